@@ -1,0 +1,70 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class AAVSOContributorsForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AAVSOContributorsForm))
+        Me.DGV = New System.Windows.Forms.DataGridView()
+        Me.TotalNbrObs_Lbl = New System.Windows.Forms.Label()
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'DGV
+        '
+        Me.DGV.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DGV.Location = New System.Drawing.Point(0, 29)
+        Me.DGV.Name = "DGV"
+        Me.DGV.RowHeadersWidth = 62
+        Me.DGV.Size = New System.Drawing.Size(522, 395)
+        Me.DGV.TabIndex = 0
+        '
+        'TotalNbrObs_Lbl
+        '
+        Me.TotalNbrObs_Lbl.AutoSize = True
+        Me.TotalNbrObs_Lbl.Location = New System.Drawing.Point(135, 6)
+        Me.TotalNbrObs_Lbl.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
+        Me.TotalNbrObs_Lbl.Name = "TotalNbrObs_Lbl"
+        Me.TotalNbrObs_Lbl.Size = New System.Drawing.Size(115, 13)
+        Me.TotalNbrObs_Lbl.TabIndex = 1
+        Me.TotalNbrObs_Lbl.Text = "Total Observations:"
+        '
+        'AAVSOContributorsForm
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(525, 636)
+        Me.Controls.Add(Me.TotalNbrObs_Lbl)
+        Me.Controls.Add(Me.DGV)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "AAVSOContributorsForm"
+        Me.Text = "AAVSO Contributors"
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents DGV As System.Windows.Forms.DataGridView
+    Friend WithEvents TotalNbrObs_Lbl As System.Windows.Forms.Label
+End Class

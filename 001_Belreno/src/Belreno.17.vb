@@ -1,0 +1,236 @@
+Imports System.Globalization
+Imports System.Threading
+
+Partial Public Class Belreno
+    Inherits Form
+
+    Private yrw As System.ComponentModel.IContainer
+
+#Region " General file open handling "
+
+    ''' <summary>
+    ''' Codes outside 1 to 13 fall through and return the enum's default value.
+    ''' </summary>
+    Private Function FileTypeFromCode(Code As Short) As BelrenoFileType
+
+        Select Case Code
+            Case 1 : Return BelrenoFileType.cBelreno3File
+            Case 2 : Return BelrenoFileType.cLPAAVSOFile
+            Case 3 : Return BelrenoFileType.cLPCBAFile
+            Case 4 : Return BelrenoFileType.cBelreno2File
+            Case 5 : Return BelrenoFileType.cASAS
+            Case 6 : Return BelrenoFileType.cASASSN
+            Case 7 : Return BelrenoFileType.cAAVSOeff
+            Case 8 : Return BelrenoFileType.cAAVSOaid
+            Case 9 : Return BelrenoFileType.cAIP4Win2
+            Case 10 : Return BelrenoFileType.cDASCH
+            Case 11 : Return BelrenoFileType.cALCDEF
+            Case 12 : Return BelrenoFileType.cTxt
+            Case 13 : Return BelrenoFileType.cUnknown
+        End Select
+    End Function
+
+    Public Function zia(File As String, Optional FileTypeHint As BelrenoFileType = BelrenoFileType.cUnknown) As BelrenoFileType
+        Try
+            Dim IsCorrect As Boolean = False
+            Select Case FileTypeHint
+                Case BelrenoFileType.cBelreno3File : IsCorrect = zpq(File)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : IsCorrect = agyt(File)
+                Case BelrenoFileType.cLPCBAFile : IsCorrect = agzd(File)
+                Case BelrenoFileType.cBelreno2File : IsCorrect = ahom(File)
+                Case BelrenoFileType.cASAS : IsCorrect = agwj(File)
+                Case BelrenoFileType.cASASSN : IsCorrect = ahdt(File)
+                Case BelrenoFileType.cAAVSOaid : IsCorrect = ahec(File)
+                Case BelrenoFileType.cAIP4Win2 : IsCorrect = ahnc(File)
+                Case BelrenoFileType.cDASCH : IsCorrect = ahef(File)
+                Case BelrenoFileType.cALCDEF : IsCorrect = ahbd(File)
+                ' cTxt is never confirmed here and never returned by probing.
+                Case BelrenoFileType.cTxt : IsCorrect = False
+                Case Else : IsCorrect = False
+            End Select
+            ' A confirmed hint skips detection. For cAAVSOeff this keeps the hint, whereas the
+            ' probe below reports the same file as cLPAAVSOFile.
+            If IsCorrect = True Then Return FileTypeHint
+            zqx(True)
+            ' The probes run in a fixed order and the first match wins, so reordering them changes
+            ' how a file that fits several formats is classified.
+            If zpq(File) Then Return BelrenoFileType.cBelreno3File
+            If agyt(File) Then Return BelrenoFileType.cLPAAVSOFile
+            If agzd(File) Then Return BelrenoFileType.cLPCBAFile
+            If ahom(File) Then Return BelrenoFileType.cBelreno2File
+            If agwj(File) Then Return BelrenoFileType.cASAS
+            If ahdt(File) Then Return BelrenoFileType.cASASSN
+            If ahec(File) Then Return BelrenoFileType.cAAVSOaid
+            If ahnc(File) Then Return BelrenoFileType.cAIP4Win2
+            If ahef(File) Then Return BelrenoFileType.cDASCH
+            If ahbd(File) Then Return BelrenoFileType.cALCDEF
+            zqx(False)
+            Return BelrenoFileType.cUnknown
+
+        Catch ex As Exception
+            ' Any probe failure counts as an unknown format, so the caller shows the
+            ' unknown-format message.
+            Return BelrenoFileType.cUnknown
+        End Try
+    End Function
+
+    Private Sub OpenLayoutFile(FileName As String, FileTypeCode As Short)
+        Try
+            If Not FileIO.FileSystem.FileExists(FileName) Then
+                MsgBox(d.nic, MsgBoxStyle.Critical, d.nie)
+                Exit Sub
+            End If
+            zqx(True)
+            ' This is stored before the format is known, so it is set even when the file later
+            ' turns out to be unknown.
+            PM.MainLevel.LatestBelrenoLayoutFile = FileName
+            Select Case zia(FileName, CType(FileTypeCode, BelrenoFileType))
+                Case BelrenoFileType.cBelreno3File : OpenBelreno3File(FileName)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : agza(FileName)
+                Case BelrenoFileType.cLPCBAFile : agzp(FileName)
+                Case BelrenoFileType.cBelreno2File : ahon(FileName)
+                Case BelrenoFileType.cASAS : agws(FileName, Nothing)
+                Case BelrenoFileType.cASASSN : ahea(FileName)
+                Case BelrenoFileType.cAAVSOaid : ahee(FileName)
+                Case BelrenoFileType.cAIP4Win2 : ahne(FileName)
+                Case BelrenoFileType.cDASCH : ahej(FileName)
+                Case BelrenoFileType.cALCDEF : ahbk(FileName, Nothing)
+                ' Exiting here means zhy is never called for an unreadable file.
+                Case BelrenoFileType.cUnknown
+                    MsgBox(d.nig, , d.nii)
+                    zqx(False)
+                    Exit Sub
+            End Select
+
+            zhy(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
+            zqx(False)
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+#End Region
+
+#Region " Belreno file version 3"
+
+    Private Sub OpenBelreno3File(FileName As String)
+        Try
+            zqx(True)
+            If zpr(FileName) Then
+                ReadBelreno3File(zpl(FileName))
+                zpm(FileName)
+            Else
+                ReadBelreno3File(FileName)
+            End If
+            zqx(False)
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub ReadBelreno3File(FileName As String)
+        Try
+            LayoutFileReader.ahas(FileName)
+            LayoutFileReader.ahau(d.nik)
+
+            ' This replaces the culture of the whole thread and nothing here restores it. Every
+            ' later CShort and CDbl on this thread, including the version check below, parses with
+            ' it.
+            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(d.nim)
+            ReadObsWindows()
+            LayoutFileReader.ahat()
+
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub ReadObsWindows()
+        Try
+            zqx(True)
+            LayoutFileReader.ahau(d.nio)
+            BelrenoFile_CreatedWithVersion = LayoutFileReader.ahax(d.niq)
+
+            Dim ObsWin As ObsWindow
+            ' The count is parsed as a Short before being widened. A value above 32767 throws and
+            ' ends the loading, and a value of 0 creates no windows.
+            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ahax(d.nis))
+            ' Window sections are numbered from 1, and their names are the prefix followed by this
+            ' index.
+            For ObsNbr As Integer = 1 To NbrObsWindows
+                zqx(True)
+                LayoutFileReader.ahau(d.niu & CStr(ObsNbr))
+                ObsWin = zai(True, False)
+                zqx(True)
+                ObsWin.agbq()
+                zqx(True)
+                Dim ObsForm As ObsWindowForm = ObsWin.ObsWinForm
+                If ObsWin.afxk() Then
+                    ObsForm.Text &= ObsWin.afxl()
+                End If
+                ObsForm.acrr()
+                ObsForm.acru(False)
+                zqx(True)
+                ObsForm.Left = ObsForm.ObsWinFormLeft
+
+                ' reopen Display panel (previously open) with Display panel position restored
+                If ObsForm.AAVSOBandsFormVisible AndAlso ObsWin.IsAAVSOLightCurve = True Then
+                    ObsForm.AAVSOBandsForm.zsp()
+                    ObsForm.AAVSOBandsForm.Left = ObsForm.AAVSOBandsForm_DeferredLeft
+                    ObsForm.AAVSOBandsForm.Top = ObsForm.AAVSOBandsForm_DeferredTop
+                End If
+                If ObsWin.IsAAVSOLightCurve = True AndAlso Not ObsForm.AAVSOSkipContributorsFormCreationUponOpenLayout Then
+                    ObsForm.AAVSOContributorsForm.Form_Show(ObsForm, True)
+                    ObsForm.AAVSOContributorsForm.Top = ObsForm.AAVSOContributorsForm_DeferredTop
+                    ObsForm.AAVSOContributorsForm.SetCheckBoxValues(ObsForm.AAVSOContributorsForm_DeferredShowCheckBoxes, False)
+                    ObsForm.AAVSOContributorsForm.SetCheckBoxValues(ObsForm.AAVSOContributorsForm_DeferredHighlightCheckBoxes, True)
+                    ObsForm.AAVSOContributorsForm.Form_Update()
+                    ObsForm.AAVSOContributorsForm.TotalNbrVisibleObs = ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs
+                    ObsForm.AAVSOContributorsForm.TotalNbrObs_Lbl.Text = d.niw & CStr(ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs)
+                End If
+                'reclose Contributors form (if needed)
+                If ObsWin.IsAAVSOLightCurve = True Then
+                    ' The Contributors form has already been shown and filled, and it is closed
+                    ' only afterwards. Its Top is always set, but its Left is set only when it
+                    ' stays open.
+                    If ObsForm.AAVSOSkipContributorsFormCreationUponOpenLayout = False Then
+                        If Not ObsForm.AAVSOContributorsForm_DeferredVisible Then
+                            ObsForm.AAVSOContributorsForm.Close()
+                        Else
+                            ObsForm.AAVSOContributorsForm.Left = ObsForm.AAVSOContributorsForm_DeferredLeft
+                        End If
+                    End If
+                End If
+                If ObsForm.StickyNoteFormVisible Then
+                    ObsForm.StickyNoteForm = New StickyNote
+                    ObsForm.StickyNoteForm.aezh(ObsForm)
+                    ObsForm.StickyNoteForm.Show()
+                End If
+                ' OrElse keeps CDbl away from an empty version string. CDbl parses with the
+                ' culture set before this loop, so "3.0003" must match that culture's decimal
+                ' separator.
+                If BelrenoFile_CreatedWithVersion.Length = 0 OrElse CDbl(BelrenoFile_CreatedWithVersion) < 3.0003 Then ObsForm.acqo() ' set scaling of the Y error bars (from Min to Max) for all graphs in layout file
+                ' Pending window messages are handled before the next window is built, so event
+                ' handlers can run in the middle of loading.
+                Application.DoEvents()
+            Next ObsNbr
+            zqx(False)
+        Catch ex1 As Exception
+            ' The remaining windows are skipped, but windows created before the failure stay open.
+            zqx(False)
+            zqv(ex1, False)
+        End Try
+    End Sub
+
+#End Region
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        Try
+            If disposing AndAlso yrw IsNot Nothing Then yrw.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class

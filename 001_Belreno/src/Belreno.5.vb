@@ -1,0 +1,14 @@
+Partial Public Class Belreno
+
+    ''' <summary>
+    ''' Saving errors are swallowed by this handler.
+    ''' </summary>
+    Private Sub CurrentWindowSaveToolStripButton_Click(sender As Object, e As EventArgs) Handles SaveToolStripButton.Click
+        Try
+            DoSaveObservationWindowToFile()
+            Exit Sub
+        Catch ex As Exception
+        End Try
+    End Sub
+
+End Class

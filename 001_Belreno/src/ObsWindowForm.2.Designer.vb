@@ -1,0 +1,53 @@
+Partial Class ObsWindowForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents AddObservationSetToolStripButton As ToolStripButton
+    Friend WithEvents AddMultipleObservationSetsToolStripButton As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents FullViewToolStripButton As ToolStripButton
+    Friend WithEvents LeftMarginCursorToolStripButton As ToolStripButton
+    Friend WithEvents RightMarginCursorToolStripButton As ToolStripButton
+    Friend WithEvents ExtremumToolStripButton As ToolStripButton
+    Friend WithEvents LightCurveWorkBenchToolStripButton As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents PeriodToolStripButton As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ZoomOnFirstObsSetToolStripButton As ToolStripButton
+    Friend WithEvents ZoomOnPreviousObsSetToolStripButton As ToolStripButton
+    Friend WithEvents ZoomOnActiveObsSetToolStripButton As ToolStripButton
+    Friend WithEvents ZoomOnNextObsSetToolStripButton As ToolStripButton
+    Friend WithEvents ZoomOnLastObsSetToolStripButton As ToolStripButton
+    Friend WithEvents ObsSetPropertiesToolStripButton As ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents InfoToolStripButton As ToolStripButton
+    Friend WithEvents TextualViewToolStripButton As ToolStripButton
+    Friend WithEvents ObsWinPropertiesToolStripButton As ToolStripButton
+    Friend WithEvents NotePadToolStripButton As ToolStripButton
+    Friend WithEvents HelpToolStripButton As ToolStripButton
+    Friend WithEvents Chart2 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents MouseLabel As Label
+    Friend WithEvents TitleLabel As Label
+    Friend WithEvents XAxisTitleLabel As Label
+    Friend WithEvents ScrollLeft_Btn As Button
+    Friend WithEvents ScrollRight_Btn As Button
+    Friend WithEvents ScrollUp_Btn As Button
+    Friend WithEvents ScrollDown_Btn As Button
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents CopyToClipboardToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AddInternetLC_TSDDButton As ToolStripDropDownButton
+    Friend WithEvents AAVSO_TSMI As ToolStripMenuItem
+    Friend WithEvents ASAS3LightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanSTARRSLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NSVSLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ZTFLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CatalinaCSDR2LightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Kepler1LightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SuperWASPLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents GaiaLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HipparcosLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Kepler2LightCurveToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents SkyMapperLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TESSLightCurveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ASASSNLightCurveToolStripMenuItem As ToolStripMenuItem
+End Class

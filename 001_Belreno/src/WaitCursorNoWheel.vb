@@ -1,0 +1,25 @@
+Public Class WaitCursorNoWheel
+
+    Public ParentObsWin As ObsWindow
+
+    Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        Me.StartPosition = FormStartPosition.Manual
+        ' The top-left corner goes to the primary screen's far corner, so the form opens out of
+        ' view.
+        Dim tmpPoint As New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+        Me.Location = tmpPoint
+
+        Me.MdiParent = Belreno
+        Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+
+    End Sub
+
+    Private Sub WaitCursorNoWheel_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
+
+        ' With no border style, this black outline is the form's only visible frame.
+        ControlPaint.DrawBorder(e.Graphics, e.ClipRectangle, Color.Black, ButtonBorderStyle.Solid)
+
+    End Sub
+
+End Class
