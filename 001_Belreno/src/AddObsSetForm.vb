@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Globalization
 Imports System.IO
-Imports LineStyleComboBoxCSharp
+Imports LSComboBoxCSharp
 
 ''' <summary>AddObsSetForm: Add a new observation set
 ''' </summary>

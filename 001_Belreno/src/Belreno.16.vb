@@ -4,7 +4,7 @@ Imports System.IO
 Imports Newtonsoft.Json
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.ToolBar
-Imports LineStyleComboBoxCSharp
+Imports LSComboBoxCSharp
 Imports System.Drawing.Drawing2D
 Imports System.Management
 Imports System.Data.SqlTypes

@@ -1758,14 +1758,14 @@ Module File_Belreno2
     ''' become 96 pixels.
     ''' </summary>
     Private Function ObsWin_ConvertTwipsToPixelsX(ByVal Twips As Integer) As Integer
-        Return CInt(Twips / Microsoft.VisualBasic.Compatibility.VB6.Support.TwipsPerPixelX)
+        Return CInt(Twips / (1440 / Graphics.FromHwnd(IntPtr.Zero).DpiX))
     End Function
 
     ''' <summary>
     ''' The same conversion vertically, using the pixel height in twips.
     ''' </summary>
     Private Function ObsWin_ConvertTwipsToPixelsY(ByVal Twips As Integer) As Integer
-        Return CInt(Twips / Microsoft.VisualBasic.Compatibility.VB6.Support.TwipsPerPixelY)
+        Return CInt(Twips / (1440 / Graphics.FromHwnd(IntPtr.Zero).DpiY))
     End Function
 
 End Module
