@@ -238,7 +238,7 @@ Public Class FalcWBForm
             Base.SetMousePointer(True)
 
             ' Perform the FALC analysis
-            iPeriodFalc.Initialize(iParentObsWinForm)
+            iPeriodFalc.SetParentObsWinForm(iParentObsWinForm)
 
             Dim mStart = Belreno.PM.FALCWB.MinPeriod
             ' Periods are in hours. For example, MinPeriod 1, Steps 300 and Increment 0.001 give
@@ -248,7 +248,7 @@ Public Class FalcWBForm
 
             ' The range is passed in days, hence the division by 24. Order is passed as an
             ' absolute value because Automatic mode stores it negative.
-            iPeriodFalc.ExecuteAction(Base.PMethod.cFALCAnalysis, mStart / 24.0#, mEnd / 24.0#, Belreno.PM.FALCWB.Steps, "Searching order", "Evaluating frequency", Math.Abs(Belreno.PM.FALCWB.Order), 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
+            iPeriodFalc.PeriodLomb(Base.PMethod.cFALCAnalysis, mStart / 24.0#, mEnd / 24.0#, Belreno.PM.FALCWB.Steps, "Searching order", "Evaluating frequency", Math.Abs(Belreno.PM.FALCWB.Order), 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
 
             ' The parent keeps the range in hours, while ExecuteAction received it in days.
             iPeriodFalc.ParentPerWin.RangeStart = mStart
@@ -299,7 +299,7 @@ Public Class FalcWBForm
 
 
             ' Perform the FALC analysis
-            iPeriodFalc.Initialize(iParentObsWinForm)
+            iPeriodFalc.SetParentObsWinForm(iParentObsWinForm)
             mStartPer = Belreno.PM.FALCWB.MinPeriod
             ' This is a one-step range of width |Increment|. Harmonic mode stores Increment
             ' negative, hence the Abs.
@@ -314,7 +314,7 @@ Public Class FalcWBForm
             mHighOrderLimit = Belreno.PM.FALCWB.Order + Belreno.PM.FALCWB.Steps - 1
 
             For i = mLowOrderLimit To mHighOrderLimit
-                iPeriodFalc.ExecuteAction(Base.PMethod.cFALCAnalysis, mStartPer / 24.0#, mEndPer / 24.0#, 1, "Searching order", "Evaluating frequency", i, 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
+                iPeriodFalc.PeriodLomb(Base.PMethod.cFALCAnalysis, mStartPer / 24.0#, mEndPer / 24.0#, 1, "Searching order", "Evaluating frequency", i, 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
 
                 ' If no evaluated period matches MinPeriod, the three values keep what they held
                 ' before. On the first pass that is 0.
@@ -374,7 +374,7 @@ Public Class FalcWBForm
             Base.SetMousePointer(True)
 
             ' Perform the FALC analysis
-            iPeriodFalc.Initialize(iParentObsWinForm)
+            iPeriodFalc.SetParentObsWinForm(iParentObsWinForm)
             iPeriodFalc.FalcWorkbenchAutomatic = True
 
 
@@ -384,7 +384,7 @@ Public Class FalcWBForm
 
             mEnd = iPeriodFalc.FindMaxPeriod(mStart, Belreno.PM.FALCWB.Increment, Belreno.PM.FALCWB.Steps)
 
-            iPeriodFalc.ExecuteAction(Base.PMethod.cFALCAnalysis, mStart / 24.0#, mEnd / 24.0#, Belreno.PM.FALCWB.Steps, "Searching order", "Evaluating frequency", Math.Abs(Belreno.PM.FALCWB.Order), 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
+            iPeriodFalc.PeriodLomb(Base.PMethod.cFALCAnalysis, mStart / 24.0#, mEnd / 24.0#, Belreno.PM.FALCWB.Steps, "Searching order", "Evaluating frequency", Math.Abs(Belreno.PM.FALCWB.Order), 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
 
             iPeriodFalc.ParentPerWin.RangeStart = mStart
             iPeriodFalc.ParentPerWin.RangeEnd = mEnd

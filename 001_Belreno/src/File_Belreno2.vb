@@ -1260,92 +1260,92 @@ Module File_Belreno2
         Select Case Method
             Case Base.PMethod.cLombAnalysis
                 Dim LombScargle As New Period_LombScargle
-                LombScargle.SetObsWinForm(mObsWin.ObsWinForm)
+                LombScargle.SetParentObsWinForm(mObsWin.ObsWinForm)
                 LombScargle.ParentPerWin = mPerWin
                 LombScargle.PrepareObservations()
             Case Base.PMethod.CLombGLSAnalysis
                 Dim LombScargleGLS As New Period_LombScargleGLS
-                LombScargleGLS.SetObsWinForm(mObsWin.ObsWinForm)
+                LombScargleGLS.SetParentObsWinForm(mObsWin.ObsWinForm)
                 LombScargleGLS.ParentPerWin = mPerWin
                 LombScargleGLS.PrepareObservations()
             Case Base.PMethod.cBloomfieldAnalysis
                 Dim Bloomfield As New Period_Bloomfield
-                Bloomfield.SetObsWinForm(mObsWin.ObsWinForm)
+                Bloomfield.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Bloomfield.ParentPerWin = mPerWin
                 Bloomfield.PrepareObservations()
             Case Base.PMethod.cFourierDeemingAnalysis
                 Dim Deeming As New Period_Deeming
-                Deeming.SetObsWinForm(mObsWin.ObsWinForm)
+                Deeming.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Deeming.ParentPerWin = mPerWin
                 Deeming.PrepareObservations()
             Case Base.PMethod.cDCDFTAnalysis
                 Dim DCDFT As New Period_DCDFT
-                DCDFT.SetObsWinForm(mObsWin.ObsWinForm)
+                DCDFT.SetParentObsWinForm(mObsWin.ObsWinForm)
                 DCDFT.ParentPerWin = mPerWin
                 DCDFT.PrepareObservations()
             Case Base.PMethod.cCleanestAnalysis
                 Dim CLEANest As New Period_CLEANest
-                CLEANest.SetObsWinForm(mObsWin.ObsWinForm)
+                CLEANest.SetParentObsWinForm(mObsWin.ObsWinForm)
                 CLEANest.ParentPerWin = mPerWin
                 CLEANest.PrepareObservations()
             Case Base.PMethod.cFALCAnalysis
                 Dim FALC As New Period_FALC
-                FALC.SetObsWinForm(mObsWin.ObsWinForm)
+                FALC.SetParentObsWinForm(mObsWin.ObsWinForm)
                 FALC.ParentPerWin = mPerWin
                 FALC.PrepareObservations()
             Case Base.PMethod.cWWZAnalysis
                 Dim WWZ As New Period_WWZ
-                WWZ.SetObsWinForm(mObsWin.ObsWinForm)
+                WWZ.SetParentObsWinForm(mObsWin.ObsWinForm)
                 WWZ.ParentPerWin = mPerWin
                 WWZ.PrepareObservations()
             Case Base.PMethod.cANOVAAnalysis
                 Dim Anova As New Period_Anova
-                Anova.SetObsWinForm(mObsWin.ObsWinForm)
+                Anova.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Anova.ParentPerWin = mPerWin
                 Anova.PrepareObservations()
             Case Base.PMethod.cJurkewichAnalysis
                 Dim Jurkewich As New Period_Jurkewich
-                Jurkewich.SetObsWinForm(mObsWin.ObsWinForm)
+                Jurkewich.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Jurkewich.ParentPerWin = mPerWin
                 Jurkewich.PrepareObservations()
             Case Base.PMethod.cDworetskyAnalysis
                 Dim Dworetsky As New Period_Dworetsky
-                Dworetsky.SetObsWinForm(mObsWin.ObsWinForm)
+                Dworetsky.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Dworetsky.ParentPerWin = mPerWin
                 Dworetsky.PrepareObservations()
             Case Base.PMethod.cRensonAnalysis
                 Dim Renson As New Period_Renson
-                Renson.SetObsWinForm(mObsWin.ObsWinForm)
+                Renson.SetParentObsWinForm(mObsWin.ObsWinForm)
                 Renson.ParentPerWin = mPerWin
                 Renson.PrepareObservations()
             Case Base.PMethod.cPDMAnalysis
                 Dim PDM As New Period_PDM
-                PDM.SetObsWinForm(mObsWin.ObsWinForm)
+                PDM.SetParentObsWinForm(mObsWin.ObsWinForm)
                 PDM.ParentPerWin = mPerWin
                 PDM.PrepareObservations()
             Case Base.PMethod.cLaflerKinmanAnalysis
                 Dim LaflerKinman As New Period_LaflerKinman
-                LaflerKinman.SetObsWinForm(mObsWin.ObsWinForm)
+                LaflerKinman.SetParentObsWinForm(mObsWin.ObsWinForm)
                 LaflerKinman.ParentPerWin = mPerWin
                 LaflerKinman.PrepareObservations()
             Case Base.PMethod.cAoVAnalysis
                 Dim AoV As New Period_AoV
-                AoV.SetObsWinForm(mObsWin.ObsWinForm)
+                AoV.SetParentObsWinForm(mObsWin.ObsWinForm)
                 AoV.ParentPerWin = mPerWin
                 AoV.PrepareObservations()
             Case Base.PMethod.cEEBLSAnalysis
                 Dim EEBLS As New Period_EEBLS
-                EEBLS.SetObsWinForm(mObsWin.ObsWinForm)
+                EEBLS.SetParentObsWinForm(mObsWin.ObsWinForm)
                 EEBLS.ParentPerWin = mPerWin
                 EEBLS.PrepareObservations()
             Case Base.PMethod.cAoVTrAnalysis
                 Dim AoVTransit As New Period_AoVTransit
-                AoVTransit.SetObsWinForm(mObsWin.ObsWinForm)
+                AoVTransit.SetParentObsWinForm(mObsWin.ObsWinForm)
                 AoVTransit.ParentPerWin = mPerWin
                 AoVTransit.PrepareObservations()
             Case Base.PMethod.cSpectralWindowAnalysis
                 Dim SpectralWindow As New Period_SpectralWindow
-                SpectralWindow.SetObsWinForm(mObsWin.ObsWinForm)
+                SpectralWindow.SetParentObsWinForm(mObsWin.ObsWinForm)
                 SpectralWindow.ParentPerWin = mPerWin
                 SpectralWindow.PrepareObservations()
         End Select

@@ -174,7 +174,7 @@ End Class
 
 Public Class Period_LombScargle
     Inherits Period_Base
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val1 As Double
         Static norm_val2 As Double
         Static f_best As Double
@@ -233,7 +233,7 @@ Public Class Period_LombScargleGLS
     Private sum_weigh_YY As Double
     Private i_dummy As Long = 0
 
-    Public Overrides Sub initial_theta(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
+    Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
         Try
             ReDim weight_array(CInt(BigN))
             ReDim difference_array(CInt(BigN))
@@ -276,7 +276,7 @@ Public Class Period_LombScargleGLS
 
     End Sub
 
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val As Double
         Static norm_val1 As Double
         Static f_best As Double
@@ -326,7 +326,7 @@ Public Class Period_LombScargleGLS
     ''' <summary>
     ''' Runs after the scan and stores the power levels for 10%, 5% and 1% false-alarm probability.
     ''' </summary>
-    Public Overrides Sub ending()
+    Public Overrides Sub Overriden()
         ParentPerWin.GLS_FAP10 = FAP(0.1)
         ParentPerWin.GLS_FAP5 = FAP(0.05)
         ParentPerWin.GLS_FAP1 = FAP(0.01)
@@ -355,7 +355,7 @@ End Class
 
 Public Class Period_Bloomfield
     Inherits Period_Base
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val As Double
         Static norm_val1 As Double
         Static f_best As Double
@@ -417,7 +417,7 @@ End Class
 
 Public Class Period_Deeming
     Inherits Period_Base
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val1 As Double
         Static norm_val2 As Double
         Static f_best As Double
@@ -467,7 +467,7 @@ Public Class Period_Anova
     Private wksp1 As cComplex.pComplex()
     Private wksp2 As cComplex.pComplex()
 
-    Public Overrides Sub initial_theta(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
+    Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
         Try
             npoints = Nh
             m = npoints * 2
@@ -496,7 +496,7 @@ Public Class Period_Anova
         End Try
     End Sub
 
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val As Double
         Static norm_val1 As Double
         Static f_best As Double
@@ -586,7 +586,7 @@ End Class
 
 Public Class Period_Jurkewich
     Inherits Period_Base
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val1 As Double
         Static norm_val2 As Double
         Static f_best As Double
@@ -642,7 +642,7 @@ End Class
 
 Public Class Period_Dworetsky
     Inherits Period_Base
-    Public Overrides Function Theta(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static norm_val1 As Double
         Static norm_val2 As Double
         Static f_best As Double

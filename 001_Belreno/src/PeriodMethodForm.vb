@@ -464,14 +464,14 @@ Public Class PeriodMethodForm
 
                     Dim LSPeriod As New Period_LombScargle
 
-                    LSPeriod.SetParentForm(LObsWinForm)
+                    LSPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' In the calls below, RunAnalysis takes three integer slots and two double
                     ' slots after the unit. The integers carry harmonics or time divisions, then
                     ' Nb, then Nc. The doubles default to 0.01 and 0.05 and are replaced per
                     ' method by the decay value, the Renson value, the Rayleigh harmonics or the
                     ' EEBLS fractions.
-                    LSPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    LSPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     ' The run used the day-based range, while the window keeps the text as entered
                     ' in the selected base and unit. These lines rely on RunAnalysis having set
@@ -484,9 +484,9 @@ Public Class PeriodMethodForm
 
                     Dim LSPeriodGLS As New Period_LombScargleGLS
 
-                    LSPeriodGLS.SetParentForm(LObsWinForm)
+                    LSPeriodGLS.SetParentObsWinForm(LObsWinForm)
 
-                    LSPeriodGLS.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    LSPeriodGLS.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     LSPeriodGLS.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     LSPeriodGLS.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -496,9 +496,9 @@ Public Class PeriodMethodForm
 
                     Dim BGLSPeriod As New Period_BGLS
 
-                    BGLSPeriod.SetParentForm(LObsWinForm)
+                    BGLSPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    BGLSPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    BGLSPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     BGLSPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     BGLSPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -508,9 +508,9 @@ Public Class PeriodMethodForm
 
                     Dim BloomfieldPeriodGLS As New Period_Bloomfield
 
-                    BloomfieldPeriodGLS.SetParentForm(LObsWinForm)
+                    BloomfieldPeriodGLS.SetParentObsWinForm(LObsWinForm)
 
-                    BloomfieldPeriodGLS.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    BloomfieldPeriodGLS.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     BloomfieldPeriodGLS.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     BloomfieldPeriodGLS.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -520,9 +520,9 @@ Public Class PeriodMethodForm
 
                     Dim DFTPeriodGLS As New Period_Deeming
 
-                    DFTPeriodGLS.SetParentForm(LObsWinForm)
+                    DFTPeriodGLS.SetParentObsWinForm(LObsWinForm)
 
-                    DFTPeriodGLS.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    DFTPeriodGLS.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     DFTPeriodGLS.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     DFTPeriodGLS.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -532,9 +532,9 @@ Public Class PeriodMethodForm
 
                     Dim DeemingPeriodGLS As New Period_DCDFT
 
-                    DeemingPeriodGLS.SetParentForm(LObsWinForm)
+                    DeemingPeriodGLS.SetParentObsWinForm(LObsWinForm)
 
-                    DeemingPeriodGLS.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    DeemingPeriodGLS.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     DeemingPeriodGLS.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     DeemingPeriodGLS.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -544,9 +544,9 @@ Public Class PeriodMethodForm
 
                     Dim CleanestPeriod As New Period_CLEANest
 
-                    CleanestPeriod.SetParentForm(LObsWinForm)
+                    CleanestPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    CleanestPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    CleanestPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     CleanestPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     CleanestPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -558,9 +558,9 @@ Public Class PeriodMethodForm
 
                     Dim EASolverPeriod As New Period_EASolver
 
-                    EASolverPeriod.SetParentForm(LObsWinForm)
+                    EASolverPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    EASolverPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    EASolverPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     EASolverPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     EASolverPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -572,11 +572,11 @@ Public Class PeriodMethodForm
 
                     Dim FALCPeriod As New Period_FALC
 
-                    FALCPeriod.SetParentForm(LObsWinForm)
+                    FALCPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' The integer slot gets the harmonics; Decay_TB here holds the FALC
                     ' observational magnitude error.
-                    FALCPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(NbrHarmonics_TB.Text), 0, 0, CDbl(Decay_TB.Text), 0.05)
+                    FALCPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(NbrHarmonics_TB.Text), 0, 0, CDbl(Decay_TB.Text), 0.05)
 
                     FALCPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     FALCPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -586,11 +586,11 @@ Public Class PeriodMethodForm
 
                     Dim WWZPeriod As New Period_WWZ
 
-                    WWZPeriod.SetParentForm(LObsWinForm)
+                    WWZPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' WWZ passes its time divisions in the integer slot that FALC and ANOVA use
                     ' for harmonics.
-                    WWZPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(TimeDivisions_TB.Text), 0, 0, CDbl(Decay_TB.Text), 0.05)
+                    WWZPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(TimeDivisions_TB.Text), 0, 0, CDbl(Decay_TB.Text), 0.05)
 
                     WWZPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     WWZPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -600,9 +600,9 @@ Public Class PeriodMethodForm
 
                     Dim AnovaPeriod As New Period_Anova
 
-                    AnovaPeriod.SetParentForm(LObsWinForm)
+                    AnovaPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    AnovaPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(NbrHarmonics_TB.Text), 0, 0, 0.01, 0.05)
+                    AnovaPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, CInt(NbrHarmonics_TB.Text), 0, 0, 0.01, 0.05)
 
                     AnovaPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     AnovaPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -612,9 +612,9 @@ Public Class PeriodMethodForm
 
                     Dim JurkewichPeriod As New Period_Jurkewich
 
-                    JurkewichPeriod.SetParentForm(LObsWinForm)
+                    JurkewichPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    JurkewichPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    JurkewichPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     JurkewichPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     JurkewichPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -624,9 +624,9 @@ Public Class PeriodMethodForm
 
                     Dim DworetskyPeriod As New Period_Dworetsky
 
-                    DworetskyPeriod.SetParentForm(LObsWinForm)
+                    DworetskyPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    DworetskyPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    DworetskyPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     DworetskyPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     DworetskyPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -636,11 +636,11 @@ Public Class PeriodMethodForm
 
                     Dim RensonPeriod As New Period_Renson
 
-                    RensonPeriod.SetParentForm(LObsWinForm)
+                    RensonPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' Renson's value goes in as a double in the slot FALC uses for its Decay_TB
                     ' value, not as an integer.
-                    RensonPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, CDbl(NbrHarmonics_TB.Text), 0.05)
+                    RensonPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, CDbl(NbrHarmonics_TB.Text), 0.05)
 
                     RensonPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     RensonPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -650,9 +650,9 @@ Public Class PeriodMethodForm
 
                     Dim PDMPeriod As New Period_PDM
 
-                    PDMPeriod.SetParentForm(LObsWinForm)
+                    PDMPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    PDMPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
+                    PDMPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
 
                     PDMPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     PDMPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -662,9 +662,9 @@ Public Class PeriodMethodForm
 
                     Dim CEPeriod As New Period_ConditionalEntropy
 
-                    CEPeriod.SetParentForm(LObsWinForm)
+                    CEPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    CEPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
+                    CEPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
 
                     CEPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     CEPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -674,9 +674,9 @@ Public Class PeriodMethodForm
 
                     Dim LaflerPeriod As New Period_LaflerKinman
 
-                    LaflerPeriod.SetParentForm(LObsWinForm)
+                    LaflerPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    LaflerPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    LaflerPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     LaflerPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     LaflerPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -686,9 +686,9 @@ Public Class PeriodMethodForm
 
                     Dim AoVPeriod As New Period_AoV
 
-                    AoVPeriod.SetParentForm(LObsWinForm)
+                    AoVPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    AoVPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
+                    AoVPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
 
                     AoVPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     AoVPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -698,10 +698,10 @@ Public Class PeriodMethodForm
 
                     Dim EEPeriod As New Period_EEBLS
 
-                    EEPeriod.SetParentForm(LObsWinForm)
+                    EEPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' The Nc slot is 0; MinFrac and MaxFrac take the two double slots.
-                    EEPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), 0, CDbl(MinFrac_TB.Text), CDbl(MaxFrac_TB.Text))
+                    EEPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), 0, CDbl(MinFrac_TB.Text), CDbl(MaxFrac_TB.Text))
 
                     EEPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     EEPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -711,9 +711,9 @@ Public Class PeriodMethodForm
 
                     Dim AoVTrPeriod As New Period_AoVTransit
 
-                    AoVTrPeriod.SetParentForm(LObsWinForm)
+                    AoVTrPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    AoVTrPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
+                    AoVTrPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
 
                     AoVTrPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     AoVTrPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -723,11 +723,11 @@ Public Class PeriodMethodForm
 
                     Dim RayleighPeriod As New Period_ModifiedRayleigh
 
-                    RayleighPeriod.SetParentForm(LObsWinForm)
+                    RayleighPeriod.SetParentObsWinForm(LObsWinForm)
 
                     ' The Rayleigh harmonics go in as a double in the tenth slot, not in the
                     ' integer slot ANOVA uses.
-                    RayleighPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, CDbl(NbrHarmonics_TB.Text), 0.05)
+                    RayleighPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, CDbl(NbrHarmonics_TB.Text), 0.05)
 
                     RayleighPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     RayleighPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -742,9 +742,9 @@ Public Class PeriodMethodForm
                     ' only when the stored selector names it.
                     Dim ZPeriod As New Period_ModifiedZ
 
-                    ZPeriod.SetParentForm(LObsWinForm)
+                    ZPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    ZPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
+                    ZPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, CInt(Nb_TB.Text), CInt(Nc_TB.Text), 0.01, 0.05)
 
                     ZPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     ZPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)
@@ -754,9 +754,9 @@ Public Class PeriodMethodForm
 
                     Dim SWPeriod As New Period_SpectralWindow
 
-                    SWPeriod.SetParentForm(LObsWinForm)
+                    SWPeriod.SetParentObsWinForm(LObsWinForm)
 
-                    SWPeriod.RunAnalysis(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
+                    SWPeriod.PeriodLomb(PerMethod, RangeStart_DaysTime, RangeEnd_DaysTime, CInt(CDbl(RangeResolution_TB.Text)), ProcBase, ProcUnit, 0, 0, 0, 0.01, 0.05)
 
                     SWPeriod.ParentPerWin.PeriodStartValue = CDbl(RangeStart_TB.Text)
                     SWPeriod.ParentPerWin.PeriodEndValue = CDbl(RangeEnd_TB.Text)

@@ -20,7 +20,7 @@ Public Class Period_AoV
     Dim ssq1 As Double
     Const MinPointsPerBin As Integer = 5
 
-    Public Overrides Function Analysis(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static bestaov1 As Double
         Static bestaov2 As Double
         Static bestfreq1 As Double
@@ -201,7 +201,7 @@ Public Class Period_AoV
         End Try
 
     End Function
-    Public Overrides Sub BeforeAnalysis(firstfreq As Double, lastfreq As Double, mResolution As Double)
+    Public Overrides Sub ConditionalOverride(firstfreq As Double, lastfreq As Double, mResolution As Double)
 
         Try
             'mBigN needs to be >=5 * TrNb
@@ -248,7 +248,7 @@ Public Class Period_AoV
         End Try
 
     End Sub
-    Public Overrides Sub AfterAnalysis()
+    Public Overrides Sub Overriden()
         BigN -= 1
     End Sub
 

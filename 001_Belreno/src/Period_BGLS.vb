@@ -15,7 +15,7 @@ Public Class Period_BGLS
     ''' <summary>
     ''' The whole spectrum is computed in this setup routine, not per frequency.
     ''' </summary>
-    Public Overrides Sub __n9cb75ca0711164084b5521d9(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal mResolution As Double)
+    Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal mResolution As Double)
         'note: no equal time spacing (etc) code here!
 
         Try
@@ -78,9 +78,9 @@ Public Class Period_BGLS
 
                 If Not BatchMode Then
 
-                    If Me.ahfg(ProgressBarForm) Then
+                    If Me.IsFormClosed(ProgressBarForm) Then
                         ParentPerWinForm = ParentPerWin.PerWinForm
-                        ProgressBarForm = Me.__n4e82c24415ba96baa034a06e(CInt(mResolution))
+                        ProgressBarForm = Me.CreateNewProgressBarForm(CInt(mResolution))
                     End If
 
 
@@ -231,7 +231,7 @@ Public Class Period_BGLS
 
     End Sub
 
-    Public Overrides Sub __n4052de4c5f6dc456337dbf50(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
+    Public Overrides Sub Conditional(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
 
         Try
 
@@ -250,7 +250,7 @@ Public Class Period_BGLS
                 previoustheta = previousY
                 previousY = ParentPerWin.Thetas(FreqCounter)
 
-                ahfl(jk, previousY, mm)
+                AddMinThetas(jk, previousY, mm)
 
                 FreqCounter += 1
                 jk = jk + mm
@@ -259,7 +259,7 @@ Public Class Period_BGLS
 
             If ParentPerWin.PeriodAnalysisCanceled = False Then
                 If Not BatchMode Then
-                    Call __nf8809f8b4fd2d090467f56cc()
+                    Call PerformEndOfThings()
                 End If
             End If
 
@@ -271,7 +271,7 @@ Public Class Period_BGLS
     End Sub
 
 
-    Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Try
 
         Catch ex As Exception
@@ -279,7 +279,7 @@ Public Class Period_BGLS
         End Try
     End Function
 
-    Public Overrides Sub __n38e81f71aea29058a1dae1f8()
+    Public Overrides Sub Overriden()
 
     End Sub
 

@@ -7,11 +7,11 @@ Public Class Period_ConditionalEntropy
 
     Private m_chisquare As Double, m_lastchisquare As Double, m_firstFreq As Double
 
-    Public Overrides Sub __n9cb75ca0711164084b5521d9(firstfreq As Double, lastfreq As Double, mResolution As Double)
+    Public Overrides Sub ConditionalOverride(firstfreq As Double, lastfreq As Double, mResolution As Double)
 
     End Sub
 
-    Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
 
         Try
             ' Extreme starting values so the first magnitude replaces both.
@@ -122,7 +122,7 @@ Public Class Period_ConditionalEntropy
         End Try
     End Function
 
-    Public Overrides Sub __n38e81f71aea29058a1dae1f8()
+    Public Overrides Sub Overriden()
 
     End Sub
 

@@ -37,7 +37,7 @@ Public Class Period_DCDFT
 
     Private beste, besteold, bestf, bestp As Double
 
-    Public Overrides Sub __n9cb75ca0711164084b5521d9(ByVal firstfreq As Double,
+    Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double,
                     ByVal lastfreq As Double, ByVal mResolution As Double)
 
         Try
@@ -57,7 +57,7 @@ Public Class Period_DCDFT
 
     End Sub
 
-    Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
 
         Try
 

@@ -14,7 +14,7 @@ Public Class Period_EASolver
     Dim Len As Long
     Dim beste, besteold, bestf As Double
 
-    Public Overrides Sub __n9cb75ca0711164084b5521d9(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
+    Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
         Try
             'code largely based on BaSPL
             ReDim times(BigN + 1)
@@ -43,7 +43,7 @@ Public Class Period_EASolver
         End Try
     End Sub
 
-    Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Try
             Dim theta As Double
             Dim BJ As Double = f
@@ -101,7 +101,7 @@ Public Class Period_EASolver
     End Function
 
 
-    Public Overrides Sub __n4052de4c5f6dc456337dbf50(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
+    Public Overrides Sub Conditional(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
         Dim thetas As Double
         Dim sd As Double
         Try
@@ -111,21 +111,21 @@ Public Class Period_EASolver
             While mdeltaFreq > 1 / (finalfreq) AndAlso Not ParentPerWin.PeriodAnalysisCanceled
 
                 previoustheta = thetas
-                thetas = __nbfa4de4976d49ff11bda8e92(mdeltaFreq)
+                thetas = Component1(mdeltaFreq)
                 If ThetaError Then
                     ProgressBarForm.adjb()
                     Exit Sub 'Exit if error
                 End If
 
-                ahfl(mdeltaFreq, thetas, sd)
+                AddMinThetas(mdeltaFreq, thetas, sd)
                 FreqCounter += 1
                 ParentPerWin.Frequencies(FreqCounter) = mdeltaFreq
                 ParentPerWin.Thetas(FreqCounter) = thetas
 
                 If Not BatchMode Then
-                    If Me.ahfg(ProgressBarForm) Then
+                    If Me.IsFormClosed(ProgressBarForm) Then
                         ParentPerWinForm = ParentPerWin.PerWinForm
-                        ProgressBarForm = Me.__n4e82c24415ba96baa034a06e(CInt(resolution))
+                        ProgressBarForm = Me.CreateNewProgressBarForm(CInt(resolution))
                     End If
 
                     If SignificanceCalcOngoing Then
@@ -143,7 +143,7 @@ Public Class Period_EASolver
 
             If ParentPerWin.PeriodAnalysisCanceled = False Then
                 If Not BatchMode Then
-                    Call __nf8809f8b4fd2d090467f56cc()
+                    Call PerformEndOfThings()
                 End If
             End If
         Catch ex As Exception

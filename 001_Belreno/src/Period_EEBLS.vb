@@ -15,7 +15,7 @@ Public Class Period_EEBLS
     Public qtran As Double
     Public depth As Double
 
-    Public Overrides Function Analysis(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static bestdefuse1 As Double
         Static bestdefuse2 As Double
         Static bestfreq1 As Double
@@ -161,7 +161,7 @@ Public Class Period_EEBLS
         End Try
     End Function
 
-    Public Overrides Sub BeforeAnalysis(firstfreq As Double, lastfreq As Double, mResolution As Double)
+    Public Overrides Sub ConditionalOverride(firstfreq As Double, lastfreq As Double, mResolution As Double)
 
         Try
             ' Example: Nb=200, MinFrac=0.01, MaxFrac=0.1 gives minbin=2 and maxbin=21.
@@ -192,10 +192,10 @@ End Class
 Public Class Period_AoVTransit
     Inherits Period_AoV
 
-    Public Overrides Function Analysis(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         ' The flag is set on every call and never cleared, so this instance always runs the
         ' transit branch.
         Transits = True
-        Return MyBase.Analysis(f)
+        Return MyBase.Component1(f)
     End Function
 End Class

@@ -40,7 +40,7 @@ Public Class Period_FALC
 	''' Must run before the theta function, which reads mKnots, mWeightedMags, mReducedJD and
 	''' mSumWeights from here. The work vectors are 1-based and slot 0 is unused.
 	''' </summary>
-	Public Overrides Sub __n9cb75ca0711164084b5521d9(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
+	Public Overrides Sub ConditionalOverride(ByVal firstfreq As Double, ByVal lastfreq As Double, ByVal mResolution As Double)
 		Dim a As Double
 		Dim i As Long
 		Dim j As Long
@@ -104,7 +104,7 @@ Public Class Period_FALC
 	''' returns -1. The Static locals keep the last two thetas across calls, so a dip can be spotted
 	''' one frequency late.
 	''' </summary>
-	Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+	Public Overrides Function Component1(ByRef f As Double) As Double
 		Static lastTheta As Double
 		Static prevTheta As Double
 		Static lastFreq As Double
@@ -179,7 +179,7 @@ Public Class Period_FALC
 			If ier <> 0 Then
 				MsgBox(d.hhq, , Nothing)
 				ThetaError = True
-				__nbfa4de4976d49ff11bda8e92 = -1
+				Component1 = -1
 				Exit Function
 			End If
 
@@ -204,11 +204,11 @@ Public Class Period_FALC
 			prevTheta = lastTheta
 			lastTheta = theta
 			lastFreq = f
-			__nbfa4de4976d49ff11bda8e92 = theta
+			Component1 = theta
 		Catch ex As Exception
 			MsgBox(d.hhs, , Nothing)
 			ThetaError = True
-			__nbfa4de4976d49ff11bda8e92 = -1
+			Component1 = -1
 		End Try
 	End Function
 
@@ -463,7 +463,7 @@ ER:
 	''' plus a 0.1 h step gives 12.1 h, i.e. 1.983 per day. The point count is fixed, not tied to
 	''' reaching firstfreq.
 	''' </summary>
-	Public Overrides Sub __n4052de4c5f6dc456337dbf50(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
+	Public Overrides Sub Conditional(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
 		Dim freq As Double
 		Dim theta As Double
 		Dim tho As Double
@@ -492,12 +492,12 @@ ER:
 			Do While FreqCounter < nbrfreq And Not ParentPerWin.PeriodAnalysisCanceled
 
 				previoustheta = theta
-				theta = __nbfa4de4976d49ff11bda8e92(freq)
+				theta = Component1(freq)
 				If ThetaError Then ' Theta Error ?
 					ProgressBarForm.adjb()
 					Exit Sub
 				End If
-				ahfl(freq, theta, ofo)
+				AddMinThetas(freq, theta, ofo)
 
 				FreqCounter += 1
 				ParentPerWin.Frequencies(FreqCounter) = freq
@@ -521,7 +521,7 @@ ER:
 			Loop
 
 			If Not ParentPerWin.PeriodAnalysisCanceled Then
-				__nf8809f8b4fd2d090467f56cc()
+				PerformEndOfThings()
 			End If
 
 		Catch ex As Exception
@@ -557,7 +557,7 @@ ER:
 	''' <summary>
 	''' In harmonic workbench mode this analysis removes its own window entry and disposes the form.
 	''' </summary>
-	Public Overrides Sub __n38e81f71aea29058a1dae1f8()
+	Public Overrides Sub Overriden()
 		Try
 			If FalcWorkbenchHarmonic Then
 				ParentPerWin.PerWinForm.ParentObsWin.PerWins.RemoveAll(Function(perw) perw.Key = ParentPerWin.Key)
@@ -567,19 +567,19 @@ ER:
 
 		End Try
 	End Sub
-	Public Overrides Function __n4e82c24415ba96baa034a06e(Resolution As Integer) As PeriodAnalysisProgressForm
+	Public Overrides Function CreateNewProgressBarForm(Resolution As Integer) As PeriodAnalysisProgressForm
 		If FalcWorkbenchHarmonic Then
 			Return Nothing
 		Else
-			Return MyBase.__n4e82c24415ba96baa034a06e(Resolution)
+			Return MyBase.CreateNewProgressBarForm(Resolution)
 		End If
 	End Function
 
-	Public Overrides Sub __nf8809f8b4fd2d090467f56cc()
+	Public Overrides Sub PerformEndOfThings()
 		If FalcWorkbenchHarmonic Then
 			Exit Sub
 		Else
-			MyBase.__nf8809f8b4fd2d090467f56cc()
+			MyBase.PerformEndOfThings()
 		End If
 	End Sub
 

@@ -5,7 +5,7 @@
 Public Class Period_LaflerKinman
     Inherits Period_Base
 
-    Public Overrides Function Analysis(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Static bestdefuse1 As Double
         Static bestdefuse2 As Double
         Static bestfreq1 As Double

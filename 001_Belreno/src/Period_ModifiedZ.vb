@@ -5,7 +5,7 @@ Public Class Period_ModifiedZ
     Private prevTheta As Double
     Private lastFreq As Double
 
-    Public Overrides Function __nbfa4de4976d49ff11bda8e92(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         Try
 
             Dim r As Double

@@ -9,7 +9,7 @@ Public Class Period_PDM
     Public SumX(,) As Double
     Public Sumn(,) As Double
 
-    Public Overrides Function Analysis(ByRef f As Double) As Double
+    Public Overrides Function Component1(ByRef f As Double) As Double
         ' Static, so these keep the last two theta values and the last frequency between calls on
         ' this instance, including from one search into the next.
         Static therme1 As Double

@@ -147,20 +147,20 @@ Public Class Period_CLEANest
 					' Periods are turned into frequencies per day, so the range end gives the
 					' first frequency. For example, 0.5..2 days gives 0.5..2, and 12..48 h gives
 					' 0.5..2.
-					__n4052de4c5f6dc456337dbf50(1 / ParentPerWin.RangeEnd, 1 / ParentPerWin.RangeStart, ParentPerWin.RangeSteps)
+					Conditional(1 / ParentPerWin.RangeEnd, 1 / ParentPerWin.RangeStart, ParentPerWin.RangeSteps)
 				Else
-					__n4052de4c5f6dc456337dbf50(1 / (ParentPerWin.RangeEnd / 24), 1 / (ParentPerWin.RangeStart / 24), ParentPerWin.RangeSteps)
+					Conditional(1 / (ParentPerWin.RangeEnd / 24), 1 / (ParentPerWin.RangeStart / 24), ParentPerWin.RangeSteps)
 				End If
 			Else
 				If (ParentPerWin.BaseIsDays) Then
-					__n4052de4c5f6dc456337dbf50(ParentPerWin.RangeStart, ParentPerWin.RangeEnd, ParentPerWin.RangeSteps)
+					Conditional(ParentPerWin.RangeStart, ParentPerWin.RangeEnd, ParentPerWin.RangeSteps)
 				Else
 					'CustomFreq
-					__n4052de4c5f6dc456337dbf50(ParentPerWin.RangeStart * 24, ParentPerWin.RangeEnd * 24, ParentPerWin.RangeSteps)
+					Conditional(ParentPerWin.RangeStart * 24, ParentPerWin.RangeEnd * 24, ParentPerWin.RangeSteps)
 				End If
 			End If
 
-			__n38e81f71aea29058a1dae1f8()
+			Overriden()
 
 			DFourAmp2 = 0
 
