@@ -170,7 +170,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Using
         End Sub
 
-        ''' <summary>The topmost data point at a chart pixel (markers, error bars and line segments), else the plotting area or nothing.</summary>
+        ''' <summary>The topmost data point whose marker covers a chart pixel, else the plotting area or nothing.</summary>
         Public Function HitTest(x As Integer, y As Integer) As HitTestResult
             Dim result As New HitTestResult
             For ai As Integer = ChartAreas.Count - 1 To 0 Step -1
@@ -197,28 +197,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private Shared Function PointHit(area As ChartArea, s As Series, i As Integer, x As Integer, y As Integer) As Boolean
             Dim p As DataPoint = s.Points(i)
-            If p.IsEmpty Then Return False
+            If p.IsEmpty OrElse s.ChartType = SeriesChartType.ErrorBar OrElse MarkerOf(s, p) = MarkerStyle.None Then Return False
             Dim c As PointF = Pixel(area, p)
-            Select Case s.ChartType
-                Case SeriesChartType.ErrorBar
-                    If p.YValues.Length < 3 Then Return False
-                    Dim y1 As Double = area.AxisY.ValueToPixelPosition(p.YValues(1))
-                    Dim y2 As Double = area.AxisY.ValueToPixelPosition(p.YValues(2))
-                    Return Math.Abs(x - c.X) <= p.MarkerSize / 2.0 + 1 AndAlso y >= Math.Min(y1, y2) - 1 AndAlso y <= Math.Max(y1, y2) + 1
-                Case SeriesChartType.Line
-                    If i > 0 AndAlso Not s.Points(i - 1).IsEmpty AndAlso p.Color.A > 0 AndAlso
-                       SegmentDistance(Pixel(area, s.Points(i - 1)), c, x, y) <= s.BorderWidth / 2.0 + 2 Then Return True
-            End Select
-            If MarkerOf(s, p) = MarkerStyle.None Then Return False
             Dim r As Double = p.MarkerSize / 2.0 + 1
             Return Math.Abs(x - c.X) <= r AndAlso Math.Abs(y - c.Y) <= r
-        End Function
-
-        Private Shared Function SegmentDistance(a As PointF, b As PointF, x As Double, y As Double) As Double
-            Dim dx As Double = b.X - a.X, dy As Double = b.Y - a.Y
-            Dim t As Double = 0
-            If dx <> 0 OrElse dy <> 0 Then t = Math.Max(0, Math.Min(1, ((x - a.X) * dx + (y - a.Y) * dy) / (dx * dx + dy * dy)))
-            Return Math.Sqrt((x - a.X - t * dx) ^ 2 + (y - a.Y - t * dy) ^ 2)
         End Function
 
     End Class
