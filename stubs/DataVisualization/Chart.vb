@@ -91,14 +91,13 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     ' A segment takes the colour of the point it ends at, so a transparent point hides the segment before it.
                     For i As Integer = 1 To pts.Count - 1
                         Dim a As DataPoint = pts(i - 1), b As DataPoint = pts(i)
-                        If a.IsEmpty OrElse b.IsEmpty Then Continue For
                         Using pen As New Pen(SeriesColor(b.Color), s.BorderWidth) With {.DashStyle = ToDashStyle(s.BorderDashStyle)}
                             g.DrawLine(pen, Pixel(area, a), Pixel(area, b))
                         End Using
                     Next
                 Case SeriesChartType.ErrorBar
                     For Each p As DataPoint In pts
-                        If p.IsEmpty OrElse p.YValues.Length < 3 Then Continue For
+                        If p.YValues.Length < 3 Then Continue For
                         Dim x As Single = CSng(area.AxisX.ValueToPixelPosition(p.XValue))
                         Dim y1 As Single = CSng(area.AxisY.ValueToPixelPosition(p.YValues(1)))
                         Dim y2 As Single = CSng(area.AxisY.ValueToPixelPosition(p.YValues(2)))
@@ -113,7 +112,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Select
             For Each p As DataPoint In pts
                 Dim m As MarkerStyle = MarkerOf(s, p)
-                If p.IsEmpty OrElse m = MarkerStyle.None Then Continue For
+                If m = MarkerStyle.None Then Continue For
                 DrawMarker(g, m, Pixel(area, p), p)
             Next
         End Sub
@@ -170,7 +169,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Using
         End Sub
 
-        ''' <summary>The topmost data point whose marker covers a chart pixel, else the plotting area or nothing.</summary>
+        ''' <summary>The topmost data point whose marker covers a chart pixel, else nothing.</summary>
         Public Function HitTest(x As Integer, y As Integer) As HitTestResult
             Dim result As New HitTestResult
             For ai As Integer = ChartAreas.Count - 1 To 0 Step -1
@@ -189,15 +188,13 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                         End If
                     Next
                 Next
-                result.ChartElementType = ChartElementType.PlottingArea
-                Return result
             Next
             Return result
         End Function
 
         Private Shared Function PointHit(area As ChartArea, s As Series, i As Integer, x As Integer, y As Integer) As Boolean
             Dim p As DataPoint = s.Points(i)
-            If p.IsEmpty OrElse s.ChartType = SeriesChartType.ErrorBar OrElse MarkerOf(s, p) = MarkerStyle.None Then Return False
+            If s.ChartType = SeriesChartType.ErrorBar OrElse MarkerOf(s, p) = MarkerStyle.None Then Return False
             Dim c As PointF = Pixel(area, p)
             Dim r As Double = p.MarkerSize / 2.0 + 1
             Return Math.Abs(x - c.X) <= r AndAlso Math.Abs(y - c.Y) <= r

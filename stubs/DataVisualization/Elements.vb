@@ -20,9 +20,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Enum
 
     Public Enum SeriesChartType
-        Point = 0
-        Line = 3
-        ErrorBar = 28
+        Point
+        Line
+        ErrorBar
     End Enum
 
     Public Enum MarkerStyle
@@ -38,8 +38,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Enum ChartElementType
         [Nothing]
-        DataPoint = 16
-        PlottingArea = 18
+        DataPoint
     End Enum
 
     Public Class ChartNamedElement
@@ -47,7 +46,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Friend Chart As Chart
     End Class
 
-    ''' <summary>Series, ChartAreas, Legends and Titles of a chart; an item is also found by its name.</summary>
+    ''' <summary>Series, ChartAreas, Legends and Titles of a chart; a change repaints the chart.</summary>
     Public Class ChartNamedElementCollection(Of T As ChartNamedElement)
         Inherits Collection(Of T)
 
@@ -56,15 +55,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Friend Sub New(owner As Chart)
             Me.Owner = owner
         End Sub
-
-        Default Public Overloads ReadOnly Property Item(name As String) As T
-            Get
-                For Each e As T In Me
-                    If e.Name = name Then Return e
-                Next
-                Throw New ArgumentException("No chart element named '" & name & "'.")
-            End Get
-        End Property
 
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             item.Chart = Owner
@@ -322,7 +312,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property XValue As Double
         Public Property YValues As Double()
         Public Property Tag As Object
-        Public Property IsEmpty As Boolean
 
         Protected Overrides ReadOnly Property Parent As DataPointCustomProperties
             Get
