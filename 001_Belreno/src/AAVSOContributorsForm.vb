@@ -147,27 +147,27 @@ Public Class AAVSOContributorsForm
         ' Order matters: the table is filled before showing is allowed; the form is placed only on
         ' its first non-deferred show; and it is sized after Show so column widths are real.
         Try
-            SetWait(True)
+            set_wait_cursor(True)
             myParentObsWinForm = cParentObsWinForm
             Me.Text = cTextPre & Me.myParentObsWinForm.Text
 
             PopulateDT()
             OverrideSetVisibleCore = False
             If Not Deferred Then Me.Visible = True
-            If Not FirstTimeShown AndAlso Not Deferred Then PlaceForm(cParentObsWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
+            If Not FirstTimeShown AndAlso Not Deferred Then SetWindowPlacement(cParentObsWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
             FirstTimeShown = True
             If Deferred Then
                 ' Deferred shows keep the form far to the right, off screen, while still letting
                 ' it load and size.
-                Me.Left = GetPixels(5000)
+                Me.Left = ScaleX(5000)
             End If
             Me.Show()
             DGVDoneLoading()
             myParentObsWinForm.AAVSOContributorsFormVisible = True
-            SetWait(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            SetWait(False)
-            DispErrMsg(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -216,7 +216,7 @@ Public Class AAVSOContributorsForm
     ''' </summary>
     Public Sub PopulateDT()
         Try
-            SetWait(True)
+            set_wait_cursor(True)
             ' Lets the wait cursor appear before the counting loop.
             Application.DoEvents()
             Dim myParentObsWin As ObsWindow = Me.myParentObsWinForm.ParentObsWin
@@ -227,14 +227,14 @@ Public Class AAVSOContributorsForm
             Dim i As Long, NbrObs As Long
 
             'Get just the AAVSO Contributors
-            If IsAssigned(SortedAAVSOContributorsDT) Then
+            If IsValidKey(SortedAAVSOContributorsDT) Then
                 SortedAAVSOContributorsDT.Clear()
             End If
             Me.SortedAAVSOContributorsDT = myParentObsWin.GetAAVSOContributorsRows() 'this captures new CurrentObsCode, Display, Highlight entries
             Dim myTempDT As DataTable = Me.SortedAAVSOContributorsDT.Copy  'so I can change the SortedAAVSOContributorsDT entries 
             Me.TotalNbrVisibleObs = 0
             'Go from top to bottom dealing only with non-blank Observation Code values
-            SetWait(True)
+            set_wait_cursor(True)
             For Each rw As DataRow In myTempDT.Rows
                 If Not IsDBNull(rw(cObsCodeH)) Then
                     Dim CurrentObsCode As String = rw(cObsCodeH)
@@ -262,13 +262,13 @@ Public Class AAVSOContributorsForm
             Me.TotalNbrObs_Lbl.Refresh()
 
             'Write the AAVSO Contributor Codes and their counts into DGV
-            SetWait(True)
+            set_wait_cursor(True)
             InitializeAAVSOContributorsDGVColumns(SortedAAVSOContributorsDT)
             Me.DTPopulated = True
-            SetWait(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            SetWait(False)
-            DispErrMsg(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -289,7 +289,7 @@ Public Class AAVSOContributorsForm
             Me.DGV.SelectionMode = DataGridViewSelectionMode.FullRowSelect
             Me.DGV.EnableHeadersVisualStyles = False
             Me.DGV.EditMode = DataGridViewEditMode.EditOnEnter
-            Me.DGV.Top = Me.TotalNbrObs_Lbl.Top + Me.TotalNbrObs_Lbl.Height + GetPixelsY(5)
+            Me.DGV.Top = Me.TotalNbrObs_Lbl.Top + Me.TotalNbrObs_Lbl.Height + ScaleY(5)
             AddHandler Me.DGV.MouseUp, AddressOf AAVSOContributorsDGV_MouseUp
         Catch ex As Exception
         End Try
@@ -325,16 +325,16 @@ Public Class AAVSOContributorsForm
             'Size the form's width
             If TooLongFlag Then
                 Me.Width = NominalColumnWidth + SystemInformation.VerticalScrollBarWidth + 
-                           GetPixels(15)
+                           ScaleX(15)
             Else
-                Me.Width = NominalColumnWidth + GetPixels(15)
+                Me.Width = NominalColumnWidth + ScaleX(15)
             End If
             Me.Show()
             Application.DoEvents()
             ' Form height = grid bottom + top and bottom frame borders + caption, plus 10 scaled
             ' pixels of margin.
             Me.Height = Me.DGV.Top + Me.DGV.Height + 2 * SystemInformation.FrameBorderSize.Height + SystemInformation.CaptionHeight
-            Me.Height += GetPixelsY(10)
+            Me.Height += ScaleY(10)
         Catch ex As Exception
         End Try
     End Sub
@@ -374,7 +374,7 @@ Public Class AAVSOContributorsForm
             DGV.Columns(j).ToolTipText = ""
             DGV.Columns(j).SortMode = DataGridViewColumnSortMode.Automatic
             DGV.Columns(j).Width = ColumnWidths(j)
-            DGV.Columns(j).MinimumWidth = GetPixels(130)
+            DGV.Columns(j).MinimumWidth = ScaleX(130)
             DGV.Columns(j).ReadOnly = True
             j += 1
             DGV.Columns(j).Name = cObsCount
@@ -447,7 +447,7 @@ Public Class AAVSOContributorsForm
         'Recount # Obs within the time and phase limits that are in effect
         Try
             If AvoidFormUpdate Then Exit Sub
-            SetWait(True)
+            set_wait_cursor(True)
             TotalNbrVisibleObs = 0
             Dim myNbr As Long
             Dim myParentObsWin As ObsWindow = Me.myParentObsWinForm.ParentObsWin
@@ -472,10 +472,10 @@ Public Class AAVSOContributorsForm
 
             TotalNbrObs_Lbl.Text = cTotalObsLabel & TotalNbrVisibleObs
             TotalNbrObs_Lbl.Refresh()
-            SetWait(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            SetWait(False)
-            DispErrMsg(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -507,7 +507,7 @@ Public Class AAVSOContributorsForm
             'Catch each Contributor's checkbox changes here
             If Me.Refreshing Then Exit Sub
             If e.RowIndex = -1 Then Exit Sub
-            SetWait(True)
+            set_wait_cursor(True)
             Me.DGV.Refresh()
             Me.BringToFront()
 
@@ -566,10 +566,10 @@ Public Class AAVSOContributorsForm
             Me.myParentObsWinForm.RedrawLine()
             Me.myParentObsWinForm.RedrawForm(True)
             Me.AvoidFormUpdate = False
-            SetWait(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            SetWait(False)
-            DispErrMsg(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 

@@ -15,12 +15,12 @@ Public Class AddObsSetForm
     Private ParentObsWinForm As ObsWindowForm
     Private MarkerColorCB As ColorComboBox
     Private MagErrorColorCB As ColorComboBox
-    Private CollapseLblSpacing As Int16 = DLU2PixY(4)
+    Private CollapseLblSpacing As Int16 = ScaleY(4)
     ''' <summary>
     ''' Both images are rescaled to 16 by 16 dialog units and are disposed in FormClosing.
     ''' </summary>
-    Private CollapseUpImage As Bitmap = New Bitmap(New Bitmap(My.Resources.CollapseUp), DLU2PixX(16), DLU2PixY(16))
-    Private CollapseDownImage As Bitmap = New Bitmap(New Bitmap(My.Resources.CollapseDown), DLU2PixX(16), DLU2PixY(16))
+    Private CollapseUpImage As Bitmap = New Bitmap(New Bitmap(My.Resources.CollapseUp), ScaleX(16), ScaleY(16))
+    Private CollapseDownImage As Bitmap = New Bitmap(New Bitmap(My.Resources.CollapseDown), ScaleX(16), ScaleY(16))
     Public ModifyFormat_Clipboard_FormVisible As Boolean = False    ' clipboard format form open=True; else false
     Private ModifyFormat_Clipboard_Form As ModifyFormatForm
     Public ModifyFormat_File_FormVisible As Boolean = False    ' file format form open=True; else false
@@ -43,7 +43,7 @@ Public Class AddObsSetForm
     Public ObservedStar As String = ""    'Observerd star, needed to set "variable star"-property
 
     Private Sub AddObsSetForm_Loading(sender As Object, e As EventArgs) Handles MyBase.Load
-        DebugLogger.WriteToLog(LogComment_Enter("Form_Loading"), "")
+        DebugLogger.WriteToLog(FormatMethodName("Form_Loading"), "")
 
         Me.StartPosition = FormStartPosition.Manual
         Dim FormPoint As New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
@@ -68,7 +68,7 @@ Public Class AddObsSetForm
         'kill AddObsSetForm
         Me.Dispose()
 
-        ReleaseResources()
+        ReleaseMemory()
     End Sub
 
     Private Sub AddObsSetForm_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
@@ -81,7 +81,7 @@ Public Class AddObsSetForm
     ''' </summary>
     Public Sub Initialize(cParentObsWinForm As ObsWindowForm)
         Try
-            DebugLogger.WriteToLog(LogComment_Enter("Initialize"), "")
+            DebugLogger.WriteToLog(FormatMethodName("Initialize"), "")
 
             ' The split button is placed relative to PasteDataBtn, DLU2PixY(34) above it, so it
             ' needs the designer layout to be in place first.
@@ -105,7 +105,7 @@ Public Class AddObsSetForm
             'column attributes of data
             Call SetListViewColumnHeaders()
 
-            DebugLogger.WriteToLog(LogComment_Enter("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingStart)
+            DebugLogger.WriteToLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingStart)
 
 
             'color personalization
@@ -117,14 +117,14 @@ Public Class AddObsSetForm
             Description_GB.Controls.Add(MarkerColorCB)
             Description_GB.Controls.Add(MagErrorColorCB)
 
-            MarkerColorCB.Size = New System.Drawing.Size(DLU2PixX(108), DLU2PixY(21))
-            MagErrorColorCB.Size = New System.Drawing.Size(DLU2PixX(108), DLU2PixY(21))
+            MarkerColorCB.Size = New System.Drawing.Size(ScaleX(108), ScaleY(21))
+            MagErrorColorCB.Size = New System.Drawing.Size(ScaleX(108), ScaleY(21))
 
             MarkerColorCB.Left = Observer_TB.Left
             MagErrorColorCB.Left = MarkerColorCB.Left
 
-            MarkerColorCB.Top = DLU2PixY(90)
-            MagErrorColorCB.Top = DLU2PixY(116)
+            MarkerColorCB.Top = ScaleY(90)
+            MagErrorColorCB.Top = ScaleY(116)
 
             If Belreno.PM.AddObsSet.MagColorName.Length = 0 Then Belreno.PM.AddObsSet.MagColorName = cCaptions.AddObsSetForm_PM_MagColorName_Default
             If Belreno.PM.AddObsSet.MagErrorColorName.Length = 0 Then Belreno.PM.AddObsSet.MagErrorColorName = cCaptions.AddObsSetForm_PM_MagErrorColorName_Default
@@ -216,7 +216,7 @@ Public Class AddObsSetForm
             Offsets_GB.Enabled = False
             ' "N" with InvariantCulture gives two decimals and comma thousands groups whatever the
             ' user's locale.
-            JDToday_Lbl.Text = System.Math.Round(GetJDToday(), 2).ToString("N", CultureInfo.InvariantCulture)
+            JDToday_Lbl.Text = System.Math.Round(GetJulianDateNow(), 2).ToString("N", CultureInfo.InvariantCulture)
 
             'indicate AddObservationSetForm form is loaded
             ParentObsWinForm.AddObservationSetFormVisible = True
@@ -224,7 +224,7 @@ Public Class AddObsSetForm
             ' so later edits are not saved to Belreno.PM.
             MagOffsetModifier_SuspendEventHandling = False     'End setting values; Activate EventHandling
 
-            DebugLogger.WriteToLog(LogComment_Enter("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingEnd)
+            DebugLogger.WriteToLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingEnd)
         Catch ex As Exception
         End Try
     End Sub
@@ -235,7 +235,7 @@ Public Class AddObsSetForm
             Dim ColCount As Int16
             Dim LenTwoDecimal As Double      'used as index everytime a column width is re-calculated
 
-            DebugLogger.WriteToLog(LogComment_Enter("SetListViewColumnHeaders"), "")
+            DebugLogger.WriteToLog(FormatMethodName("SetListViewColumnHeaders"), "")
             ListView1.Columns.Clear()
 
             For ColCount = 0 To Belreno.PM.AddObsSet.NbrColumns - 1
@@ -257,14 +257,14 @@ Public Class AddObsSetForm
             PasteDataBtn.Text = BuildPasteDataBtnText()
 
         Catch ex As Exception
-            Call ErrorMsg(ex, False)   'unhandled exception
+            Call LogException(ex, False)   'unhandled exception
         End Try
     End Sub
 
     'Format: None from: xxxxx. Nr columns: xx 
     Private Function BuildFormatFormLabel() As String
         Try
-            DebugLogger.WriteToLog(LogComment_Enter("BuildFormatFormLabel"), "")
+            DebugLogger.WriteToLog(FormatMethodName("BuildFormatFormLabel"), "")
             Dim FormatFormLabel As String = ""
 
             ' A clipboard source takes precedence over whatever file format is selected.
@@ -322,7 +322,7 @@ Public Class AddObsSetForm
 
     Private Function BuildColumnAttributesLabel() As String
         Try
-            DebugLogger.WriteToLog(LogComment_Enter("BuildColumnAttributesLabel"), "")
+            DebugLogger.WriteToLog(FormatMethodName("BuildColumnAttributesLabel"), "")
             Dim AttributesLabelText As String = ""
 
             If Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile AndAlso
@@ -361,7 +361,7 @@ Public Class AddObsSetForm
 
     Private Function BuildPasteDataBtnText() As String
         Try
-            DebugLogger.WriteToLog(LogComment_Enter("BuildPasteDataBtnText"), "")
+            DebugLogger.WriteToLog(FormatMethodName("BuildPasteDataBtnText"), "")
             Dim PasteBtnLabel As String = ""
 
             If Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cClipboard Then
@@ -391,7 +391,7 @@ Public Class AddObsSetForm
             Me.Hide()
 
             'loading MultiObs and co-ordinates
-            BusyIcon(True)
+            set_wait_cursor(True)
 
             'Mag error bar handling
             Dim MagErrorBars_Requested As Boolean = False     'set but don't display (because no data is registered)
@@ -431,12 +431,12 @@ Public Class AddObsSetForm
             ' Dispose instead of Close.
             Belreno.PM.SaveSession()
 
-            BusyIcon(False)
+            set_wait_cursor(False)
 
             'finally, end form
             Me.Dispose()
         Catch ex As Exception
-            BusyIcon(False)
+            set_wait_cursor(False)
             ErrorMsg(ex, False)   'unhandled exception
         End Try
     End Sub
@@ -458,7 +458,7 @@ Public Class AddObsSetForm
 
     Private Sub BuildModifyFormatButton()
         Try
-            DebugLogger.WriteToLog(LogComment_Enter("BuildModifyFormatButton"), "")
+            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), "")
 
             Dim SplitButtonMenu_Main As New ContextMenuStrip
 
@@ -530,17 +530,17 @@ Public Class AddObsSetForm
             ' above.
             Dim PasteDataBtnImportDataFrom As New SplitButton
             PasteDataBtnImportDataFrom.Left = PasteDataBtn.Left
-            PasteDataBtnImportDataFrom.Top = PasteDataBtn.Top - DLU2PixY(34)
+            PasteDataBtnImportDataFrom.Top = PasteDataBtn.Top - ScaleY(34)
             PasteDataBtnImportDataFrom.Size = New System.Drawing.Size(PasteDataBtn.Width, PasteDataBtn.Height)
 
             PasteDataBtnImportDataFrom.Text = cCaptions.AddObsSetForm_FormatData_MenuItem_ImportDataButtonText
             PasteDataBtnImportDataFrom.ContextMenuStrip = SplitButtonMenu_Main
 
-            DebugLogger.WriteToLog(LogComment_Enter("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingAssignMethod)
+            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingAssignMethod)
 
             ImportData_GB.Controls.Add(PasteDataBtnImportDataFrom)
 
-            DebugLogger.WriteToLog(LogComment_Enter("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingPresentElements)
+            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingPresentElements)
 
             PasteDataBtnImportDataFrom.Show()
             PasteDataBtnImportDataFrom.BringToFront()
@@ -901,7 +901,7 @@ Public Class AddObsSetForm
             Dim LineObs As ListViewItem = Nothing
             Dim DataInvalid As Boolean
 
-            BusyIcon(True)
+            set_wait_cursor(True)
 
             ApplyHC_Btn.Enabled = True              'activate button
             HelioCorrected_CB.Enabled = True        'activate CB
@@ -918,7 +918,7 @@ Public Class AddObsSetForm
             ' ListView1 was already cleared above, so an empty clipboard leaves an empty list
             ' behind.
             If Len(ClipboardRAW_Text) = 0 Then
-                BusyIcon(False)
+                set_wait_cursor(False)
                 Exit Sub
             End If
 
@@ -993,7 +993,7 @@ Public Class AddObsSetForm
                     ' One bad row stops the whole paste, and rows added before it stay in
                     ' ListView1. nr_rows / NbrColumns here is the zero-based index of the bad row.
                     MsgBox(cCaptions.AddObsSetForm_Error_ImportWrongData + CType(nr_rows / Belreno.PM.AddObsSet.NbrColumns, String), vbCritical, cCaptions.AddObsSetForm_Error_Title)
-                    BusyIcon(False)
+                    set_wait_cursor(False)
                     Exit Sub
                 End If
 
@@ -1006,11 +1006,11 @@ Public Class AddObsSetForm
                 Offsets_GB.Enabled = True        'activate menu
             End While
 
-            BusyIcon(False)
+            set_wait_cursor(False)
 
         Catch ex As Exception
-            BusyIcon(False)
-            Call ErrorMsg(ex, False)   'unhandled exception
+            set_wait_cursor(False)
+            Call LogException(ex, False)   'unhandled exception
         End Try
     End Sub
 
@@ -1033,7 +1033,7 @@ Public Class AddObsSetForm
             If Belreno.PM.AddObsSet.LatestImportFile = Nothing OrElse FileIO.FileSystem.FileExists(Belreno.PM.AddObsSet.LatestImportFile) = False Then
                 ImportFileChooser.InitialDirectory = Belreno.DocumentsFolder
             Else
-                ImportFileChooser.InitialDirectory = GetDirectory(Belreno.PM.AddObsSet.LatestImportFile)
+                ImportFileChooser.InitialDirectory = GetFilePath(Belreno.PM.AddObsSet.LatestImportFile)
             End If
 
             ' Cancelling the dialog changes nothing.
@@ -1041,7 +1041,7 @@ Public Class AddObsSetForm
                 'save import file location
                 Belreno.PM.AddObsSet.LatestImportFile = ImportFileChooser.FileName  'save import-object-path
 
-                BusyIcon(True)
+                set_wait_cursor(True)
 
                 If Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFree Then
                     ImportFile(ImportFileChooser.FileName, Belreno.PM.AddObsSet.ColumnAttributes)
@@ -1067,10 +1067,10 @@ Public Class AddObsSetForm
                 End If
             End If
 
-            BusyIcon(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            BusyIcon(False)
-            Call ErrorMsg(ex, False)   'unhandled exception
+            set_wait_cursor(False)
+            Call LogException(ex, False)   'unhandled exception
         End Try
     End Sub
 
@@ -1094,7 +1094,7 @@ Public Class AddObsSetForm
 
             For Each LeAvsoTargetElement In ImportedLeAvsoTargetList
                 NewObservationSet = New ObsSet
-                NewObservationSet.Key = GetNewObsSetKey()
+                NewObservationSet.Key = GenerateRandomAlphanumericString()
 
                 ObserverCode = ""
 
@@ -1186,7 +1186,7 @@ Public Class AddObsSetForm
             Dim ImportedMultiObs() As ObsSet.Observation = Nothing
 
             Dim NewObservationSet As New ObsSet
-            NewObservationSet.Key = GetNewObsSetKey()
+            NewObservationSet.Key = GenerateRandomAlphanumericString()
             NewObservationSet.MarkerColor = Belreno.CM.GetColor_ASASObservation()
 
             If File_ASASSN.Open_File_Precomputed(FileLocation, NewObservationSet.Key, ObservedStar, ObsColorString, ImportedMultiObs, MinJD, MaxJD, MinMag, MaxMag) Then
@@ -1216,7 +1216,7 @@ Public Class AddObsSetForm
             ' Each selected band gets its own ObsSet with its own key.
             For Each ASASelement As String In IADS_ASASSN_VorG
                 NewObservationSet = New ObsSet
-                NewObservationSet.Key = GetNewObsSetKey()
+                NewObservationSet.Key = GenerateRandomAlphanumericString()
                 NewObservationSet.MarkerColor = Belreno.CM.GetColor_ASASObservation()
 
                 If File_ASASSN.Open_File_Watcher(FileLocation, NewObservationSet.Key, ASASelement, ObservedStar, ObsColorString, ImportedMultiObs, MinJD, MaxJD, MinMag, MaxMag) Then
@@ -1244,7 +1244,7 @@ Public Class AddObsSetForm
 
 
             Dim NewObservationSet As New ObsSet
-            NewObservationSet.Key = GetNewObsSetKey()
+            NewObservationSet.Key = GenerateRandomAlphanumericString()
 
             Dim ImportedMultiObs() As ObsSet.Observation = Nothing
             If File_AAVSOaid.ImportData(FileLocation, NewObservationSet.Key, ObservedStar, aavso_Object, ImportedMultiObs, MinJD, MaxJD, MinMag, MaxMag) Then
@@ -1270,7 +1270,7 @@ Public Class AddObsSetForm
 
     Private Sub ImportFile(FileLocation As String, ImportFromFormat As PersistentMemory.cAddObsSet.eColumnAttribute())
         Try
-            BusyIcon(True)
+            set_wait_cursor(True)
             Dim ColCharElements() As String
             Dim TotalObsAdded As Long = 0
             Dim LineObs As ListViewItem = Nothing
@@ -1360,7 +1360,7 @@ Public Class AddObsSetForm
                     Else
                         'wrong data format
                         MsgBox("Wrong format in clipboard. Line nbr: " + CStr(TotalObsAdded), vbCritical, "Error")
-                        BusyIcon(False)
+                        set_wait_cursor(False)
                         Exit Sub
                     End If
 
@@ -1376,11 +1376,11 @@ Public Class AddObsSetForm
 
             'clean up
             sr.Close()
-            BusyIcon(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            BusyIcon(False)
+            set_wait_cursor(False)
 
-            Call ErrorMsg(ex, False)   'unhandled exception
+            Call LogException(ex, False)   'unhandled exception
 
 
         End Try
@@ -1499,7 +1499,7 @@ Public Class AddObsSetForm
     ''' description, main panel, offsets, buttons, then form height.
     ''' </summary>
     Private Sub CollapseZones_Redraw()
-        DebugLogger.WriteToLog(LogComment_Enter("CollapseZones_Redraw"), "")
+        DebugLogger.WriteToLog(FormatMethodName("CollapseZones_Redraw"), "")
         If Belreno.PM.AddObsSet.CollapseZone1_Visible Then
             Collapse_Btn1.Image = CollapseUpImage
             Description_GB.Visible = True
@@ -1526,7 +1526,7 @@ Public Class AddObsSetForm
 
         ' Height is the outer form height while ButtonsPanel.Bottom is in client coordinates, so
         ' DLU2PixY(40) plus spacing is added on top.
-        Me.Height = ButtonsPanel.Bottom + DLU2PixY(40) + CollapseLblSpacing
+        Me.Height = ButtonsPanel.Bottom + ScaleY(40) + CollapseLblSpacing
     End Sub
 
     Private Sub Collapse_Btn_Description_Patch(sender As Object, e As EventArgs) Handles Collapse_Btn1.Click
@@ -1570,7 +1570,7 @@ Public Class AddObsSetForm
             Dim JDElement As Double
             Dim MagElement As Double
 
-            BusyIcon(True)
+            set_wait_cursor(True)
 
             For Each LineObs As ListViewItem In ListView1.Items
 
@@ -1611,7 +1611,7 @@ Public Class AddObsSetForm
                 End If
             Next
 
-            BusyIcon(False)
+            set_wait_cursor(False)
         Catch ex As Exception
         End Try
     End Sub
@@ -1641,7 +1641,7 @@ Public Class AddObsSetForm
         Try
             Dim ItemJD As Double
 
-            BusyIcon(True)
+            set_wait_cursor(True)
 
             ' StarName_TB takes the name from Belreno.PM, and its TextChanged handler writes the
             ' same name back.
@@ -1664,7 +1664,7 @@ Public Class AddObsSetForm
             HelioCorrected_CB.Checked = True
             HelioCorrected_CB.Enabled = False
 
-            BusyIcon(False)
+            set_wait_cursor(False)
         Catch ex As Exception
             ' nada
         End Try

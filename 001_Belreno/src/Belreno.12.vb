@@ -44,7 +44,7 @@ Partial Public Class Belreno
             End If
 
         Catch ex As Exception
-            ShowExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class Belreno
                 .ShowDialog(Me)
             End With
         Catch ex As Exception
-            ShowExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -99,7 +99,7 @@ Partial Public Class Belreno
                 End If
             End With
         Catch ex As Exception
-            ShowExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -128,7 +128,7 @@ Partial Public Class Belreno
             ImageToPrint.Dispose()
 
         Catch ex As Exception
-            ShowExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 

@@ -142,7 +142,7 @@ Partial Public Class Belreno
             ObsWinForm.FalcWBForm.Show()
             ' Placed after Show, to the top right of its own observation window rather than the
             ' main window.
-            PlaceWindow(ObsWinForm, ObsWinForm.FalcWBForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(ObsWinForm, ObsWinForm.FalcWBForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub
@@ -244,7 +244,7 @@ Partial Public Class Belreno
                 ObsWins(i).ObsWinForm.Close()
             Next
         Catch ex As Exception
-            ShowExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 

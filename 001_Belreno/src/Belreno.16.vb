@@ -114,7 +114,7 @@ Partial Public Class Belreno
             ActiveObsWinForm.SetObsWinTitle(True)
 
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     ''' <summary>
@@ -178,7 +178,7 @@ Partial Public Class Belreno
                 ObsWindow.ChangeActivationSelectedObservations(True)
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -198,7 +198,7 @@ Partial Public Class Belreno
                 ObsWindow.DeleteCurrentObsSet()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -216,7 +216,7 @@ Partial Public Class Belreno
                 ObsWindow.ObsSetSplittingMode()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -234,7 +234,7 @@ Partial Public Class Belreno
                 ObsWindow.ZoomCurrentObsSet()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -252,7 +252,7 @@ Partial Public Class Belreno
                 ObsWindow.SubtractAverageMagnitude()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub ObsSet_TimeBrightnessOffsetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ObsSet_TimeBrightnessOffsetToolStripMenuItem.Click
@@ -269,7 +269,7 @@ Partial Public Class Belreno
                 ObsWindow.SetTimeBrightnessOffset()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class Belreno
                 ObsWindow.CalculateTrendline()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -305,7 +305,7 @@ Partial Public Class Belreno
                 ObsWindow.DetrendCurrentObsSet()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -323,7 +323,7 @@ Partial Public Class Belreno
                 ObsWindow.DeleteInactiveObservationsCurrentObsSet()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -341,7 +341,7 @@ Partial Public Class Belreno
                 ObsWindow.CopyObservationsToClipboard()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class Belreno
                 ObsWindow.ExportObservationsToFile()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -377,7 +377,7 @@ Partial Public Class Belreno
                 ObsWindow.ObsSetProperties()
             End If
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -427,12 +427,12 @@ Partial Public Class Belreno
                 CurrentObsWinForm = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
                 Dim NewObsWindow As ObsWindowForm = AddNewObsWindow(CurrentObsWinForm)
                 NewObsWindow.Show()
-                HandlePosNewObswin(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
+                SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
             End If
             SetIsBusyFlag(False) 'IsBusyFlag
         Catch ex As Exception
             SetIsBusyFlag(False)   'Isbusyflag
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -454,12 +454,12 @@ Partial Public Class Belreno
                 NewObsWindow.ParentObsWin.DeleteAllInactiveObservations()
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
-                HandlePosNewObswin(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
+                SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
             End If
             SetIsBusyFlag(False) 'IsBusyFlag
         Catch ex As Exception
             SetIsBusyFlag(False)   'Isbusyflag
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -481,12 +481,12 @@ Partial Public Class Belreno
                 NewObsWindow.ParentObsWin.CalculateAndSetCurrentlyVisibleAxisValues(CurrentObsWinForm.ParentObsWin.XAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.XAxisMaxZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMaxZoomValue)
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
-                HandlePosNewObswin(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
+                SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
             End If
             SetIsBusyFlag(False) 'IsBusyFlag
         Catch ex As Exception
             SetIsBusyFlag(False)   'Isbusyflag
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -509,12 +509,12 @@ Partial Public Class Belreno
                 NewObsWindow.ParentObsWin.DeleteAllInactiveObservations()
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
-                HandlePosNewObswin(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
+                SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
             End If
             SetIsBusyFlag(False) 'IsBusyFlag
         Catch ex As Exception
             SetIsBusyFlag(False)   'Isbusyflag
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -631,7 +631,7 @@ Partial Public Class Belreno
             If PM.MainLevel.LatestBelrenoLayoutFile = Nothing Then
                 sfd.InitialDirectory = DocumentsFolder
             Else
-                sfd.InitialDirectory = RemoveLayoutNameFromPath(PM.MainLevel.LatestBelrenoLayoutFile)
+                sfd.InitialDirectory = GetFilePath(PM.MainLevel.LatestBelrenoLayoutFile)
             End If
             If sfd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 PM.MainLevel.LatestBelrenoLayoutFile = sfd.FileName
@@ -690,7 +690,7 @@ Partial Public Class Belreno
             LayoutFileWriter.EndHeader()
         Catch ex As Exception
             SetIsBusyFlag(False)
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     ''' <summary>
@@ -723,7 +723,7 @@ Partial Public Class Belreno
             If PM.MainLevel.LatestBelrenoLayoutFile = Nothing Then
                 openFileDialog1.InitialDirectory = DocumentsFolder
             Else
-                openFileDialog1.InitialDirectory = RemoveLayoutNameFromPath(PM.MainLevel.LatestBelrenoLayoutFile)
+                openFileDialog1.InitialDirectory = GetFilePath(PM.MainLevel.LatestBelrenoLayoutFile)
             End If
             ' Restores the filter used last time. It is saved again only when at least one file is
             ' chosen.

@@ -51,7 +51,7 @@ Partial Public Class Belreno
             ' A confirmed hint skips detection. For cAAVSOeff this keeps the hint, whereas the
             ' probe below reports the same file as cLPAAVSOFile.
             If IsCorrect = True Then Return FileTypeHint
-            zqx(True)
+            set_wait_cursor(True)
             ' The probes run in a fixed order and the first match wins, so reordering them changes
             ' how a file that fits several formats is classified.
             If zpq(File) Then Return BelrenoFileType.cBelreno3File
@@ -64,7 +64,7 @@ Partial Public Class Belreno
             If ahnc(File) Then Return BelrenoFileType.cAIP4Win2
             If ahef(File) Then Return BelrenoFileType.cDASCH
             If ahbd(File) Then Return BelrenoFileType.cALCDEF
-            zqx(False)
+            set_wait_cursor(False)
             Return BelrenoFileType.cUnknown
 
         Catch ex As Exception
@@ -80,7 +80,7 @@ Partial Public Class Belreno
                 MsgBox(d.nic, MsgBoxStyle.Critical, d.nie)
                 Exit Sub
             End If
-            zqx(True)
+            set_wait_cursor(True)
             ' This is stored before the format is known, so it is set even when the file later
             ' turns out to be unknown.
             PM.MainLevel.LatestBelrenoLayoutFile = FileName
@@ -98,12 +98,12 @@ Partial Public Class Belreno
                 ' Exiting here means zhy is never called for an unreadable file.
                 Case BelrenoFileType.cUnknown
                     MsgBox(d.nig, , d.nii)
-                    zqx(False)
+                    set_wait_cursor(False)
                     Exit Sub
             End Select
 
             zhy(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
-            zqx(False)
+            set_wait_cursor(False)
         Catch ex As Exception
 
         End Try
@@ -115,14 +115,14 @@ Partial Public Class Belreno
 
     Private Sub OpenBelreno3File(FileName As String)
         Try
-            zqx(True)
+            set_wait_cursor(True)
             If zpr(FileName) Then
                 ReadBelreno3File(zpl(FileName))
                 zpm(FileName)
             Else
                 ReadBelreno3File(FileName)
             End If
-            zqx(False)
+            set_wait_cursor(False)
         Catch ex As Exception
 
         End Try
@@ -147,7 +147,7 @@ Partial Public Class Belreno
 
     Private Sub ReadObsWindows()
         Try
-            zqx(True)
+            set_wait_cursor(True)
             LayoutFileReader.ahau(d.nio)
             BelrenoFile_CreatedWithVersion = LayoutFileReader.ahax(d.niq)
 
@@ -158,19 +158,19 @@ Partial Public Class Belreno
             ' Window sections are numbered from 1, and their names are the prefix followed by this
             ' index.
             For ObsNbr As Integer = 1 To NbrObsWindows
-                zqx(True)
+                set_wait_cursor(True)
                 LayoutFileReader.ahau(d.niu & CStr(ObsNbr))
                 ObsWin = zai(True, False)
-                zqx(True)
+                set_wait_cursor(True)
                 ObsWin.agbq()
-                zqx(True)
+                set_wait_cursor(True)
                 Dim ObsForm As ObsWindowForm = ObsWin.ObsWinForm
                 If ObsWin.afxk() Then
                     ObsForm.Text &= ObsWin.afxl()
                 End If
                 ObsForm.acrr()
                 ObsForm.acru(False)
-                zqx(True)
+                set_wait_cursor(True)
                 ObsForm.Left = ObsForm.ObsWinFormLeft
 
                 ' reopen Display panel (previously open) with Display panel position restored
@@ -214,11 +214,11 @@ Partial Public Class Belreno
                 ' handlers can run in the middle of loading.
                 Application.DoEvents()
             Next ObsNbr
-            zqx(False)
+            set_wait_cursor(False)
         Catch ex1 As Exception
             ' The remaining windows are skipped, but windows created before the failure stay open.
-            zqx(False)
-            zqv(ex1, False)
+            set_wait_cursor(False)
+            LogException(ex1, False)
         End Try
     End Sub
 

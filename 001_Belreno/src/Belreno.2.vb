@@ -89,7 +89,7 @@ Partial Public Class Belreno
     Private Sub InitData()
         Try
         Catch ex As Exception
-            Base.error_report(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -158,16 +158,16 @@ Partial Public Class Belreno
         InitMRUManager()
 
         '===============================================
-        Dim l As Integer = CInt(MaxOf(PM.Geometry.Left, 0))
-        Dim t As Integer = CInt(MaxOf(PM.Geometry.Top, 0))
+        Dim l As Integer = CInt(Maximum(PM.Geometry.Left, 0))
+        Dim t As Integer = CInt(Maximum(PM.Geometry.Top, 0))
         If l > Screen.PrimaryScreen.Bounds.Width Then l = 0
         If t > Screen.PrimaryScreen.Bounds.Height Then t = 0
         Me.Location = New Drawing.Point(l, t)
 
         ' Width is kept between 818 and the primary screen width. A stored 500 gives 818, and a
         ' stored 3000 on a 1920-wide screen gives 1920.
-        Dim w As Integer = CInt(MinOf(MaxOf(818, PM.Geometry.Width), Screen.PrimaryScreen.Bounds.Width))
-        Dim h As Integer = CInt(MinOf(MaxOf(583, PM.Geometry.Height), Screen.PrimaryScreen.Bounds.Height))
+        Dim w As Integer = CInt(Minimum(Maximum(818, PM.Geometry.Width), Screen.PrimaryScreen.Bounds.Width))
+        Dim h As Integer = CInt(Minimum(Maximum(583, PM.Geometry.Height), Screen.PrimaryScreen.Bounds.Height))
         Me.Size = New Drawing.Size(w, h)
         ' Applied after Location and Size so that a maximised window keeps these as its normal
         ' bounds.
@@ -322,7 +322,7 @@ Partial Public Class Belreno
             Application.Exit()
         Catch ex As Exception
             Thread.CurrentThread.CurrentCulture = myCultureInfo
-            error_report(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class Belreno
     ''' </summary>
     Public Function CreateNewObsWin(Optional ShowWin As Boolean = True, Optional LoadDefaults As Boolean = False) As ObsWindow
         Try
-            AssignWaitCursor(True)
+            set_wait_cursor(True)
             CreationNewObsWinOngoing = True
 
             'create an instance of the obs window
@@ -403,11 +403,11 @@ Partial Public Class Belreno
             ' the list.
             ObsWins.Add(NewObsWin)
             CreationNewObsWinOngoing = False
-            AssignWaitCursor(False)
+            set_wait_cursor(False)
             Return NewObsWin
         Catch ex As Exception
-            AssignWaitCursor(False)
-            error_report(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
             CreationNewObsWinOngoing = False
         End Try
     End Function
@@ -588,7 +588,7 @@ Partial Public Class Belreno
             End With
         Catch ex As Exception
             Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("UpdateMainMenuItemsAndMainToolStripItemsVisibility"), ex.ToString())
-            error_report(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 

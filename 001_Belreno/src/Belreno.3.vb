@@ -16,7 +16,7 @@ Partial Public Class Belreno
         Dim ObsWin As ObsWindow
         Try
             ObsWin = AddNewObservationWindow(True, True)   ' Boolean: AssignObsNumberFromObsWindowClosed
-            ObsWin.CreationDateJD = CurrentJD()
+            ObsWin.CreationDateJD = GetJulianDateNow()
             ObsWin.ObsWinForm.Left = 0
             ObsWin.ObsWinForm.RippleInsertObsWinCreationComment()
             ObsWin.ObsWinForm.CenterObsNumAndDateCurrentPosition(False)

@@ -196,7 +196,7 @@ Partial Public Class Belreno
             tCurActiveObsWinForm.ObsWinPropertiesForm.Show()
             ' The form is positioned after Show, at the top right of the active observation
             ' window.
-            PlaceChildWindow(tCurActiveObsWinForm, tCurActiveObsWinForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(tCurActiveObsWinForm, tCurActiveObsWinForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
          End If
 
       Catch ex As Exception
@@ -769,7 +769,7 @@ Partial Public Class Belreno
             ' The new form is bound to its period window before Show and placed after it.
             tCurPerWinForm.FreqCursorValueForm.spyPerWinForm(tCurPerWinForm)
             tCurPerWinForm.FreqCursorValueForm.Show()
-            PlaceChildWindow(tCurPerWinForm, tCurPerWinForm.FreqCursorValueForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(tCurPerWinForm, tCurPerWinForm.FreqCursorValueForm, eWindowPlacementMethod.cTopRightPlacement)
          End If
 
 

@@ -39,7 +39,7 @@ Partial Public Class Belreno
             ObsWinForm.CleanLPReportFileForm.Show()
             ' This panel is centred on its window, while the other panels in this file are placed
             ' at the top right.
-            SetSubFormLocation(ObsWinForm, ObsWinForm.CleanLPReportFileForm, eWindowPlacementMethod.cCenteredPlacement)
+            SetWindowPlacement(ObsWinForm, ObsWinForm.CleanLPReportFileForm, eWindowPlacementMethod.cCenteredPlacement)
 
         Catch ex As Exception
         End Try
@@ -70,7 +70,7 @@ Partial Public Class Belreno
                 TargetForm.ObsWinPropertiesForm = New ObsWinPropertiesForm()
                 TargetForm.ObsWinPropertiesForm.Initialize_Form(TargetForm)
                 TargetForm.ObsWinPropertiesForm.Show()
-                SetSubFormLocation(TargetForm, TargetForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(TargetForm, TargetForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             ElseIf SourceControlName = LPCWindowsNames(eLPChildWindowsNames.cPerWindowForm).ToUpper Then
                 Dim TargetForm As PerWindowForm = DirectCast(cms.SourceControl, PerWindowForm)
 
@@ -81,7 +81,7 @@ Partial Public Class Belreno
                 TargetForm.PerWinPropertiesForm = New PerWinPropertiesForm()
                 TargetForm.PerWinPropertiesForm.Initialize_Form(TargetForm)
                 TargetForm.PerWinPropertiesForm.Show()
-                SetSubFormLocation(TargetForm, TargetForm.PerWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(TargetForm, TargetForm.PerWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             ElseIf SourceControlName = LPCWindowsNames(eLPChildWindowsNames.cPhaseWindowForm).ToUpper Then
                 Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
 
@@ -92,7 +92,7 @@ Partial Public Class Belreno
                 TargetForm.PhaseWinPropertiesForm = New PhaseWinPropertiesForm()
                 TargetForm.PhaseWinPropertiesForm.Initialize_Form(TargetForm)
                 TargetForm.PhaseWinPropertiesForm.Show()
-                SetSubFormLocation(TargetForm, TargetForm.PhaseWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(TargetForm, TargetForm.PhaseWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             Else
             End If
 
@@ -341,7 +341,7 @@ Partial Public Class Belreno
                 TargetForm.DaschAflagsSelectorForm.Initialize_Form(TargetForm)
                 TargetForm.DaschAflagsSelectorForm.Show()
                 TargetForm.DaschAflagsSelectorFormVisible = True
-                SetSubFormLocation(TargetForm, TargetForm.DaschAflagsSelectorForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(TargetForm, TargetForm.DaschAflagsSelectorForm, eWindowPlacementMethod.cTopRightPlacement)
 
             Else
             End If
@@ -412,7 +412,7 @@ Partial Public Class Belreno
             TargetForm.ASASApertureColorGradeForm.Initialize_Form(TargetForm)
             TargetForm.ASASApertureColorGradeForm.Show()
             TargetForm.ASASApertureColorGradeFormVisible = True
-            SetSubFormLocation(TargetForm, TargetForm.ASASApertureColorGradeForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(TargetForm, TargetForm.ASASApertureColorGradeForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -456,7 +456,7 @@ Partial Public Class Belreno
             ' Passing False puts the shared export panel into file mode. The mode is set after
             ' Initialize_Form and Show.
             obsWinForm.ExportToFileForm.Set_CopyToClipboard_Mode(False)
-            SetSubFormLocation(obsWinForm, obsWinForm.ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(obsWinForm, obsWinForm.ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -470,7 +470,7 @@ Partial Public Class Belreno
             winForm.ExportFormVisible = True
             winForm.ExportForm.Initialize_Form(winForm)
             winForm.ExportForm.Show()
-            SetSubFormLocation(winForm, winForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(winForm, winForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -486,7 +486,7 @@ Partial Public Class Belreno
             phaseWinForm.ExportFormVisible = True
             phaseWinForm.ExportForm.Initialize_Form(phaseWinForm)
             phaseWinForm.ExportForm.Show()
-            SetSubFormLocation(phaseWinForm, phaseWinForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(phaseWinForm, phaseWinForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -559,7 +559,7 @@ Partial Public Class Belreno
             obsWinForm.CopyToClipboardForm.Initialize_Form(obsWinForm, False)
             obsWinForm.CopyToClipboardForm.Show()
             obsWinForm.CopyToClipboardForm.Set_CopyToClipboard_Mode(True)
-            SetSubFormLocation(obsWinForm, obsWinForm.CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(obsWinForm, obsWinForm.CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -726,7 +726,7 @@ Partial Public Class Belreno
                 ' The contributors form is an existing instance held by the window and is not
                 ' created here. It is shown first and positioned afterwards.
                 TargetForm.AAVSOContributorsForm.Form_Show(TargetForm, False)
-                SetSubFormLocation(TargetForm, TargetForm.AAVSOContributorsForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(TargetForm, TargetForm.AAVSOContributorsForm, eWindowPlacementMethod.cTopRightPlacement)
             Else
             End If
 

@@ -21,7 +21,7 @@ Module DebugLogger
    Public Sub ActivateDebugLogger()
       Try
          If Not My.Forms.Belreno.DebugLogger Then Exit Sub
-         DebugFile = My.Forms.Belreno.DocumentsFolder & d.azy & Math.Round(TimeJDNow(), 3).ToString & d.baa
+         DebugFile = My.Forms.Belreno.DocumentsFolder & d.azy & Math.Round(GetJulianDateNow(), 3).ToString & d.baa
          ' ToolActivated is never reset, so system details are written only on the first
          ' activation in a process.
          If ToolActivated = False Then Call DebugLoggerSysInfo() : ToolActivated = True

@@ -80,11 +80,11 @@ Public Class FalcWBForm
             Belreno.PM.SaveSetupChanges()
             breakLoop = True
 
-            Base.SetMousePointer(False)
+            Base.set_wait_cursor(False)
 
             Me.Dispose()
 
-            Base.ReleaseMouse()
+            Base.ReleaseMemory()
 
         Catch ex As Exception
 
@@ -235,7 +235,7 @@ Public Class FalcWBForm
 
 
             ' Display and invoke search
-            Base.SetMousePointer(True)
+            Base.set_wait_cursor(True)
 
             ' Perform the FALC analysis
             iPeriodFalc.Initialize(iParentObsWinForm)
@@ -258,12 +258,12 @@ Public Class FalcWBForm
             ' Create textual view
             CreateFALCTextualView()
 
-            Base.SetMousePointer(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
             ' Revert pointer and flag
-            Base.SetMousePointer(False)
-            Base.ShowErrorMessage(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -288,7 +288,7 @@ Public Class FalcWBForm
             Me.Show()
 
             ' Set mouse pointer
-            Base.SetMousePointer(True)
+            Base.set_wait_cursor(True)
 
             ' Initialize the DataGridView
             DGV.Rows.Clear()
@@ -327,13 +327,13 @@ Public Class FalcWBForm
             iPeriodFalc.FalcWorkbenchHarmonic = False
 
             ' Revert pointer and flag
-            Base.SetMousePointer(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
             ' Revert pointer and flag
             iPeriodFalc.FalcWorkbenchHarmonic = False
-            Base.SetMousePointer(False)
-            Base.ShowErrorMessage(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -371,7 +371,7 @@ Public Class FalcWBForm
 
 
             ' Set pointer
-            Base.SetMousePointer(True)
+            Base.set_wait_cursor(True)
 
             ' Perform the FALC analysis
             iPeriodFalc.Initialize(iParentObsWinForm)
@@ -403,13 +403,13 @@ Public Class FalcWBForm
 
             iPeriodFalc.FalcWorkbenchAutomatic = False
 
-            Base.SetMousePointer(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
             ' Revert pointer and flag
             iPeriodFalc.FalcWorkbenchAutomatic = False
-            Base.SetMousePointer(False)
-            Base.ShowErrorMessage(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -545,7 +545,7 @@ Public Class FalcWBForm
         Try
 
             Me.Show()
-            Base.SetMousePointer(True)
+            Base.set_wait_cursor(True)
 
             ' Initialize the DataGridView
             DGV.Rows.Clear()
@@ -578,7 +578,7 @@ Public Class FalcWBForm
                 ' Checked after DoEvents, which is where a close request can run FormClosing and
                 ' set breakLoop.
                 If breakLoop Then
-                    Base.SetMousePointer(False)
+                    Base.set_wait_cursor(False)
                     Exit Sub
                 End If
 
@@ -588,12 +588,12 @@ Public Class FalcWBForm
             cell = DGV.Rows(mBestFalcIndex - 1).Cells(0)
             DGV.CurrentCell = cell
 
-            Base.SetMousePointer(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
             ' Revert pointer and flag
-            Base.SetMousePointer(False)
-            Base.ShowErrorMessage(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -630,17 +630,17 @@ Public Class FalcWBForm
             DGV.Rows(iTextualViewRowIndex).Cells(0).Value = mCount
             ' Converts the frequency in cycles per day to a period in hours. For example, a
             ' frequency of 10 gives 2.4.
-            DGV.Rows(iTextualViewRowIndex).Cells(1).Value = Base.FormatNumber(Math.Round(((1.0# / mFrequency) * 24#), timeDigits), timeDigits)
-            DGV.Rows(iTextualViewRowIndex).Cells(2).Value = Base.FormatNumber(Math.Round(mTheta, ThetaDigits), ThetaDigits)
-            DGV.Rows(iTextualViewRowIndex).Cells(3).Value = Base.FormatNumber(Math.Round(U1, 7), 7)
-            DGV.Rows(iTextualViewRowIndex).Cells(4).Value = Base.FormatNumber(Math.Round(U2, 7), 7)
+            DGV.Rows(iTextualViewRowIndex).Cells(1).Value = Base.FormatDecimals(Math.Round(((1.0# / mFrequency) * 24#), timeDigits), timeDigits)
+            DGV.Rows(iTextualViewRowIndex).Cells(2).Value = Base.FormatDecimals(Math.Round(mTheta, ThetaDigits), ThetaDigits)
+            DGV.Rows(iTextualViewRowIndex).Cells(3).Value = Base.FormatDecimals(Math.Round(U1, 7), 7)
+            DGV.Rows(iTextualViewRowIndex).Cells(4).Value = Base.FormatDecimals(Math.Round(U2, 7), 7)
 
             ' Moving the current cell to the newest row keeps it in view while the table fills.
             DGV.CurrentCell = DGV.Rows(iTextualViewRowIndex).Cells(0)
 
             iTextualViewRowIndex += 1
         Catch ex As Exception
-            Base.ShowErrorMessage(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -763,7 +763,7 @@ Public Class FalcWBForm
 
                     ' Regular and Harmonic expect 2 to 20. A negative value in range is flipped,
                     ' so −5 becomes 5.
-                    If Base.InInterval(CInt(Order_TB.Text), -20.0, -2.0) Then
+                    If Base.IsInRange(CInt(Order_TB.Text), -20.0, -2.0) Then
                         Order_TB.Text = Math.Abs(CInt(Order_TB.Text))
                     End If
 
@@ -780,7 +780,7 @@ Public Class FalcWBForm
 
                     ' Automatic expects −20 to −2. A positive value in range is flipped, so 5
                     ' becomes −5.
-                    If Base.InInterval(CInt(Order_TB.Text), 2.0, 20.0) Then
+                    If Base.IsInRange(CInt(Order_TB.Text), 2.0, 20.0) Then
                         Order_TB.Text = -Math.Abs(CInt(Order_TB.Text))
                     End If
 
@@ -830,7 +830,7 @@ Public Class FalcWBForm
 
                     ' Regular and Automatic expect 0.0000001 to 100000. A negative value in range
                     ' is made positive.
-                    If Base.InInterval(CDbl(Increment_TB.Text), -100000.0, -0.0000001) Then
+                    If Base.IsInRange(CDbl(Increment_TB.Text), -100000.0, -0.0000001) Then
                         Increment_TB.Text = Math.Abs(CDbl(Increment_TB.Text))
                     End If
 
@@ -847,7 +847,7 @@ Public Class FalcWBForm
 
                     ' Harmonic expects −100000 to −0.0000001. A positive value in range is made
                     ' negative.
-                    If Base.InInterval(CDbl(Increment_TB.Text), 0.0000001, 100000.0) Then
+                    If Base.IsInRange(CDbl(Increment_TB.Text), 0.0000001, 100000.0) Then
                         Increment_TB.Text = -Math.Abs(CDbl(Increment_TB.Text))
                     End If
 
@@ -884,7 +884,7 @@ Public Class FalcWBForm
                 MinPeriod_TB.Text = 0.1
             End If
             ' Accepts 0.0000001 to 24. Anything else becomes 1/24, about 0.041667.
-            If Not Base.InInterval(CDbl(MinPeriod_TB.Text), 0.0000001, 24.0) Then
+            If Not Base.IsInRange(CDbl(MinPeriod_TB.Text), 0.0000001, 24.0) Then
                 MinPeriod_TB.Text = 1 / 24
             End If
 
@@ -911,7 +911,7 @@ Public Class FalcWBForm
             ' CInt rounds before the range check, using banker's rounding, so "2.5" becomes 2.
             ' Values outside 2 to 10000 become 100.
             Steps_TB.Text = CInt(Steps_TB.Text)
-            If Not Base.InInterval(CDbl(Steps_TB.Text), 2.0, 10000.0) Then
+            If Not Base.IsInRange(CDbl(Steps_TB.Text), 2.0, 10000.0) Then
                 Steps_TB.Text = 100
             End If
 
@@ -935,7 +935,7 @@ Public Class FalcWBForm
                 MagError_TB.Text = 0.0001
             End If
             ' Values below 0.0001 or above 100000 become 0.0001.
-            If Not Base.InInterval(CDbl(MagError_TB.Text), 0.0001, 100000.0) Then
+            If Not Base.IsInRange(CDbl(MagError_TB.Text), 0.0001, 100000.0) Then
                 MagError_TB.Text = 0.0001
             End If
 

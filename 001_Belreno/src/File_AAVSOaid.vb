@@ -43,7 +43,7 @@ Module File_AAVSOaid
                     ByRef MaxMag As Double) As Boolean
 
         Try
-            zqx(True)
+            set_wait_cursor(True)
 
             Dim Delimiter As String = ""
 
@@ -96,8 +96,8 @@ Module File_AAVSOaid
                     End If
                     Obs(curObs).mag = CDbl(SubStrings(1))
                 End If
-                zmo(Obs(curObs).jd, MinJD, MaxJD)
-                zmp(Obs(curObs).mag, MinMag, MaxMag)
+                UpdateMinMaxValue(Obs(curObs).jd, MinJD, MaxJD)
+                UpdateMinMaxValue(Obs(curObs).mag, MinMag, MaxMag)
 
                 ' A non-numeric uncertainty is stored as the sentinel, and the check below keeps
                 ' it out of the magnitude range.
@@ -107,8 +107,8 @@ Module File_AAVSOaid
                     Obs(curObs).mag_error = CDbl(SubStrings(2))
                 End If
                 If Not (Math.Abs(Obs(curObs).mag_error) = 9.99E+101) Then
-                    zmp(Obs(curObs).mag + Obs(curObs).mag_error, MinMag, MaxMag)
-                    zmp(Obs(curObs).mag - Obs(curObs).mag_error, MinMag, MaxMag)
+                    UpdateMinMaxValue(Obs(curObs).mag + Obs(curObs).mag_error, MinMag, MaxMag)
+                    UpdateMinMaxValue(Obs(curObs).mag - Obs(curObs).mag_error, MinMag, MaxMag)
                 End If
 
                 Obs(curObs).Active = True
@@ -126,14 +126,14 @@ Module File_AAVSOaid
             ' At least one data line was read here, so the upper bound is never negative.
             ReDim Preserve Obs(curObs - 1)
 
-            zqx(False)
+            set_wait_cursor(False)
 
             objReader.Close()
             Return True
 
         Catch ex As Exception
-            zqx(False)
-            zqv(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
             Return False
 
         End Try
@@ -145,7 +145,7 @@ Module File_AAVSOaid
     ''' </summary>
     Public Sub ahee(ByVal DataFilePath As String)
         Try
-            zqx(True)
+            set_wait_cursor(True)
             Dim obsset1 As New ObsSet
             Dim Observer As String = "", ObservedStar As String = ""
             Dim Obs() As ObsSet.Observation = Nothing
@@ -154,7 +154,7 @@ Module File_AAVSOaid
             Dim ObsWin As ObsWindow = Belreno.zai(True, True)
 
             ''AID files will have infinite time span, so define the CreationDate explicitly here
-            ObsWin.CreationDateJD = zme()
+            ObsWin.CreationDateJD = GetJulianDateNow()
 
             ObsWin.afwp(obsset1)
 
@@ -172,15 +172,15 @@ Module File_AAVSOaid
                 ObsWin.ObsWinForm.acru(False)
                 ObsWin.ObsWinForm.acqk()
             Else
-                zqx(False)
+                set_wait_cursor(False)
                 ObsWin.afwq(obsset1.Key)
                 MsgBox(d.iqs, vbCritical, "File type error")
                 ObsWin.afwk()
                 ObsWin.ObsWinForm.Close()
             End If
-            zqx(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            zqx(False)
+            set_wait_cursor(False)
             ' Any exception, including one from creating the window, shows this generic message.
             MsgBox("This is not a proper AAVSO AID file", vbCritical, "File type error")
         End Try

@@ -66,7 +66,7 @@ Module File_ASAS
             objReader.Close()
             Return tFilterNames
         Catch ex As Exception
-            ExceptionOccured(ex, False)
+            LogException(ex, False)
             Return emptyArray
         End Try
     End Function
@@ -92,7 +92,7 @@ Module File_ASAS
             objReader.Close()
             Return tdesignation.Trim & " (" & System.IO.Path.GetFileName(aFile) & ")"
         Catch ex As Exception
-            ExceptionOccured(ex, False)
+            LogException(ex, False)
             Return ""
         End Try
 
@@ -177,7 +177,7 @@ Module File_ASAS
                     ' The first field is stored with 2450000 added, e.g. 3456.789 becomes
                     ' 2453456.789.
                     mObs(counter).jd = tLineJD + 2450000
-                    Base.GetMinMaxJD(tLineJD, aMinJD, aMaxJD)
+                    Base.UpdateMinMaxValue(tLineJD, aMinJD, aMaxJD)
                     GetJDAndMagFromASASAsASASlong(aLineString, aFilternumber, tGetToFilter, tMag, tMagError)
                     aFilternumber += 1
                     If tMag = -1 OrElse tMagError = -1 Then
@@ -190,8 +190,8 @@ Module File_ASAS
                         mObs(counter).mag_error = tMagError
                         ' The magnitude range is widened by the error bar on both sides, e.g.
                         ' 11.20 with error 0.05 gives 11.15 and 11.25.
-                        Base.GetMinMaxMag(tMag - tMagError, aMinMag, aMaxMag)
-                        Base.GetMinMaxMag(tMag + tMagError, aMinMag, aMaxMag)
+                        Base.UpdateMinMaxValue(tMag - tMagError, aMinMag, aMaxMag)
+                        Base.UpdateMinMaxValue(tMag + tMagError, aMinMag, aMaxMag)
                         mObs(counter).Filter = aFilter
                         mObs(counter).ObsCode = aLastMag
                         mObs(counter).FainterThan = False
@@ -229,14 +229,14 @@ Module File_ASAS
         Dim tObs() As ObsSet.Observation
         Try
             If DataFilePath = "" Then Return False
-            Base.StartwithoutReadingData(True)
+            Base.set_wait_cursor(True)
             Dim tDesignation As String = GetDesignationFromAsasFile(DataFilePath)
             Dim aParentObsWin As ObsWindow
             If Not IsNothing(mObsWin) Then
                 aParentObsWin = mObsWin
             Else
                 aParentObsWin = My.Forms.Belreno.CreateNewObsWindow(True, True)
-                aParentObsWin.CreationDateJD = CurrentDateJD()
+                aParentObsWin.CreationDateJD = GetJulianDateNow()
             End If
             If tDesignation <> "" Then
                 aParentObsWin.ObsWinForm.TitleLabel.Text = tDesignation.Trim
@@ -254,14 +254,14 @@ Module File_ASAS
             aParentObsWin.ASASGradesColors(1) = My.Forms.Belreno.CM.GetColor(ASASB, 1)
             aParentObsWin.ASASGradesColors(2) = My.Forms.Belreno.CM.GetColor("ASAS", 2)
             aParentObsWin.ASASGradesColors(3) = My.Forms.Belreno.CM.GetColor(ASASD, 3)
-            Base.StartwithoutReadingData(True)
+            Base.set_wait_cursor(True)
             Dim objReader As System.IO.StreamReader
             objReader = My.Computer.FileSystem.OpenTextFileReader(DataFilePath)
             Dim adataFilled As Boolean
             ' aLineString is shared with AddJDdata. The inner loop leaves the first data line in
             ' it for AddJDdata to process.
             aLineString = ""
-            Base.StartwithoutReadingData(True)
+            Base.set_wait_cursor(True)
             While Not objReader.EndOfStream
                 adataFilled = False
                 Do While Not objReader.EndOfStream AndAlso Not adataFilled
@@ -296,13 +296,13 @@ Module File_ASAS
             aParentObsWin.SetObsSetAreas()
             aParentObsWin.ObsWinForm.ShowColors(False)
             aParentObsWin.ObsWinForm.SetTimeText()
-            Base.StartwithoutReadingData(False)
+            Base.set_wait_cursor(False)
             Return True
         Catch ex As Exception
             ' Clears the flag set at the start so an exception does not leave it on.
-            Base.StartwithoutReadingData(False)
+            Base.set_wait_cursor(False)
             MsgBox("This is not a proper ASAS file", MsgBoxStyle.Critical, "File type error")
-            ExceptionOccured(ex, False)
+            LogException(ex, False)
             Return False
         End Try
     End Function

@@ -46,14 +46,14 @@ Module File_ASASSNlcg
 
             ' Each later exit calls Base.zqx(False) before returning; the Catch path calls
             ' Base.zqy instead. Keep this pairing when adding returns.
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             ' OrElse skips the record count when the search failed.
             If searchResult.Status.Equals(SurveyRequestStatus.LOAD_FAILED) OrElse searchResult.Records.Count = 0 Then
 
                 MsgBox(d.btf, MsgBoxStyle.Critical, d.bth)
 
-                Base.zqx(False)
+                Base.set_wait_cursor(False)
 
                 Return False
             End If
@@ -86,14 +86,14 @@ Module File_ASASSNlcg
 
             searchResult = Nothing
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
             Return success
 
         Catch ex As Exception
             ' HANDLE ERROR 
 
-            Base.zqy(False, "", Nothing, "")
+            Base.show_wait_cursor(False, "", Nothing, "")
 
             MsgBox(d.btn, MsgBoxStyle.Critical, d.btp)
             Return False
@@ -113,7 +113,7 @@ Module File_ASASSNlcg
             ' leaving one spare slot; after 3 rows obs has upper bound 3 and NumberOfObservations
             ' is 4.
             Dim NumberOfObservations As Long = 1
-            If Base.zqw(ObsSet.Key) Then
+            If Base.IsValidKey(ObsSet.Key) Then
                 ReDim ObsSet.obs(0)
             End If
 
@@ -142,7 +142,7 @@ Module File_ASASSNlcg
                 End If
             Next i
 
-            If Base.zqw(ObsSet.Key) Then
+            If Base.IsValidKey(ObsSet.Key) Then
                 ' Drops the spare slot: 3 rows give upper bound 4 - 2 = 2, and zero rows give -1,
                 ' an empty array.
                 ReDim Preserve ObsSet.obs(CInt(NumberOfObservations - 2))

@@ -111,7 +111,7 @@ Module File_ASAS_3
             Dim tResult As String = vStreamReader.ReadToEnd
             ' Path.Combine with one argument returns the temp path, which ends in a separator, so
             ' plain concatenation forms a valid path.
-            FileName = Path.Combine(Path.GetTempPath()) & GenerateObsSetKey() & ASASFileExt
+            FileName = Path.Combine(Path.GetTempPath()) & GenerateRandomAlphanumericString() & ASASFileExt
             File.WriteAllText(FileName, tResult)
             Return True
         Catch ex As Exception

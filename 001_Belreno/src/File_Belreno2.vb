@@ -348,7 +348,7 @@ Module File_Belreno2
 
         Try
 
-            Base.Log_Status(True)
+            Base.set_wait_cursor(True)
             My.Forms.Belreno.BelrenoFile_CreatedWithVersion = CStr(My.Forms.Belreno.BelrenoProductVersion)
 
             LayoutFile = My.Computer.FileSystem.OpenTextFileReader(DataFilePath)
@@ -405,16 +405,16 @@ Module File_Belreno2
 
             LayoutFile.Close()
 
-            Base.Log_Status(False)
+            Base.set_wait_cursor(False)
 
             Exit Sub
 
         Catch ex As Exception
             ' Windows created before the failure stay open. The reader is closed and the error is
             ' reported.
-            Base.Log_Status(False)
+            Base.set_wait_cursor(False)
             LayoutFile.Close()
-            Base.Log_ShowError(ex, False)
+            Base.LogException(ex, False)
             Exit Sub
         End Try
 
@@ -530,13 +530,13 @@ Module File_Belreno2
         Dim mObsWinForm As ObsWindowForm
         Dim myPoint As Point
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         Layout_OpenObsWinSection()
         Layout_OpenObsWinSections2to4()
 
         mObsWin = My.Forms.Belreno.ObsWin_New(True, False)
-        mObsWin.CreationDateJD = Base.GetJDNow
+        mObsWin.CreationDateJD = Base.GetJulianDateNow
 
         mObsWinForm = mObsWin.ObsWinForm
 
@@ -573,7 +573,7 @@ Module File_Belreno2
         mObsWinForm.LeftMarginCursorToolStripButton.Checked = myOverlayS.LeftMarginCursorVisible
         mObsWinForm.RightMarginCursorToolStripButton.Checked = myOverlayS.RightMarginCursorVisible
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         Application.DoEvents()
 
@@ -581,7 +581,7 @@ Module File_Belreno2
 
     Private Sub OpenObsWinLayout_SetObsWinCrossBarsVisiblity()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         mObsWin.SetAxisLimits(myObsWinForm.XAxisMin, myObsWinForm.XAxisMax, myObsWinForm.YAxisMin, myObsWinForm.YAxisMax)
 
@@ -599,7 +599,7 @@ Module File_Belreno2
 
     Private Sub OpenObsSetLayout_OpenOverlayObsSection()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         Layout_OpenObsSetSection()
 
@@ -651,7 +651,7 @@ Module File_Belreno2
 
             ' Each point line holds JD, magnitude, magnitude error and active flag, separated by
             ' spaces. Repeated spaces are collapsed before splitting.
-            Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+            Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
             myObsSet.obs(nLng).JD = CDbl(Values(0))
             myObsSet.obs(nLng).Mag = CDbl(Values(1))
@@ -746,7 +746,7 @@ Module File_Belreno2
             Dim splitval() As String
 
             For nPoint As Integer = 0 To myOverlayS.Size - 1
-                splitval = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+                splitval = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
                 myOverlayS.x(nPoint) = CDbl(splitval(0))
                 myOverlayS.y(nPoint) = CDbl(splitval(1))
             Next
@@ -770,7 +770,7 @@ Module File_Belreno2
 
     Private Sub Layout_OpenOverlay()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         Layout_OpenOverlaySection()
         Layout_OpenOverlayDataSection()
@@ -794,7 +794,7 @@ Module File_Belreno2
             ' A fresh key is made on every load. The extremum below stores it as ParentPolyFitKey,
             ' and Layout_CreatePolyFits copies the key unchanged, so the link survives the
             ' rebuild.
-            NewPolyFit.Key = Base.GetNewKey()
+            NewPolyFit.Key = Base.GenerateRandomAlphanumericString()
             NewPolyFit.IsVisible = myOverlayS.Visible
             NewPolyFit.CurveColorName = myOverlayS.OverlayColor.Name
             NewPolyFit.CurveSize = myOverlayS.OverlayWidth
@@ -837,7 +837,7 @@ Module File_Belreno2
         Dim Fitter As PolynomialFit
         Dim Coefficients As List(Of Double)
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         For Each LayoutPolyFit As ObsWindow.PolyFit In myOverlayS.PolyFits
             NewPolyFit = New ObsWindow.PolyFit
@@ -917,7 +917,7 @@ Module File_Belreno2
 
         ' This line holds left, top, width and height in twips plus a visibility flag, separated
         ' by spaces. The next line gives how many text lines follow.
-        Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+        Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
         myNotePadS.Left = CInt(Values(0))
         myNotePadS.Top = CInt(Values(1))
@@ -961,7 +961,7 @@ Module File_Belreno2
 
         mObsWin.ObsWinForm.StickyNoteForm.ApplySettings()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
     End Sub
 
@@ -1018,7 +1018,7 @@ Module File_Belreno2
     ''' </summary>
     Private Sub OpenBelrenoLayout_OpenPerWinSection()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         OpenBelrenoLayout_OpenPerWinSettings()
         OpenBelrenoLayout_OpenPerWinGeometry()
@@ -1158,7 +1158,7 @@ Module File_Belreno2
 
             For nLng As Long = 0 To myPerWinFormS.NbrPeriods - 1
 
-                Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+                Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
                 myPerWinFormS.Frequencies(nLng) = CDbl(Values(0))
                 myPerWinFormS.Thetas(nLng) = CDbl(Values(1))
@@ -1171,7 +1171,7 @@ Module File_Belreno2
 
             For nLng As Long = 0 To myPerWinFormS.NbrPeriods - 1
 
-                Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+                Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
                 myPerWinFormS.Frequencies(nLng) = CDbl(Values(0))
                 myPerWinFormS.Thetas(nLng) = CDbl(Values(1))
@@ -1196,7 +1196,7 @@ Module File_Belreno2
 
         For nLng As Long = 0 To NbrPoints - 1
 
-            Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+            Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
             myPerWinFormS.Aarray(nLng).jd = CDbl(Values(0))
             myPerWinFormS.Aarray(nLng).mag = CDbl(Values(1))
@@ -1220,7 +1220,7 @@ Module File_Belreno2
 
         For nPeak As Integer = 1 To NbrPeaks
 
-            Values = Base.Remove_ExplicitDoubleSpacesAndTrim(LayoutFile.ReadLine.Trim).Split(" "c)
+            Values = Base.RemoveExtraSpacesFromString(LayoutFile.ReadLine.Trim).Split(" "c)
 
             myPerWinFormS.PeakMatrix(nPeak).Freq = CDbl(Values(0))
             myPerWinFormS.PeakMatrix(nPeak).freqerr = CDbl(Values(1))
@@ -1438,7 +1438,7 @@ Module File_Belreno2
         mPerWinForm.ParentObsWin = mObsWin
         mPerWin.PerWinForm = mPerWinForm
         mPerWin.Is2DWWZPerWin = False
-        mPerWin.CreationDateJD = Base.GetJDNow
+        mPerWin.CreationDateJD = Base.GetJulianDateNow
 
         OpenPerWin_XaxisMinandMaxOvershootvalues()
         OpenPerWin_ZoomMinAndMaxValues()
@@ -1529,7 +1529,7 @@ Module File_Belreno2
 
         mPerWinForm.IsPreWhitened = myPerWinFormS.PreWhitened
 
-        mPerWinForm.Text = mPerWinForm.GetTitleBarCaption(Base.GetMethodName(mPerWin.PeriodAnalysisMethod))
+        mPerWinForm.Text = mPerWinForm.GetTitleBarCaption(Base.GetPeriodMethodName(mPerWin.PeriodAnalysisMethod))
 
 
         mPerWinForm.MouseLabel.Visible = myPerWinFormS.MouseLabelVisible
@@ -1572,7 +1572,7 @@ Module File_Belreno2
     ''' </summary>
     Private Sub OpenBelrenoLayout_OpenPhaseWinForm()
 
-        Base.Log_Status(True)
+        Base.set_wait_cursor(True)
 
         OpenPhaseWinLayout_OpenSettings()
         OpenPhaseWinLayout_OpenGeometry()
@@ -1695,7 +1695,7 @@ Module File_Belreno2
             mPerWinForm.FrequencyIndicatorFreq = myPhaseWinFormS.FreqVal
 
             mPhaseWin = ParentObsWindow.ObsWin_Phase_New(False)
-            mPhaseWin.CreationDateJD = Base.GetJDNow
+            mPhaseWin.CreationDateJD = Base.GetJulianDateNow
 
             mPhaseWinForm = ParentObsWindow.CreateBelrenoPhaseWindow(mPhaseWin, False)
 

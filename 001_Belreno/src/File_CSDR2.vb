@@ -28,13 +28,13 @@ Module File_CSDR2
 		' Get observations from CSDR2
 		Try
 			
-			Base.zqx(True)
+			Base.set_wait_cursor(True)
             
 			Dim Words As String()
 			Words = ObjectName.Split(" ")
 			' RA is converted from degrees to hours, so 150 becomes 10.
-			Dim ra As String = Base.zkn((Words(0) / 15.0), 2)
-			Dim dec As String = Base.zkn(Words(1), 2)
+			Dim ra As String = Base.RAorDeclStringfromDouble((Words(0) / 15.0), 2)
+			Dim dec As String = Base.RAorDeclStringfromDouble(Words(1), 2)
 			' A positive declination gets an explicit "+" sign. Zero and negative values stay as
 			' formatted.
 			If Words(1) > 0 Then dec = "+" + dec
@@ -66,7 +66,7 @@ Module File_CSDR2
 			
 			' Test, if there are objects within FOV found
 			If CSDR2_ObjectsFounded(str) Then
-				Base.zqx(False)
+				Base.set_wait_cursor(False)
 				Return False
 			End If
 			' Get link to CSV file
@@ -74,41 +74,41 @@ Module File_CSDR2
 			str = Nothing
 			
 			' Download, unzip and load CSV file with the objects within the chosen FOV
-			Dim tmpFile As String = IO.Path.GetTempPath & Left(Base.zkk, 10) & d.fpf
+			Dim tmpFile As String = IO.Path.GetTempPath & Left(Base.GenerateRandomAlphanumericString, 10) & d.fpf
 			Try
 				If IO.File.Exists(tmpFile) Then
 					IO.File.Delete(tmpFile)
 				End If
 			Catch ex As Exception
 			End Try
-			Base.zqy(True, d.fph, ParentObsWin, "")
+			Base.show_wait_cursor(True, d.fph, ParentObsWin, "")
 			' Reset before starting. The completion handler sets this only on success, so a failed
 			' or cancelled download keeps the loop waiting until Base.zny() is False or the user
 			' cancels.
 			CSDR2_DownloadComplete = False
-			Base.znw(600)
+			Base.set_wait_time(600)
 			Using DownloadClient As Net.WebClient = New Net.WebClient()
 				' Specify the Completed event handler.
 				AddHandler DownloadClient.DownloadFileCompleted, AddressOf CSDR2_DownloadFileCompleted
 				
 				DownloadClient.DownloadFileAsync(New Uri(sCSVfile), tmpFile)
 			End Using
-			Do Until CSDR2_DownloadComplete OrElse Not Base.zny() OrElse ParentObsWin.CircularWaitCursorCanceled
-				Base.zra(0.1, False)
+			Do Until CSDR2_DownloadComplete OrElse Not Base.circular_wait_cursor() OrElse ParentObsWin.CircularWaitCursorCanceled
+				Base.wait(0.1, False)
 			Loop
-			If Not Base.zny() Then
-				Base.zqy(False, "", Nothing, "")
+			If Not Base.circular_wait_cursor() Then
+				Base.show_wait_cursor(False, "", Nothing, "")
 				MsgBox(d.fpj, MsgBoxStyle.Critical, d.fpl)
 				Return False
 			End If
-			Base.znx()
+			Base.hide_wait_cursor()
 			If ParentObsWin.CircularWaitCursorCanceled Then
-				Base.zqy(False, "", Nothing, "")
+				Base.show_wait_cursor(False, "", Nothing, "")
 				MsgBox(d.fpn, MsgBoxStyle.Critical, d.fpp)
 				Return False
 			End If
-			Base.zqy(False, "", Nothing, "")
-			Base.zqx(True)
+			Base.show_wait_cursor(False, "", Nothing, "")
+			Base.set_wait_cursor(True)
 			
 			Dim PSIDs As List(Of Long) = CSDR2_ObjectsFound(tmpFile)
 			Dim PSID As Long
@@ -120,7 +120,7 @@ Module File_CSDR2
 				PSID = 0
 			End If
 			
-			Base.zqx(True)
+			Base.set_wait_cursor(True)
 			
 			Dim result As Boolean
 			Dim items As New List(Of File_CSDR2.CSDR2_Observation)
@@ -138,21 +138,21 @@ Module File_CSDR2
 			Catch ex As Exception
 			End Try
 			
-			Base.zqx(True)
+			Base.set_wait_cursor(True)
 			
 			' Import objects into Obs
 			result = result AndAlso CSDR2_ImportIntern(items, gObsSet)
 			
 			items = Nothing
 			
-			Base.zqx(False)
+			Base.set_wait_cursor(False)
 			
 			Return result
 			
 			' An error occured
 		Catch ex As Exception
 			
-			Base.zqx(False)
+			Base.set_wait_cursor(False)
 			Return False
 			
 		End Try
@@ -215,8 +215,8 @@ Module File_CSDR2
 			
 			' Excel names the single sheet of an opened CSV after the file, so the sheet name is
 			' derived from the file name.
-			Dim SheetName As String = Base.zjh(CSVFile, Base.zke(CSVFile))
-			SheetName = Base.zjj(Base.zkg(SheetName))
+			Dim SheetName As String = Base.RemoveSubstrFrom(CSVFile, Base.GetFilePath(CSVFile))
+			SheetName = Base.CleanNumberText(Base.zkg(SheetName))
 			
 			xlBook = xlApp.Workbooks.Open(CSVFile)
 			xlSheet = xlBook.Sheets(SheetName)
@@ -319,8 +319,8 @@ Module File_CSDR2
 		Dim xlSheet As Microsoft.Office.Interop.Excel.Worksheet
 		Dim xlRange As Microsoft.Office.Interop.Excel.Range
 		
-		Dim SheetName As String = Base.zjh(mCSVFile, Base.zke(mCSVFile))
-		SheetName = Base.zjj(Base.zkg(SheetName))
+		Dim SheetName As String = Base.RemoveSubstrFrom(mCSVFile, Base.GetFilePath(mCSVFile))
+		SheetName = Base.CleanNumberText(Base.zkg(SheetName))
 		
 		xlBook = xlApp.Workbooks.Open(mCSVFile)
 		xlSheet = xlBook.Sheets(SheetName)
@@ -366,7 +366,7 @@ Module File_CSDR2
 		Dim k1 As Integer = InStr(s, d.fql, CompareMethod.Text)
 		' Mid is 1-based, hence the +1 after the marker length.
 		Dim n1 As String = Mid(s, k1 + d.fqn.Length + 1)
-		n1 = Base.zjh(n1, d.fqp)
+		n1 = Base.RemoveSubstrFrom(n1, d.fqp)
 		Dim k2 As Integer = InStr(n1, ">", CompareMethod.Text)
 		' If no ">" follows, k2 is 0 and Mid throws. The caller's Catch then returns False.
 		n1 = Mid(n1, 1, k2 - 1)

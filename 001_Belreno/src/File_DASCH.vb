@@ -55,13 +55,13 @@ Module File_DASCH
             If aFile = "" Then Return ""
             Dim objReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(aFile)
             Dim r As String = ""
-            Dim sLine As String = zjl(objReader.ReadLine)
+            Dim sLine As String = RemoveExtraSpacesFromString(objReader.ReadLine)
             Dim ss() As String = sLine.Split(" ")
             If ss.Count >= 5 Then r = ss(4)
             objReader.Close()
             Return r
         Catch ex As Exception
-            zqv(ex, False)
+            LogException(ex, False)
             Return ""
         End Try
     End Function
@@ -82,7 +82,7 @@ Module File_DASCH
                          ByRef MaxMag As Double) As Boolean
 
         Try
-            zqx(True)
+            set_wait_cursor(True)
 
             Dim objReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(FilePath)
             Dim sLine As String = ""
@@ -109,7 +109,7 @@ Module File_DASCH
             MaxMag = -MinMag
 
             While (Not objReader.EndOfStream)
-                sLine = zjl(objReader.ReadLine.Trim)
+                sLine = RemoveExtraSpacesFromString(objReader.ReadLine.Trim)
                 ' Columns are tab-separated: 0 date, 2 magnitude, 3 error, 11 and 14 integers. Any
                 ' non-numeric cell throws, and the whole read returns False.
                 Dim s() As String = sLine.Split(vbTab)
@@ -142,9 +142,9 @@ Module File_DASCH
                 End If
                 Obs(curObs) = Obs1(i)
                 Obs(curObs).ObsSetKey = ObsSetKey
-                zmp(Obs(curObs).mag + Obs(curObs).mag_error, MinMag, MaxMag)
-                zmp(Obs(curObs).mag - Obs(curObs).mag_error, MinMag, MaxMag)
-                zmo(Obs(curObs).jd, MinJD, MaxJD)
+                UpdateMinMaxValue(Obs(curObs).mag + Obs(curObs).mag_error, MinMag, MaxMag)
+                UpdateMinMaxValue(Obs(curObs).mag - Obs(curObs).mag_error, MinMag, MaxMag)
+                UpdateMinMaxValue(Obs(curObs).jd, MinJD, MaxJD)
                 curObs += 1
                 ReDim Preserve Obs(curObs)
             Next
@@ -152,12 +152,12 @@ Module File_DASCH
             ReDim Preserve Obs(curObs - 1)
 
 
-            zqx(False)
+            set_wait_cursor(False)
             Return True
 
         Catch ex As Exception
-            zqx(False)
-            zqv(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
             Return False
         End Try
 
@@ -194,7 +194,7 @@ Module File_DASCH
     ''' </summary>
     Public Sub ahej(ByVal DataFilePath As String)
         Try
-            zqx(True)
+            set_wait_cursor(True)
             Dim BlackObset As New ObsSet
             Dim RedObsset As New ObsSet
 
@@ -208,7 +208,7 @@ Module File_DASCH
             Dim ObsWin As ObsWindow = Belreno.zai(True, True)
 
             ''DASCH files will contain their own ephemeris, so define the CreationDate explicitly here
-            ObsWin.CreationDateJD = zme()
+            ObsWin.CreationDateJD = GetJulianDateNow()
 
 
             ObsWin.IsDASCHLightCurve = True
@@ -237,7 +237,7 @@ Module File_DASCH
                 Next
             Else
                 weHaveRedData = False
-                zqx(False)
+                set_wait_cursor(False)
                 ObsWin.afwq(RedObsset.Key)
                 MsgBox(d.fst, vbCritical, d.fsv)
             End If
@@ -258,7 +258,7 @@ Module File_DASCH
                     BlackObset.Description = d.fsx
                     BlackObset.StarName = ObservedStar
                 Else
-                    zqx(False)
+                    set_wait_cursor(False)
                     ObsWin.afwq(BlackObset.Key)
                     MsgBox(d.fsz, vbCritical, "File type error")
                 End If
@@ -277,9 +277,9 @@ Module File_DASCH
                 ObsWin.afwk()
                 ObsWin.ObsWinForm.Close()
             End If
-            zqx(False)
+            set_wait_cursor(False)
         Catch ex As Exception
-            zqx(False)
+            set_wait_cursor(False)
             MsgBox(d.ftb, vbCritical, "File type error")
         End Try
     End Sub

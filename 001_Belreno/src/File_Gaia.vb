@@ -31,7 +31,7 @@ Module File_Gaia
 
         Try
 
-            Cursor_Busy(True)
+            set_wait_cursor(True)
 
             ' ObjectName must hold at least three space-separated tokens. With fewer, this line
             ' throws and the user gets the catch-all failure message. The third token is divided
@@ -40,7 +40,7 @@ Module File_Gaia
 
             Dim SurveyProvider As GaiaSurveyProvider = New GaiaSurveyProvider
 
-            Base.SetStatusBar(True, gUserInteraction_SearchingSurveyData_str, GaiaObsWin, Con_GaiaModuleName)
+            Base.show_wait_cursor(True, gUserInteraction_SearchingSurveyData_str, GaiaObsWin, Con_GaiaModuleName)
             ' The search always asks for DR3. gSource only affects the ID override and the
             ' light-curve request below.
             Dim SearchResult As AstroSurveySearchResult(Of GaiaSearchResult) = SurveyProvider.SearchForLatestDataSinceDate(
@@ -49,11 +49,11 @@ Module File_Gaia
                 sName(2) / 60.0,
                 GaiaSource.GaiaDR3)
 
-            Base.SetStatusBar(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
+            Base.show_wait_cursor(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
 
             If SearchResult.Records.Count = 0 Then
                 MsgBox(gMsgBox_Panama_NoSurveyDataFound, MsgBoxStyle.Critical, gMsgBoxCaption_Panama_ObjectNotFound)
-                Cursor_Busy(False)
+                set_wait_cursor(False)
                 Return False
             End If
 
@@ -63,28 +63,28 @@ Module File_Gaia
             ' of the survey ID.
             If gSource = GaiaSource.GaiaAlerts Then GaiaSearchRecord.ID = gObsSet.StarName
 
-            Base.SetStatusBar(True, gUserInteraction_WaitingForSurveyDataServerResponse_str, GaiaObsWin, Con_GaiaModuleName)
+            Base.show_wait_cursor(True, gUserInteraction_WaitingForSurveyDataServerResponse_str, GaiaObsWin, Con_GaiaModuleName)
 
             Dim LcRecord As AstroSurveyRecord(Of LightCurveCsvModel) = SurveyProvider.GetLightCurveCSVByRecord(GaiaSearchRecord.ID, gUnits, gSource, GaiaIdConvertedToAlerts)
-            Base.SetStatusBar(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
+            Base.show_wait_cursor(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
 
             If Not LcRecord.Status.Equals(SurveyRequestStatus.LOAD_SUCCESS) OrElse SearchResult.Records.Count = 0 Then
-                Cursor_Busy(False)
+                set_wait_cursor(False)
                 Return False
             End If
 
-            Cursor_Busy(True)
+            set_wait_cursor(True)
             Status = LcRecord.LC.AsCsvString.Length > 0 AndAlso LoadGaiaCsvData(LcRecord.LC.AsCsvString, gObsSet, gUserInteraction_Panama_GaiaString_str, gUnits, gSource)
 
             LcRecord = Nothing
             SearchResult = Nothing
 
-            Cursor_Busy(False)
+            set_wait_cursor(False)
             Return Status
 
         Catch ex As Exception
-            Cursor_Busy(False)
-            Base.SetStatusBar(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
+            set_wait_cursor(False)
+            Base.show_wait_cursor(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
             MsgBox(gMsgBox_Panama_GetSurveyObjectFailed, MsgBoxStyle.Critical, gMsgBoxCaption_Panama_SearchForSurveyObjectFailed)
             Return False
         End Try

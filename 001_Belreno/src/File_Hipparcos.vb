@@ -24,7 +24,7 @@ Module File_Hipparcos
 		
 		Try
 			
-			Base.zqx(True)
+			Base.set_wait_cursor(True)
 			
 			' Get Hipparcos_Main identification
 			Dim xds As String
@@ -41,7 +41,7 @@ Module File_Hipparcos
 				Dim dec As Double = CDbl(words(1))
 				Dim Radius As Double = CDbl(words(2)) / 60.0 ' d
 				If Not Base.zmy(ra, dec, Radius, xds) Then
-					Base.zqx(False)
+					Base.set_wait_cursor(False)
 					Return False
 				End If
 			End If
@@ -49,32 +49,32 @@ Module File_Hipparcos
 			Dim url As String = d.cez & xds & "h"
 			Dim MyHipparcosWebClient As New Base.CookieAwareWebClient
 			
-			Base.zqy(True, d.cfb, ParentObsWin, "")
+			Base.show_wait_cursor(True, d.cfb, ParentObsWin, "")
 			' Get coming back from the website if success
 			ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 			AddHandler MyHipparcosWebClient.DownloadStringCompleted, AddressOf Hipparcos_DownloadStringCompleted
 			' The completion handler sets this flag and Data only on success.
 			HipparcosLightCurveDownloaded = False
-			Base.znw(60)
+			Base.set_wait_time(60)
 			Base.zrm()
 			MyHipparcosWebClient.DownloadStringAsync(New Uri(url))
-			Do Until HipparcosLightCurveDownloaded OrElse Not Base.zny OrElse ParentObsWin.CircularWaitCursorCanceled
-				Base.zra(0.1, False)
+			Do Until HipparcosLightCurveDownloaded OrElse Not Base.circular_wait_cursor OrElse ParentObsWin.CircularWaitCursorCanceled
+				Base.wait(0.1, False)
 			Loop
-			If Not Base.zny() Then
-				Base.zqy(False, "", Nothing, "")
+			If Not Base.circular_wait_cursor() Then
+				Base.show_wait_cursor(False, "", Nothing, "")
 				MyHipparcosWebClient.Dispose()
 				MsgBox(d.cfd, MsgBoxStyle.Critical, d.cff)
 				Return False
 			End If
-			Base.znx()
+			Base.hide_wait_cursor()
 			If ParentObsWin.CircularWaitCursorCanceled Then
-				Base.zqy(False, "", Nothing, "")
+				Base.show_wait_cursor(False, "", Nothing, "")
 				MyHipparcosWebClient.Dispose()
 				MsgBox(d.cfh, MsgBoxStyle.Critical, d.cfj)
 				Return False
 			End If
-			Base.zqy(False, "", Nothing, "")
+			Base.show_wait_cursor(False, "", Nothing, "")
 			MyHipparcosWebClient.Dispose()
 			
 			' The first two pieces are skipped. For example, 10 pieces leave 8 in obsdata.
@@ -88,12 +88,12 @@ Module File_Hipparcos
 			' Redim obs array
 			Hipparcos_Import = Hipparcos_ImportIntern(gobsset, obsdata)
 			
-			Base.zqx(False)
+			Base.set_wait_cursor(False)
 			Return Hipparcos_Import
 			
 		Catch ex As Exception
 			
-			Base.zqx(False)
+			Base.set_wait_cursor(False)
 			Return False
 			
 		End Try
@@ -112,7 +112,7 @@ Module File_Hipparcos
 			For Each Zeile In mLines
 				' Reading stops at the first empty line. The final ReDim trims the unused slots.
 				If Zeile.Length = 0 Then Exit For
-				Zeile = Base.zjl(Zeile)
+				Zeile = Base.RemoveExtraSpacesFromString(Zeile)
 				arr = Split(Zeile, " ")
 				' The first column is offset from JD 2440000, so 8000.5 becomes 2448000.5.
 				mObsSet.obs(offs - 1).jd = arr(0) + 2440000.0

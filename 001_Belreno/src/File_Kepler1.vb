@@ -278,7 +278,7 @@ Module File_Kepler1
                 gObsWin.KeplerDataSelector = New Form_KeplerDatasetSelector
                 gObsWin.KeplerDataSelector.Init(gObsWin, records, IsK2Light)
                 gObsWin.KeplerDataSelector.Show()
-                Call PositionPopupWindow(mObsWin.ObsWinForm, gObsWin.KeplerDataSelector, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(mObsWin.ObsWinForm, gObsWin.KeplerDataSelector, eWindowPlacementMethod.cTopRightPlacement)
             End If
         Catch ex As Exception
         End Try

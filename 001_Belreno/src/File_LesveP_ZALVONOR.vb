@@ -34,7 +34,7 @@ Module File_LesveP_ZALVONOR
                 Return False
             End If
         Catch ex As Exception
-            Base.HandleError(ex, False)
+            Base.LogException(ex, False)
             Return False
         End Try
     End Function
@@ -88,7 +88,7 @@ Module File_LesveP_ZALVONOR
             Dim TheField As String
             Dim FilterFieldPos As Integer
             If FieldPos < 5 Then
-                AllFields = Base.ReplaceMultipleSpaces(OneLine.Trim).Split(" ")
+                AllFields = Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" ")
                 TheField = AllFields(FieldPos - 1)
                 Return TheField.Trim
             End If
@@ -98,7 +98,7 @@ Module File_LesveP_ZALVONOR
             If FieldsCount = 0 Then
                 FieldsCount = CountLesveP_ZALVONORLines(CurrentFile) + 10
             End If
-            AllFields = Base.ReplaceMultipleSpaces(OneLine.Trim).Split(" ")
+            AllFields = Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" ")
             ' Shorter lines shift the position left by the shortfall. For example, with
             ' FieldsCount 13, a 12-field line and FieldPos 11, field 10 is returned.
             If AllFields.Length < FieldsCount Then
@@ -144,7 +144,7 @@ Module File_LesveP_ZALVONOR
             Do While Not sr.EndOfStream AndAlso Not OneLine.Contains("LimitingMagnitude")
                 OneLine = sr.ReadLine.Trim
             Loop
-            Dim AllFields As String() = Base.ReplaceMultipleSpaces(OneLine.Trim).Split(" ")
+            Dim AllFields As String() = Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" ")
             Dim TheField As String
             Dim FilterPos As Integer
             For i As Integer = 0 To AllFields.Length - 1 Step 1
@@ -167,7 +167,7 @@ Module File_LesveP_ZALVONOR
             Dim FilterPos As Integer = GetCalibrator(aFile)
             Dim FiltersList As New List(Of String)
             Dim aFilter As String
-            Base.SetOutPutOff(True)
+            Base.set_wait_cursor(True)
             Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(aFile)
             ' Must be set before GetField runs, because the first call counts fields in this file.
             CurrentFile = aFile
@@ -202,7 +202,7 @@ Module File_LesveP_ZALVONOR
 
     Function CountLesveP_ZALVONORLines(aFile As String) As Integer
         Try
-            Base.SetOutPutOff(True)
+            Base.set_wait_cursor(True)
             Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(aFile)
             Dim OneLine As String = ""
             ' The second line after the d.jru marker holds the star labels.
@@ -229,7 +229,7 @@ Module File_LesveP_ZALVONOR
             Return FieldsCount
 
         Catch ex As Exception
-            Base.SetOutPutOff(False)
+            Base.set_wait_cursor(False)
             Return 0
         End Try
     End Function
@@ -237,7 +237,7 @@ Module File_LesveP_ZALVONOR
     Function ImportLesveP_ZALVONOR(FilePath As String, Filter As String, ObsSetKey As String, ByRef ObservedStar As String, ByRef Observer As String, ByRef Obs As ObsSet.Observation(),
                            ByRef MinJD As Double, ByRef MaxJD As Double, ByRef MinMag As Double, ByRef MaxMag As Double) As Boolean
         Try
-            Base.SetOutPutOff(True)
+            Base.set_wait_cursor(True)
             ' Same filter column as GetFilters, so the strings compared below match the list
             ' entries.
             Dim FN_Pos As Integer = GetCalibrator(FilePath)
@@ -306,7 +306,7 @@ Module File_LesveP_ZALVONOR
                 EOF = True
             End If
             Do While Not sr.EndOfStream OrElse EOF
-                OneObs = Base.ReplaceMultipleSpaces(OneLine).Split(" ")
+                OneObs = Base.RemoveExtraSpacesFromString(OneLine).Split(" ")
                 Obs(ObsCounter).Filter = GetField(OneLine, FN_Pos)
                 If Obs(ObsCounter).Filter <> Filter Then
                     If sr.EndOfStream Then
@@ -321,7 +321,7 @@ Module File_LesveP_ZALVONOR
                 End If
                 ' The text fields are converted implicitly to numbers.
                 Obs(ObsCounter).jd = OneObs(0)
-                Base.FindMinMaxJD(Obs(ObsCounter).jd, MinJD, MaxJD)
+                Base.UpdateMinMaxValue(Obs(ObsCounter).jd, MinJD, MaxJD)
                 ' A leading "<" marks an upper limit; the value after it is kept as the magnitude.
                 If Left(OneObs(1), 1) = "<" Then
                     Obs(ObsCounter).FainterThan = True
@@ -330,7 +330,7 @@ Module File_LesveP_ZALVONOR
                     Obs(ObsCounter).FainterThan = False
                     Obs(ObsCounter).mag = OneObs(1)
                 End If
-                Base.FindMinMaxVal(Obs(ObsCounter).mag, MinMag, MaxMag)
+                Base.UpdateMinMaxValue(Obs(ObsCounter).mag, MinMag, MaxMag)
                 If Not IsNumeric(OneObs(2)) Then
                     ' 9.99E+101 marks a missing error, so the range check below skips it.
                     Obs(ObsCounter).mag_error = 9.99E+101
@@ -339,8 +339,8 @@ Module File_LesveP_ZALVONOR
                 End If
                 If Not (Math.Abs(Obs(ObsCounter).mag_error) = 9.99E+101) Then
                     ' The magnitude range is widened by the error bar on both sides.
-                    Base.FindMinMaxVal((Obs(ObsCounter).mag + Obs(ObsCounter).mag_error), MinMag, MaxMag)
-                    Base.FindMinMaxVal((Obs(ObsCounter).mag - Obs(ObsCounter).mag_error), MinMag, MaxMag)
+                    Base.UpdateMinMaxValue((Obs(ObsCounter).mag + Obs(ObsCounter).mag_error), MinMag, MaxMag)
+                    Base.UpdateMinMaxValue((Obs(ObsCounter).mag - Obs(ObsCounter).mag_error), MinMag, MaxMag)
                 End If
                 Obs(ObsCounter).Active = True
                 Obs(ObsCounter).ObsSetKey = ObsSetKey
@@ -353,11 +353,11 @@ Module File_LesveP_ZALVONOR
                 ObsCounter += 1
                 ReDim Preserve Obs(ObsCounter)
             Loop
-            Base.SetOutPutOff(False)
+            Base.set_wait_cursor(False)
             sr.Close()
             Return True
         Catch ex As Exception
-            Base.SetOutPutOff(False)
+            Base.set_wait_cursor(False)
             Return False
         End Try
 
@@ -365,13 +365,13 @@ Module File_LesveP_ZALVONOR
 
     Sub ImportLesveP_ZALVONORLightCurve(DataFilePath As String)
         Try
-            Base.SetOutPutOff(True)
+            Base.set_wait_cursor(True)
             Dim Obs As ObsSet.Observation()
             Dim MinJD As Double, MaxJD As Double
             Dim ObservedStar As String = ""
             Dim Observer As String = ""
             Dim ObsWindow As ObsWindow = My.Forms.Belreno.CreateLightCurveWindow(True, True)
-            ObsWindow.CreationDateJD = Base.NowJD()
+            ObsWindow.CreationDateJD = Base.GetJulianDateNow()
             Dim FiltersList As List(Of String) = GetFilters(DataFilePath)
             Dim MinMag As Double, MaxMag As Double
             ' Each filter becomes its own data set. ObservedStar and Observer carry over between
@@ -391,7 +391,7 @@ Module File_LesveP_ZALVONOR
                 Else
                     ' One failing filter discards every set and closes the window, so nothing is
                     ' partly loaded.
-                    Base.SetOutPutOff(False)
+                    Base.set_wait_cursor(False)
                     ObsWindow.DeleteObsByKey(OSet.Key)
                     MsgBox(d.jss, MsgBoxStyle.Critical, d.jsu)
                     ObsWindow.DeleteAllObs()
@@ -405,9 +405,9 @@ Module File_LesveP_ZALVONOR
             ObsWindow.ObsWinForm.Left = ObsWindow.ObsWinForm.ObsWinFormLeft
             ObsWindow.ObsWinForm.ShowAll(False)
             ObsWindow.ObsWinForm.OptimizeScale()
-            Base.SetOutPutOff(False)
+            Base.set_wait_cursor(False)
         Catch ex As Exception
-            Base.SetOutPutOff(False)
+            Base.set_wait_cursor(False)
             MsgBox("This is not a proper Lesve Photometry ZALVONOR Report file", MsgBoxStyle.Critical, "File type error")
         End Try
     End Sub

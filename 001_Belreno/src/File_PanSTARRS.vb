@@ -104,18 +104,18 @@ Module File_PanSTARRS
 
         Try
 
-            If IsWriteable(g_ObsSet.Key) Then
+            If IsValidKey(g_ObsSet.Key) Then
                 ReDim g_ObsSet.obs(0)
-                If IsWriteable(r_ObsSet.Key) Then ReDim r_ObsSet.obs(0)
+                If IsValidKey(r_ObsSet.Key) Then ReDim r_ObsSet.obs(0)
             End If
-            If IsWriteable(i_ObsSet.Key) Then
+            If IsValidKey(i_ObsSet.Key) Then
                 ReDim i_ObsSet.obs(0)
-                If IsWriteable(z_ObsSet.Key) Then ReDim z_ObsSet.obs(0)
+                If IsValidKey(z_ObsSet.Key) Then ReDim z_ObsSet.obs(0)
             End If
-            If IsWriteable(y_ObsSet.Key) Then ReDim y_ObsSet.obs(0)
+            If IsValidKey(y_ObsSet.Key) Then ReDim y_ObsSet.obs(0)
 
             For j As Int64 = 0 To psObs.Length - 1
-                If psObs(j).Filter = "g" AndAlso IsWriteable(g_ObsSet.Key) Then
+                If psObs(j).Filter = "g" AndAlso IsValidKey(g_ObsSet.Key) Then
                     ReDim Preserve g_ObsSet.obs(g_index)
                     g_ObsSet.obs(g_index - 1).jd = psObs(j).jd
                     g_ObsSet.obs(g_index - 1).mag = psObs(j).mag
@@ -130,7 +130,7 @@ Module File_PanSTARRS
                     g_ObsSet.addMinJD(psObs(j).jd)
                     g_ObsSet.addMaxMag(psObs(j).mag)
                     g_index += 1
-                ElseIf psObs(j).Filter = "r" AndAlso IsWriteable(r_ObsSet.Key) Then
+                ElseIf psObs(j).Filter = "r" AndAlso IsValidKey(r_ObsSet.Key) Then
                     ReDim Preserve r_ObsSet.obs(r_index)
                     r_ObsSet.obs(r_index - 1).jd = psObs(j).jd
                     r_ObsSet.obs(r_index - 1).mag = psObs(j).mag
@@ -145,7 +145,7 @@ Module File_PanSTARRS
                     r_ObsSet.addMinJD(psObs(j).jd)
                     r_ObsSet.addMaxMag(psObs(j).mag)
                     r_index += 1
-                ElseIf psObs(j).Filter = "i" AndAlso IsWriteable(i_ObsSet.Key) Then
+                ElseIf psObs(j).Filter = "i" AndAlso IsValidKey(i_ObsSet.Key) Then
                     ReDim Preserve i_ObsSet.obs(i_index)
                     i_ObsSet.obs(i_index - 1).jd = psObs(j).jd
                     i_ObsSet.obs(i_index - 1).mag = psObs(j).mag
@@ -160,7 +160,7 @@ Module File_PanSTARRS
                     i_ObsSet.addMinJD(psObs(j).jd)
                     i_ObsSet.addMaxMag(psObs(j).mag)
                     i_index += 1
-                ElseIf psObs(j).Filter = "z" AndAlso IsWriteable(z_ObsSet.Key) Then
+                ElseIf psObs(j).Filter = "z" AndAlso IsValidKey(z_ObsSet.Key) Then
                     ReDim Preserve z_ObsSet.obs(z_index)
                     z_ObsSet.obs(z_index - 1).jd = psObs(j).jd
                     z_ObsSet.obs(z_index - 1).mag = psObs(j).mag
@@ -175,7 +175,7 @@ Module File_PanSTARRS
                     z_ObsSet.addMinJD(psObs(j).jd)
                     z_ObsSet.addMaxMag(psObs(j).mag)
                     z_index += 1
-                ElseIf psObs(j).Filter = "y" AndAlso IsWriteable(y_ObsSet.Key) Then
+                ElseIf psObs(j).Filter = "y" AndAlso IsValidKey(y_ObsSet.Key) Then
                     ReDim Preserve y_ObsSet.obs(y_index)
                     y_ObsSet.obs(y_index - 1).jd = psObs(j).jd
                     y_ObsSet.obs(y_index - 1).mag = psObs(j).mag
@@ -192,7 +192,7 @@ Module File_PanSTARRS
                     y_index += 1
                 End If
             Next
-            If IsWriteable(g_ObsSet.Key) Then
+            If IsValidKey(g_ObsSet.Key) Then
                 ' This trims the array to exactly index-1 entries. For example, 3 g points leave
                 ' g_index=4, so obs(0..3) becomes obs(0..2). With no points the bound is -1, which
                 ' gives an empty array.
@@ -202,22 +202,22 @@ Module File_PanSTARRS
                 ' description.
                 g_ObsSet.Description &= Lang.StringTable.PanSTARRS_imported_from & ObjectName & "]"
             End If
-            If IsWriteable(r_ObsSet.Key) Then
+            If IsValidKey(r_ObsSet.Key) Then
                 ReDim Preserve r_ObsSet.obs(r_index - 2)
                 r_ObsSet.Observer = Lang.StringTable.PanSTARRS_r_filterObserver
                 r_ObsSet.Description &= Lang.StringTable.PanSTARRS_r_imported_from & ObjectName & "]"
             End If
-            If IsWriteable(i_ObsSet.Key) Then
+            If IsValidKey(i_ObsSet.Key) Then
                 ReDim Preserve i_ObsSet.obs(i_index - 2)
                 i_ObsSet.Observer = Lang.StringTable.PanSTARRS_i_filterObserver
                 i_ObsSet.Description &= Lang.StringTable.PanSTARRS_i_imported_from & ObjectName & "]"
             End If
-            If IsWriteable(z_ObsSet.Key) Then
+            If IsValidKey(z_ObsSet.Key) Then
                 ReDim Preserve z_ObsSet.obs(z_index - 2)
                 z_ObsSet.Observer = Lang.StringTable.PanSTARRS_z_filterObserver
                 z_ObsSet.Description &= Lang.StringTable.PanSTARRS_z_imported_from & ObjectName & "]"
             End If
-            If IsWriteable(y_ObsSet.Key) Then
+            If IsValidKey(y_ObsSet.Key) Then
                 ReDim Preserve y_ObsSet.obs(y_index - 2)
                 y_ObsSet.Observer = Lang.StringTable.PanSTARRS_y_filterObserver
                 y_ObsSet.Description &= Lang.StringTable.PanSTARRS_y_imported_from & ObjectName & "]"

@@ -49,11 +49,11 @@ Module File_SkyMapper
 
             ' Check result
 
-            Cursor_Busy(True)
+            set_wait_cursor(True)
 
             If SearchResult.Status.Equals(SurveyRequestStatus.LOAD_FAILED) OrElse SearchResult.Records.Count = 0 Then
                 MsgBox(gMsgBox_Panama_NoSurveyDataFound, MsgBoxStyle.Critical, gMsgBoxCaption_Panama_ObjectNotFound)
-                Cursor_Busy(False)
+                set_wait_cursor(False)
                 Return False
             End If
 
@@ -89,11 +89,11 @@ Module File_SkyMapper
 
             SearchResult = Nothing
 
-            Cursor_Busy(False)
+            set_wait_cursor(False)
             Return Status
 
         Catch ex As Exception
-            Base.SetStatusBar(False, gModuleName_WinPanama, Nothing, gUserInteraction_Ready_str)
+            Base.show_wait_cursor(False, gModuleName_WinPanama, Nothing, gUserInteraction_Ready_str)
             MsgBox(gMsgBox_Panama_RequestUrlFailed, MsgBoxStyle.Critical, gCaption_WPTools_KeplerLightCurveFile)
             Return False
         End Try

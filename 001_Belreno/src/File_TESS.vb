@@ -71,7 +71,7 @@ Module File_TESS
             ' Skipped for an empty list, so no loading box appears when only cached data is used.
             If (DataSetKeys.Length > 0) Then
 
-                loadingbox(True, Loc.JSONLoading, ParentObsWin, Loc.JSONLoadingTitle)
+                show_wait_cursor(True, Loc.JSONLoading, ParentObsWin, Loc.JSONLoadingTitle)
 
             End If
 
@@ -98,7 +98,7 @@ Module File_TESS
             Next
 
 
-            loadingbox(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
 
             If (Result) OrElse (DataAvailableOnTessCacheServer) Then
 
@@ -140,7 +140,7 @@ Module File_TESS
 
             ' Every exception ends here without a message. The loading box is closed so it does
             ' not stay on screen.
-            loadingbox(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
             LC_Busy_Working(False)
 
         End Try
@@ -217,11 +217,11 @@ Module File_TESS
 
             str = ObjectName.Split(" ")
 
-            loadingbox(True, Loc.JSONLookUp, ParentObsWin, Loc.JSONLookUpTitle)
+            show_wait_cursor(True, Loc.JSONLookUp, ParentObsWin, Loc.JSONLookUpTitle)
 
             stars = TESSsurvey.SearchForCoordinate(str(0), str(1), str(2))
 
-            loadingbox(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
 
             ' Only a sector number above zero counts as found data.
             If (Not TESS_SectorsPresent(stars)) Then
@@ -277,7 +277,7 @@ Module File_TESS
 
             ParentObsWinForm.TESSDataSelector = New Form_TESSDatasetSelector()
             ParentObsWinForm.TESSDataSelector.SetParentWindow(ParentObsWinForm, stars)
-            PlaceWindow(ParentObsWin.ObsWinForm, ParentObsWinForm.TESSDataSelector, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(ParentObsWin.ObsWinForm, ParentObsWinForm.TESSDataSelector, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
 

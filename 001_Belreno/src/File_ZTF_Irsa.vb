@@ -28,15 +28,15 @@ Private isDownloadCompleted As Boolean = False
 
             'Build online query command
             Dim QueryString As String = d.emu + ObjectName.Trim
-            If Base.zqw(rObsSet.Key) = True Then
+            If Base.IsValidKey(rObsSet.Key) = True Then
                 QueryString += d.emw
-                If Base.zqw(gObsSet.Key) = True Then QueryString += d.emy
+                If Base.IsValidKey(gObsSet.Key) = True Then QueryString += d.emy
             End If
-            If Base.zqw(iObsSet.Key) = True Then QueryString += d.ena
+            If Base.IsValidKey(iObsSet.Key) = True Then QueryString += d.ena
             QueryString += d.enc
 
 
-            Base.zqy(True, d.ene, mParentObsWin, "")
+            Base.show_wait_cursor(True, d.ene, mParentObsWin, "")
 
             Dim client As WebClient = New WebClient
             ' This sets the TLS version for the whole process, not just this client. It has to be
@@ -47,33 +47,33 @@ Private isDownloadCompleted As Boolean = False
             ' cleared before the new request starts.
             isDownloadCompleted = False
 
-            Base.znw(600)
+            Base.set_wait_time(600)
             client.DownloadStringAsync(New Uri(QueryString))
 
             ' A failed or cancelled download never sets isDownloadCompleted. The loop then runs
             ' until Base.zny() turns false or the user cancels.
-            Do While (Not isDownloadCompleted) AndAlso Base.zny() AndAlso Not mParentObsWin.CircularWaitCursorCanceled
-                Base.zra(0.1, False)
+            Do While (Not isDownloadCompleted) AndAlso Base.circular_wait_cursor() AndAlso Not mParentObsWin.CircularWaitCursorCanceled
+                Base.wait(0.1, False)
             Loop
 
-            If Not Base.zny() Then      'if request timed out
-                Base.zqy(False, "", Nothing, "")
+            If Not Base.circular_wait_cursor() Then      'if request timed out
+                Base.show_wait_cursor(False, "", Nothing, "")
                 MsgBox(d.eng, MsgBoxStyle.Critical, d.eni)
                 Return False
             End If
 
-            Base.znx()      'close timer thread
+            Base.hide_wait_cursor()      'close timer thread
             If mParentObsWin.CircularWaitCursorCanceled Then
-                Base.zqy(False, "", Nothing, "")
+                Base.show_wait_cursor(False, "", Nothing, "")
                 MsgBox(d.enk, MsgBoxStyle.Critical, d.enm)
                 Return False
             End If
 
 
-            Base.zqy(False, "", Nothing, "")
-            Base.zqx(True)
+            Base.show_wait_cursor(False, "", Nothing, "")
+            Base.set_wait_cursor(True)
             ' GetTempPath ends with a separator, so plain concatenation gives a valid path.
-            Dim pathName As String = IO.Path.Combine({IO.Path.GetTempPath}) + Base.zkk + d.eno       'temporary data file
+            Dim pathName As String = IO.Path.Combine({IO.Path.GetTempPath}) + Base.GenerateRandomAlphanumericString + d.eno       'temporary data file
             IO.File.WriteAllText(pathName, SvyXmlString)
             ahak(pathName, rObsSet, gObsSet, iObsSet)
 
@@ -83,14 +83,14 @@ Private isDownloadCompleted As Boolean = False
             Catch ex As Exception
             End Try
 
-            Base.zqx(False)
-            Base.zqy(False, "", Nothing, "")
+            Base.set_wait_cursor(False)
+            Base.show_wait_cursor(False, "", Nothing, "")
             Return True
 
         Catch ex As Exception
-            Base.zqy(False, "", Nothing, "")
-            Base.zqx(False)
-            Base.zqv(ex)
+            Base.show_wait_cursor(False, "", Nothing, "")
+            Base.set_wait_cursor(False)
+            Base.LogException(ex)
             Return False
         End Try
     End Function
@@ -110,11 +110,11 @@ Private isDownloadCompleted As Boolean = False
 
         Try
 
-            If Base.zqw(gObsSet.Key) Then      'initialize arrays
+            If Base.IsValidKey(gObsSet.Key) Then      'initialize arrays
                 ReDim gObsSet.obs(0)
-                If Base.zqw(rObsSet.Key) Then ReDim rObsSet.obs(0)
+                If Base.IsValidKey(rObsSet.Key) Then ReDim rObsSet.obs(0)
             End If
-            If Base.zqw(iObsSet.Key) Then ReDim iObsSet.obs(0)
+            If Base.IsValidKey(iObsSet.Key) Then ReDim iObsSet.obs(0)
 
             With pXmR
                 Dim tObsCode As String
@@ -132,7 +132,7 @@ Private isDownloadCompleted As Boolean = False
                     NextDataAvailable = ReadNextObservation(tObsCode, tJD, tmag, tdMag, tBand)   'get col values
 
                     'Update g array
-                    If (tBand = d.enu) AndAlso Base.zqw(gObsSet.Key) Then
+                    If (tBand = d.enu) AndAlso Base.IsValidKey(gObsSet.Key) Then
 
                         ' Grow first, then write at count-1, which leaves the new last slot spare.
                         ReDim Preserve gObsSet.obs(gObsCount)
@@ -149,7 +149,7 @@ Private isDownloadCompleted As Boolean = False
                         gObsCount += 1      'set next array pointer
                         '
                         'Update r array
-                    ElseIf (tBand = d.eny) AndAlso Base.zqw(rObsSet.Key) Then
+                    ElseIf (tBand = d.eny) AndAlso Base.IsValidKey(rObsSet.Key) Then
 
                         ReDim Preserve rObsSet.obs(rObsCount)
                         rObsSet.obs(rObsCount - 1).jd = tJD
@@ -163,7 +163,7 @@ Private isDownloadCompleted As Boolean = False
                         rObsSet.agsr(tJD)
                         rObsSet.agss(tmag)
                         rObsCount += 1      'set next array pointer
-                    ElseIf (tBand = d.eoc) AndAlso Base.zqw(iObsSet.Key) Then
+                    ElseIf (tBand = d.eoc) AndAlso Base.IsValidKey(iObsSet.Key) Then
 
                         ReDim Preserve iObsSet.obs(iObsCount)
                         iObsSet.obs(iObsCount - 1).jd = tJD
@@ -186,17 +186,17 @@ Private isDownloadCompleted As Boolean = False
         Catch ex As Exception
         End Try
 
-        If Base.zqw(rObsSet.Key) Then
+        If Base.IsValidKey(rObsSet.Key) Then
             ' Trims the spare slot. With 3 observations the count is 4 and the upper bound is 3,
             ' so obs(2) keeps exactly 3. With none, the count is 1, obs(-1) gives an empty array.
             ReDim Preserve rObsSet.obs(rObsCount - 2)
             rObsSet.Observer = d.eog
         End If
-        If Base.zqw(gObsSet.Key) Then
+        If Base.IsValidKey(gObsSet.Key) Then
             ReDim Preserve gObsSet.obs(gObsCount - 2)
             gObsSet.Observer = d.eoi
         End If
-        If Base.zqw(iObsSet.Key) Then
+        If Base.IsValidKey(iObsSet.Key) Then
             ReDim Preserve iObsSet.obs(iObsCount - 2)
             iObsSet.Observer = d.eok
         End If

@@ -22,7 +22,7 @@ Module File_ZTF_Lasair
 
         Try
 
-            JD_WriteIniLogEntry(True, fzd, G24_Win, "")
+            show_wait_cursor(True, fzd, G24_Win, "")
 
             Dim MyHWC As New System.Net.WebHeaderCollection
             Dim ConeCoords = ConeAsRADecl.Split(","c)
@@ -42,10 +42,10 @@ Module File_ZTF_Lasair
             Dim ID As String
             Dim MyNames() As String
             If Not ZTF_getHTMLTextWithWait1(MyUrl, ID, MyHWC) Then
-                JD_WriteIniLogEntry(False, "", Nothing, "")
+                show_wait_cursor(False, "", Nothing, "")
                 Return False
             End If
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
 
             Dim NamesRead As JsonTextReader = New JsonTextReader(New StringReader(ID))
             Dim NameCount As Integer = 0
@@ -63,7 +63,7 @@ Module File_ZTF_Lasair
                     End If
                 End If
             End While
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
 
             ' When no name was found, MyNames is Nothing, so indexing it throws and the Catch
             ' returns False.
@@ -76,7 +76,7 @@ Module File_ZTF_Lasair
             Return (ZTFName.Length > 0)
 
         Catch ex As Exception
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
             Return False
         End Try
     End Function
@@ -109,23 +109,23 @@ Module File_ZTF_Lasair
         Try
             Dim Url As String = fzz & ConvName & "/"
 
-            JD_WriteIniLogEntry(True, gab, G24_Win, "")
+            show_wait_cursor(True, gab, G24_Win, "")
             Dim MyHWC As New System.Net.WebHeaderCollection
             Dim ResultText As String
             If Not ZTF_getHTMLTextWithWait1(Url, ResultText, MyHWC) Then
-                JD_WriteIniLogEntry(False, "", Nothing, "")
+                show_wait_cursor(False, "", Nothing, "")
                 Return False
             End If
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
 
             Dim xs As String = gad
             Dim i As Integer = InStr(ResultText, xs, vbTextCompare)
             ' The response has no coordinate marker, so nothing is parsed.
             If i < 1 Then Return False
-            JD_Work(True)
+            set_wait_cursor(True)
 
             ResultText = Mid(ResultText, i)
-            ResultText = JD_RemoveString(ResultText, xs & "(")
+            ResultText = RemoveSubstrFrom(ResultText, xs & "(")
             ' The text from the marker up to the first ")" is split at commas. For example, a
             ' remaining "150.1,2.2" gives RA 150.1 and Dec 2.2. With no ")", Left gets -1,
             ' throws, and the Catch returns False.
@@ -136,7 +136,7 @@ Module File_ZTF_Lasair
             DECdegrees = CDbl(Antwort(1))
             Return True
         Catch ex As Exception
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            show_wait_cursor(False, "", Nothing, "")
             Return False
         End Try
     End Function
@@ -154,24 +154,24 @@ Module File_ZTF_Lasair
             AddHandler webClient.DownloadStringCompleted, AddressOf webClient_DownloadStringCompleted
             ' Reset before starting, because the flag is shared with earlier downloads.
             waitdownload = False
-            JD_StartTimer_Sec(20)
+            set_wait_time(20)
             webClient.DownloadStringAsync(uri)
             ' The completion event is raised on this UI thread, so Application.DoEvents is
             ' needed for it to run. The loop ends on success, when the timer expires, or when
             ' the wait cursor is cancelled. A failed download never sets the flag, so it ends
             ' only by timeout or cancel.
-            While Not waitdownload AndAlso JD_TimerOn() AndAlso Not G24_Win.CircularWaitCursorCanceled
-                JD_Wait(0.1, False)
+            While Not waitdownload AndAlso circular_wait_cursor() AndAlso Not G24_Win.CircularWaitCursorCanceled
+                wait(0.1, False)
                 Application.DoEvents()
             End While
 
             ' The message appears only when the timer expired, not when the user cancelled.
-            If Not JD_TimerOn() Then
-                JD_WriteIniLogEntry(False, "", Nothing, "")
+            If Not circular_wait_cursor() Then
+                show_wait_cursor(False, "", Nothing, "")
                 MsgBox("Connection to ZTF Lasair website failed", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Error")
                 Return False
             End If
-            JD_StopTimer()
+            hide_wait_cursor()
             Result = G24_ResponseString
             MyHWC = webClient.ResponseHeaders
             Return True
@@ -188,7 +188,7 @@ Module File_ZTF_Lasair
     Public Function ZTF_LoadIntoObsSets_JSON(ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ObjectName As String, Optional ApparentMags As Boolean = False) As Boolean
 
         Try
-            JD_WriteIniLogEntry(True, gaf, G24_Win, "")
+            show_wait_cursor(True, gaf, G24_Win, "")
             Dim Url As String = gah & ObjectName & gaj
             Dim ZTF_Lasair_UserToken As String = gal
             Try
@@ -204,23 +204,23 @@ Module File_ZTF_Lasair
 
 
             If Not ZTF_getHTMLTextWithWait1(FullUrl, MyAnswer, MyHWC) Then
-                JD_WriteIniLogEntry(False, "", Nothing, "")
+                show_wait_cursor(False, "", Nothing, "")
                 Return False
             End If
 
-            JD_WriteIniLogEntry(False, "", Nothing, "")
-            JD_Work(True)
+            show_wait_cursor(False, "", Nothing, "")
+            set_wait_cursor(True)
             ' Parse errors are swallowed inside, so True can come back with no points added.
             ZTF_Lasair_ReadObsFromJSON(MyAnswer, rObsSet, gObsSet, ApparentMags)
-            JD_Work(False)
-            JD_WriteIniLogEntry(False, "", Nothing, "")
+            set_wait_cursor(False)
+            show_wait_cursor(False, "", Nothing, "")
 
             Return True
 
         Catch ex As Exception
-            JD_WriteIniLogEntry(False, "", Nothing, "")
-            JD_Work(False)
-            JD_ErrorExit(ex, False)
+            show_wait_cursor(False, "", Nothing, "")
+            set_wait_cursor(False)
+            LogException(ex, False)
             Return False
         End Try
     End Function
@@ -233,10 +233,10 @@ Module File_ZTF_Lasair
         Try
             Dim MyData As ArrayList = JsonConvert.DeserializeObject(Of ArrayList)(JsonString)
 
-            If JD_NotAssigned(gObsSet.Key) Then
+            If IsValidKey(gObsSet.Key) Then
                 ReDim gObsSet.obs(0)
             End If
-            If JD_NotAssigned(rObsSet.Key) Then
+            If IsValidKey(rObsSet.Key) Then
                 ReDim rObsSet.obs(0)
             End If
             ' Counts start at 1 so that each point's slot is count - 1 and one spare slot
@@ -246,10 +246,10 @@ Module File_ZTF_Lasair
             For Each record As JToken In MyData
                 Dim objectname As String = record.SelectToken(gar)
                 ' Option Compare Text makes this name comparison case-insensitive.
-                If JD_NotAssigned(gObsSet.Key) AndAlso (objectname <> gObsSet.StarName) Then
+                If IsValidKey(gObsSet.Key) AndAlso (objectname <> gObsSet.StarName) Then
                     Continue For
                 End If
-                If JD_NotAssigned(rObsSet.Key) AndAlso (objectname <> rObsSet.StarName) Then
+                If IsValidKey(rObsSet.Key) AndAlso (objectname <> rObsSet.StarName) Then
                     Continue For
                 End If
                 Try
@@ -289,7 +289,7 @@ Module File_ZTF_Lasair
 
                         Dim mFaintMag As Boolean = False
                         ' fid values other than "1" and "2" are ignored.
-                        If fid = "1" AndAlso JD_NotAssigned(gObsSet.Key) Then
+                        If fid = "1" AndAlso IsValidKey(gObsSet.Key) Then
                             If ApparentMags Then ZTF_CalcMagNew(1, mFlux, mFluxErr, mFlux_orig_ZP, mFluxErr_orig_ZP, mMagZP, magkey, mMag, mMagErr)
                             ReDim Preserve gObsSet.obs(gPointCount)
                             gObsSet.obs(gPointCount - 1).jd = myJD
@@ -304,7 +304,7 @@ Module File_ZTF_Lasair
                             gObsSet.agsr(myJD)
                             gObsSet.agss(mMag)
                             gPointCount += 1
-                        ElseIf fid = "2" AndAlso JD_NotAssigned(rObsSet.Key) Then
+                        ElseIf fid = "2" AndAlso IsValidKey(rObsSet.Key) Then
                             If ApparentMags Then ZTF_CalcMagNew(2, mFlux, mFluxErr, mFlux_orig_ZP, mFluxErr_orig_ZP, mMagZP, magkey, mMag, mMagErr)
                             ReDim Preserve rObsSet.obs(rPointCount)
                             rObsSet.obs(rPointCount - 1).jd = myJD
@@ -325,13 +325,13 @@ Module File_ZTF_Lasair
                     Continue For
                 End Try
             Next
-            If JD_NotAssigned(rObsSet.Key) Then
+            If IsValidKey(rObsSet.Key) Then
                 ' Trims the spare slot. For example, 3 points leave rPointCount at 4 and
                 ' bounds 0..2. With no points, obs(-1) gives an empty array.
                 ReDim Preserve rObsSet.obs(rPointCount - 2)
                 rObsSet.Observer = gbt
             End If
-            If JD_NotAssigned(gObsSet.Key) Then
+            If IsValidKey(gObsSet.Key) Then
                 ReDim Preserve gObsSet.obs(gPointCount - 2)
                 gObsSet.Observer = gbv
             End If

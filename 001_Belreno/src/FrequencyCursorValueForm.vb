@@ -61,8 +61,8 @@ Public Class FrequencyCursorValueForm
         lock = True
         Dim FreqSigDigit As Integer = Belreno.PM.MainLevel.FrequencySignificantDigits
         Dim TimeSigDigit As Integer = Belreno.PM.MainLevel.TimeSignificantDigits
-        Freq_TB.Text = DblToStr(Math.Round(mParentPerWinForm.FrequencyIndicatorFreq, FreqSigDigit), FreqSigDigit)
-        Period_TB.Text = DblToStr(Math.Round(1 / mParentPerWinForm.FrequencyIndicatorFreq, TimeSigDigit), TimeSigDigit)
+        Freq_TB.Text = FormatDecimals(Math.Round(mParentPerWinForm.FrequencyIndicatorFreq, FreqSigDigit), FreqSigDigit)
+        Period_TB.Text = FormatDecimals(Math.Round(1 / mParentPerWinForm.FrequencyIndicatorFreq, TimeSigDigit), TimeSigDigit)
         lock = False
     End Sub
 
@@ -75,12 +75,12 @@ Public Class FrequencyCursorValueForm
                 ' When the axis is in time units it holds periods, so the frequency bounds are the
                 ' reciprocals, swapped. For example, an axis from 2 to 10 d allows frequencies
                 ' from 0.1 to 0.5.
-                If IsBetween(CDbl(Freq_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
+                If IsInRange(CDbl(Freq_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
                     mParentPerWinForm.FrequencyIndicatorFreq = CDbl(Freq_TB.Text)
                     mParentPerWinForm.XLRange_Changed(True)
                 End If
             Else
-                If IsBetween(CDbl(Freq_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
+                If IsInRange(CDbl(Freq_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
                     mParentPerWinForm.FrequencyIndicatorFreq = CDbl(Freq_TB.Text)
                     mParentPerWinForm.XLRange_Changed(True)
                 End If
@@ -104,18 +104,18 @@ Public Class FrequencyCursorValueForm
             Dim pw As PerWindow = mParentPerWinForm.ParentPerWin
             If pw.UnitIsTime = True Then
                 ' Out-of-range text leaves the period box unchanged.
-                If IsBetween(CDbl(Freq_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
+                If IsInRange(CDbl(Freq_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
                     lock = True
                     Dim TimeSigDigit As Integer = Belreno.PM.MainLevel.TimeSignificantDigits
-                    Period_TB.Text = DblToStr(Math.Round(1 / CDbl(Freq_TB.Text), TimeSigDigit), TimeSigDigit)
+                    Period_TB.Text = FormatDecimals(Math.Round(1 / CDbl(Freq_TB.Text), TimeSigDigit), TimeSigDigit)
                     lock = False
                 End If
 
             Else
-                If IsBetween(CDbl(Freq_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
+                If IsInRange(CDbl(Freq_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
                     lock = True
                     Dim TimeSigDigit As Integer = Belreno.PM.MainLevel.TimeSignificantDigits
-                    Period_TB.Text = DblToStr(Math.Round(1 / CDbl(Freq_TB.Text), TimeSigDigit), TimeSigDigit)
+                    Period_TB.Text = FormatDecimals(Math.Round(1 / CDbl(Freq_TB.Text), TimeSigDigit), TimeSigDigit)
                     lock = False
                 End If
 
@@ -138,17 +138,17 @@ Public Class FrequencyCursorValueForm
                 ' The period is turned into a frequency first, so both boxes are checked against
                 ' the same bounds. A period of zero gives an infinite frequency here, not an
                 ' exception.
-                If IsBetween(1 / CDbl(Period_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
+                If IsInRange(1 / CDbl(Period_TB.Text), 1 / pw.XAxisMaxOvershootValue, 1 / pw.XAxisMinOvershootValue) = True Then
                     lock = True
                     Dim FreqSigDigit As Integer = Belreno.PM.MainLevel.FrequencySignificantDigits
-                    Freq_TB.Text = DblToStr(Math.Round(1 / CDbl(Period_TB.Text), FreqSigDigit), FreqSigDigit)
+                    Freq_TB.Text = FormatDecimals(Math.Round(1 / CDbl(Period_TB.Text), FreqSigDigit), FreqSigDigit)
                     lock = False
                 End If
             Else
-                If IsBetween(1 / CDbl(Period_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
+                If IsInRange(1 / CDbl(Period_TB.Text), pw.XAxisMinOvershootValue, pw.XAxisMaxOvershootValue) = True Then
                     lock = True
                     Dim FreqSigDigit As Integer = Belreno.PM.MainLevel.FrequencySignificantDigits
-                    Freq_TB.Text = DblToStr(Math.Round(1 / CDbl(Period_TB.Text), FreqSigDigit), FreqSigDigit)
+                    Freq_TB.Text = FormatDecimals(Math.Round(1 / CDbl(Period_TB.Text), FreqSigDigit), FreqSigDigit)
                     lock = False
                 End If
             End If

@@ -28,7 +28,7 @@ Public Class GlobalSettingsForm
             ' swallowed, so closing never fails.
             Belreno.PM.RaiseSignalChanged()
             MyBase.Dispose()
-            Base.EnableCriticalWindows()
+            Base.ReleaseMemory()
         Catch ex As Exception
 
         End Try

@@ -19,14 +19,14 @@ Public Class HeliocentricCorrectAllForm
         ObsWinForm.HelioCorrectAllFormVisible = True
     End Sub
     Private Sub HeliocentricCorrectAllForm_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        Base.SetWaitCursor(False)
+        Base.set_wait_cursor(False)
         ' Closes the identification window together with this form.
         If StarIDFormVisible = True Then
             StarIDForm.Close()
         End If
         ObsWinForm.HelioCorrectAllFormVisible = False
         Me.Dispose()
-        Base.DisposeForm()
+        Base.ReleaseMemory()
     End Sub
 
 #Region "Event Handlers"
@@ -113,7 +113,7 @@ Public Class HeliocentricCorrectAllForm
 
     Private Sub Apply_Btn_Click(sender As Object, e As EventArgs) Handles Apply_Btn.Click
         Try
-            Base.SetWaitCursor(True)
+            Base.set_wait_cursor(True)
             ' Apply runs whenever neither Set nor Unset is checked, including when no option is
             ' checked at all.
             If Set_RB.Checked Then
@@ -123,9 +123,9 @@ Public Class HeliocentricCorrectAllForm
             Else
                 ActionApplyHelio()
             End If
-            Base.SetWaitCursor(False)
+            Base.set_wait_cursor(False)
         Catch ex As Exception
-            Base.ShowAndLogError(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
     Private Sub ActionSetHelioAll()

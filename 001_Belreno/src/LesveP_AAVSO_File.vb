@@ -58,7 +58,7 @@ Module LesveP_AAVSO_File
 
         Catch ex As Exception
 
-            ProcessError(ex, False)
+            LogException(ex, False)
             Return False
 
         End Try
@@ -90,7 +90,7 @@ Module LesveP_AAVSO_File
             Return Delimiter
 
         Catch ex As Exception
-            ProcessError(ex, False)
+            LogException(ex, False)
             Return ""
         End Try
 
@@ -371,7 +371,7 @@ Module LesveP_AAVSO_File
         Catch ex As Exception
 
             LC_Busy_Working(False)
-            ProcessError(ex, False)
+            LogException(ex, False)
             Return False
 
         End Try
@@ -400,7 +400,7 @@ Module LesveP_AAVSO_File
 
             Dim theParentObsWin = Belreno.NewObservationWindow(True, True)
 
-            theParentObsWin.CreationDateJD = Conv_Now_To_JD()
+            theParentObsWin.CreationDateJD = GetJulianDateNow()
 
             ' A read error returns Nothing, which makes the For Each throw and ends in the Catch
             ' message.

@@ -30,7 +30,7 @@ Module Lowess_fit
 
             Dim last As Long
             Dim m1 As Long = x.Count - 1
-            Dim n As Long = zld(zlc(CLng(Int(f * m1)), m1), 2)
+            Dim n As Long = Maximum(Minimum(CLng(Int(f * m1)), m1), 2)
 
 
             ' For the test case this is 20*3=60.
@@ -105,7 +105,7 @@ Module Lowess_fit
                         i += 1
                     Loop
 
-                    i = zld(last + 1, i - 1)
+                    i = Maximum(last + 1, i - 1)
                     If last >= m1 Then Exit Do
                     If ParentLCWBForm.LowessCancelClicked Then Exit Do
                 Loop
@@ -128,7 +128,7 @@ Module Lowess_fit
                 For j As Long = 1 To m1
                     ' rw temporarily holds zlh of each residual for the median sort. It is
                     ' overwritten with weights below.
-                    rw(j) = zlh(res(j))
+                    rw(j) = Absolute(res(j))
                 Next
 
 
@@ -146,14 +146,14 @@ Module Lowess_fit
                 Dim c001 As Double = 0.001 * c
 
                 For j As Long = 1 To m1
-                    Dim resj = zlh(res(j))
+                    Dim resj = Absolute(res(j))
                     If resj <= c001 Then
                         rw(j) = 1.0
                     ElseIf resj > cut Then
                         'Large residual
                         rw(j) = 0.0
                     Else
-                        rw(j) = zly(1.0 - zly(resj / c))
+                        rw(j) = Square(1.0 - Square(resj / c))
                     End If
                 Next
 
@@ -180,13 +180,13 @@ Module Lowess_fit
 
             Dim range As Double = xv(last) - xv(1)
 
-            Dim h As Double = zlb(xi - xv(nLeft), xv(nRight) - xi)
+            Dim h As Double = Maximum(xi - xv(nLeft), xv(nRight) - xi)
             Dim h9 As Double = 0.999 * h
             Dim h1 As Double = 0.001 * h
             Dim sum As Double = 0.0
             For ja = nLeft To last
                 wgt(ja) = 0.0
-                r = zlh(xv(ja) - xi)
+                r = Absolute(xv(ja) - xi)
                 If r <= h9 Then 'Weights are non-zero for these values of x
                     If r > h1 Then
                         ' For example, r/h=0.5 gives (1-0.125)^3, about 0.670.
@@ -229,7 +229,7 @@ Module Lowess_fit
                     c += wgt(ja) * (xv(ja) - sum) ^ 2
                 Next
                 'c is the weighted sum of squares
-                If zlg(c) > 0.001 * range Then
+                If SquareRoot(c) > 0.001 * range Then
                     'Fit a straight line: adjust the weights by the slope term
                     b /= c
                     ' After this adjustment, the weighted sum of y below gives the local line's

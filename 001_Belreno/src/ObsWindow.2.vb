@@ -353,7 +353,7 @@ Partial Public Class ObsWindow
         Catch ex As Exception
             ' Errors are shown to the user and not rethrown, so callers continue as if the zoom
             ' finished.
-            Base.ShowExceptionMessage(ex, False)
+            Base.LogException(ex, False)
 
         End Try
 
@@ -418,8 +418,8 @@ Partial Public Class ObsWindow
 
                 ' The magnitude range includes the error bars. Example: mag 12.30 with error 0.05
                 ' widens the range to 12.25 and 12.35.
-                Base.UpdateMinMaxMagValue(P.mag - P.mag_error, Mag_min, Mag_max)
-                Base.UpdateMinMaxMagValue(P.mag + P.mag_error, Mag_min, Mag_max)
+                Base.UpdateMinMaxValue(P.mag - P.mag_error, Mag_min, Mag_max)
+                Base.UpdateMinMaxValue(P.mag + P.mag_error, Mag_min, Mag_max)
                 counter += 1
             Next
 
@@ -745,7 +745,7 @@ Partial Public Class ObsWindow
 
         Catch ex As Exception
 
-            Base.ShowExceptionMessage(ex, False)
+            Base.LogException(ex, False)
 
         End Try
 

@@ -163,7 +163,7 @@ Partial Public Class ObsWindow
             agas = dv.ToTable()
         Catch ex As Exception
             ' On error the function returns Nothing after reporting.
-            zqv(ex, False)
+            LogException(ex, False)
         End Try
 
     End Function
@@ -318,11 +318,11 @@ Partial Public Class ObsWindow
                 Return
             End If
 
-            XAxisMinZoomValue = zla(JDstart, JDend)
-            XAxisMaxZoomValue = zlb(JDstart, JDend)
+            XAxisMinZoomValue = Minimum(JDstart, JDend)
+            XAxisMaxZoomValue = Maximum(JDstart, JDend)
 
-            YAxisMinZoomValue = zla(MagStart, MagEnd)
-            YAxisMaxZoomValue = zlb(MagStart, MagEnd)
+            YAxisMinZoomValue = Minimum(MagStart, MagEnd)
+            YAxisMaxZoomValue = Maximum(MagStart, MagEnd)
 
         Catch ex As Exception
         End Try
@@ -338,7 +338,7 @@ Partial Public Class ObsWindow
     Public Sub agbb(mObsSet As ObsSet)
         Try
 
-            Call zqx(True)
+            Call set_wait_cursor(True)
             ZoomMode = True
 
             Dim JD_Start As Double = mObsSet.MinJD
@@ -373,7 +373,7 @@ Partial Public Class ObsWindow
                 ObsWinForm.ObsSetPropertiesForm.aclh(mObsSet)
             End If
 
-            Call zqx(False)
+            Call set_wait_cursor(False)
         Catch ex As Exception
         End Try
     End Sub

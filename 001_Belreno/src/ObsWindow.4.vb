@@ -18,7 +18,7 @@ Partial Public Class ObsWindow
         Dim RefObsWindowKey As Integer = CType(Belreno.LayoutFileReader.ReadValue(d.opb), Integer)
         CreationDateJD = CType(Belreno.LayoutFileReader.ReadValue(d.opd), Double)
         ' A zero date is taken as absent and replaced with a fresh one.
-        If CreationDateJD = 0 Then CreationDateJD = GetCreationDateJD()
+        If CreationDateJD = 0 Then CreationDateJD = GetJulianDateNow()
         ParentObsWinCreationDateJD = CType(Belreno.LayoutFileReader.ReadValue(d.opf), Double)
 
         ResidualsPolynomialDegree = CType(Belreno.LayoutFileReader.ReadValue(d.oph), Integer)
@@ -186,7 +186,7 @@ Partial Public Class ObsWindow
         Catch ex As Exception
             ' Sets added before the failure stay in ObsSets, and the rest are skipped.
             SetMainThreadProcedure(False)
-            DisplayException(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -230,7 +230,7 @@ Partial Public Class ObsWindow
             Next
         Catch ex As Exception
             SetMainThreadProcedure(False)
-            DisplayException(ex, True)
+            LogException(ex, True)
         End Try
     End Sub
     Private Sub ReadPf_Layout(ByRef pf As PolyFit, ByVal PolFitKey As Integer, ByVal window_key As Integer)

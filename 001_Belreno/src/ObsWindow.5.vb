@@ -16,7 +16,7 @@ Partial Public Class ObsWindow
         ' With Resume Next, a missing or unconvertible entry skips only its own assignment and
         ' keeps the property's previous value. CloseFile and the cursor reset below still run.
         On Error Resume Next
-        SetWaitCursor(True)
+        set_wait_cursor(True)
 
         Belreno.LayoutFileReader2.OpenFile(Belreno.DocumentsFolder & LayoutFolderName)
         Belreno.LayoutFileReader2.GoToLayoutSection(LayoutItemNames.Empty)
@@ -68,7 +68,7 @@ Partial Public Class ObsWindow
         ObsWinForm.TrendlineLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TrendlineLineStyle)))
 
         Belreno.LayoutFileReader2.CloseFile()
-        SetWaitCursor(False)
+        set_wait_cursor(False)
     End Sub
 
     ''' <summary>
@@ -198,7 +198,7 @@ Partial Public Class ObsWindow
     ''' </summary>
     Private Sub LoadLayoutPerWindows(ByVal Index As Integer)
         Try
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             Belreno.LayoutFileReader.GoToLayoutSection(LayoutItemNames.PerWinSection & CStr(Index))
 
             Dim NumberOfPerWins As Integer
@@ -207,11 +207,11 @@ Partial Public Class ObsWindow
                 ' the cursor is reset first.
                 NumberOfPerWins = CShort(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.PerWinCount))
             Catch ex As Exception
-                SetWaitCursor(False)
+                set_wait_cursor(False)
                 Exit Sub
             End Try
 
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             For i As Integer = 1 To NumberOfPerWins
                 ' The subsection name joins the window index and the child number. For Index 2 and
                 ' i = 3 it ends in "2_3".
@@ -221,7 +221,7 @@ Partial Public Class ObsWindow
                 ' version, or with a version of 3.0003 or lower, never read the WWZ flag and
                 ' always reopen a classic period window.
                 If Belreno.BelrenoFile_CreatedWithVersion.Length <> 0 AndAlso CDbl(Belreno.BelrenoFile_CreatedWithVersion) > 3.0003 Then IsWWZPerWin = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.PerWinIs3DWWZ))
-                SetWaitCursor(True)
+                set_wait_cursor(True)
                 If IsWWZPerWin Then
                     LoadLayoutWWZPerWindow(Index)
                 Else
@@ -232,8 +232,8 @@ Partial Public Class ObsWindow
                 Application.DoEvents()
             Next
         Catch ex As Exception
-            SetWaitCursor(False)
-            CatchErr(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -243,24 +243,24 @@ Partial Public Class ObsWindow
     ''' </summary>
     Private Sub LoadLayoutPerWindow(ByVal Index As Integer)
         Try
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             Dim PerWin As PerWindow = CreatePerWindow(False)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             Dim NewPerWinForm As PerWindowForm = CreatePerWindowForm(PerWin, False)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             ' The form is linked to its PerWindow and parent before LoadLayoutPerWin runs. The
             ' Left and Top applied below come from that form.
             PerWin.PerWinForm = NewPerWinForm
             PerWin.PerWinForm.ParentObsWin = Me
             PerWin.LoadLayoutPerWin(Index)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             ' Manual start position must be set before Show, or Windows Forms ignores the restored
             ' Left and Top.
             PerWin.PerWinForm.StartPosition = FormStartPosition.Manual
             PerWin.PerWinForm.Left = PerWin.PerWinForm.PerWinFormLeft
             PerWin.PerWinForm.Top = PerWin.PerWinForm.PerWinFormTop
             PerWin.PerWinForm.Show()
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             ' The title is built after Show, from the analysis method that LoadLayoutPerWin
             ' restored.
             PerWin.PerWinForm.Text = PerWin.PerWinForm.BuildFormTitle(GetPeriodAnalysisMethodName(PerWin.PeriodAnalysisMethod))
@@ -281,17 +281,17 @@ Partial Public Class ObsWindow
     ''' </summary>
     Private Sub LoadLayoutWWZPerWindow(ByVal Index As Integer)
         Try
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             Dim PerWin As PerWindow = CreatePerWindow(False)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             ' Marked as WWZ before its form is created and its layout read.
             PerWin.Is3DWWZPerWin = True
             Dim NewWWZPerWinForm As WWZPerWindowForm = CreateWWZPerWindowForm(PerWin, False)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             PerWin.WWZPerWinForm = NewWWZPerWinForm
             PerWin.WWZPerWinForm.ParentObsWin = Me
             PerWin.LoadLayoutWWZPerWin(Index)
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             PerWin.WWZPerWinForm.StartPosition = FormStartPosition.Manual
             ' LoadLayoutOngoing is True only while InitializeFromLayout runs, so the
             ' initialization can tell a layout restore apart from normal use.
@@ -299,15 +299,15 @@ Partial Public Class ObsWindow
             PerWin.WWZPerWinForm.InitializeFromLayout(Me, PerWin)
             PerWin.LoadLayoutOngoing = False
             PerWin.WWZPerWinForm.ShowFromLayout()
-            SetWaitCursor(True)
+            set_wait_cursor(True)
             If NewWWZPerWinForm.StickyNoteFormVisible Then
                 NewWWZPerWinForm.StickyNoteForm = New StickyNote()
                 NewWWZPerWinForm.StickyNoteForm.AttachToWWZPerWinForm(NewWWZPerWinForm)
                 NewWWZPerWinForm.StickyNoteForm.Show()
             End If
         Catch ex As Exception
-            SetWaitCursor(False)
-            CatchErr(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 

@@ -14,7 +14,7 @@ Partial Public Class ObsWindow
 
         'This procedure saves the state of the current Obs. window as a "New" (child) window procedure.
 
-        ShowBusyCursor(True)
+        set_wait_cursor(True)
         ' Values that the writer formats with the thread culture are forced to en-US here, so a
         ' decimal point is written on every machine, e.g. 2459000.5 rather than 2459000,5. The
         ' thread keeps this culture after the method returns.
@@ -36,8 +36,8 @@ Partial Public Class ObsWindow
         Belreno.LayoutFileWriter.Write(WinLocationXString, ObsWinForm.Location.X)
         ' Location is written as is, while width and height pass through ScaleWidth and
         ' ScaleHeight.
-        Belreno.LayoutFileWriter.Write(WinWidthString, ScaleWidth(ObsWinForm.Size.Width))
-        Belreno.LayoutFileWriter.Write(WinHightString, ScaleHeight(ObsWinForm.Size.Height))
+        Belreno.LayoutFileWriter.Write(WinWidthString, ScaleX(ObsWinForm.Size.Width))
+        Belreno.LayoutFileWriter.Write(WinHightString, ScaleY(ObsWinForm.Size.Height))
         Belreno.LayoutFileWriter.Write(WinStateString, ObsWinForm.WindowState)
         Belreno.LayoutFileWriter.Write(WinBackColorString, Belreno.CM.ColorToHex(ObsWinForm.BackColor))
         Belreno.LayoutFileWriter.Write(WinTitleLabelTextString, ObsWinForm.TitleLabel.Text)
@@ -118,16 +118,16 @@ Partial Public Class ObsWindow
         SaveObsSets(NewWinID)
         ' SaveObsSets and SaveStickyNote switch the busy cursor off when they fail, so it is
         ' switched on again after each helper before the next one runs.
-        ShowBusyCursor(True)
+        set_wait_cursor(True)
 
         SavePolyFits(NewWinID)
-        ShowBusyCursor(True)
+        set_wait_cursor(True)
 
         SaveStickyNote()
-        ShowBusyCursor(True)
+        set_wait_cursor(True)
 
         SaveExcludedObsInfo(NewWinID)
-        ShowBusyCursor(True)
+        set_wait_cursor(True)
 
         LP = False
 
@@ -151,7 +151,7 @@ Partial Public Class ObsWindow
             Belreno.LayoutFileWriter.Write("NbrObsSets", GetNbrObsSets())
             ObsCounter = 1
             For Each Obs As ObsSet In ObsSets
-                ShowBusyCursor(True)
+                set_wait_cursor(True)
                 Obs.SaveObsSetInfo(ObsCounter, a)
                 ObsCounter = ObsCounter + 1
             Next
@@ -160,8 +160,8 @@ Partial Public Class ObsWindow
 
         Catch ex As Exception
             ' An exception stops the loop, so sets after the failing one are not written.
-            ShowBusyCursor(False)
-            ErrPrint(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
             Exit Sub
         End Try
 
@@ -201,7 +201,7 @@ Partial Public Class ObsWindow
 
 
         Catch ex As Exception
-            ErrPrint(ex, False)
+            LogException(ex, False)
             Exit Sub
         End Try
 
@@ -262,7 +262,7 @@ Partial Public Class ObsWindow
             ' section is written.
             If ObsWinForm.StickyNoteRichTB.TextLength = 0 Then Exit Sub
 
-            ShowBusyCursor(True)
+            set_wait_cursor(True)
 
             ' The temp file name is built from the note key, e.g. key K gives the temp folder
             ' path, then K, then StickyNoteExt. Any leftover file of that name is deleted first so
@@ -297,7 +297,7 @@ Partial Public Class ObsWindow
 
         Catch ex As Exception
             ' Failures end here without ErrPrint; the window save goes on without the note.
-            ShowBusyCursor(False)
+            set_wait_cursor(False)
             Exit Sub
         End Try
 

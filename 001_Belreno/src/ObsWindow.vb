@@ -243,7 +243,7 @@ Partial Public Class ObsWindow
             Do Until Success
                 NumExt += 1
                 Key = csObsSet & Trim(NumExt)
-                Success = CheckKey(Key)
+                Success = IsValidKey(Key)
             Loop
 
             NewObsSet.ParentObsWin = Me
@@ -253,7 +253,7 @@ Partial Public Class ObsWindow
             DetermineGrayScaleObsWinFlag()
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
         Catch ex As Exception
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -290,7 +290,7 @@ Partial Public Class ObsWindow
             ObsWindowSetToChanged()
             Return True
         Catch ex As Exception
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             Return False
         End Try
     End Function
@@ -319,7 +319,7 @@ Partial Public Class ObsWindow
             Return NewPerWin
         Catch ex As Exception
             LoadStop(False)
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
         End Try
@@ -343,7 +343,7 @@ Partial Public Class ObsWindow
             Return NewPhaseWin
         Catch ex As Exception
             LoadStop(False)
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             CreationNewPhaseWinOngoing = False
             Return Nothing
         End Try
@@ -376,7 +376,7 @@ Partial Public Class ObsWindow
             Return NewPerWinForm
         Catch ex As Exception
             LoadStop(False)
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
         End Try
@@ -405,7 +405,7 @@ Partial Public Class ObsWindow
             Return NewPhaseWinForm
         Catch ex As Exception
             LoadStop(False)
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             CreationNewPhaseWinOngoing = False
             Return Nothing
         End Try
@@ -435,7 +435,7 @@ Partial Public Class ObsWindow
             Return NewWwzPerWinForm
         Catch ex As Exception
             LoadStop(False)
-            HandleUnexpectedException(ex, False)
+            LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
         End Try

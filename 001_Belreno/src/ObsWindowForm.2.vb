@@ -27,8 +27,8 @@ Partial Public Class ObsWindowForm
 			' the primary screen while it loads, so the saved normal position is not this
 			' off-screen Left.
 			Left = Screen.PrimaryScreen.Bounds.Width
-			Width = ScaleWidth(660)
-			Height = ScaleHeight(450)
+			Width = ScaleX(660)
+			Height = ScaleY(450)
 			NormalModeHeight = Height 'The Height of NORMAL state window
 			NormalModeWidth = Width 'The  Width of NORMAL state window
 
@@ -51,7 +51,7 @@ Partial Public Class ObsWindowForm
 			' LoadLayoutOngoing is cleared here too; if it stayed True, every later Resize would
 			' be ignored.
 			LoadLayoutOngoing = False
-			HandleException(ex, False)
+			LogException(ex, False)
 		End Try
 
 	End Sub
@@ -172,10 +172,10 @@ Partial Public Class ObsWindowForm
 				MsgBox(d.qed & My.Forms.Belreno.PM.MainLevel.LatestBelrenoLayoutFile, MsgBoxStyle.OkOnly, d.qef)
 			End If
 
-			CallGarbageCollector() 'Call the garbage collector
+			ReleaseMemory() 'Call the garbage collector
 
 		Catch ex As Exception
-			HandleException(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -237,8 +237,8 @@ Partial Public Class ObsWindowForm
 					' strips and half a scroll bar, plus 5 scaled pixels. For example, with a
 					' client width of 1200 and a 17 pixel scroll bar, 1200 - 8.5 + 5 = 1196.5,
 					' which VB rounds to even when assigning the Integer, giving 1196.
-					Width = My.Forms.Belreno.ClientSize.Width - SystemInformation.VerticalScrollBarWidth / 2 + ScaleWidth(5)
-					Height = My.Forms.Belreno.ClientSize.Height - My.Forms.Belreno.ToolStrip1.Height - My.Forms.Belreno.MenuStrip1.Height - SystemInformation.HorizontalScrollBarHeight / 2 + ScaleHeight(5)
+					Width = My.Forms.Belreno.ClientSize.Width - SystemInformation.VerticalScrollBarWidth / 2 + ScaleX(5)
+					Height = My.Forms.Belreno.ClientSize.Height - My.Forms.Belreno.ToolStrip1.Height - My.Forms.Belreno.MenuStrip1.Height - SystemInformation.HorizontalScrollBarHeight / 2 + ScaleY(5)
 					Left = 0
 					Top = 0
 
@@ -275,8 +275,8 @@ Partial Public Class ObsWindowForm
 
 					IsResizingProgrammatically = False
 				Else
-					Width = WithinBounds(ScaleWidth(500), Me.Width)
-					Height = WithinBounds(ScaleHeight(270), Me.Height)
+					Width = Maximum(ScaleX(500), Me.Width)
+					Height = Maximum(ScaleY(270), Me.Height)
 					' Saving after the WithinBounds step stores the clamped size as the normal
 					' size.
 					SaveNormalModeWidthHeightTopLeft(-100)
@@ -304,18 +304,18 @@ Partial Public Class ObsWindowForm
 
 	Private Sub UpdateChart(Optional ByVal DoRescaleChart As Boolean = False)
 		Try
-			SetMainFormBusy(True)
+			set_wait_cursor(True)
 
 			PrepareChartUpdate()
 
 			PerformVisualUpdateOfChart(DoRescaleChart)
 
-			SetMainFormBusy(False)
+			set_wait_cursor(False)
 		Catch ex As Exception
 			' The busy state is cleared on both paths so the main form is not left busy after an
 			' error.
-			SetMainFormBusy(False)
-			HandleException(ex, False)
+			set_wait_cursor(False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -324,7 +324,7 @@ Partial Public Class ObsWindowForm
 
 			'This is a heavy function and should not be called when isProgrammaticaly=TRUE
 
-			SetMainFormBusy(True)
+			set_wait_cursor(True)
 
 			ParentObsWin.ZoomMode = False
 
@@ -334,11 +334,11 @@ Partial Public Class ObsWindowForm
 			PrepareChartUpdate()
 			PerformVisualUpdateOfChart(True)
 
-			SetMainFormBusy(False)
+			set_wait_cursor(False)
 
 		Catch ex As Exception
-			SetMainFormBusy(False)
-			HandleException(ex, False)
+			set_wait_cursor(False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -585,7 +585,7 @@ Partial Public Class ObsWindowForm
 		Catch ex As Exception
 			EnableSplitMultiObsSet = False
 			Cursor = Cursors.Arrow
-			HandleException(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -642,7 +642,7 @@ Partial Public Class ObsWindowForm
 			RefreshManagerOfOneDataSetLightCurve()
 
 		Catch ex As Exception
-			HandleException(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -774,7 +774,7 @@ Partial Public Class ObsWindowForm
 			CopyToClipboardForm.Show()
 			CopyToClipboardForm.SetObsSet(mObsSet)
 			CopyToClipboardForm.SetCopyToClipboard(True)
-			PositionRelativeToParentGUI(Me, CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
+			SetWindowPlacement(Me, CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception
 		End Try
@@ -794,7 +794,7 @@ Partial Public Class ObsWindowForm
 			ExportToFileForm.Show()
 			ExportToFileForm.SetObsSet(mObsSet)
 			ExportToFileForm.SetCopyToClipboard(False)
-			PositionRelativeToParentGUI(Me, ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
+			SetWindowPlacement(Me, ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception
 		End Try
@@ -822,7 +822,7 @@ Partial Public Class ObsWindowForm
 			ObsSetPropertiesForm.Form_Load(Me, mObsSet)
 			ObsSetPropertiesForm.Show()
 			ObsSetPropertiesFormVisible = True
-			PositionRelativeToParentGUI(Me, ObsSetPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+			SetWindowPlacement(Me, ObsSetPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
 
 			PropagateObsSetChangesInOChart(mObsSet)
 

@@ -28,7 +28,7 @@ Partial Public Class ObsWindowForm
 
             TimeBrightnessOffSetForm.Show()
 
-            Call zqj(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
+            Call SetWindowPlacement(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
 
             acqp(curObsSet)
 
@@ -58,7 +58,7 @@ Partial Public Class ObsWindowForm
 
             TimeBrightnessOffSetForm.Show()
 
-            Call zqj(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
+            Call SetWindowPlacement(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
 
@@ -121,7 +121,7 @@ Partial Public Class ObsWindowForm
             YAxisTitleLabel.Size = New Size(20, acof)
             YAxisTitleLabel.Location = New System.Drawing.Point(1, 1)
             YAxisTitleLabel.Text = ""
-            YAxisTitleLabel.Left = zqc(1)
+            YAxisTitleLabel.Left = ScaleX(1)
             ' This centres the label vertically. For example, with a client height of 400, a width
             ' of 20 and acof of 100, Top = 200 - 10 - 50 = 140.
             YAxisTitleLabel.Top = ClientSize.Height / 2 - YAxisTitleLabel.Width / 2 - acof / 2
@@ -144,7 +144,7 @@ Partial Public Class ObsWindowForm
             Call acrn(5)                    'Manual # Results (o) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
 
         Catch ex As Exception
-            Call zqv(ex, False)
+            Call LogException(ex, False)
 
         End Try
 
@@ -295,7 +295,7 @@ Partial Public Class ObsWindowForm
             XAxisTitleLabel.Text = ""
 
         Catch ex As Exception
-            Call zqv(ex, False)
+            Call LogException(ex, False)
         End Try
 
     End Sub
@@ -312,7 +312,7 @@ Partial Public Class ObsWindowForm
             End With
 
         Catch ex As Exception
-            Call zqv(ex, False)
+            Call LogException(ex, False)
         End Try
 
     End Sub
@@ -338,7 +338,7 @@ Partial Public Class ObsWindowForm
 
             ' zqx(True) is paired with zqx(False) both at the end and in the Catch, so the flag is
             ' reset even when drawing fails.
-            Call zqx(True)
+            Call set_wait_cursor(True)
 
             ' When skipped, the DataPicture size from the previous call is kept.
             If SkipSetFormDimensions = False Then Call acrw()
@@ -374,11 +374,11 @@ Partial Public Class ObsWindowForm
             Call acwp()
             Call acwq()
 
-            Call zqx(False)
+            Call set_wait_cursor(False)
 
         Catch ex As Exception
-            Call zqx(False)
-            Call zqv(ex, False)
+            Call set_wait_cursor(False)
+            Call LogException(ex, False)
         End Try
 
     End Sub
@@ -432,7 +432,7 @@ Partial Public Class ObsWindowForm
             If IsNothing(acoh) = True Then Exit Sub
 
             DataPicture_Left = acoc
-            DataPicture_Top = zqd(1)
+            DataPicture_Top = ScaleY(1)
 
             ' This measures one line of text in the default label font. Its height is reserved at
             ' the bottom, together with MouseLabel and two 2 px gaps.
@@ -459,13 +459,13 @@ Partial Public Class ObsWindowForm
                     DataPicture_Top += (ToolStrip1.Height + 2)
                     DataPicture_Height -= (ToolStrip1.Height + 2)
                 Else
-                    DataPicture_Top += zqd(10)
-                    DataPicture_Height -= zqd(10)
+                    DataPicture_Top += ScaleY(10)
+                    DataPicture_Height -= ScaleY(10)
                 End If
             End If
 
         Catch ex As Exception
-            Call zqv(ex, False)
+            Call LogException(ex, False)
         End Try
 
     End Sub
@@ -605,7 +605,7 @@ Partial Public Class ObsWindowForm
             StdDevPen.Dispose()
 
         Catch ex As Exception
-            Call zqv(ex, True)
+            Call LogException(ex, True)
         End Try
 
     End Sub
@@ -637,7 +637,7 @@ Partial Public Class ObsWindowForm
             Dim aModelFunctionPoints(acot.Count - 2) As Point
 
             Dim aModelFunctionPen As Pen = New Pen(ModelFunctionColor, ModelFunctionLineWidth)
-            aModelFunctionPen.DashStyle = zpk(ModelFunctionLineStyle)
+            aModelFunctionPen.DashStyle = ConvertDashStyle(ModelFunctionLineStyle)
 
             Try
                 ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -671,7 +671,7 @@ Partial Public Class ObsWindowForm
             aModelFunctionPen.Dispose()
 
         Catch ex As Exception
-            Call zqv(ex, True)
+            Call LogException(ex, True)
         End Try
 
     End Sub
@@ -744,7 +744,7 @@ Partial Public Class ObsWindowForm
             Next
 
         Catch ex As Exception
-            Call zqv(ex, True)
+            Call LogException(ex, True)
         End Try
 
     End Sub
@@ -789,7 +789,7 @@ Partial Public Class ObsWindowForm
             If Double.IsNaN(a) OrElse Double.IsNaN(b) Then Exit Sub
 
             Dim aTrendLinePen As Pen = New Pen(TrendlineColor, TrendlineLineWidth)
-            aTrendLinePen.DashStyle = zpk(TrendlineLineStyle)
+            aTrendLinePen.DashStyle = ConvertDashStyle(TrendlineLineStyle)
 
             ' y = a * (x - xTrunc) + b, so b is the value at x = xTrunc. For example, with a =
             ' 0.01, b = 12 and xTrunc = 2450000, JD 2450010 gives 12.1.
@@ -798,7 +798,7 @@ Partial Public Class ObsWindowForm
             aTrendLinePen.Dispose()
 
         Catch ex As Exception
-            Call zqv(ex, True)
+            Call LogException(ex, True)
         End Try
 
     End Sub
@@ -870,7 +870,7 @@ Partial Public Class ObsWindowForm
             PfitPen.Dispose()
 
         Catch ex As Exception
-            Call zqv(ex, True)
+            Call LogException(ex, True)
         End Try
 
     End Sub

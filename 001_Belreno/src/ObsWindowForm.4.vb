@@ -65,7 +65,7 @@ Partial Public Class ObsWindowForm
             p.Dispose()
 
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
 
     End Sub
@@ -130,7 +130,7 @@ Partial Public Class ObsWindowForm
             End If
 
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
 
     End Sub
@@ -210,7 +210,7 @@ Partial Public Class ObsWindowForm
             If LCWBFormVisible Then LCWBForm.DrawMeanStdDevLines()
             p.Dispose()
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
 
     End Sub
@@ -266,10 +266,10 @@ Partial Public Class ObsWindowForm
             For Each PFitExt In ParentObsWin.PolyFitsExtrema
                 If Not PFitExt.IsVisible Then Continue For
                 PFitLeft = ValueToPixel(PFitExt.ExtX)
-                If Not TakeWithinLimits(PFitLeft, 0, DataPicture_Width) Then Continue For
-                JDText = NumStrDec(PFitExt.ExtX, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qff
-                JDText = JDText & NumStrDec(PFitExt.ExtXError, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qfh
-                JDText = JDText & d.qfj & NumStrDec(PFitExt.ExtY, CShort(Maximum(5, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits)))
+                If Not IsInRange(PFitLeft, 0, DataPicture_Width) Then Continue For
+                JDText = FormatDecimals(PFitExt.ExtX, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qff
+                JDText = JDText & FormatDecimals(PFitExt.ExtXError, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qfh
+                JDText = JDText & d.qfj & FormatDecimals(PFitExt.ExtY, CShort(Maximum(5, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits)))
                 JDLabelSize = TextRenderer.MeasureText(JDText, Font)
                 ' A label that would run past the right edge is pulled left first.
                 If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ZoomCoeffX(3))
@@ -277,7 +277,7 @@ Partial Public Class ObsWindowForm
                 ' at 300 and width 120 give a left edge of 240. It is then held at least
                 ' ZoomCoeffX(5) from the left.
                 LeftTextMargin = DataPicture_Left + PFitLeft - JDLabelSize.Width
-                LeftTextMargin = CInt(MaximumInt(ZoomCoeffX(5), LeftTextMargin))
+                LeftTextMargin = CInt(Maximum(ZoomCoeffX(5), LeftTextMargin))
                 DrawText(ChartAreaGraphics, JDText, Font, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke,
                                        LeftTextMargin, ZoomCoeffY(7) + TextHeights, False)
                 ' Each visible extremum stacks its label below the previous one. TextHeights
@@ -291,19 +291,19 @@ Partial Public Class ObsWindowForm
 
             'draw Extremum JD
             PFitLeft = ValueToPixel(ExtremumCursorJD) 'horizontal location
-            If Not TakeWithinLimits(PFitLeft, 0, DataPicture_Width) Then Exit Sub
-            JDText = NumStrDec(ExtremumCursorJD, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
-            JDText = JDText & " +/- " & NumStrDec(ExtremumCursorJDErr, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
+            If Not IsInRange(PFitLeft, 0, DataPicture_Width) Then Exit Sub
+            JDText = FormatDecimals(ExtremumCursorJD, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
+            JDText = JDText & " +/- " & FormatDecimals(ExtremumCursorJDErr, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
             JDLabelSize = TextRenderer.MeasureText(JDText, Font)
             If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ZoomCoeffX(3))
             LeftTextMargin = DataPicture_Left + PFitLeft - JDLabelSize.Width
-            LeftTextMargin = CInt(MaximumInt(ZoomCoeffX(5), LeftTextMargin))
+            LeftTextMargin = CInt(Maximum(ZoomCoeffX(5), LeftTextMargin))
             DrawText(ChartAreaGraphics, JDText, Font, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke,
                                        LeftTextMargin, DataPicture_Height - JDLabelSize.Height - ZoomCoeffY(7), False)
             Font.Dispose()
 
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
     End Sub
 
@@ -342,7 +342,7 @@ Partial Public Class ObsWindowForm
                 ParentObsWin.DrawMagnitudes(Me)
             End If
         Catch e As Exception
-            WriteError(e, False)
+            LogException(e, False)
         End Try
 
     End Sub
@@ -551,7 +551,7 @@ Partial Public Class ObsWindowForm
                 System.Threading.Thread.Sleep(500)
             Next
         Catch e As Exception
-            WriteError(e, False)
+            LogException(e, False)
         End Try
     End Sub
 
@@ -662,7 +662,7 @@ Partial Public Class ObsWindowForm
                             DataPicture_Left = LeftAxisLabelsMaxWidth + ZoomCoeffX(5)
                     End Select
 
-                    LeftAxisLabels(i).Text = NumStrDec(CurrentPosition, CShort(Precision))
+                    LeftAxisLabels(i).Text = FormatDecimals(CurrentPosition, CShort(Precision))
                     ' Positive values get a "+". Zero and negative values show only their own
                     ' sign.
                     If CurrentPosition > 0 Then LeftAxisLabels(i).Text = "+" & LeftAxisLabels(i).Text
@@ -693,7 +693,7 @@ Partial Public Class ObsWindowForm
                 i = i + 1
             End While
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
     End Sub
 
@@ -740,7 +740,7 @@ Partial Public Class ObsWindowForm
                     ' Bottom labels show time relative to LabelPosition. With LabelPosition
                     ' 2459000.0 and a step of 0.5, they read 0, 0.5, 1.0.
                     RelativeTime = CurrentPosition - LabelPosition
-                    BottomAxisLabels(i).Text = NumStrDec(RelativeTime, CShort(Precision))
+                    BottomAxisLabels(i).Text = FormatDecimals(RelativeTime, CShort(Precision))
                     Dim TextSize As Size = TextRenderer.MeasureText(BottomAxisLabels(i).Text, BottomAxisLabels(i).Font)
                     BottomAxisLabels(i).ForeColor = Color.Black
                     BottomAxisLabels(i).Visible = True
@@ -765,7 +765,7 @@ Partial Public Class ObsWindowForm
                 i = i + 1
             End While
         Catch e As Exception
-            WriteError(e, True)
+            LogException(e, True)
         End Try
     End Sub
 

@@ -17,13 +17,13 @@ Partial Public Class ObsWindowForm
                 DecPl = 20
                 ' The checks run in this order so that the narrower test wins. Example: a width of
                 ' 650 scaled pixels first gives 10, then 5.
-                If Me.Width < ScaledPixels(1000) Then DecPl = 10 'make room for the label
-                If Me.Width < ScaledPixels(700) Then DecPl = 5
+                If Me.Width < ScaleX(1000) Then DecPl = 10 'make room for the label
+                If Me.Width < ScaleX(700) Then DecPl = 5
                 Dim MainScale As Double, SeriesScale As Double, SeriesScalePower As Integer
                 GetPlotScale(XAxisMin, XAxisMax, DecPl, MainScale, SeriesScale, SeriesScalePower)
                 ' The title ends with a closing parenthesis after the separator and the scale,
                 ' which is formatted with SeriesScalePower.
-                XAxisTitleLabel.Text = XAxisTitleLabelPrefix & MainSeparatorString & DoubleToString(SeriesScale, CShort(SeriesScalePower)) & ")"
+                XAxisTitleLabel.Text = XAxisTitleLabelPrefix & MainSeparatorString & FormatDecimals(SeriesScale, CShort(SeriesScalePower)) & ")"
             End If
             Dim SizeD As Size
             SizeD = System.Windows.Forms.TextRenderer.MeasureText(XAxisTitleLabel.Text, XAxisTitleLabel.Font)
@@ -42,7 +42,7 @@ Partial Public Class ObsWindowForm
         Try
             If ObsWinPropertiesFormVisible Then ObsWinPropertiesForm.OrganizeAsixScalesFormControls()
             YAxisTitleLabel.Text = YAxisTitleLabelPrefix
-            YAxisTitleLabel.Left = ScaledPixels(1)
+            YAxisTitleLabel.Left = ScaleX(1)
             Dim SizeD As Size
             SizeD = System.Windows.Forms.TextRenderer.MeasureText(YAxisTitleLabel.Text, YAxisTitleLabel.Font)
             ' Width and height are swapped, so the box is as tall as the text is long and as wide
@@ -74,7 +74,7 @@ Partial Public Class ObsWindowForm
             If ObsWinPropertiesFormVisible Then ObsWinPropertiesForm.OrganizeAsixScalesFormControls()
         Catch ex As Exception
             ' Errors here are reported. The two public label helpers swallow theirs silently.
-            ReportError(ex, True)
+            LogException(ex, True)
         End Try
     End Sub
 
@@ -163,7 +163,7 @@ Partial Public Class ObsWindowForm
             ' chart background. It does nothing when ChartAreaGraphics is not set.
             ChartAreaGraphics.FillRectangle(New SolidBrush(Me.Chart1.BackColor), New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
         Catch ex As Exception
-            ReportError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -274,9 +274,9 @@ Partial Public Class ObsWindowForm
             Dim Data As String
             ' The time and its error are separated by a tab and formatted with the same number of
             ' time digits.
-            Data = DoubleToString(ExtremumCursorJD, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
+            Data = FormatDecimals(ExtremumCursorJD, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
             Data &= TabulationString
-            Data &= DoubleToString(ExtremumCursorJDErr, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
+            Data &= FormatDecimals(ExtremumCursorJDErr, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
             Clipboard.SetText(Data)
         Catch ex As Exception
         End Try
@@ -285,7 +285,7 @@ Partial Public Class ObsWindowForm
     'Toolbars
     Private Sub AddObservationSetToolStripButton_Click(sender As Object, e As EventArgs) Handles AddObservationSetToolStripButton.Click
         Try
-            DebugLogger.WriteLine(GetDeclaringMethod("AddObservationSetToolStripButton_Click"), "")
+            DebugLogger.WriteLine(FormatMethodName("AddObservationSetToolStripButton_Click"), "")
             ' Only one such form exists at a time. If it is already visible, it is brought forward
             ' instead of being created again.
             If AddObservationSetFormVisible Then
@@ -295,7 +295,7 @@ Partial Public Class ObsWindowForm
             AddObsSetForm = New AddObsSetForm
             AddObsSetForm.InitializeForm(Me)
             AddObsSetForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, AddObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, AddObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub
@@ -309,7 +309,7 @@ Partial Public Class ObsWindowForm
             AddMultiObsSetForm = New AddMultiObsSetForm
             AddMultiObsSetForm.InitializeForm(Me)
             AddMultiObsSetForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, AddMultiObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, AddMultiObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub
@@ -329,7 +329,7 @@ Partial Public Class ObsWindowForm
             AAVSOlcgForm = New Form_AAVSOlcg
             AAVSOlcgForm.InitializeForm(Me)
             AAVSOlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, AAVSOlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, AAVSOlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             ' AddHandler_ObsWins is called only when a new fetch form is created, not when an
             ' existing one is brought forward.
             AddHandler_ObsWins()
@@ -350,7 +350,7 @@ Partial Public Class ObsWindowForm
             ZTFlcgForm = New Form_ZTFlcg
             ZTFlcgForm.InitializeForm(Me)
             ZTFlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, ZTFlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ZTFlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -369,7 +369,7 @@ Partial Public Class ObsWindowForm
             NSVSlcgForm = New Form_NSVSlcg
             NSVSlcgForm.InitializeForm(Me)
             NSVSlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, NSVSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, NSVSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -388,7 +388,7 @@ Partial Public Class ObsWindowForm
             TESSlcgForm = New Form_TESS
             TESSlcgForm.InitializeForm(Me)
             TESSlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, TESSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, TESSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -407,7 +407,7 @@ Partial Public Class ObsWindowForm
             GaialcgForm = New Form_Gaia
             GaialcgForm.InitializeForm(Me)
             GaialcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, GaialcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, GaialcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -429,7 +429,7 @@ Partial Public Class ObsWindowForm
             ' existing form forward without switching mode.
             Kepler1lcgForm.InitializeForm(Me, False)
             Kepler1lcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, Kepler1lcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, Kepler1lcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -448,7 +448,7 @@ Partial Public Class ObsWindowForm
             Kepler1lcgForm = New Form_Kepler1lcg
             Kepler1lcgForm.InitializeForm(Me, True)
             Kepler1lcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, Kepler1lcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, Kepler1lcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -467,7 +467,7 @@ Partial Public Class ObsWindowForm
             CSDR2lcgForm = New CSDR2LcgForm
             CSDR2lcgForm.InitializeForm(Me)
             CSDR2lcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, CSDR2lcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, CSDR2lcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -486,7 +486,7 @@ Partial Public Class ObsWindowForm
             SMDR2lcgForm = New Form_SkyMapperlcg
             SMDR2lcgForm.InitializeForm(Me)
             SMDR2lcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, SMDR2lcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, SMDR2lcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -505,7 +505,7 @@ Partial Public Class ObsWindowForm
             WASPlcgForm = New Form_SuperWASP
             WASPlcgForm.InitializeForm(Me)
             WASPlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, WASPlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, WASPlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -524,7 +524,7 @@ Partial Public Class ObsWindowForm
             HIPlcgForm = New Form_Hipparcos
             HIPlcgForm.InitializeForm(Me)
             HIPlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, HIPlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, HIPlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -543,7 +543,7 @@ Partial Public Class ObsWindowForm
             ASASSNlcgForm = New Form_ASASSNlcg
             ASASSNlcgForm.InitializeForm(Me)
             ASASSNlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, ASASSNlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ASASSNlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -562,7 +562,7 @@ Partial Public Class ObsWindowForm
             ASASlcgForm = New Form_ASASlcg
             ASASlcgForm.InitializeForm(Me)
             ASASlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, ASASlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ASASlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -581,7 +581,7 @@ Partial Public Class ObsWindowForm
             PanSTARRSlcgForm = New Form_PanSTARRSlcg
             PanSTARRSlcgForm.InitializeForm(Me)
             PanSTARRSlcgForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, PanSTARRSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, PanSTARRSlcgForm, eWindowPlacementMethod.cTopRightPlacement)
             AddHandler_ObsWins()
         Catch ex As Exception
         End Try
@@ -628,7 +628,7 @@ Partial Public Class ObsWindowForm
             ObsSetPropertiesForm.Show()
             ' The visibility flag is set here, right after Show.
             ObsSetPropertiesFormVisible = True
-            PlaceNewChildFormInFavorableParentPosition(Me, ObsSetPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ObsSetPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub
@@ -642,7 +642,7 @@ Partial Public Class ObsWindowForm
             ObsWinPropertiesForm = New ObsWinPropertiesForm
             ObsWinPropertiesForm.InitializeForm(Me)
             ObsWinPropertiesForm.Show()
-            PlaceNewChildFormInFavorableParentPosition(Me, ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub

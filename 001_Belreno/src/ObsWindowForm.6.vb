@@ -144,8 +144,8 @@ Partial Public Class ObsWindowForm
                 LCObsSet = New List(Of ObsSet.Observation)
 
                 ' Sorts the margins so the left cursor may sit to the right of the right cursor.
-                LeftMarginJD = Base.Min(LeftMarginCursorJD, RightMarginCursorJD)
-                RightMarginJD = Base.Max(LeftMarginCursorJD, RightMarginCursorJD)
+                LeftMarginJD = Base.Minimum(LeftMarginCursorJD, RightMarginCursorJD)
+                RightMarginJD = Base.Maximum(LeftMarginCursorJD, RightMarginCursorJD)
 
                 'Find all observations falling between the left and right margins:
                 LCObsSet = ParentObsWin.GetAllObservationsBetweenLimits(LeftMarginJD, RightMarginJD, ParentObsWin.MaxBrightness, ParentObsWin.MinBrightness)
@@ -837,7 +837,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, True)
+            LogException(ex, True)
 
         End Try
 
@@ -889,7 +889,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -975,7 +975,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -1025,7 +1025,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -1108,7 +1108,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -1157,7 +1157,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -1239,7 +1239,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, False)
+            LogException(ex, False)
 
         End Try
 
@@ -1290,7 +1290,7 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
 
-            ErrMsgBox(ex, True)
+            LogException(ex, True)
 
         End Try
 

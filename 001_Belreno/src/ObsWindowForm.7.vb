@@ -90,20 +90,20 @@ Partial Public Class ObsWindowForm
 
     Private Sub DrawMouseOverCUtLine(a As Integer, b As Integer)
         Try
-            Dim MarginWidth As Integer = DpiScaleX(5)
-            Dim MarginHeight As Integer = DpiScaleY(5)
+            Dim MarginWidth As Integer = ScaleX(5)
+            Dim MarginHeight As Integer = ScaleY(5)
 
             Dim gpnew1 = New System.Drawing.Pen(Color.Blue, 2)
             gpnew1.DashStyle = Drawing2D.DashStyle.DashDot
 
             Dim MouseOverPoint0 = New Point(mMouseXDown, mMouseYDown)
-            Dim X1 As Integer = Math.Round(LimitToMinimum(a, 1))
+            Dim X1 As Integer = Math.Round(Maximum(a, 1))
             ' The end point is kept inside the plot, within a DPI-scaled 5-pixel margin of the
             ' right and bottom edges.
             If X1 > (DataPicture_Width - MarginWidth) Then
                 X1 = DataPicture_Width - MarginWidth
             End If
-            Dim Y1 As Integer = Math.Round(LimitToMinimum(b, 1))
+            Dim Y1 As Integer = Math.Round(Maximum(b, 1))
             If Y1 > (DataPicture_Height - MarginHeight) Then
                 Y1 = DataPicture_Height - MarginHeight
             End If
@@ -154,11 +154,11 @@ Partial Public Class ObsWindowForm
 
             Dim NewStringSize As SizeF = ChartAreaGraphics.MeasureString(NewCutLineText, MouseLabelFont)
 
-            Dim MarginLeftNewString As Integer = X1 + DpiScaleX(7)
-            Dim MarginTopNewString As Integer = Y1 + DpiScaleY(7)
+            Dim MarginLeftNewString As Integer = X1 + ScaleX(7)
+            Dim MarginTopNewString As Integer = Y1 + ScaleY(7)
 
-            MarginLeftNewString = Math.Round(LimitToMinimum(MarginLeftNewString, 1))
-            MarginTopNewString = Math.Round(LimitToMinimum(MarginTopNewString, 1))
+            MarginLeftNewString = Math.Round(Maximum(MarginLeftNewString, 1))
+            MarginTopNewString = Math.Round(Maximum(MarginTopNewString, 1))
 
             ' A label that would run past the right edge flips to the left of the pointer.
             ' Example: width 500, margin 5, left 480, text 60 wide; 540 > 495, so left becomes 480
@@ -192,8 +192,8 @@ Partial Public Class ObsWindowForm
 
             ' The release point is capped so the rectangle stays within DataPictureMargin of the
             ' right and bottom edges.
-            Dim NewX As Integer = CInt(LimitToMaximum(a, DataPicture_Width - DataPictureMargin))
-            Dim NewY As Integer = CInt(LimitToMaximum(b, DataPicture_Height - DataPictureMargin))
+            Dim NewX As Integer = CInt(Minimum(a, DataPicture_Width - DataPictureMargin))
+            Dim NewY As Integer = CInt(Minimum(b, DataPicture_Height - DataPictureMargin))
 
             Dim LeftMarginJD As Double = XPixelsToJD(mMouseXDown)
             Dim RightMarginJD As Double = XPixelsToJD(NewX)
@@ -221,10 +221,10 @@ Partial Public Class ObsWindowForm
         Try
 
             ' The new window spans 2 DPI-scaled pixels on each side of the click, on both axes.
-            Dim LeftMarginJD As Double = XPixelsToJD(a - DpiScaleX(2))
-            Dim RightMarginJD As Double = XPixelsToJD(a + DpiScaleX(2))
-            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(b + DpiScaleY(2))
-            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(b - DpiScaleY(2))
+            Dim LeftMarginJD As Double = XPixelsToJD(a - ScaleX(2))
+            Dim RightMarginJD As Double = XPixelsToJD(a + ScaleX(2))
+            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(b + ScaleY(2))
+            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(b - ScaleY(2))
 
             ParentObsWin.AdjustObsWindow(LeftMarginJD, RightMarginJD, UpperMarginMagnitude, LowerMarginMagnitude, False, False)
             Call MarginCursorsFrameTopLeft()
@@ -335,7 +335,7 @@ Partial Public Class ObsWindowForm
             End If
 
         Catch ex As Exception
-            ExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -410,7 +410,7 @@ Partial Public Class ObsWindowForm
 
             End If
         Catch ex As Exception
-            ExceptionMessage(ex, True)
+            LogException(ex, True)
         End Try
     End Sub
 
@@ -438,7 +438,7 @@ Partial Public Class ObsWindowForm
             End If
 
         Catch ex As Exception
-            ExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -501,7 +501,7 @@ Partial Public Class ObsWindowForm
             SetHorizontalScrollBars_ChartPictureExtendedSize()
 
         Catch ex As Exception
-            ExceptionMessage(ex, True)
+            LogException(ex, True)
         End Try
     End Sub
 
@@ -696,7 +696,7 @@ Partial Public Class ObsWindowForm
     ''' Format is "[time, separator, brightness]", using the configured time and brightness digits.
     ''' </summary>
     Private Function PositionString(a As Double, b As Double) As String
-        PositionString = "[" & FormatDouble(a, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & TextConstants.PositionSeparator & FormatDouble(b, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+        PositionString = "[" & FormatDecimals(a, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & TextConstants.PositionSeparator & FormatDecimals(b, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
     End Function
 
     Private Sub DisplayRaDecOnInfoForm()
@@ -751,7 +751,7 @@ Partial Public Class ObsWindowForm
 
                 pToolTip.INfotext_change(MesureLargesttooltip)
 
-                pToolTip.Location = New Point(ToolTipMouseX + Left + Chart1.Left + pToolTip.Label1.Left + DpiScaleX(2), ToolTipMouseY + Top + Chart1.Top + pToolTip.Label1.Top + SystemInformation.CaptionHeight + DpiScaleY(2))
+                pToolTip.Location = New Point(ToolTipMouseX + Left + Chart1.Left + pToolTip.Label1.Left + ScaleX(2), ToolTipMouseY + Top + Chart1.Top + pToolTip.Label1.Top + SystemInformation.CaptionHeight + ScaleY(2))
 
                 pToolTip.ShowToolTip()
 
@@ -766,14 +766,14 @@ Partial Public Class ObsWindowForm
                 If AdjustToolTipPositionToAvoidTaskBar(ToolTipMouseX, ToolTipMouseY) = True Then
                     MyToolTip.IsBalloon = False
                     MyToolTip.Active = True
-                    MyToolTip.Show(MesureLargesttooltip, Chart1, ToolTipMouseX + DpiScaleX(2), ToolTipMouseY + DpiScaleY(2))
+                    MyToolTip.Show(MesureLargesttooltip, Chart1, ToolTipMouseX + ScaleX(2), ToolTipMouseY + ScaleY(2))
                 Else
                     MyToolTip.IsBalloon = True
                     MyToolTip.Active = True
                     MyToolTip.Show(MesureLargesttooltip, Chart1, 100)
                     MyToolTip.Active = False
                     MyToolTip.Active = True
-                    MyToolTip.Show(MesureLargesttooltip, Chart1, ToolTipMouseX + DpiScaleX(2), ToolTipMouseY + DpiScaleY(2))
+                    MyToolTip.Show(MesureLargesttooltip, Chart1, ToolTipMouseX + ScaleX(2), ToolTipMouseY + ScaleY(2))
                 End If
             Else
                 MyToolTipIsActive = False
@@ -783,7 +783,7 @@ Partial Public Class ObsWindowForm
 
                 ' Height grows 13 pixels per line plus 5, before DPI scaling. Example: 4 lines
                 ' give 4*13+5 = 57.
-                oToolTipContent.label1.Height = NumberOfLines * DpiScaleY(13) + DpiScaleY(5)
+                oToolTipContent.label1.Height = NumberOfLines * ScaleY(13) + ScaleY(5)
 
                 oToolTipContent.label1.Text = MesureLargesttooltip
                 StringSize = TextRenderer.MeasureText(ConvertToolTipContentToSingleLine(MesureLargesttooltip), oToolTipContent.label1.Font)
@@ -808,7 +808,7 @@ Partial Public Class ObsWindowForm
             myToolTipTimer.Interval = 20000
             myToolTipTimer.Start()
         Catch ex As Exception
-            ExceptionMessage(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -844,7 +844,7 @@ Partial Public Class ObsWindowForm
 
             ScreenHeight = Screen.PrimaryScreen.Bounds.Height
             ' The bottom band is a fixed fraction of the primary screen height, scaled for DPI.
-            BoundaryHeight = DpiScaleY(CInt(ScreenHeight * 0.1574074074074074))
+            BoundaryHeight = ScaleY(CInt(ScreenHeight * 0.1574074074074074))
 
             If MousePositionA.Y > ScreenHeight - BoundaryHeight Then
                 Return True
@@ -856,7 +856,7 @@ Partial Public Class ObsWindowForm
                 ScreenWidthInPrimaryMonitor = Screen.AllScreens(1).Bounds.Width
             End If
 
-            BoundaryWidth = DpiScaleX(CInt(ScreenWidth * 0.11979166666666667))
+            BoundaryWidth = ScaleX(CInt(ScreenWidth * 0.11979166666666667))
 
             ' X below the primary width, including negative X on a monitor to its left, is treated
             ' as the primary screen. Larger X is compared against the primary width plus the width

@@ -142,7 +142,7 @@ Partial Public Class ObsWindowForm
             ' Top-right placement happens only when StickyNoteTop and StickyNoteLeft are both 0. A
             ' note left exactly at 0,0 is therefore placed the same way again.
             If StickyNoteTop = 0 AndAlso StickyNoteLeft = 0 Then
-               PlaceWindow(Me, StickyNoteForm, eWindowPlacementMethod.cTopRightPlacement)
+               SetWindowPlacement(Me, StickyNoteForm, eWindowPlacementMethod.cTopRightPlacement)
             End If
          End If
 
@@ -239,7 +239,7 @@ Partial Public Class ObsWindowForm
          End Try
 
       Catch ex As Exception
-         DisplayError(ex, True)
+         LogException(ex, True)
       End Try
    End Sub
 
@@ -374,7 +374,7 @@ skipPoint:
             MagErrBarsSeries.Points(MagErrBarsSeries.Points.Count - 1).Color = MagErrorColor
          End If
       Catch ex As Exception
-         DisplayError(ex, False)
+         LogException(ex, False)
       End Try
    End Sub
 
@@ -441,7 +441,7 @@ skipPoint:
             MagErrBarsSeries.Points(MagErrBarsSeries.Points.Count - 1).Color = MagErrorColor
          End If
       Catch ex As Exception
-         DisplayError(ex, False)
+         LogException(ex, False)
       End Try
    End Sub
 
@@ -504,7 +504,7 @@ skipPoint:
             Special1ObservationsMagErrBarsSeries.Points(Special1ObservationsMagErrBarsSeries.Points.Count - 1).Color = MagErrorColor
          End If
       Catch ex As Exception
-         DisplayError(ex, False)
+         LogException(ex, False)
       End Try
    End Sub
 
@@ -633,7 +633,7 @@ skipPoint:
             End If
          End If
       Catch ex As Exception
-         DisplayError(ex, False)
+         LogException(ex, False)
       End Try
    End Sub
 

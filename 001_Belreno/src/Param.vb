@@ -271,7 +271,7 @@ Public Class Period_LombScargleGLS
                 fitfsin_array(i) = Math.Sin(2.0 * Math.PI * frequency_p2 * (ParentPerWin.a(i).jd - ParentPerWin.a(0).jd))
             Next
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -492,7 +492,7 @@ Public Class Period_Anova
             ReDim wksp2(CInt(BigN))
             ReDim coef(m)
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 

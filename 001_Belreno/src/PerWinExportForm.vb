@@ -25,7 +25,7 @@ Public Class PerWinExportForm
     Private Sub Export_Form_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             Belreno.PM.PCWaitEnd()
-            Call CalculationInProgress(False)
+            Call set_wait_cursor(False)
             If TrCalcFormIsParent Then
             ElseIf ParentPhaseIsParent Then
                 ParentPhaseWinForm.ExportFormVisible = False
@@ -115,7 +115,7 @@ Public Class PerWinExportForm
             End If
             Belreno.PM.PCWaitEnd()
             Me.Dispose()
-            CreateErrorReport(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub ExportFile()
@@ -131,7 +131,7 @@ Public Class PerWinExportForm
             ' No byte-order mark is written. Append is False, so an existing file is overwritten.
             Dim UTF8 As New System.Text.UTF8Encoding(False)
             Dim FILE_NAME As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Belreno.PM.ExportForm.ExportPerfilePath, False, UTF8)
-            CalculationInProgress(True)
+            set_wait_cursor(True)
             ' When the unit is time, each frequency is written as a period, 1/f; for example, 0.25
             ' is written as 4. Index 0 is never exported in either branch.
             If ParentPerWin.UnitIsTime = True Then
@@ -143,7 +143,7 @@ Public Class PerWinExportForm
                     Call Write_To_File(ParentPerWin.Frequencies(k), ParentPerWin.Thetas(k), FILE_NAME)
                 Next
             End If
-            CalculationInProgress(False)
+            set_wait_cursor(False)
             FILE_NAME.Close()
             MsgBox("Export is successfully completed.", MsgBoxStyle.OkOnly, "Result")
         Catch ex As Exception
@@ -172,18 +172,18 @@ Public Class PerWinExportForm
             ' The Julian date is rounded to TimeSignificantDigits. With 5 digits, 2459000.1234567
             ' is written as 2459000.12346.
             Dim TRRound As Int32 = Belreno.PM.MainLevel.TimeSignificantDigits
-            CalculationInProgress(True)
+            set_wait_cursor(True)
             For i As Int64 = 0 To ParentTrCalcForm.TransitEpochs.Count - 2
                 LineJD = ParentTrCalcForm.TransitEpochs(i)
                 LineTime = FormatDateTime(LineJD)
                 LineString = LineTime.Date.ToShortDateString() & CharSep & LineTime.TimeOfDay.ToString() & CharSep & FormatDecimals(Math.Round(LineJD, TRRound), CShort(TRRound))
                 Call FILE_NAME.WriteLine(LineString.Trim)
             Next
-            CalculationInProgress(False)
+            set_wait_cursor(False)
             FILE_NAME.Close()
             MsgBox("Export is successfully completed.", MsgBoxStyle.OkOnly, "Result")
         Catch ex As Exception
-            CreateErrorReport(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub ExportPhaseFile()
@@ -193,7 +193,7 @@ Public Class PerWinExportForm
             Dim CharSep As String = Separator_Selector(Belreno.PM.ExportForm.ExportPerSeparator)
             Dim LineString = ""
             Dim PhaseList As New List(Of PhaseWindow.pPhasePoint)
-            CalculationInProgress(True)
+            set_wait_cursor(True)
             ' Points are written in ascending phase. With the doubled view, the same sorted list
             ' is written a second time with each phase raised by 1, so 0.25 also appears as 1.25.
             PhaseList = ParentPhaseWin.PhasePoints.OrderBy(Function(x) x.phase).ToList
@@ -206,11 +206,11 @@ Public Class PerWinExportForm
                 Next
             End If
             PhaseList = Nothing
-            CalculationInProgress(False)
+            set_wait_cursor(False)
             FILE_NAME.Close()
             MsgBox("Export is successfully completed.", MsgBoxStyle.OkOnly, "Result")
         Catch ex As Exception
-            CreateErrorReport(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub ExportFileNameSelector_Btn_Click(sender As Object, e As EventArgs) Handles ExportFileNameSelector_Btn.Click
@@ -223,7 +223,7 @@ Public Class PerWinExportForm
         If Belreno.PM.ExportForm.ExportPerfilePath = "" Then
             ExportTrDialog.InitialDirectory = Belreno.DocumentsFolder
         Else
-            ExportTrDialog.InitialDirectory = DirectoryFrFile(FileFrPath(Belreno.PM.ExportForm.ExportPerfilePath))
+            ExportTrDialog.InitialDirectory = NormalizeFolderPath(GetFilePath(Belreno.PM.ExportForm.ExportPerfilePath))
         End If
 
         If (ExportTrDialog.ShowDialog = DialogResult.OK) Then

@@ -51,7 +51,7 @@ Public Class PerWinInfoForm
             If Me.MNPLFormVisible Then Me.MNPLForm.Close()
             If Me.EpochFormVisible Then Me.EpochForm.Close()
             MyBase.Dispose()
-            MemoryManagement()
+            ReleaseMemory()
         Catch AnyException As Exception
         End Try 'err PerWinInfoForm.Closing()
     End Sub
@@ -243,7 +243,7 @@ Public Class PerWinInfoForm
             If PW.PeriodStartValue > PW.PeriodEndValue Then
                 ' This keeps the range shown in ascending order, whichever way round the values
                 ' were stored.
-                SwapDouble(PW.PeriodStartValue, PW.PeriodEndValue)
+                Swap(PW.PeriodStartValue, PW.PeriodEndValue)
             End If
 
             ' For files created with version 3.0004 or earlier the range boxes are not filled.
@@ -262,14 +262,14 @@ Public Class PerWinInfoForm
                 ' button. For Renson in phase mode Close goes to 335 + 25 + 12 = 372, and this
                 ' text box goes to 345 (unscaled).
                 Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetTotalAmplitude()
-                Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - DpiScaleY(25) - DpiScaleY(2)
-                Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + DpiScaleY(2)
+                Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - ScaleY(25) - ScaleY(2)
+                Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + ScaleY(2)
             Else
                 ' This shrink is relative to the absolute height ShowExtraANOVAdata has just set,
                 ' so that call must come first. For Renson outside phase mode it gives 405 + 25 -
                 ' 25 = 405 unscaled pixels, with the Close button back at 335.
-                Me.Height = Me.Height - DpiScaleY(25)
-                Me.Close_Btn.Top -= DpiScaleY(25)
+                Me.Height = Me.Height - ScaleY(25)
+                Me.Close_Btn.Top -= ScaleY(25)
             End If
 
             ' Focus goes to Close, which is also the AcceptButton, so Enter closes the box and no
@@ -277,7 +277,7 @@ Public Class PerWinInfoForm
             Me.Close_Btn.Select()
         Catch ex As Exception
             ' Unlike most handlers in this class, errors here are reported rather than dropped.
-            UnhandledExceptionHandling(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub UpdateWWZWindow()
@@ -322,17 +322,17 @@ Public Class PerWinInfoForm
 
             If Me.InPhaseWinMode Then
                 Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetTotalAmplitude()
-                Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - DpiScaleY(25) - DpiScaleY(2)
-                Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + DpiScaleY(2)
+                Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - ScaleY(25) - ScaleY(2)
+                Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + ScaleY(2)
             Else
-                Me.Height = Me.Height - DpiScaleY(25)
-                Me.Close_Btn.Top -= DpiScaleY(25)
+                Me.Height = Me.Height - ScaleY(25)
+                Me.Close_Btn.Top -= ScaleY(25)
 
             End If
 
             Me.Close_Btn.Select()
         Catch AnyException As Exception
-            UnhandledExceptionHandling(AnyException, False)
+            LogException(AnyException, False)
         End Try 'err PerWinInfoForm.UpdateWWZWindow()
     End Sub
     Private Sub ShowEEBLSdata(ByVal CurrentPerWin As PerWindow)
@@ -369,9 +369,9 @@ Public Class PerWinInfoForm
 
             ' 405 and 335 are the unscaled form height and Close button top with no extra rows.
             ' Each extra row adds 25, and phase mode adds another 12 for the mean-amplitude row.
-            Dim ExtraLabelsStartPosition As Integer = DpiScaleY(12)
-            Dim PerInfoFormSmallHeight As Integer = DpiScaleY(405)
-            Dim PerInfoFormCloseButtonSmallTop As Integer = DpiScaleY(335)
+            Dim ExtraLabelsStartPosition As Integer = ScaleY(12)
+            Dim PerInfoFormSmallHeight As Integer = ScaleY(405)
+            Dim PerInfoFormCloseButtonSmallTop As Integer = ScaleY(335)
 
             ' A method that matches no case leaves Height and Close_Btn.Top as they were.
             Select Case CurrentPerWin.PeriodAnalysisMethod
@@ -381,8 +381,8 @@ Public Class PerWinInfoForm
                     Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop
 
                 Case PMethod.cRensonAnalysis, PMethod.cANOVAAnalysis
-                    Me.Height = PerInfoFormSmallHeight + DpiScaleY(25)
-                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + DpiScaleY(25)
+                    Me.Height = PerInfoFormSmallHeight + ScaleY(25)
+                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + ScaleY(25)
                     If Me.InPhaseWinMode Then
                         Me.Close_Btn.Top += ExtraLabelsStartPosition
                         Me.Height += ExtraLabelsStartPosition
@@ -393,16 +393,16 @@ Public Class PerWinInfoForm
                     Dim NthLabel As New Label
                     Dim NthTextBox As New TextBox
                     NthLabel.Text = "Time Divisions of ANOVA"
-                    NthLabel.Width = DpiScaleX(123)
+                    NthLabel.Width = ScaleX(123)
                     NthLabel.Left = Me.Epoch_Lbl.Left
-                    NthLabel.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
+                    NthLabel.Top = Me.Epoch_Lbl.Top + ScaleY(29)
                     Me.Controls.Add(NthLabel)
 
                     NthTextBox.Text = CurrentPerWin.Nh
                     NthTextBox.ReadOnly = True
-                    NthTextBox.Width = DpiScaleX(40)
+                    NthTextBox.Width = ScaleX(40)
                     NthTextBox.Left = Me.Epoch_TB.Left
-                    NthTextBox.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    NthTextBox.Top = Me.Epoch_TB.Top + ScaleY(29)
                     Me.Controls.Add(NthTextBox)
 
                     'The Renson Method uses "Dm"
@@ -413,8 +413,8 @@ Public Class PerWinInfoForm
                     NthTextBox.BringToFront() 'Disables Mnemonic selection, allowing user to copy the value from the text field
 
                 Case PMethod.cPDMAnalysis, PMethod.cAoVAnalysis, PMethod.cAoVTrAnalysis, PMethod.cCEAnalysis
-                    Me.Height = PerInfoFormSmallHeight + DpiScaleY(25)
-                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + DpiScaleY(25)
+                    Me.Height = PerInfoFormSmallHeight + ScaleY(25)
+                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + ScaleY(25)
                     If Me.InPhaseWinMode Then
                         Me.Close_Btn.Top += ExtraLabelsStartPosition
                         Me.Height += ExtraLabelsStartPosition
@@ -427,21 +427,21 @@ Public Class PerWinInfoForm
                     Par2Label.Text = "Nr of bins/cycle"
 
                     Par1Label.Left = Me.Epoch_Lbl.Left
-                    Par1Label.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
-                    Par2Label.Left = Par1Label.Left + DpiScaleX(100)
-                    Par2Label.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
+                    Par1Label.Top = Me.Epoch_Lbl.Top + ScaleY(29)
+                    Par2Label.Left = Par1Label.Left + ScaleX(100)
+                    Par2Label.Top = Me.Epoch_Lbl.Top + ScaleY(29)
                     Me.Controls.Add(Par1Label)
                     Me.Controls.Add(Par2Label)
 
                     Par1TextBox.ReadOnly = True
-                    Par1TextBox.Width = DpiScaleX(40)
-                    Par1TextBox.Left = Par1Label.Left + DpiScaleX(30)
-                    Par1TextBox.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    Par1TextBox.Width = ScaleX(40)
+                    Par1TextBox.Left = Par1Label.Left + ScaleX(30)
+                    Par1TextBox.Top = Me.Epoch_TB.Top + ScaleY(29)
 
                     Par2TextBox.ReadOnly = True
-                    Par2TextBox.Width = DpiScaleX(40)
+                    Par2TextBox.Width = ScaleX(40)
                     Par2TextBox.Left = Me.Epoch_TB.Left
-                    Par2TextBox.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    Par2TextBox.Top = Me.Epoch_TB.Top + ScaleY(29)
 
                     Par1TextBox.Text = CurrentPerWin.TrNb
                     Par2TextBox.Text = CurrentPerWin.TrNc
@@ -458,8 +458,8 @@ Public Class PerWinInfoForm
 
                 Case PMethod.cFALCAnalysis
                     ' FALC shows two extra rows, hence 2 × 25.
-                    Me.Height = PerInfoFormSmallHeight + 2 * DpiScaleY(25)
-                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + 2 * DpiScaleY(25)
+                    Me.Height = PerInfoFormSmallHeight + 2 * ScaleY(25)
+                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + 2 * ScaleY(25)
                     If Me.InPhaseWinMode Then
                         Me.Close_Btn.Top += ExtraLabelsStartPosition
                         Me.Height += ExtraLabelsStartPosition
@@ -470,28 +470,28 @@ Public Class PerWinInfoForm
                     Dim m0TextBox As New TextBox
                     Dim NfbTextBox As New TextBox
                     m0Label.Text = "Nr of terms/Best-Fit Sinusoid"
-                    m0Label.Width = DpiScaleX(123)
+                    m0Label.Width = ScaleX(123)
                     m0Label.Left = Me.Epoch_Lbl.Left
-                    m0Label.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
+                    m0Label.Top = Me.Epoch_Lbl.Top + ScaleY(29)
                     Me.Controls.Add(m0Label)
 
                     m0TextBox.ReadOnly = True
-                    m0TextBox.Width = DpiScaleX(40)
+                    m0TextBox.Width = ScaleX(40)
                     m0TextBox.Left = Me.Epoch_TB.Left
-                    m0TextBox.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    m0TextBox.Top = Me.Epoch_TB.Top + ScaleY(29)
                     m0TextBox.Text = CurrentPerWin.Nh
                     Me.Controls.Add(m0TextBox)
 
                     NfbLabel.Text = "Nr of terms /cycle"
-                    NfbLabel.Width = DpiScaleX(123)
+                    NfbLabel.Width = ScaleX(123)
                     NfbLabel.Left = Me.Epoch_Lbl.Left
-                    NfbLabel.Top = m0Label.Top + DpiScaleY(29)
+                    NfbLabel.Top = m0Label.Top + ScaleY(29)
                     Me.Controls.Add(NfbLabel)
 
                     NfbTextBox.ReadOnly = True
-                    NfbTextBox.Width = DpiScaleX(40)
+                    NfbTextBox.Width = ScaleX(40)
                     NfbTextBox.Left = Me.Epoch_TB.Left
-                    NfbTextBox.Top = m0TextBox.Top + DpiScaleY(29)
+                    NfbTextBox.Top = m0TextBox.Top + ScaleY(29)
                     NfbTextBox.Text = CurrentPerWin.dm
                     Me.Controls.Add(NfbTextBox)
 
@@ -502,8 +502,8 @@ Public Class PerWinInfoForm
 
                     ' EEBLS shows three extra rows, so the height becomes 405 + 75 = 480 unscaled,
                     ' plus 12 in phase mode.
-                    Me.Height = PerInfoFormSmallHeight + 3 * DpiScaleY(25)
-                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + 3 * DpiScaleY(25)
+                    Me.Height = PerInfoFormSmallHeight + 3 * ScaleY(25)
+                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + 3 * ScaleY(25)
                     If Me.InPhaseWinMode Then
                         Me.Close_Btn.Top += ExtraLabelsStartPosition
                         Me.Height += ExtraLabelsStartPosition
@@ -519,39 +519,39 @@ Public Class PerWinInfoForm
 
                     NumObs2Label.Text = "Number of observations/unit"
                     NumObs2Label.Left = Me.Epoch_Lbl.Left
-                    NumObs2Label.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
+                    NumObs2Label.Top = Me.Epoch_Lbl.Top + ScaleY(29)
                     Me.Controls.Add(NumObs2Label)
 
                     NumObs2TextBox.Text = CurrentPerWin.Nb
                     NumObs2TextBox.ReadOnly = True
-                    NumObs2TextBox.Width = DpiScaleX(40)
+                    NumObs2TextBox.Width = ScaleX(40)
                     NumObs2TextBox.Left = Me.Epoch_TB.Left
-                    NumObs2TextBox.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    NumObs2TextBox.Top = Me.Epoch_TB.Top + ScaleY(29)
                     Me.Controls.Add(NumObs2TextBox)
 
                     FracNbobsLabel.Text = "Minimum transit fraction"
-                    FracNbobsLabel.Width = DpiScaleX(123)
+                    FracNbobsLabel.Width = ScaleX(123)
                     FracNbobsLabel.Left = Me.Epoch_Lbl.Left
-                    FracNbobsLabel.Top = NumObs2Label.Top + DpiScaleY(29)
+                    FracNbobsLabel.Top = NumObs2Label.Top + ScaleY(29)
                     Me.Controls.Add(FracNbobsLabel)
                     MinFracTextBox.Text = CurrentPerWin.MinFrac
                     MinFracTextBox.ReadOnly = True
-                    MinFracTextBox.Width = DpiScaleX(40)
+                    MinFracTextBox.Width = ScaleX(40)
                     MinFracTextBox.Left = Me.Epoch_TB.Left
-                    MinFracTextBox.Top = NumObs2TextBox.Top + DpiScaleY(29)
+                    MinFracTextBox.Top = NumObs2TextBox.Top + ScaleY(29)
                     Me.Controls.Add(MinFracTextBox)
 
                     MaxFracLabel.Text = "Maxium transit fraction"
-                    MaxFracLabel.Width = DpiScaleX(123)
+                    MaxFracLabel.Width = ScaleX(123)
                     MaxFracLabel.Left = Me.Epoch_Lbl.Left
-                    MaxFracLabel.Top = FracNbobsLabel.Top + DpiScaleY(29)
+                    MaxFracLabel.Top = FracNbobsLabel.Top + ScaleY(29)
                     Me.Controls.Add(MaxFracLabel)
 
                     MaxFracTextBox.Text = CurrentPerWin.MaxFrac
                     MaxFracTextBox.ReadOnly = True
-                    MaxFracTextBox.Width = DpiScaleX(40)
+                    MaxFracTextBox.Width = ScaleX(40)
                     MaxFracTextBox.Left = Me.Epoch_TB.Left
-                    MaxFracTextBox.Top = MinFracTextBox.Top + DpiScaleY(29)
+                    MaxFracTextBox.Top = MinFracTextBox.Top + ScaleY(29)
                     Me.Controls.Add(MaxFracTextBox)
 
                     MinFracTextBox.BringToFront()
@@ -561,8 +561,8 @@ Public Class PerWinInfoForm
 
                     ' DecayConstant and TimeDivisions share one row, so only one extra row of
                     ' height is added.
-                    Me.Height = PerInfoFormSmallHeight + DpiScaleY(25)
-                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + DpiScaleY(25)
+                    Me.Height = PerInfoFormSmallHeight + ScaleY(25)
+                    Me.Close_Btn.Top = PerInfoFormCloseButtonSmallTop + ScaleY(25)
                     If Me.InPhaseWinMode Then
                         Me.Close_Btn.Top += ExtraLabelsStartPosition
                         Me.Height += ExtraLabelsStartPosition
@@ -574,21 +574,21 @@ Public Class PerWinInfoForm
                     FoldingConstantLbl.Text = "Fading memory"
                     TimeDivisionsLabel.Text = "Nr time bins"
                     FoldingConstantLbl.Left = Me.Epoch_Lbl.Left
-                    FoldingConstantLbl.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
-                    TimeDivisionsLabel.Left = Me.Epoch_TB.Left + DpiScaleX(20)
-                    TimeDivisionsLabel.Top = Me.Epoch_Lbl.Top + DpiScaleY(29)
+                    FoldingConstantLbl.Top = Me.Epoch_Lbl.Top + ScaleY(29)
+                    TimeDivisionsLabel.Left = Me.Epoch_TB.Left + ScaleX(20)
+                    TimeDivisionsLabel.Top = Me.Epoch_Lbl.Top + ScaleY(29)
                     Me.Controls.Add(FoldingConstantLbl)
                     Me.Controls.Add(TimeDivisionsLabel)
 
                     FoldingConstantTB.ReadOnly = True
-                    FoldingConstantTB.Width = DpiScaleX(40)
-                    FoldingConstantTB.Left = FoldingConstantLbl.Left + DpiScaleX(90)
-                    FoldingConstantTB.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    FoldingConstantTB.Width = ScaleX(40)
+                    FoldingConstantTB.Left = FoldingConstantLbl.Left + ScaleX(90)
+                    FoldingConstantTB.Top = Me.Epoch_TB.Top + ScaleY(29)
 
                     TimeDivisionsTB.ReadOnly = True
-                    TimeDivisionsTB.Width = DpiScaleX(40)
+                    TimeDivisionsTB.Width = ScaleX(40)
                     TimeDivisionsTB.Left = Me.Epoch_Btn.Left
-                    TimeDivisionsTB.Top = Me.Epoch_TB.Top + DpiScaleY(29)
+                    TimeDivisionsTB.Top = Me.Epoch_TB.Top + ScaleY(29)
 
                     FoldingConstantTB.Text = CurrentPerWin.DecayConstant
                     TimeDivisionsTB.Text = CurrentPerWin.TimeDivisions
@@ -615,7 +615,7 @@ Public Class PerWinInfoForm
                 MNPLForm.InitMNPLForm(Me)
                 MNPLForm.Show()
                 ' Placement runs after Show, at the top right of this box.
-                PlaceOtherForm(Me, MNPLForm, eWindowPlacementMethod.cTopRightPlacement)
+                SetWindowPlacement(Me, MNPLForm, eWindowPlacementMethod.cTopRightPlacement)
             End If
         Catch AnyException As Exception
         End Try 'err PerWinInfoForm.MNPL_Btn_Click()
@@ -635,7 +635,7 @@ Public Class PerWinInfoForm
                     EpochForm.InitEpochForm(Me)
                 End If
                 EpochForm.Show()
-                PlaceOtherForm(Me, EpochForm, eWindowPlacementMethod.cBottomRightPlacement)
+                SetWindowPlacement(Me, EpochForm, eWindowPlacementMethod.cBottomRightPlacement)
             End If
         Catch AnyException As Exception
         End Try 'err PerWinInfoForm.Epoch_Btn_Click()

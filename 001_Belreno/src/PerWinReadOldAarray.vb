@@ -45,7 +45,7 @@ Public Class PerWinReadOldAarray
             myarray = xmlserial.Deserialize(serialStream)
             serialStream.Dispose()
         Catch ex As Exception
-            HandleError(ex, True)
+            LogException(ex, True)
         End Try
     End Sub
 

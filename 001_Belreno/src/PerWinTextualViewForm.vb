@@ -47,9 +47,9 @@ Public Class PerWinTextualViewForm
             ' Enforces a minimum width after a user resize; FALC needs less minimum than the other
             ' methods here.
             If ParentPerWin.PeriodAnalysisMethod = PMethod.cFALCAnalysis Then
-                Width = CInt(MaxOf(NuDn(290), Width))
+                Width = CInt(Maximum(NuDn(290), Width))
             Else
-                Width = CInt(MaxOf(NuDn(300), Width))
+                Width = CInt(Maximum(NuDn(300), Width))
             End If
             ' Leaves room for the vertical scrollbar so the last column is not covered.
             If DGVThereIsAVBar(DGV) Then
@@ -156,7 +156,7 @@ Public Class PerWinTextualViewForm
 
             Show()
             DGV.Height = Height - DGV_PB.Height - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight - NuDnV(6)
-            PositionForm(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
             ' Lets the form paint at its final position before the long row fill starts.
             System.Windows.Forms.Application.DoEvents()
             PerWinTextualViewFormLoaded = True
@@ -259,22 +259,22 @@ Public Class PerWinTextualViewForm
                     ' Freq is in cycles per day. Period in days is 1/Freq; in hours it is 24/Freq,
                     ' e.g. 2 c/d gives 12 h. Frequency per hour is Freq/24, e.g. 2 c/d gives about
                     ' 0.0833 c/h.
-                    DGV.Rows(ColIndex).Cells(0).Value = NFormatNumberAsStr(System.Math.Round(1.0 / Freq, FrequencySdValue), FrequencySdValue)
+                    DGV.Rows(ColIndex).Cells(0).Value = FormatDecimals(System.Math.Round(1.0 / Freq, FrequencySdValue), FrequencySdValue)
                 Else
-                    DGV.Rows(ColIndex).Cells(0).Value = NFormatNumberAsStr(System.Math.Round(Freq, FrequencySdValue), FrequencySdValue)
+                    DGV.Rows(ColIndex).Cells(0).Value = FormatDecimals(System.Math.Round(Freq, FrequencySdValue), FrequencySdValue)
                 End If
             Else
                 If ParentPerWin.UnitIsTime Then
-                    DGV.Rows(ColIndex).Cells(0).Value = NFormatNumberAsStr(System.Math.Round(1.0 / Freq * 24.0, FrequencySdValue), FrequencySdValue)
+                    DGV.Rows(ColIndex).Cells(0).Value = FormatDecimals(System.Math.Round(1.0 / Freq * 24.0, FrequencySdValue), FrequencySdValue)
                 Else
-                    DGV.Rows(ColIndex).Cells(0).Value = NFormatNumberAsStr(System.Math.Round(Freq / 24.0, FrequencySdValue), FrequencySdValue)
+                    DGV.Rows(ColIndex).Cells(0).Value = FormatDecimals(System.Math.Round(Freq / 24.0, FrequencySdValue), FrequencySdValue)
                 End If
             End If
-            DGV.Rows(ColIndex).Cells(1).Value = NFormatNumberAsStr(System.Math.Round(oTheta, ThetaSdValue), ThetaSdValue)
+            DGV.Rows(ColIndex).Cells(1).Value = FormatDecimals(System.Math.Round(oTheta, ThetaSdValue), ThetaSdValue)
             If Not U1 = 9.99E+101 Then
                 ' U1 and U2 always use 7 decimals, not the user's significant-digit settings.
-                DGV.Rows(ColIndex).Cells(2).Value = NFormatNumberAsStr(System.Math.Round(U1, 7), 7)
-                DGV.Rows(ColIndex).Cells(3).Value = NFormatNumberAsStr(System.Math.Round(U2, 7), 7)
+                DGV.Rows(ColIndex).Cells(2).Value = FormatDecimals(System.Math.Round(U1, 7), 7)
+                DGV.Rows(ColIndex).Cells(3).Value = FormatDecimals(System.Math.Round(U2, 7), 7)
             End If
             ' Moving the current cell to each new row keeps the grid scrolled to the row being
             ' filled.

@@ -81,7 +81,7 @@ Public Class PerWindowForm
     ''' <summary>Stile della linea del frequency indicator</summary>
     Public FrequencyIndicatorLineStyle As ChartDashStyle = ChartDashStyle.Dot
     ''' <summary>Valore di default del DataPicture_Left</summary>
-    Private DataPictureDefaultLeft As Integer = Base.zqc(60)
+    Private DataPictureDefaultLeft As Integer = Base.ScaleX(60)
 
     'Font usato per la label del title della form
     Private TitleLabelFont As Font = New Font("", 11, FontStyle.Bold)
@@ -97,7 +97,7 @@ Public Class PerWindowForm
     ''' <summary>Label per il titolo dell'asse Y (ruotata)</summary>
     Public WithEvents YAxisTitleLabel As New RotatedText
     ''' <summary>Larghezza iniziale dell'YAxisTitleLabel.</summary>
-    Private YAxisTitleLabelWidth As Integer = Base.zqd(40)
+    Private YAxisTitleLabelWidth As Integer = Base.ScaleY(40)
     ''' <summary>Numero massimo di tick labels su ciascun asse.</summary>
     Private Const MaxTickLabels As Integer = 20
     ''' <summary>Labels che mostrano il valore dei tick sull'asse X</summary>
@@ -260,15 +260,15 @@ Public Class PerWindowForm
 
                 PerWinFormUnresizedTop = Me.Top
                 PerWinFormUnresizedLeft = Me.Left
-                Me.Width = Base.zqc(560)
-                Me.Height = Base.zqd(350)
+                Me.Width = Base.ScaleX(560)
+                Me.Height = Base.ScaleY(350)
                 PerWinFormUnresizedHeight = Me.Height
                 PerWinFormUnresizedWidth = Me.Width
 
             End If
 
-            Dim NewToolStripIconSize As Integer = Base.zpb(18)
-            Me.ToolStrip1.Height = Base.zqd(30)
+            Dim NewToolStripIconSize As Integer = Base.ScaleIconSize(18)
+            Me.ToolStrip1.Height = Base.ScaleY(30)
             ' With AutoSize off, the toolbar keeps the height set above instead of fitting its
             ' icons.
             Me.ToolStrip1.AutoSize = False
@@ -285,7 +285,7 @@ Public Class PerWindowForm
 
         Catch ex As Exception
             PerWinFormLoading = False
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -358,7 +358,7 @@ Public Class PerWindowForm
 
             MyBase.Dispose()
 
-            Base.MemoryOptimization()
+            Base.ReleaseMemory()
 
         Catch ex As Exception
         End Try
@@ -434,14 +434,14 @@ Public Class PerWindowForm
                 Else
                     Me.Width = CInt(My.Forms.Belreno.ClientSize.Width -
                                     SystemInformation.VerticalScrollBarWidth / 2 +
-                                    Base.zqc(5))
+                                    Base.ScaleX(5))
                     ' The height leaves out the main toolbar, the menu strip and half a scroll bar
                     ' height, then adds Base.zqd(5).
                     Me.Height = CInt(My.Forms.Belreno.ClientSize.Height -
                                      My.Forms.Belreno.ToolStrip1.Height -
                                      My.Forms.Belreno.MenuStrip1.Height -
                                      SystemInformation.HorizontalScrollBarHeight / 2 +
-                                     Base.zqd(5))
+                                     Base.ScaleY(5))
                     Me.Left = 0
                     Me.Top = 0
 
@@ -466,8 +466,8 @@ Public Class PerWindowForm
                     RestorePerWinSizeAndPosition()
                     PerWinFormResizingIsProgrammatic = False
                 Else
-                    Me.Width = CInt(Base.zlb(Base.zqc(500), Me.Width))
-                    Me.Height = CInt(Base.zlb(Base.zqd(270), Me.Height))
+                    Me.Width = CInt(Base.Maximum(Base.ScaleX(500), Me.Width))
+                    Me.Height = CInt(Base.Maximum(Base.ScaleY(270), Me.Height))
 
                     ' A user resize in Normal state becomes the new size to restore.
                     SetPerWinSizeAndPosition()
@@ -494,24 +494,24 @@ Public Class PerWindowForm
 
             ' Base.zqx(True) and Base.zqx(False) bracket the redraw, and the Catch calls
             ' Base.zqx(False) as well.
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             ClearGridAndTickLabels()
 
             RefreshGraphicForm(SkipSetFormDimensions)
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
     Public Sub FullRefresh()
         Try
 
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             ' Leaves zoom mode and resets the range through ParentPerWin.ahgy. True keeps the
             ' current form layout.
@@ -522,11 +522,11 @@ Public Class PerWindowForm
 
             RefreshGraphicForm(True)
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -645,7 +645,7 @@ Public Class PerWindowForm
             YAxisTitleLabel.Size = New Size(20, YAxisTitleLabelWidth)
             YAxisTitleLabel.Location = New Point(1, 1)
             YAxisTitleLabel.Text = ""
-            YAxisTitleLabel.Left = Base.zqc(1)
+            YAxisTitleLabel.Left = Base.ScaleX(1)
             YAxisTitleLabel.Top = CInt(ClientSize.Height / 2 - YAxisTitleLabel.Width / 2 - YAxisTitleLabelWidth / 2)
             Me.Controls.Add(YAxisTitleLabel)
 
@@ -667,7 +667,7 @@ Public Class PerWindowForm
             AddTextSerie(2)
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -738,7 +738,7 @@ Public Class PerWindowForm
             XAxisTitleLabel.Text = ""
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -753,7 +753,7 @@ Public Class PerWindowForm
             End With
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -776,32 +776,32 @@ Public Class PerWindowForm
                 If Not pl.Is3DWWZPerWin AndAlso
                     Mid(pl.PerWinForm.Text, 10, PeriodMethod.Length) = PeriodMethod Then
 
-                    Dim tmp As String = Base.zjh(pl.PerWinForm.Text,
+                    Dim tmp As String = Base.RemoveSubstrFrom(pl.PerWinForm.Text,
                                                  "" & PeriodMethod & "")
 
                     If InStr(pl.PerWinForm.Text, "", CompareMethod.Text) <> 0 Then
-                        tmp = Base.zjh(tmp, "" & ParentObsWin.ObsWinForm.Text & "")
+                        tmp = Base.RemoveSubstrFrom(tmp, "" & ParentObsWin.ObsWinForm.Text & "")
                     Else
-                        tmp = Base.zjh(tmp, "" & ParentObsWin.ObsWinForm.Text)
+                        tmp = Base.RemoveSubstrFrom(tmp, "" & ParentObsWin.ObsWinForm.Text)
                     End If
 
                     ' The rest of the title must parse as a number. Any other text makes CInt
                     ' throw, and the Catch returns the fallback name.
                     Dim peakNumber As Integer = CInt(tmp.Trim)
 
-                    HighestPerWinNumber = CInt(Base.zlb(HighestPerWinNumber,
+                    HighestPerWinNumber = CInt(Base.Maximum(HighestPerWinNumber,
                                                         peakNumber))
 
                 ElseIf pl.Is3DWWZPerWin AndAlso
                         Strings.Left(pl.WWZPerWinForm.Text, PeriodMethod.Length) = PeriodMethod Then
 
-                    Dim tmp As String = Base.zjh(pl.WWZPerWinForm.Text,
+                    Dim tmp As String = Base.RemoveSubstrFrom(pl.WWZPerWinForm.Text,
                                                  PeriodMethod & "")
-                    tmp = Base.zjh(tmp, "" & ParentObsWin.ObsWinForm.Text)
+                    tmp = Base.RemoveSubstrFrom(tmp, "" & ParentObsWin.ObsWinForm.Text)
 
                     Dim peakNumber As Integer = CInt(tmp.Trim)
 
-                    HighestPerWinNumber = CInt(Base.zlb(HighestPerWinNumber,
+                    HighestPerWinNumber = CInt(Base.Maximum(HighestPerWinNumber,
                                                         peakNumber))
                 End If
             Next
@@ -831,7 +831,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
 
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             If Not SkipSetFormDimensions Then
                 SetFormDimensions()
@@ -861,11 +861,11 @@ Public Class PerWindowForm
             RepositionLabels()
             AbilitiesControl()
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -929,7 +929,7 @@ Public Class PerWindowForm
             End If
 
             DataPicture_Left = DataPictureDefaultLeft
-            DataPicture_Top = Base.zqd(1)
+            DataPicture_Top = Base.ScaleY(1)
 
             'Altezza del testo delle tick labels in basso
             Dim LabelFontSize As New Label
@@ -959,13 +959,13 @@ Public Class PerWindowForm
                     DataPicture_Top += ToolStrip1.Height + 2
                     DataPicture_Height -= ToolStrip1.Height + 2
                 Else
-                    DataPicture_Top += Base.zqd(10)
-                    DataPicture_Height -= Base.zqd(10)
+                    DataPicture_Top += Base.ScaleY(10)
+                    DataPicture_Height -= Base.ScaleY(10)
                 End If
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -1043,16 +1043,16 @@ Public Class PerWindowForm
             SetUnsetFrequencyCursorToolStripButton.Checked = True
 
             Dim IndicatorPen As New Pen(FrequencyIndicatorColor, FrequencyIndicatorLineWidth)
-            IndicatorPen.DashStyle = Base.zpk(FrequencyIndicatorLineStyle)
+            IndicatorPen.DashStyle = Base.ConvertDashStyle(FrequencyIndicatorLineStyle)
 
             If ParentPerWin.UnitIsTime Then
                 Graphics.DrawLine(IndicatorPen,
-                                  New Point(FindPlotAreasValueOfX(1.0 / FrequencyIndicatorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(1.0 / FrequencyIndicatorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(1.0 / FrequencyIndicatorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(1.0 / FrequencyIndicatorFreq), DataPicture_Height - Base.ScaleY(1)))
             Else
                 Graphics.DrawLine(IndicatorPen,
-                                  New Point(FindPlotAreasValueOfX(FrequencyIndicatorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(FrequencyIndicatorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(FrequencyIndicatorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(FrequencyIndicatorFreq), DataPicture_Height - Base.ScaleY(1)))
             End If
 
             IndicatorPen.Dispose()
@@ -1109,7 +1109,7 @@ Public Class PerWindowForm
             Dim XAxisMax As Double = ParentPerWin.XAxisMaxOvershootValue
 
             Dim PeaksPen As New Pen(PeaksColor, PeaksLineWidth)
-            PeaksPen.DashStyle = Base.zpk(PeaksLineStyle)
+            PeaksPen.DashStyle = Base.ConvertDashStyle(PeaksLineStyle)
 
             Dim PeaksCount As Integer = ParentPerWin.PeakMatrix.Count
 
@@ -1135,11 +1135,11 @@ Public Class PerWindowForm
 
                 If ParentPerWin.UnitIsTime Then
                     Graphics.DrawLine(PeaksPen,
-                                      New Point(FindPlotAreasValueOfX(1.0 / ParentPerWin.PeakMatrix(Idx).Freq), DataPicture_Height - Base.zqd(1)),
+                                      New Point(FindPlotAreasValueOfX(1.0 / ParentPerWin.PeakMatrix(Idx).Freq), DataPicture_Height - Base.ScaleY(1)),
                                       New Point(FindPlotAreasValueOfX(1.0 / ParentPerWin.PeakMatrix(Idx).Freq), FindPlotAreasValueOfY(ParentPerWin.PeakMatrix(Idx).power)))
                 Else
                     Graphics.DrawLine(PeaksPen,
-                                      New Point(FindPlotAreasValueOfX(ParentPerWin.PeakMatrix(Idx).Freq), DataPicture_Height - Base.zqd(1)),
+                                      New Point(FindPlotAreasValueOfX(ParentPerWin.PeakMatrix(Idx).Freq), DataPicture_Height - Base.ScaleY(1)),
                                       New Point(FindPlotAreasValueOfX(ParentPerWin.PeakMatrix(Idx).Freq), FindPlotAreasValueOfY(ParentPerWin.PeakMatrix(Idx).power)))
                 End If
             Next
@@ -1174,46 +1174,46 @@ Public Class PerWindowForm
 
             ' The legend box sits in the top-right corner of the data area. It is three rows tall,
             ' each row LegendTextSize.Height + Base.zqd(2).
-            Dim LegendX As Integer = DataPicture_Width - LegendTextSize.Width - Base.zqc(28)
-            Dim LegendY As Integer = 3 * (LegendTextSize.Height + Base.zqd(2)) + Base.zqd(1)
-            Dim LegendRect As New Rectangle(LegendX, Base.zqd(1),
-                                            DataPicture_Width - Base.zqc(2) - LegendX,
-                                            LegendY - Base.zqd(2))
+            Dim LegendX As Integer = DataPicture_Width - LegendTextSize.Width - Base.ScaleX(28)
+            Dim LegendY As Integer = 3 * (LegendTextSize.Height + Base.ScaleY(2)) + Base.ScaleY(1)
+            Dim LegendRect As New Rectangle(LegendX, Base.ScaleY(1),
+                                            DataPicture_Width - Base.ScaleX(2) - LegendX,
+                                            LegendY - Base.ScaleY(2))
             Graphics.DrawRectangle(New Pen(Color.LightGray), LegendRect)
             Graphics.FillRectangle(New SolidBrush(Color.Ivory), LegendRect)
 
-            LegendX = DataPicture_Width - LegendTextSize.Width - Base.zqc(25)
-            LegendY = CInt(LegendTextSize.Height / 2 + Base.zqd(2))
+            LegendX = DataPicture_Width - LegendTextSize.Width - Base.ScaleX(25)
+            LegendY = CInt(LegendTextSize.Height / 2 + Base.ScaleY(2))
 
             ' Each level is a horizontal line across the whole X range at its GLS_FAP value, with
             ' a matching short sample line in its legend row.
             FAPPen = New Pen(GLS_FAP1LineColor, GLS_FAP1LineWidth)
-            FAPPen.DashStyle = Base.zpk(GLS_FAP1LineStyle)
+            FAPPen.DashStyle = Base.ConvertDashStyle(GLS_FAP1LineStyle)
             Graphics.DrawLine(FAPPen,
                               New Point(FindPlotAreasValueOfX(XAxisMin), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP1)),
                               New Point(FindPlotAreasValueOfX(XAxisMax), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP1)))
-            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.zqc(15), LegendY))
+            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.ScaleX(15), LegendY))
 
             FAPPen = New Pen(GLS_FAP5LineColor, GLS_FAP5LineWidth)
-            FAPPen.DashStyle = Base.zpk(GLS_FAP5LineStyle)
+            FAPPen.DashStyle = Base.ConvertDashStyle(GLS_FAP5LineStyle)
             Graphics.DrawLine(FAPPen,
                               New Point(FindPlotAreasValueOfX(XAxisMin), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP5)),
                               New Point(FindPlotAreasValueOfX(XAxisMax), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP5)))
-            LegendY += LegendTextSize.Height + Base.zqd(2)
-            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.zqc(15), LegendY))
+            LegendY += LegendTextSize.Height + Base.ScaleY(2)
+            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.ScaleX(15), LegendY))
 
             FAPPen = New Pen(GLS_FAP10LineColor, GLS_FAP10LineWidth)
-            FAPPen.DashStyle = Base.zpk(GLS_FAP10LineStyle)
+            FAPPen.DashStyle = Base.ConvertDashStyle(GLS_FAP10LineStyle)
             Graphics.DrawLine(FAPPen,
                               New Point(FindPlotAreasValueOfX(XAxisMin), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP10)),
                               New Point(FindPlotAreasValueOfX(XAxisMax), FindPlotAreasValueOfY(ParentPerWin.GLS_FAP10)))
-            LegendY += LegendTextSize.Height + Base.zqd(2)
-            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.zqc(15), LegendY))
+            LegendY += LegendTextSize.Height + Base.ScaleY(2)
+            Graphics.DrawLine(FAPPen, New Point(LegendX, LegendY), New Point(LegendX + Base.ScaleX(15), LegendY))
 
             FAPPen.Dispose()
 
-            Dim TextX As Integer = DataPicture_Width - LegendTextSize.Width - Base.zqc(5)
-            Dim TextY As Integer = Base.zqd(2)
+            Dim TextX As Integer = DataPicture_Width - LegendTextSize.Width - Base.ScaleX(5)
+            Dim TextY As Integer = Base.ScaleY(2)
 
             LegendText = ""
             Dim TextPoint As New Point(TextX, TextY)
@@ -1221,13 +1221,13 @@ Public Class PerWindowForm
                                 New SolidBrush(Color.Black), TextPoint)
 
             LegendText = ""
-            TextY += LegendTextSize.Height + Base.zqd(2)
+            TextY += LegendTextSize.Height + Base.ScaleY(2)
             TextPoint = New Point(TextX, TextY)
             Graphics.DrawString(LegendText, New Font("", 8, FontStyle.Regular),
                                 New SolidBrush(Color.Black), TextPoint)
 
             LegendText = ""
-            TextY += LegendTextSize.Height + Base.zqd(2)
+            TextY += LegendTextSize.Height + Base.ScaleY(2)
             TextPoint = New Point(TextX, TextY)
             Graphics.DrawString(LegendText, New Font("", 8, FontStyle.Regular),
                                 New SolidBrush(Color.Black), TextPoint)
@@ -1235,7 +1235,7 @@ Public Class PerWindowForm
             LegendFont.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1273,16 +1273,16 @@ Public Class PerWindowForm
             ExtremumToolStripButton.Checked = True
 
             Dim ExtremumPen As New Pen(ExtremumColor, ExtremumLineWidth)
-            ExtremumPen.DashStyle = Base.zpk(ExtremumLineStyle)
+            ExtremumPen.DashStyle = Base.ConvertDashStyle(ExtremumLineStyle)
 
             If ParentPerWin.UnitIsTime Then
                 Graphics.DrawLine(ExtremumPen,
-                                  New Point(FindPlotAreasValueOfX(1.0 / ExtremumCursorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(1.0 / ExtremumCursorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(1.0 / ExtremumCursorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(1.0 / ExtremumCursorFreq), DataPicture_Height - Base.ScaleY(1)))
             Else
                 Graphics.DrawLine(ExtremumPen,
-                                  New Point(FindPlotAreasValueOfX(ExtremumCursorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(ExtremumCursorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(ExtremumCursorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(ExtremumCursorFreq), DataPicture_Height - Base.ScaleY(1)))
             End If
 
             ExtremumPen.Dispose()
@@ -1290,7 +1290,7 @@ Public Class PerWindowForm
             ExtremumCursorVisible = True
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1340,16 +1340,16 @@ Public Class PerWindowForm
             End If
 
             Dim CursorPen As New Pen(MarginCursorColor, MarginCursorLineWidth)
-            CursorPen.DashStyle = Base.zpk(MarginCursorLineStyle)
+            CursorPen.DashStyle = Base.ConvertDashStyle(MarginCursorLineStyle)
 
-            Dim ArrowHeight As Short = CShort(Base.zqd(10))
-            Dim ArrowWidth As Short = CShort(Base.zqc(10))
-            Dim ArrowTop As Short = CShort(Base.zqd(2))
+            Dim ArrowHeight As Short = CShort(Base.ScaleY(10))
+            Dim ArrowWidth As Short = CShort(Base.ScaleX(10))
+            Dim ArrowTop As Short = CShort(Base.ScaleY(2))
 
             If MarginCursor = MarginCursors.Left Then
                 Graphics.DrawLine(CursorPen,
-                                  New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq), DataPicture_Height - Base.ScaleY(1)))
                 Graphics.FillPolygon(New SolidBrush(MarginCursorColor),
                                      New Point() {New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq), ArrowTop),
                                                   New Point(FindPlotAreasValueOfX(LeftMarginCursorFreq) + ArrowWidth, CInt(ArrowTop + ArrowHeight / 2)),
@@ -1357,8 +1357,8 @@ Public Class PerWindowForm
                 LeftMarginCursorVisible = True
             Else
                 Graphics.DrawLine(CursorPen,
-                                  New Point(FindPlotAreasValueOfX(RightMarginCursorFreq), Base.zqd(1)),
-                                  New Point(FindPlotAreasValueOfX(RightMarginCursorFreq), DataPicture_Height - Base.zqd(1)))
+                                  New Point(FindPlotAreasValueOfX(RightMarginCursorFreq), Base.ScaleY(1)),
+                                  New Point(FindPlotAreasValueOfX(RightMarginCursorFreq), DataPicture_Height - Base.ScaleY(1)))
                 ' Negating the width makes the right cursor's arrow point left, while the left
                 ' cursor's arrow points right.
                 ArrowWidth = -ArrowWidth
@@ -1372,7 +1372,7 @@ Public Class PerWindowForm
             CursorPen.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1424,30 +1424,30 @@ Public Class PerWindowForm
                     ExtremumX = FindPlotAreasValueOfX(ExtremumCursorFreq)
                 End If
 
-                If Not Base.zlm(ExtremumX, 0.0, DataPicture_Width) Then
+                If Not Base.IsInRange(ExtremumX, 0.0, DataPicture_Width) Then
                     Exit Sub
                 End If
 
                 LabelText = FindExtremumCursorText()
                 LabelSize = TextRenderer.MeasureText(LabelText, LabelFont)
 
-                If ExtremumX + LabelSize.Width / 2 + Base.zqc(6) > DataPicture_Width Then
-                    ExtremumX = CInt(DataPicture_Width - LabelSize.Width / 2 - Base.zqc(6) + Base.zqc(2))
+                If ExtremumX + LabelSize.Width / 2 + Base.ScaleX(6) > DataPicture_Width Then
+                    ExtremumX = CInt(DataPicture_Width - LabelSize.Width / 2 - Base.ScaleX(6) + Base.ScaleX(2))
                 End If
 
-                Dim LabelLeft As Integer = CInt(ExtremumX - LabelSize.Width / 2 - Base.zqc(6))
-                LabelLeft = CInt(Base.zlb(Base.zqc(6) + Base.zqc(2), LabelLeft))
+                Dim LabelLeft As Integer = CInt(ExtremumX - LabelSize.Width / 2 - Base.ScaleX(6))
+                LabelLeft = CInt(Base.Maximum(Base.ScaleX(6) + Base.ScaleX(2), LabelLeft))
 
                 Dim LabelTop As Integer
                 ' When both labels are shown, the extremum label sits one row above the frequency
                 ' label.
                 If FrequencyIndicatorVisible Then
-                    LabelTop = DataPicture_Height - 2 * LabelSize.Height - Base.zqd(12)
+                    LabelTop = DataPicture_Height - 2 * LabelSize.Height - Base.ScaleY(12)
                 Else
-                    LabelTop = DataPicture_Height - LabelSize.Height - Base.zqd(7)
+                    LabelTop = DataPicture_Height - LabelSize.Height - Base.ScaleY(7)
                 End If
 
-                Base.zql(Graphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20),
+                Base.DrawText(Graphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20),
                          Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
             End If
 
@@ -1460,17 +1460,17 @@ Public Class PerWindowForm
                     IndicatorX = FindPlotAreasValueOfX(FrequencyIndicatorFreq)
                 End If
 
-                If Not Base.zlm(IndicatorX, 0.0, DataPicture_Width) Then
+                If Not Base.IsInRange(IndicatorX, 0.0, DataPicture_Width) Then
                     Exit Sub
                 End If
 
                 If ParentPerWin.BaseIsDays Then
                     If ParentPerWin.UnitIsTime Then
-                        LabelText = Base.zjm(1.0 / FrequencyIndicatorFreq,
+                        LabelText = Base.FormatDecimals(1.0 / FrequencyIndicatorFreq,
                                              My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                         LabelText += ""
                     Else
-                        LabelText = Base.zjm(FrequencyIndicatorFreq,
+                        LabelText = Base.FormatDecimals(FrequencyIndicatorFreq,
                                              My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                         LabelText += ""
                     End If
@@ -1479,11 +1479,11 @@ Public Class PerWindowForm
                     ' cycles per hour. Example: f = 2 c/d appears as a 12 h period or as 0.0833
                     ' c/h.
                     If ParentPerWin.UnitIsTime Then
-                        LabelText = Base.zjm(1.0 / FrequencyIndicatorFreq * 24.0,
+                        LabelText = Base.FormatDecimals(1.0 / FrequencyIndicatorFreq * 24.0,
                                              My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                         LabelText += ""
                     Else
-                        LabelText = Base.zjm(FrequencyIndicatorFreq / 24.0,
+                        LabelText = Base.FormatDecimals(FrequencyIndicatorFreq / 24.0,
                                              My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                         LabelText += " c/h"
                     End If
@@ -1491,23 +1491,23 @@ Public Class PerWindowForm
 
                 LabelSize = TextRenderer.MeasureText(LabelText, LabelFont)
 
-                If IndicatorX + LabelSize.Width / 2 + Base.zqc(6) > DataPicture_Width Then
-                    IndicatorX = CInt(DataPicture_Width - LabelSize.Width / 2 - Base.zqc(6) + Base.zqc(2))
+                If IndicatorX + LabelSize.Width / 2 + Base.ScaleX(6) > DataPicture_Width Then
+                    IndicatorX = CInt(DataPicture_Width - LabelSize.Width / 2 - Base.ScaleX(6) + Base.ScaleX(2))
                 End If
 
-                Dim LabelLeft As Integer = CInt(IndicatorX - LabelSize.Width / 2 - Base.zqc(6))
-                LabelLeft = CInt(Base.zlb(Base.zqc(6) + Base.zqc(2), LabelLeft))
+                Dim LabelLeft As Integer = CInt(IndicatorX - LabelSize.Width / 2 - Base.ScaleX(6))
+                LabelLeft = CInt(Base.Maximum(Base.ScaleX(6) + Base.ScaleX(2), LabelLeft))
 
-                Dim LabelTop As Integer = DataPicture_Height - LabelSize.Height - Base.zqd(7)
+                Dim LabelTop As Integer = DataPicture_Height - LabelSize.Height - Base.ScaleY(7)
 
-                Base.zql(Graphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20),
+                Base.DrawText(Graphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20),
                          Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
 
                 LabelFont.Dispose()
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1520,30 +1520,30 @@ Public Class PerWindowForm
             ' BaseIsDays is False.
             If ParentPerWin.BaseIsDays Then
                 If ParentPerWin.UnitIsTime Then
-                    ECVString = Base.zjm(1.0 / ExtremumCursorFreq,
+                    ECVString = Base.FormatDecimals(1.0 / ExtremumCursorFreq,
                                          My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                     ECVString += ""
-                    ECVString += Base.zjm(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr),
+                    ECVString += Base.FormatDecimals(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr),
                                           My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                 Else
-                    ECVString = Base.zjm(ExtremumCursorFreq,
+                    ECVString = Base.FormatDecimals(ExtremumCursorFreq,
                                          My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                     ECVString += ""
-                    ECVString += Base.zjm(ExtremumCursorFreqErr,
+                    ECVString += Base.FormatDecimals(ExtremumCursorFreqErr,
                                           My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                 End If
             Else
                 If ParentPerWin.UnitIsTime Then
-                    ECVString = Base.zjm(1.0 / ExtremumCursorFreq * 24.0,
+                    ECVString = Base.FormatDecimals(1.0 / ExtremumCursorFreq * 24.0,
                                          My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                     ECVString += ""
-                    ECVString += Base.zjm(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr) * 24.0,
+                    ECVString += Base.FormatDecimals(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr) * 24.0,
                                           My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                 Else
-                    ECVString = Base.zjm(ExtremumCursorFreq / 24.0,
+                    ECVString = Base.FormatDecimals(ExtremumCursorFreq / 24.0,
                                          My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                     ECVString += ""
-                    ECVString += Base.zjm(ExtremumCursorFreqErr / 24.0,
+                    ECVString += Base.FormatDecimals(ExtremumCursorFreqErr / 24.0,
                                           My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits)
                 End If
             End If
@@ -1559,7 +1559,7 @@ Public Class PerWindowForm
         Try
             FindMouseLabelValueofX = ChartArea.AxisX.PixelPositionToValue(PixelX)
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Function
 
@@ -1650,7 +1650,7 @@ Public Class PerWindowForm
             PeriodLine.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1682,12 +1682,12 @@ Public Class PerWindowForm
     Private Sub AdjustDataPictureLeft()
         Dim Overlap As Integer = YTickLabelsRight - DataPicture_Left
         If Overlap > 0 Then
-            DataPicture_Left = YTickLabelsRight + Base.zqc(3)
+            DataPicture_Left = YTickLabelsRight + Base.ScaleX(3)
         Else
             ' Both branches end at the same value: DataPicture_Left becomes YTickLabelsRight +
             ' Base.zqc(3). Example: labels ending at 50 with a left edge of 60 give an overlap of
             ' -10, so the new left is 60 - 10 + 3 = 53.
-            DataPicture_Left += Overlap + Base.zqc(3)
+            DataPicture_Left += Overlap + Base.ScaleX(3)
         End If
         ' The width is recomputed so the data area still reaches the right edge of the client area
         ' after its left edge has moved.
@@ -1716,10 +1716,10 @@ Public Class PerWindowForm
             ' Base.zqc(700). The upper value must not exceed the 20 tick labels created in
             ' SetupGraphicForm, because each tick indexes XTickLabel.
             MaxTicks = 20
-            If Me.Width < Base.zqc(1000) Then
+            If Me.Width < Base.ScaleX(1000) Then
                 MaxTicks = 10
             End If
-            If Me.Width < Base.zqc(700) Then
+            If Me.Width < Base.ScaleX(700) Then
                 MaxTicks = 5
             End If
 
@@ -1737,8 +1737,8 @@ Public Class PerWindowForm
                 End If
             End If
 
-            Base.zre(XAxisMin, XAxisMax, MaxTicks, TickStep, TickStart, TickPrecision)
-            Base.zlo(TickStart, TickPrecision, TickValue)
+            Base.CalculateScaleParameters(XAxisMin, XAxisMax, MaxTicks, TickStep, TickStart, TickPrecision)
+            Base.RoundToSignificantDigitsFloat(TickStart, TickPrecision, TickValue)
 
             Do While TickValue < XAxisMax
 
@@ -1789,7 +1789,7 @@ Public Class PerWindowForm
                     GridSerie.Points(BottomPointIdx).Color = GridColor
 
                     Dim LabelValue As Double = TickValue
-                    XTickLabel(LabelIdx).Text = Base.zjm(LabelValue, CShort(TickPrecision))
+                    XTickLabel(LabelIdx).Text = Base.FormatDecimals(LabelValue, CShort(TickPrecision))
 
                     Dim StringSize As Size = TextRenderer.MeasureText(XTickLabel(LabelIdx).Text,
                                                                       XTickLabel(LabelIdx).Font)
@@ -1818,7 +1818,7 @@ Public Class PerWindowForm
                 End If
 
                 TickValue += TickStep
-                Base.zlo(TickValue, TickPrecision, TickValue)
+                Base.RoundToSignificantDigitsFloat(TickValue, TickPrecision, TickValue)
             Loop
 
             ' Labels after the last one used are hidden, so labels left over from an earlier,
@@ -1829,7 +1829,7 @@ Public Class PerWindowForm
             Loop
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1851,15 +1851,15 @@ Public Class PerWindowForm
 
             Dim LeftPointIdx, RightPointIdx, LabelIdx As Integer
             Dim MaxTicks As Integer = 20
-            If Me.Height < Base.zqd(600) Then
+            If Me.Height < Base.ScaleY(600) Then
                 MaxTicks = 10
             End If
-            If Me.Height < Base.zqd(400) Then
+            If Me.Height < Base.ScaleY(400) Then
                 MaxTicks = 5
             End If
 
-            Base.zre(YAxisMin, YAxisMax, MaxTicks, TickStep, TickStart, TickPrecision)
-            Base.zlo(TickStart, TickPrecision, TickValue)
+            Base.CalculateScaleParameters(YAxisMin, YAxisMax, MaxTicks, TickStep, TickStart, TickPrecision)
+            Base.RoundToSignificantDigitsFloat(TickStart, TickPrecision, TickValue)
 
             LabelIdx = 0
             ' Only ticks within the range from YAxisMin up to, but not including, YAxisMax get a
@@ -1884,10 +1884,10 @@ Public Class PerWindowForm
 
                     Dim Precision As Short = CShort(TickPrecision)
                     If Not (Precision < 3) Then
-                        DataPicture_Left = DataPictureDefaultLeft + Base.zqc(5)
+                        DataPicture_Left = DataPictureDefaultLeft + Base.ScaleX(5)
                     End If
 
-                    YTickLabel(LabelIdx).Text = Base.zjm(TickValue, Precision)
+                    YTickLabel(LabelIdx).Text = Base.FormatDecimals(TickValue, Precision)
                     ' Positive tick values get a leading plus sign.
                     If TickValue > 0 Then
                         YTickLabel(LabelIdx).Text = "+" & YTickLabel(LabelIdx).Text
@@ -1905,7 +1905,7 @@ Public Class PerWindowForm
                     ' DataPicture_Height, so SetFormDimensions must already have run.
                     YTickLabel(LabelIdx).Top = CInt(DataPicture_Top + FindLinearYPosition(TickValue) -
                                                     YTickLabel(LabelIdx).Height / 2.3)
-                    YTickLabel(LabelIdx).Left = Base.zqc(18)
+                    YTickLabel(LabelIdx).Left = Base.ScaleX(18)
 
                     ' Every Y label starts at Base.zqc(18). YTickLabelsRight keeps the right edge
                     ' of the most recently laid-out label, and AdjustDataPictureLeft reads it.
@@ -1923,7 +1923,7 @@ Public Class PerWindowForm
                 End If
 
                 TickValue += TickStep
-                Base.zlo(TickValue, TickPrecision, TickValue)
+                Base.RoundToSignificantDigitsFloat(TickValue, TickPrecision, TickValue)
             Loop
 
             Do While LabelIdx < MaxTickLabels
@@ -1932,7 +1932,7 @@ Public Class PerWindowForm
             Loop
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2008,7 +2008,7 @@ Public Class PerWindowForm
                 YAxisTitleLabel.Text = YAxisTitleLabelPrefix
             End If
 
-            YAxisTitleLabel.Left = Base.zqc(1)
+            YAxisTitleLabel.Left = Base.ScaleX(1)
 
             Dim YTitleLabelSize As Size
             YTitleLabelSize = TextRenderer.MeasureText(YAxisTitleLabel.Text,
@@ -2056,7 +2056,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2161,7 +2161,7 @@ Public Class PerWindowForm
                                    New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2286,22 +2286,22 @@ Public Class PerWindowForm
     Public Sub CreatePeriodAtFrequencyCursor()
         Try
 
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             Dim NewPhaseWin As PhaseWindow
             NewPhaseWin = ParentObsWin.afws(True)
-            NewPhaseWin.CreationDateJD = Base.zme()
+            NewPhaseWin.CreationDateJD = Base.GetJulianDateNow()
             PhaseWinForm = ParentObsWin.CreateNewPhaseFunctionWinForm(NewPhaseWin, True)
             PhaseWinForm.LinkPhaseWinToRelatedObjects(Me, NewPhaseWin)
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
             PhaseWinForm.Show()
             RefreshFormsData()
-            Base.zqj(Me, PhaseWinForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PhaseWinForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
         End Try
 
     End Sub
@@ -2320,7 +2320,7 @@ Public Class PerWindowForm
             PerWinPropertiesForm.Link_PerWin_PerWinPropertiesForm(Me)
 
             PerWinPropertiesForm.Show()
-            Base.zqj(Me, PerWinPropertiesForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PerWinPropertiesForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2339,7 +2339,7 @@ Public Class PerWindowForm
             PerWinInfoForm.LinkPerWinInfoFormToPerWinForm(Me)
 
             PerWinInfoForm.Show()
-            Base.zqj(Me, PerWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PerWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2416,7 +2416,7 @@ Public Class PerWindowForm
             ProminentPeriodsForm.Link_ProminentPeriodsForm(Me)
 
             ProminentPeriodsForm.Show()
-            Base.zqj(Me, ProminentPeriodsForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, ProminentPeriodsForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2447,7 +2447,7 @@ Public Class PerWindowForm
             CLEANestWBForm = New CLEANestWBForm
             CLEANestWBForm.Link_CLEANestWBForm(Me)
             CLEANestWBForm.Show()
-            Base.zqj(Me, CLEANestWBForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, CLEANestWBForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2466,7 +2466,7 @@ Public Class PerWindowForm
             PerWinTextualViewForm.LinkDataTextualViewFormToPerWin(Me)
 
             PerWinTextualViewForm.Show()
-            Base.zqj(Me, PerWinTextualViewForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PerWinTextualViewForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2485,7 +2485,7 @@ Public Class PerWindowForm
             PeriodSignificanceForm.Link_PeriodSignificanceForm(Me)
 
             PeriodSignificanceForm.Show()
-            Base.zqj(Me, PeriodSignificanceForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PeriodSignificanceForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2504,7 +2504,7 @@ Public Class PerWindowForm
             PreWhiteningForm.LinkPreWhiteningForm(Me)
 
             PreWhiteningForm.Show()
-            Base.zqj(Me, PreWhiteningForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PreWhiteningForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
         End Try
@@ -2527,8 +2527,8 @@ Public Class PerWindowForm
                 Exit Sub
             End If
 
-            LeftFreq = Base.zla(LeftMarginCursorFreq, RightMarginCursorFreq)
-            RightFreq = Base.zlb(LeftMarginCursorFreq, RightMarginCursorFreq)
+            LeftFreq = Base.Minimum(LeftMarginCursorFreq, RightMarginCursorFreq)
+            RightFreq = Base.Maximum(LeftMarginCursorFreq, RightMarginCursorFreq)
 
             ' Under UnitIsTime the cursors hold periods, so they are inverted to frequencies
             ' before ahgn and ahgo are called.
@@ -2626,7 +2626,7 @@ Public Class PerWindowForm
             If StickyNoteTop = 0 AndAlso
                 StickyNoteLeft = 0 Then
 
-                Base.zqj(Me, StickyNoteForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+                Base.SetWindowPlacement(Me, StickyNoteForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
             End If
 
@@ -2724,7 +2724,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2762,7 +2762,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2816,7 +2816,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2852,7 +2852,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2906,7 +2906,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2940,7 +2940,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2992,7 +2992,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -3029,7 +3029,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
 
     End Sub
@@ -3076,14 +3076,14 @@ Public Class PerWindowForm
                 CursorArrowX = FindPlotAreasValueOfX(LeftMarginCursorFreq)
                 ' The left cursor is tested first, so when both are within Base.zqc(8) of the
                 ' pointer the left one is dragged.
-                If Abs(CursorArrowX - eventX) < Base.zqc(8) Then
+                If Abs(CursorArrowX - eventX) < Base.ScaleX(8) Then
                     DraggingMarginCursorNumber = MarginCursors.Left
                     Return True
                 End If
             End If
             If RightMarginCursorVisible Then
                 CursorArrowX = FindPlotAreasValueOfX(RightMarginCursorFreq)
-                If Abs(CursorArrowX - eventX) < Base.zqc(8) Then
+                If Abs(CursorArrowX - eventX) < Base.ScaleX(8) Then
                     DraggingMarginCursorNumber = MarginCursors.Right
                     Return True
                 End If
@@ -3117,17 +3117,17 @@ Public Class PerWindowForm
             ' The value label counts as hit within Base.zqc(50) of the cursor horizontally, and in
             ' a band about 20 units high above the bottom of the data area. That band sits higher
             ' when the frequency label is shown below it.
-            If Abs(CursorArrowX - eventX) < Base.zqc(50) Then
+            If Abs(CursorArrowX - eventX) < Base.ScaleX(50) Then
 
                 Dim CursorBoxTopY As Integer
                 If FrequencyIndicatorVisible Then
-                    CursorBoxTopY = DataPicture_Height - Base.zqd(20)
-                    If Base.zlm(eventY, CursorBoxTopY, CursorBoxTopY - Base.zqd(20)) Then
+                    CursorBoxTopY = DataPicture_Height - Base.ScaleY(20)
+                    If Base.IsInRange(eventY, CursorBoxTopY, CursorBoxTopY - Base.ScaleY(20)) Then
                         Return True
                     End If
                 Else
                     CursorBoxTopY = DataPicture_Height
-                    If CursorBoxTopY - eventY < Base.zqd(21) Then
+                    If CursorBoxTopY - eventY < Base.ScaleY(21) Then
                         Return True
                     End If
                 End If
@@ -3158,7 +3158,7 @@ Public Class PerWindowForm
             End If
 
             ' Uses the same Base.zqc(8) catch width as the margin cursors.
-            Return Abs(CursorArrowX - eventX) < Base.zqc(8)
+            Return Abs(CursorArrowX - eventX) < Base.ScaleX(8)
 
         Catch ex As Exception
             Exit Function
@@ -3219,8 +3219,8 @@ Public Class PerWindowForm
 
             RefreshChart()
 
-            Dim RectEndX As Integer = CInt(Base.zla(EventX, DataPicture_Width - RectSelectionMargin))
-            Dim RectEndY As Integer = CInt(Base.zla(EventY, DataPicture_Height - RectSelectionMargin))
+            Dim RectEndX As Integer = CInt(Base.Minimum(EventX, DataPicture_Width - RectSelectionMargin))
+            Dim RectEndY As Integer = CInt(Base.Minimum(EventY, DataPicture_Height - RectSelectionMargin))
 
             ' The selection corners are converted with the chart's own axes, so the new bounds are
             ' in plotted axis units.
@@ -3341,7 +3341,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -3412,7 +3412,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -3443,7 +3443,7 @@ Public Class PerWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -3552,7 +3552,7 @@ Public Class PerWindowForm
             ClearChartRightEdge()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -3572,7 +3572,7 @@ Public Class PerWindowForm
                 PeriodInputForm = New PerWinPeriodInputForm
                 PeriodInputForm.aebe(Me)
                 PeriodInputForm.Show()
-                Base.zqj(Me, PeriodInputForm, Base.eWindowPlacementMethod.cCenteredPlacement)
+                Base.SetWindowPlacement(Me, PeriodInputForm, Base.eWindowPlacementMethod.cCenteredPlacement)
 
             Else
                 Me.Select()
@@ -3673,36 +3673,36 @@ Public Class PerWindowForm
             ' is False, X is converted the same way as the tick labels.
             If ParentPerWin.BaseIsDays Then
                 If ParentPerWin.Is2DWWZPerWin Then
-                    Return "[" & Base.zjm(XValue, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                           "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+                    Return "[" & Base.FormatDecimals(XValue, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                           "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
                 End If
 
-                Return "[" & Base.zjm(XValue, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                       "" & Base.zjm(1.0 / XValue, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
-                       "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+                Return "[" & Base.FormatDecimals(XValue, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                       "" & Base.FormatDecimals(1.0 / XValue, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
+                       "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
             End If
 
             If ParentPerWin.UnitIsTime Then
                 If ParentPerWin.Is2DWWZPerWin Then
-                    Return "[" & Base.zjm(XValue * 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                           "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+                    Return "[" & Base.FormatDecimals(XValue * 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                           "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
                 End If
 
                 ' Example: X = 0.5 d shows 12 h and 1 / 0.5 / 24 = 0.0833 c/h.
-                Return "[" & Base.zjm(XValue * 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                       "" & Base.zjm(1.0 / XValue / 24.0, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
-                       "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+                Return "[" & Base.FormatDecimals(XValue * 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                       "" & Base.FormatDecimals(1.0 / XValue / 24.0, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
+                       "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
             End If
 
             If ParentPerWin.Is2DWWZPerWin Then
-                Return "[" & Base.zjm(XValue / 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                       "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+                Return "[" & Base.FormatDecimals(XValue / 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                       "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
             End If
 
             ' Example: X = 2 c/d shows 0.0833 c/h and 1 / 2 x 24 = 12 h.
-            Return "[" & Base.zjm(XValue / 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
-                   "" & Base.zjm(1.0 / XValue * 24.0, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
-                   "" & Base.zjm(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
+            Return "[" & Base.FormatDecimals(XValue / 24.0, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) &
+                   "" & Base.FormatDecimals(1.0 / XValue * 24.0, My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits) &
+                   "" & Base.FormatDecimals(YValue, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits) & "]"
 
         Catch ex As Exception
             Exit Function
@@ -3810,7 +3810,7 @@ Public Class PerWindowForm
             End Try
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 

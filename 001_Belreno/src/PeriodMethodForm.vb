@@ -54,7 +54,7 @@ Public Class PeriodMethodForm
         ' The form is disposed while closing, so this instance cannot be shown again.
         MyBase.Dispose()
 
-        Base.FreeMemory()
+        Base.ReleaseMemory()
     End Sub
 
     ''' <summary>
@@ -278,8 +278,8 @@ Public Class PeriodMethodForm
             ' These texts are in the applied window's own base and unit, with the smaller value
             ' first to match the swap above.
             RangeResolution_TB.Text = CStr(PerWin.RangeSteps)
-            RangeStart_TB.Text = CStr(Base.MinOf(PerWin.RangeStart, PerWin.RangeEnd))
-            RangeEnd_TB.Text = CStr(Base.MaxOf(PerWin.RangeStart, PerWin.RangeEnd))
+            RangeStart_TB.Text = CStr(Base.Minimum(PerWin.RangeStart, PerWin.RangeEnd))
+            RangeEnd_TB.Text = CStr(Base.Maximum(PerWin.RangeStart, PerWin.RangeEnd))
             ResetMethodsSelector()
 
             RangeResolution_TB.Visible = True
@@ -441,7 +441,7 @@ Public Class PeriodMethodForm
             ' AcceptButton without leaving the text box, so without this line the run would use
             ' the previous range.
             OK_Btn.Select()
-            Base.SetBusy(True)
+            Base.set_wait_cursor(True)
 
             Belreno.PM.ResetMainLevels()
 
@@ -764,7 +764,7 @@ Public Class PeriodMethodForm
             End Select
         Catch ex As Exception
             ' Failures end here without a message; only the busy state is cleared.
-            Base.SetBusy(False)
+            Base.set_wait_cursor(False)
         End Try
     End Sub
 

@@ -83,7 +83,7 @@ Public Class PeriodSignificanceForm
             End If
             mLoading = False
         Catch ex As Exception
-            ErrorHandler(ex, False)
+            LogException(ex, False)
             mLoading = False
         End Try
     End Sub

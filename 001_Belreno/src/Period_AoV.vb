@@ -244,7 +244,7 @@ Public Class Period_AoV
                 ssq1 += bla2 * bla2
             Next j
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub

@@ -104,7 +104,7 @@ Public Class Period_BGLS
                 ' log10(mConstant * e^c) is computed as a sum, so e^c is never evaluated for a
                 ' large exponent.
                 FoptData(FreqCounter) = System.Math.Log10(ym(FreqCounter)) + c(FreqCounter) * System.Math.Log10(System.Math.Exp(1))
-                maxchi2 = Base.zlb(FoptData(FreqCounter), maxchi2)
+                maxchi2 = Base.Maximum(FoptData(FreqCounter), maxchi2)
                 FreqCounter += 1
             Loop
 
@@ -264,7 +264,7 @@ Public Class Period_BGLS
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
 
         End Try
 

@@ -73,8 +73,8 @@ Public Class Period_Base
     End Sub
     Public Overridable Sub PeriodLomb(ByVal AnalysisMethod As Base.PMethod, ByVal mStartVal As Double, ByVal mEndVal As Double, ByVal mResolution As Integer, ByVal Base As String, ByVal Unit As String, ByVal NbrHarmonics As Integer, ByVal mNb As Integer, ByVal mNc As Integer, Optional ByVal mDm As Double = 0.01, Optional ByVal mMaxFrac As Double = 0.05)
         Try
-            Global.Belreno.Base.SetBusy(True)
-            If Not SignificanceCalcOngoing Then Global.Belreno.Base.SetBusy(True)
+            Global.Belreno.Base.set_wait_cursor(True)
+            If Not SignificanceCalcOngoing Then Global.Belreno.Base.set_wait_cursor(True)
             StartVal = mStartVal
             EndVal = mEndVal
             If StartVal > EndVal Then Global.Belreno.Base.Swap(StartVal, EndVal)
@@ -136,7 +136,7 @@ Public Class Period_Base
             Else
                 ParentPerWin.SortPeriodDescending(PerWindow.SortOrder.SortAscending)
             End If
-            Global.Belreno.Base.SetBusy(True)
+            Global.Belreno.Base.set_wait_cursor(True)
             ProgressBarForm = CreateNewProgressBarForm(mResolution)
             ' The period bounds become frequencies. After the swap StartVal <= EndVal, so the scan
             ' runs from 1/EndVal up to 1/StartVal, and neither bound may be zero. For example, 0.5
@@ -147,10 +147,10 @@ Public Class Period_Base
             ParentPerWin.PerWinForm.FrequencyIndicatorVisible = True
             ParentPerWin.PerWinForm.UpdateFrequencyIndicator()
             Overriden()
-            Global.Belreno.Base.SetBusy(False)
+            Global.Belreno.Base.set_wait_cursor(False)
         Catch ex As Exception
-            Global.Belreno.Base.SetBusy(False)
-            Global.Belreno.Base.ShowError(ex, False)
+            Global.Belreno.Base.set_wait_cursor(False)
+            Global.Belreno.Base.LogException(ex, False)
         End Try
     End Sub
     Public Overridable Sub Conditional(ByVal firstfreq As Double, ByVal finalfreq As Double, ByVal resolution As Double)
@@ -206,7 +206,7 @@ Public Class Period_Base
                 If BatchMode = False Then PerformEndOfThings()
             End If
         Catch ex As Exception
-            Base.ShowError(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
     ''' <summary>
@@ -310,7 +310,7 @@ Public Class Period_Base
             DtZero = mean_time / backup
             DtZero = backup * Int(DtZero + 0.5)
         Catch ex As Exception
-            Base.ShowError(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
     Public Overridable Sub PerformEndOfThings()
@@ -329,7 +329,7 @@ Public Class Period_Base
         Try
             If SignificanceCalcOngoing Then Exit Sub
             ParentPerWin = ParentObsWinForm.ParentObsWin.CreateNewPerWindow(False)
-            ParentPerWin.CreationDateJD = Base.GetCurrentDate()
+            ParentPerWin.CreationDateJD = Base.GetJulianDateNow()
             ParentPerWin.SetPeriodParameters(StartVal, EndVal, BaseIsDays, UnitIsTime, AnalysisMethod)
         Catch ex As Exception
         End Try
@@ -394,7 +394,7 @@ Public Class Period_Base
                 t.DoCalculationsPDM(SourcePerWinPreWhiteningFreq)
                 ParentPerWin.UsePerWinAsInputSource(t)
             Else
-                Base.SetBusy(True)
+                Base.set_wait_cursor(True)
                 Dim obl As List(Of ObsSet.Observation) = ParentObsWinForm.ParentObsWin.GetObservationList(True)
                 ' Sorted ascending by jd, which PreCalcStatistics relies on.
                 obl.Sort(Function(x, y) (x.jd.CompareTo(y.jd)))
@@ -408,11 +408,11 @@ Public Class Period_Base
                     ' GetObsColor returns black if the point color cannot be read.
                     ParentPerWin.a(CInt(i)).obscolor = GetObsColor(ParentPerWin.a(CInt(i)).jd, ParentPerWin.a(CInt(i)).mag)
                 Next
-                Base.SetBusy(False)
+                Base.set_wait_cursor(False)
             End If
         Catch ex As Exception
-            Base.SetBusy(False)
-            Base.ShowError(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
     Private Function GetObsColor(a As Double, b As Double) As Color

@@ -51,7 +51,7 @@ Public Class Period_DCDFT
             Exit Sub
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
 
         End Try
 
@@ -73,7 +73,7 @@ Public Class Period_DCDFT
             FreqToTest(NbrFrequencies) = f
             CalcThetaDCDFT(NbrFrequencies, power, thisamp2)
 
-            thisamp = Base.zlg(2.0# * (thisamp2 - DFourAmp2))
+            thisamp = Base.SquareRoot(2.0# * (thisamp2 - DFourAmp2))
 
             NbrCos = Poly + 1
             NbrSin = NbrCos + 1
@@ -139,7 +139,7 @@ Public Class Period_DCDFT
                 For k2 = k + 1 To NbrFreq
                     ' Two trial frequencies closer than 1e-8 give near-identical columns and a
                     ' singular matrix, so zero power is returned instead.
-                    If Base.zlh(FreqToTest(k) - FreqToTest(k2)) < 1.0E-08 Then
+                    If Base.Absolute(FreqToTest(k) - FreqToTest(k2)) < 1.0E-08 Then
                         FStat = 0.0#
                         power = 0.0#
                         amp2 = 0.0#
@@ -273,7 +273,7 @@ Public Class Period_DCDFT
             power = power / 2
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
 
         End Try
     End Sub

@@ -69,7 +69,7 @@ Public Class Period_EASolver
             For F_Counter As Long = 0 To BigN
 
                 AX = AX + (((ParentPerWin.a(F_Counter).JD) - JD_M) * (times(F_Counter) - SumNuT))
-                BX = BX + Base.zly((times(F_Counter) - SumNuT))
+                BX = BX + Base.Square((times(F_Counter) - SumNuT))
 
             Next
 
@@ -147,7 +147,7 @@ Public Class Period_EASolver
                 End If
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 

@@ -90,7 +90,7 @@ Public Class Period_EEBLS
                     End If
                 Next i
             Next kbin
-            s = SafeSqrt(s)
+            s = SquareRoot(s)
             newbls = False
             Analysis = s
             ' best persists over the whole search until BeforeAnalysis resets it, so the box
@@ -182,7 +182,7 @@ Public Class Period_EEBLS
             ReDim sArray(Nb + maxbin)
             ReDim iArray(Nb + maxbin)
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub

@@ -92,10 +92,10 @@ Public Class Period_FALC
 
 			' From here on mSumWeights holds zlg(1 / sum of weights), not the sum named in its
 			' declaration. It serves as the scale of the amplitude constraint.
-			mSumWeights = zlg(1 / mSumWeights)
+			mSumWeights = SquareRoot(1 / mSumWeights)
 
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -183,7 +183,7 @@ Public Class Period_FALC
 				Exit Function
 			End If
 
-			sig(1) = zlg(sig(1) / eps)
+			sig(1) = SquareRoot(sig(1) / eps)
 
 			' Amplitude constraint
 			ack1 = mSumWeights * sig(1)
@@ -244,7 +244,7 @@ Public Class Period_FALC
 		ReDim pivot(n)
 		' work(1..n) holds column norms, work(n+1..2n) the negated diagonal of R, and finally
 		' work(1..rho) the residual sums.
-		ReDim work(Base.zlb(2 * n, rho))
+		ReDim work(Base.Maximum(2 * n, rho))
 
 		Dim j As Long
 		Dim k As Long
@@ -291,8 +291,8 @@ Public Class Period_FALC
 			ier = -1
 			Exit Sub
 		End If
-		alpha = Base.zlg(sumMax)
-		tol = alpha * Base.zlh(theta)
+		alpha = Base.SquareRoot(sumMax)
+		tol = alpha * Base.Absolute(theta)
 
 		lastRow = rho * m
 		k = -m
@@ -320,7 +320,7 @@ Public Class Period_FALC
 					alpha += a(l) * a(l)
 				Next l
 
-				alpha = Base.zlg(alpha)
+				alpha = Base.SquareRoot(alpha)
 				' If the best remaining column is below tol, the rank found so far is returned in
 				' ier.
 				If (alpha - tol) <= 0 Then
@@ -525,7 +525,7 @@ ER:
 			End If
 
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 
 	End Sub

@@ -79,7 +79,7 @@ Public Class Period_PDM
                 Next
             Next i0
         Catch ex As Exception
-            HandleError(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub

@@ -34,7 +34,7 @@ Public Class Period_CLEANest
 			NbrFrequencies = ParentPerWin.NbrFrequencies
 			ReDim a1(NbrFrequencies)
 			ReDim u(NbrFrequencies)
-			fac = 1 / zlg(12 * variance_time) / 4
+			fac = 1 / SquareRoot(12 * variance_time) / 4
 
 			For i = 1 To NbrFrequencies ' Calculate a good  period grid
 				a1(i) = 1 / (ParentPerWin.FreqToTest(i))
@@ -64,7 +64,7 @@ Public Class Period_CLEANest
 			k = 0
 			Do
 				If (ir < 0) And (k > 0) Then
-					Base.zpe(ip, k)
+					Base.Swap(ip, k)
 				Else
 					If ir < 0 Then
 						k = ip
@@ -127,7 +127,7 @@ Public Class Period_CLEANest
 			ahjt(NbrFrequencies, j, amp2)		'for the last time
 
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -260,10 +260,10 @@ Public Class Period_CLEANest
 				EvaluateFit(f, fitval)
 
 				' Show Obs: JD, mag (shifted) , Orig Mag
-				s = zjm(Math.Round(ParentPerWin.a(k).jd, t), t) & sep
-				s = s & zjm(Math.Round(ParentPerWin.a(k).mag - fitval + mean_mag, t2), t2) & sep
-				s = s & zjm(Math.Round(ParentPerWin.a(k).mag, t2), t2) & sep
-				s = s & zjm(Math.Round(fitval, t2), t2)
+				s = FormatDecimals(Math.Round(ParentPerWin.a(k).jd, t), t) & sep
+				s = s & FormatDecimals(Math.Round(ParentPerWin.a(k).mag - fitval + mean_mag, t2), t2) & sep
+				s = s & FormatDecimals(Math.Round(ParentPerWin.a(k).mag, t2), t2) & sep
+				s = s & FormatDecimals(Math.Round(fitval, t2), t2)
 				mWriter.WriteLine(s)
 
 			Next
@@ -271,7 +271,7 @@ Public Class Period_CLEANest
 
 		Catch ex As Exception
 			mWriter.Close()
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 
 	End Sub
@@ -304,7 +304,7 @@ Public Class Period_CLEANest
 			Next
 
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -342,7 +342,7 @@ Public Class Period_CLEANest
 			b = b / a
 			b = a * Int(b + 0.5)
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 
@@ -370,7 +370,7 @@ Public Class Period_CLEANest
 				isin = isin + 2
 				Isinp = isin - 1
 				CanditatePeriod = DCOEF(Isinp) ^ 2 + DCOEF(isin) ^ 2
-				ParentPerWin.PeakMatrix(i).ampl = zlg(CanditatePeriod)
+				ParentPerWin.PeakMatrix(i).ampl = SquareRoot(CanditatePeriod)
 				ParentPerWin.PeakMatrix(i).sini = DCOEF(isin)
 				ParentPerWin.PeakMatrix(i).cosi = DCOEF(Isinp)
 			Next
@@ -383,13 +383,13 @@ Public Class Period_CLEANest
 			' is clamped to 0.
 			yisvar = yisvar * (BigN - 2 * Power) / (BigN - 3 * NbrFrequencies) 'powrat
 			If yisvar < 0 Then yisvar = 0
-			yisvar = zlz(yisvar)
+			yisvar = SquareRoot(yisvar)
 			t43 = 2 / (BigN + 1)
-			pvar = yisvar * zlz(t43)
+			pvar = yisvar * SquareRoot(t43)
 			t43 = 6 / (BigN + 1)
 			' The time span is the last entry's jd minus the first entry's jd, so a longer
 			' baseline gives smaller frequency errors.
-			t54 = yisvar * zlz(t43) / tJD / Math.PI
+			t54 = yisvar * SquareRoot(t43) / tJD / Math.PI
 			pvar = 2.0# * pvar
 			t54 = 2.0# * t54
 
@@ -414,17 +414,17 @@ Public Class Period_CLEANest
 				If ParentPerWin.PeakMatrix(i).cosi < 0 Then PhaseJ = PhaseJ + 1 / 2
 				If PhaseJ < 0 Then PhaseJ = PhaseJ + 1
 
-				ParentPerWin.PeakMatrix(i).freqerr = zlh(ferrj)
+				ParentPerWin.PeakMatrix(i).freqerr = Absolute(ferrj)
 
-				ParentPerWin.PeakMatrix(i).pererr = zlh(perj)
+				ParentPerWin.PeakMatrix(i).pererr = Absolute(perj)
 
-				ParentPerWin.PeakMatrix(i).amplerr = zlh(pvar)
+				ParentPerWin.PeakMatrix(i).amplerr = Absolute(pvar)
 
 				ParentPerWin.PeakMatrix(i).Phase = PhaseJ
 				ParentPerWin.PeakMatrix(i).detailed_info = True
 			Next
 		Catch ex As Exception
-			zqv(ex, False)
+			LogException(ex, False)
 		End Try
 	End Sub
 

@@ -65,7 +65,7 @@ Public Class PersistentMemory
 
         Try
 
-            DebugLogger.Add(FormatLogCaption("ReadMemoryFromFile"), "")
+            DebugLogger.Add(FormatMethodName("ReadMemoryFromFile"), "")
 
             BelrenoSettingsFile = GetSettingValue(BelrenoSettingsFileRoot)
 
@@ -120,7 +120,7 @@ Public Class PersistentMemory
 
             ' Any error from the path lookup or from opening the file is reported without stopping
             ' the program. Members not yet read keep their current values.
-            ReportThisError(ex, False)
+            LogException(ex, False)
             Exit Sub
 
         End Try
@@ -198,7 +198,7 @@ Public Class PersistentMemory
 
             ' A failure while opening or finishing the file is reported and the save is abandoned.
             ' Section writers absorb their own errors and never land here.
-            ReportThisError(ex, False)
+            LogException(ex, False)
             Exit Sub
 
         End Try
@@ -302,7 +302,7 @@ Public Class PersistentMemory
         MainLevel.ZTFLasairUserToken = DecryptString(XmReader.ReadProperty(MainLevel_ZTFLasairUserToken))
         MainLevel.ByPassInternetCheck = ToBooleanSafe(XmReader.ReadProperty(MainLevel_ByPassInternetCheck))
 
-        DebugLogger.Add(FormatLogCaption("ReadMemory_MainLevel"), MainLevelRoot & MainLevel.LastClockTimeJD.ToString)
+        DebugLogger.Add(FormatMethodName("ReadMemory_MainLevel"), MainLevelRoot & MainLevel.LastClockTimeJD.ToString)
 
     End Sub
 

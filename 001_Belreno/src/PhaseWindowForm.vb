@@ -57,13 +57,13 @@ Public Class PhaseWindowForm
     Public ExtremumLineWidth As Short = 2
     Public ExtremumLineStyle As ChartDashStyle = ChartDashStyle.Dash
 
-    Dim XAxisLabelsOffsetY As Integer = Base.zqc(60)
+    Dim XAxisLabelsOffsetY As Integer = Base.ScaleX(60)
     Dim XAxisLabelsFont As New Font(d.xgb, 11, FontStyle.Bold)
 
     Public XAxisTitleLabelPrefix As String = d.xgd
     Public YAxisTitleLabelPrefix As String = ""
     Public WithEvents YAxisTitleLabel As New RotatedText
-    Dim YAxisTitleLabelHeight As Integer = Base.zqd(40)
+    Dim YAxisTitleLabelHeight As Integer = Base.ScaleY(40)
 
     Const MAXAXISLABELS As Integer = 20
     ''' <summary>
@@ -190,14 +190,14 @@ Public Class PhaseWindowForm
             If ParentPerWin.LoadLayoutOngoing = False Then
                 LastFormTop = Me.Top
                 LastFormLeft = Me.Left
-                Me.Width = Base.zqc(560)
-                Me.Height = Base.zqd(350)
+                Me.Width = Base.ScaleX(560)
+                Me.Height = Base.ScaleY(350)
                 LastFormHeight = Me.Height
                 LastFormWidth = Me.Width
             End If
 
-            Dim BtSiz As Integer = Base.zpb(18)
-            ToolStrip1.Height = Base.zqd(30)
+            Dim BtSiz As Integer = Base.ScaleIconSize(18)
+            ToolStrip1.Height = Base.ScaleY(30)
             ToolStrip1.AutoSize = False
             ToolStrip1.ImageScalingSize = New Size(BtSiz, BtSiz)
 
@@ -218,7 +218,7 @@ Public Class PhaseWindowForm
             PhaseWinFormLoading = False
         Catch ex As Exception
             PhaseWinFormLoading = False
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -266,7 +266,7 @@ Public Class PhaseWindowForm
 
             Dispose()
 
-            Base.zje()
+            Base.ReleaseMemory()
         Catch ex As Exception
         End Try
     End Sub
@@ -312,8 +312,8 @@ Public Class PhaseWindowForm
                     SetFormDimensionsToSavedValues()
                     IgnoreFormResize = False
                 Else
-                    Me.Width = Belreno.ClientSize.Width - (System.Windows.Forms.SystemInformation.VerticalScrollBarWidth / 2) + Base.zqc(5)
-                    Me.Height = Belreno.ClientSize.Height - Belreno.ToolStrip1.Height - Belreno.MenuStrip1.Height - (System.Windows.Forms.SystemInformation.HorizontalScrollBarHeight / 2) + Base.zqd(5)
+                    Me.Width = Belreno.ClientSize.Width - (System.Windows.Forms.SystemInformation.VerticalScrollBarWidth / 2) + Base.ScaleX(5)
+                    Me.Height = Belreno.ClientSize.Height - Belreno.ToolStrip1.Height - Belreno.MenuStrip1.Height - (System.Windows.Forms.SystemInformation.HorizontalScrollBarHeight / 2) + Base.ScaleY(5)
                     Me.Left = 0
                     Me.Top = 0
                     FormIsMaximized = True
@@ -339,8 +339,8 @@ Public Class PhaseWindowForm
                     ' A normal resize is held at a minimum size of Base.zqc(500) by Base.zqd(270),
                     ' and the result becomes the saved geometry that maximise and minimise return
                     ' to.
-                    Me.Width = Base.zlb(Base.zqc(500), Me.Width)
-                    Me.Height = Base.zlb(Base.zqd(270), Me.Height)
+                    Me.Width = Base.Maximum(Base.ScaleX(500), Me.Width)
+                    Me.Height = Base.Maximum(Base.ScaleY(270), Me.Height)
                     SetFormDimensionsToCurrentValues()
                 End If
 
@@ -366,7 +366,7 @@ Public Class PhaseWindowForm
 
             ' Every path out of this method must reach Base.zqx(False), which is why the Catch
             ' repeats it.
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             Me.ParentPerWinForm = pPerWinForm
             ParentPerWin = ParentPerWinForm.ParentPerWin
@@ -388,10 +388,10 @@ Public Class PhaseWindowForm
             ParentPhaseWin.SetupPhasePoints(ParentPerWinForm.FrequencyIndicatorFreq)
             ParentPhaseWin.SetOvershootValuesToZoomValues()
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
         End Try
 
     End Sub
@@ -440,19 +440,19 @@ Public Class PhaseWindowForm
                 If ParentPerWin.UnitIsTime Then
                     If InWWZPerWinMode Then
                         Freq = Math.Round(1 / ParentWWZPerWinForm.WWZIndicatorFreq, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlb & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlb & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Else
                         Freq = Math.Round(1 / ParentPerWinForm.FrequencyIndicatorFreq, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xld & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xld & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     End If
                     Title &= d.xlf
                 Else
                     If InWWZPerWinMode Then
                         Freq = Math.Round(ParentWWZPerWinForm.WWZIndicatorFreq, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlh & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlh & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Else
                         Freq = Math.Round(ParentPerWinForm.FrequencyIndicatorFreq, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlj & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlj & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     End If
                     Title &= d.xll
                 End If
@@ -460,19 +460,19 @@ Public Class PhaseWindowForm
                 If ParentPerWin.UnitIsTime Then
                     If InWWZPerWinMode Then
                         Freq = Math.Round(1 / ParentWWZPerWinForm.WWZIndicatorFreq * 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xln & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xln & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Else
                         Freq = Math.Round(1 / ParentPerWinForm.FrequencyIndicatorFreq * 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlp & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlp & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     End If
                     Title &= d.xlr
                 Else
                     If InWWZPerWinMode Then
                         Freq = Math.Round(ParentWWZPerWinForm.WWZIndicatorFreq / 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlt & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentWWZPerWinForm.Text) & d.xlt & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Else
                         Freq = Math.Round(ParentPerWinForm.FrequencyIndicatorFreq / 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
-                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlv & Base.zjm(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                        Title &= GetShortFormTitle(ParentPerWinForm.Text) & d.xlv & Base.FormatDecimals(Freq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     End If
                     Title &= d.xlx
                 End If
@@ -487,7 +487,7 @@ Public Class PhaseWindowForm
 
     Private Function GetShortFormTitle(ByVal FormTitle As String) As String
         If InStr(FormTitle, d.xlz, CompareMethod.Text) <> 0 Then
-            Return Base.zjh(FormTitle, d.xmb)
+            Return Base.RemoveSubstrFrom(FormTitle, d.xmb)
         Else
             Return FormTitle
         End If
@@ -525,13 +525,13 @@ Public Class PhaseWindowForm
     ''' </summary>
     Private Sub RecreateEverything(Optional ByVal SkipSetFormDimensions As Boolean = False)
         Try
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
             ClearGridLinesAndAxisLabels()
             ResizeAndRecreateEverything(SkipSetFormDimensions)
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -541,15 +541,15 @@ Public Class PhaseWindowForm
     ''' </summary>
     Public Sub SetFullView()
         Try
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
             ParentPhaseWin.ZoomMode = False
             ParentPhaseWin.SetOvershootValuesToZoomValues()
             ClearGridLinesAndAxisLabels()
             ResizeAndRecreateEverything(True)
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -560,15 +560,15 @@ Public Class PhaseWindowForm
     Public Function CopyChartAndLabelsToBmp() As Bitmap
         Dim result As Bitmap = Nothing
         Try
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmd)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmf & SystemInformation.FrameBorderSize.Width.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmh & SystemInformation.FrameBorderSize.Height.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmj & SystemInformation.CaptionHeight.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xml & SystemInformation.BorderSize.Width.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmn & SystemInformation.BorderSize.Height.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmp & ToolStrip1.Height.ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmr & Base.zqc(3).ToString)
-            DebugLogger.zik(Base.zoz("CopyChartAndLabelsToBmp"), d.xmt & Base.zqd(3).ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmd)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmf & SystemInformation.FrameBorderSize.Width.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmh & SystemInformation.FrameBorderSize.Height.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmj & SystemInformation.CaptionHeight.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xml & SystemInformation.BorderSize.Width.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmn & SystemInformation.BorderSize.Height.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmp & ToolStrip1.Height.ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmr & Base.ScaleX(3).ToString)
+            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmt & Base.ScaleY(3).ToString)
 
             Dim MouseLabelWasVisible As Boolean = MouseLabel.Visible
             MouseLabel.Visible = False
@@ -606,7 +606,7 @@ Public Class PhaseWindowForm
         If Not MeanCurveVisible Then
             Return d.xmv
         Else
-            Return Base.zjm(Math.Round(MeanAmpl, Belreno.PM.MainLevel.BrightnessSignificantDigits), Belreno.PM.MainLevel.BrightnessSignificantDigits)
+            Return Base.FormatDecimals(Math.Round(MeanAmpl, Belreno.PM.MainLevel.BrightnessSignificantDigits), Belreno.PM.MainLevel.BrightnessSignificantDigits)
         End If
     End Function
 
@@ -651,7 +651,7 @@ Public Class PhaseWindowForm
             YAxisTitleLabel.Size = New Size(20, YAxisTitleLabelHeight)
             YAxisTitleLabel.Location = New Point(1, 1)
             YAxisTitleLabel.Text = ""
-            YAxisTitleLabel.Left = Base.zqc(1)
+            YAxisTitleLabel.Left = Base.ScaleX(1)
             YAxisTitleLabel.Top = (Me.ClientSize.Height / 2) - (YAxisTitleLabel.Width / 2) - (YAxisTitleLabelHeight / 2)
             Me.Controls.Add(YAxisTitleLabel)
 
@@ -670,7 +670,7 @@ Public Class PhaseWindowForm
             CreatePhasePointsSeries(1)
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -716,7 +716,7 @@ Public Class PhaseWindowForm
             End With
             XAxisTitleLabel.Text = ""
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -739,7 +739,7 @@ Public Class PhaseWindowForm
                 .MajorTickMark.Enabled = False
             End With
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -750,7 +750,7 @@ Public Class PhaseWindowForm
     ''' </summary>
     Public Sub ResizeAndRecreateEverything(Optional ByVal SkipSetFormDimensions As Boolean = False)
         Try
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
 
             If SkipSetFormDimensions = False Then
                 SetFormDimensions()
@@ -774,11 +774,11 @@ Public Class PhaseWindowForm
 
             SetZoomDialogButtons()
 
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -851,7 +851,7 @@ Public Class PhaseWindowForm
             End If
 
             DataPicture_Left = XAxisLabelsOffsetY
-            DataPicture_Top = Base.zqd(1)
+            DataPicture_Top = Base.ScaleY(1)
 
             Dim TempLabel As New Label()
             TempLabel.Text = "foo"
@@ -879,13 +879,13 @@ Public Class PhaseWindowForm
                     DataPicture_Top += (ToolStrip1.Height + 2)
                     DataPicture_Height = DataPicture_Height - ToolStrip1.Height - 2
                 Else
-                    DataPicture_Top += Base.zqd(10)
-                    DataPicture_Height -= Base.zqd(10)
+                    DataPicture_Top += Base.ScaleY(10)
+                    DataPicture_Height -= Base.ScaleY(10)
                 End If
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -907,7 +907,7 @@ Public Class PhaseWindowForm
                 ' With single phase view and no zoom, the stored maximum is combined with 1.5
                 ' through Base.zla. In zoom mode the zoomed range is used as is.
                 If (ParentPhaseWin.ZoomMode = False) Then
-                    ParentPhaseWin.XAxisMaxOvershootValue = Base.zla(1.5, ParentPhaseWin.XAxisMaxOvershootValue)
+                    ParentPhaseWin.XAxisMaxOvershootValue = Base.Minimum(1.5, ParentPhaseWin.XAxisMaxOvershootValue)
                 End If
             End If
             XAxisMaxCur = ParentPhaseWin.XAxisMaxOvershootValue
@@ -935,9 +935,9 @@ Public Class PhaseWindowForm
         ' the client area.
         Dim WidthDiff As Integer = YAxisTitleAreaWidth - DataPicture_Left
         If (WidthDiff > 0) Then
-            DataPicture_Left = YAxisTitleAreaWidth + Base.zqc(3)
+            DataPicture_Left = YAxisTitleAreaWidth + Base.ScaleX(3)
         Else
-            DataPicture_Left += (WidthDiff + Base.zqc(3))
+            DataPicture_Left += (WidthDiff + Base.ScaleX(3))
         End If
         DataPicture_Width = Me.ClientSize.Width - DataPicture_Left
     End Sub
@@ -963,15 +963,15 @@ Public Class PhaseWindowForm
             YAxisMaxCur = ParentPhaseWin.YAxisMaxOvershootValue
 
             NbrLabels = 20
-            If Me.Width < Base.zqc(1000) Then
+            If Me.Width < Base.ScaleX(1000) Then
                 NbrLabels = 10
             End If
-            If Me.Width < Base.zqc(700) Then
+            If Me.Width < Base.ScaleX(700) Then
                 NbrLabels = 5
             End If
             NbrLabels = SetNiceScale(XAxisMinCur, XAxisMaxCur, NbrLabels, XAxisStep)
-            Base.zre(XAxisMinCur, XAxisMaxCur, NbrLabels, XAxisStep, numericStart, numericDigits)
-            Base.zlo(numericStart, numericDigits, XAxisLabel)
+            Base.CalculateScaleParameters(XAxisMinCur, XAxisMaxCur, NbrLabels, XAxisStep, numericStart, numericDigits)
+            Base.RoundToSignificantDigitsFloat(numericStart, numericDigits, XAxisLabel)
 
             ' The Y range is read again for every X label. Each label adds two grid stubs, one
             ' rising from the bottom and one falling from the top, each GridLengthXAxis percent of
@@ -994,7 +994,7 @@ Public Class PhaseWindowForm
                     tmpValue = XAxisLabel
                     ' At most MAXAXISLABELS labels exist. A scale producing more throws at this
                     ' index, and the Catch reports it.
-                    XAxisLabels(xLabelsCounter1).Text = Base.zjm(tmpValue, numericDigits)
+                    XAxisLabels(xLabelsCounter1).Text = Base.FormatDecimals(tmpValue, numericDigits)
                     Dim sz As Size = TextRenderer.MeasureText(XAxisLabels(xLabelsCounter1).Text, XAxisLabels(xLabelsCounter1).Font)
                     XAxisLabels(xLabelsCounter1).ForeColor = Color.Black
                     XAxisLabels(xLabelsCounter1).Visible = True
@@ -1012,7 +1012,7 @@ Public Class PhaseWindowForm
                     xLabelsCounter1 += 1
                 End If
                 XAxisLabel += XAxisStep
-                Base.zlo(XAxisLabel, numericDigits, XAxisLabel)
+                Base.RoundToSignificantDigitsFloat(XAxisLabel, numericDigits, XAxisLabel)
             End While
 
             Do Until xLabelsCounter1 >= MAXAXISLABELS
@@ -1021,7 +1021,7 @@ Public Class PhaseWindowForm
             Loop
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1037,8 +1037,8 @@ Public Class PhaseWindowForm
         Dim XAxisLabel As Double
         Dim found As Boolean = False
         While found = False AndAlso nbrTicks > 2
-            Base.zre(min, max, nbrTicks, XAxisStep, numericStart, numericEnd)
-            Base.zlo(numericStart, numericEnd, XAxisLabel)
+            Base.CalculateScaleParameters(min, max, nbrTicks, XAxisStep, numericStart, numericEnd)
+            Base.RoundToSignificantDigitsFloat(numericStart, numericEnd, XAxisLabel)
             While XAxisLabel < max
                 ' This is an exact floating-point comparison. A step that only comes near 1 does
                 ' not count, and the loop moves on to fewer ticks.
@@ -1079,14 +1079,14 @@ Public Class PhaseWindowForm
             Dim I2 As Integer
             Dim YLabelsCounter As Integer
             Dim NbrLabels As Integer = 20
-            If Me.Height < Base.zqd(600) Then
+            If Me.Height < Base.ScaleY(600) Then
                 NbrLabels = 10
             End If
-            If Me.Height < Base.zqd(400) Then
+            If Me.Height < Base.ScaleY(400) Then
                 NbrLabels = 5
             End If
-            Base.zre(YAxisMinCur, YAxisMaxCur, NbrLabels, YAxisStep, numericStart, numericDigits)
-            Base.zlo(numericStart, numericDigits, YAxisLabel)
+            Base.CalculateScaleParameters(YAxisMinCur, YAxisMaxCur, NbrLabels, YAxisStep, numericStart, numericDigits)
+            Base.RoundToSignificantDigitsFloat(numericStart, numericDigits, YAxisLabel)
 
             YLabelsCounter = 0
             While YAxisLabel < YAxisMaxCur
@@ -1113,10 +1113,10 @@ Public Class PhaseWindowForm
                     ' More than two decimals makes the labels wider, so the chart's left edge is
                     ' pushed right before SetDataPictureDimensions measures the label area.
                     If nd > 2 Then
-                        DataPicture_Left = XAxisLabelsOffsetY + Base.zqc(5)
+                        DataPicture_Left = XAxisLabelsOffsetY + Base.ScaleX(5)
                     End If
 
-                    YAxisLabels(YLabelsCounter).Text = Base.zjm(YAxisLabel, nd)
+                    YAxisLabels(YLabelsCounter).Text = Base.FormatDecimals(YAxisLabel, nd)
                     If YAxisLabel > 0 Then
                         YAxisLabels(YLabelsCounter).Text = "+" & YAxisLabels(YLabelsCounter).Text
                     End If
@@ -1129,7 +1129,7 @@ Public Class PhaseWindowForm
                     ' Dividing by 2.3 rather than 2 sets the label slightly above the centre of
                     ' its tick.
                     YAxisLabels(YLabelsCounter).Top = DataPicture_Top + YAxisPlotCoordinateY(YAxisLabel) - YAxisLabels(YLabelsCounter).Height / 2.3
-                    YAxisLabels(YLabelsCounter).Left = Base.zqc(18)
+                    YAxisLabels(YLabelsCounter).Left = Base.ScaleX(18)
                     ' This ends as the right edge of the last label placed.
                     ' SetDataPictureDimensions uses it to set the chart's left edge.
                     YAxisTitleAreaWidth = YAxisLabels(YLabelsCounter).Left + YAxisLabels(YLabelsCounter).Size.Width
@@ -1144,7 +1144,7 @@ Public Class PhaseWindowForm
                 End If
 
                 YAxisLabel += YAxisStep
-                Base.zlo(YAxisLabel, numericDigits, YAxisLabel)
+                Base.RoundToSignificantDigitsFloat(YAxisLabel, numericDigits, YAxisLabel)
             End While
 
             While YLabelsCounter < MAXAXISLABELS
@@ -1153,7 +1153,7 @@ Public Class PhaseWindowForm
             End While
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1224,10 +1224,10 @@ Public Class PhaseWindowForm
                 Dim bdigits As Integer = Belreno.PM.MainLevel.BrightnessSignificantDigits
                 Dim pdigits As Integer = Belreno.PM.MainLevel.PhaseSignificantDigits
                 Dim tdigits As Integer = Belreno.PM.MainLevel.TimeSignificantDigits
-                Dim bstr As String = Base.zjm(Math.Round(PX.mag, bdigits), bdigits)
-                Dim pstr As String = Base.zjm(Math.Round(PX.phase, pdigits), pdigits)
-                Dim pstr_next As String = Base.zjm(Math.Round(PX.phase + 1, pdigits), pdigits)
-                Dim jdstr As String = Base.zjm(Math.Round(PX.jd, tdigits), tdigits)
+                Dim bstr As String = Base.FormatDecimals(Math.Round(PX.mag, bdigits), bdigits)
+                Dim pstr As String = Base.FormatDecimals(Math.Round(PX.phase, pdigits), pdigits)
+                Dim pstr_next As String = Base.FormatDecimals(Math.Round(PX.phase + 1, pdigits), pdigits)
+                Dim jdstr As String = Base.FormatDecimals(Math.Round(PX.jd, tdigits), tdigits)
                 ' The tag doubles as the mouse-label text and as the data source for epoch
                 ' setting, jumping to a JD and measuring. Keep its field order and separators in
                 ' step with the code that splits it.
@@ -1247,7 +1247,7 @@ Public Class PhaseWindowForm
             Next PX
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -1280,15 +1280,15 @@ Public Class PhaseWindowForm
             ExtremumToolStripButton.Checked = True
 
             Dim qpen As Pen = New Pen(ExtremumColor, ExtremumLineWidth)
-            qpen.DashStyle = Base.zpk(ExtremumLineStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(ExtremumLineStyle)
 
-            ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(ExtremumCursorPhase), Base.zqd(1)), New Point(XAxisPixelPosition(ExtremumCursorPhase), DataPicture_Height - Base.zqd(1)))
+            ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(ExtremumCursorPhase), Base.ScaleY(1)), New Point(XAxisPixelPosition(ExtremumCursorPhase), DataPicture_Height - Base.ScaleY(1)))
             ExtremumCursorVisible = True
 
             qpen.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1325,17 +1325,17 @@ Public Class PhaseWindowForm
             End If
 
             Dim qpen As Pen = New Pen(MarginCursorColor, MarginCursorLineWidth)
-            qpen.DashStyle = Base.zpk(MarginCursorLineStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(MarginCursorLineStyle)
 
-            Dim ArrowWidth As Short = Base.zqd(10)
-            Dim ArrowLength As Short = Base.zqc(10)
-            Dim ArrowTop As Short = Base.zqd(2)
+            Dim ArrowWidth As Short = Base.ScaleY(10)
+            Dim ArrowLength As Short = Base.ScaleX(10)
+            Dim ArrowTop As Short = Base.ScaleY(2)
 
             If (whichCursor = NearestMarginCursor.Left) Then
 
                 ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-                ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(LeftMarginCursorPhase), Base.zqd(1)), New Point(XAxisPixelPosition(LeftMarginCursorPhase), DataPicture_Height - Base.zqd(1)))
+                ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(LeftMarginCursorPhase), Base.ScaleY(1)), New Point(XAxisPixelPosition(LeftMarginCursorPhase), DataPicture_Height - Base.ScaleY(1)))
                 ChartAreaGraphics.FillPolygon( _
                     New SolidBrush(MarginCursorColor), _
                             New Point() {New Point(XAxisPixelPosition(LeftMarginCursorPhase), ArrowTop), _
@@ -1346,7 +1346,7 @@ Public Class PhaseWindowForm
 
                 ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-                ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(RightMarginCursorPhase), Base.zqd(1)), New Point(XAxisPixelPosition(RightMarginCursorPhase), DataPicture_Height - Base.zqd(1)))
+                ChartAreaGraphics.DrawLine(qpen, New Point(XAxisPixelPosition(RightMarginCursorPhase), Base.ScaleY(1)), New Point(XAxisPixelPosition(RightMarginCursorPhase), DataPicture_Height - Base.ScaleY(1)))
                 ' The right cursor's arrow uses a negative length, so its tip points left and the
                 ' two arrows face each other. With ArrowTop 2 and ArrowWidth 10 the tip sits at y
                 ' = 7.
@@ -1361,7 +1361,7 @@ Public Class PhaseWindowForm
             qpen.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1432,7 +1432,7 @@ Public Class PhaseWindowForm
                 Me.PhaseWinPropertiesForm.SetDefaultTextAndStickyNote()
             End If
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1484,7 +1484,7 @@ Public Class PhaseWindowForm
         End If
 
         Me.YAxisTitleLabel.Text = Me.YAxisTitleLabelPrefix
-        Me.YAxisTitleLabel.Left = Base.zqc(1)
+        Me.YAxisTitleLabel.Left = Base.ScaleX(1)
 
         Dim sz As Size = TextRenderer.MeasureText(YAxisTitleLabel.Text, YAxisTitleLabel.Font)
 
@@ -1522,35 +1522,35 @@ Public Class PhaseWindowForm
             For Each PolyFitExtremum As ObsWindow.PolyFitExtremum In ParentPhaseWin.PolyFitsExtrema
                 If Not PolyFitExtremum.IsVisible Then Continue For
                 LabelHder = XAxisPixelPosition(PolyFitExtremum.ExtX)
-                If Not Base.zlm(LabelHder, 0, DataPicture_Width) Then Continue For
-                LabelText = Base.zjm(PolyFitExtremum.ExtX, Belreno.PM.MainLevel.PhaseSignificantDigits) & d.xnp
-                LabelText &= Base.zjm(PolyFitExtremum.ExtXError, Belreno.PM.MainLevel.PhaseSignificantDigits) & d.xnr
-                LabelText &= d.xnt & Base.zjm(PolyFitExtremum.ExtY, Math.Round(Base.zlb(5, Belreno.PM.MainLevel.BrightnessSignificantDigits)))
+                If Not Base.IsInRange(LabelHder, 0, DataPicture_Width) Then Continue For
+                LabelText = Base.FormatDecimals(PolyFitExtremum.ExtX, Belreno.PM.MainLevel.PhaseSignificantDigits) & d.xnp
+                LabelText &= Base.FormatDecimals(PolyFitExtremum.ExtXError, Belreno.PM.MainLevel.PhaseSignificantDigits) & d.xnr
+                LabelText &= d.xnt & Base.FormatDecimals(PolyFitExtremum.ExtY, Math.Round(Base.Maximum(5, Belreno.PM.MainLevel.BrightnessSignificantDigits)))
                 LabelSize = TextRenderer.MeasureText(LabelText, LabelFont)
                 ' A label that would cross the right edge is pulled back. Its left side is then
                 ' kept at least Base.zqc(5) from the left.
-                If LabelHder + LabelSize.Width > DataPicture_Width Then LabelHder = DataPicture_Width - (LabelSize.Width / 2) - Base.zqc(3)
+                If LabelHder + LabelSize.Width > DataPicture_Width Then LabelHder = DataPicture_Width - (LabelSize.Width / 2) - Base.ScaleX(3)
                 LabelLeft = DataPicture_Left + LabelHder - LabelSize.Width
-                LabelLeft = Math.Round(Base.zlb(Base.zqc(5), LabelLeft))
-                LabelTop = Base.zqd(7) + EndOfpreviousLabel
-                Base.zql(ChartAreaGraphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
-                EndOfpreviousLabel += LabelSize.Height + Base.zqd(5)
+                LabelLeft = Math.Round(Base.Maximum(Base.ScaleX(5), LabelLeft))
+                LabelTop = Base.ScaleY(7) + EndOfpreviousLabel
+                Base.DrawText(ChartAreaGraphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
+                EndOfpreviousLabel += LabelSize.Height + Base.ScaleY(5)
             Next
             If Not ExtremumCursorVisible Then Exit Sub
             LabelHder = XAxisPixelPosition(ExtremumCursorPhase)
-            If Not Base.zlm(LabelHder, 0, DataPicture_Width) Then Exit Sub
-            LabelText = Base.zjm(ExtremumCursorPhase, Belreno.PM.MainLevel.PhaseSignificantDigits)
+            If Not Base.IsInRange(LabelHder, 0, DataPicture_Width) Then Exit Sub
+            LabelText = Base.FormatDecimals(ExtremumCursorPhase, Belreno.PM.MainLevel.PhaseSignificantDigits)
             LabelText &= " +/- "
-            LabelText &= Base.zjm(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
+            LabelText &= Base.FormatDecimals(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
             LabelSize = TextRenderer.MeasureText(LabelText, LabelFont)
-            If LabelHder + LabelSize.Width > DataPicture_Width Then LabelHder = DataPicture_Width - (LabelSize.Width / 2) - Base.zqc(15)
+            If LabelHder + LabelSize.Width > DataPicture_Width Then LabelHder = DataPicture_Width - (LabelSize.Width / 2) - Base.ScaleX(15)
             LabelLeft = DataPicture_Left + LabelHder - LabelSize.Width
-            LabelLeft = Math.Round(Base.zlb(Base.zqc(5), LabelLeft))
-            LabelTop = DataPicture_Height - LabelSize.Height - Base.zqd(7)
-            Base.zql(ChartAreaGraphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
+            LabelLeft = Math.Round(Base.Maximum(Base.ScaleX(5), LabelLeft))
+            LabelTop = DataPicture_Height - LabelSize.Height - Base.ScaleY(7)
+            Base.DrawText(ChartAreaGraphics, LabelText, LabelFont, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke, LabelLeft, LabelTop, False)
             LabelFont.Dispose()
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1597,7 +1597,7 @@ Public Class PhaseWindowForm
             qpen.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1669,7 +1669,7 @@ Public Class PhaseWindowForm
             qpen.Dispose()
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -1698,7 +1698,7 @@ Public Class PhaseWindowForm
             ' what was drawn beyond the plot's right edge.
             ChartAreaGraphics.FillRectangle(New SolidBrush(Chart1.BackColor), New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -1796,7 +1796,7 @@ Public Class PhaseWindowForm
             If Belreno.PM.ExportForm.ExportPerfilePath = "" Then
                 SaveFileDlg.InitialDirectory = Belreno.DocumentsFolder
             Else
-                SaveFileDlg.InitialDirectory = Base.zkf(Base.zke(Belreno.PM.ExportForm.ExportObsFilePath))
+                SaveFileDlg.InitialDirectory = Base.NormalizeFolderPath(Base.GetFilePath(Belreno.PM.ExportForm.ExportObsFilePath))
             End If
 
             If (SaveFileDlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
@@ -1846,7 +1846,7 @@ Public Class PhaseWindowForm
             ParentPerWin.UserDefinedEpoch = True
             ParentPerWin.UserDefinedEpochValue = XY_JD
 
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
             SetNewTitle()
             If MeanCurveVisible Then
                 FitMeanCurveToPoints()
@@ -1856,14 +1856,14 @@ Public Class PhaseWindowForm
             If PhaseWinInfoFormVisible Then
                 PhaseWinInfoForm.ResetLabelText()
             End If
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
             MsgBox(d.xof & XY_JD, MsgBoxStyle.OkOnly, d.xoh)
             SetFocusBackOnParentObsWinForm()
 
         Catch ex As Exception
-            Base.zqx(False)
-            Base.zqv(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -1910,7 +1910,7 @@ Public Class PhaseWindowForm
             FitMeanCurveToPoints()
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2010,7 +2010,7 @@ Public Class PhaseWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2063,8 +2063,8 @@ Public Class PhaseWindowForm
 
             ' The cursors may be in either order, so their phases are sorted into XAxisMin and
             ' XAxisMax first.
-            XAxisMin = Base.zla(LeftMarginCursorPhase, RightMarginCursorPhase)
-            XAxisMax = Base.zlb(LeftMarginCursorPhase, RightMarginCursorPhase)
+            XAxisMin = Base.Minimum(LeftMarginCursorPhase, RightMarginCursorPhase)
+            XAxisMax = Base.Maximum(LeftMarginCursorPhase, RightMarginCursorPhase)
 
             TmpPhasePoints = New List(Of PhaseWindow.pPhasePoint)
             TmpPhasePoints = ParentPhaseWin.GetPhasePoints(XAxisMin, XAxisMax)
@@ -2149,7 +2149,7 @@ Public Class PhaseWindowForm
             PhaseWinInfoForm = New PerWinInfoForm()
             PhaseWinInfoForm.InitAfterLoading(Me, ParentPerWin.Is3DWWZPerWin)
             PhaseWinInfoForm.Show()
-            Base.zqj(Me, PhaseWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, PhaseWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
 
@@ -2170,7 +2170,7 @@ Public Class PhaseWindowForm
             Me.PhaseWinTextualViewForm = New PhaseWinTextualViewForm()
             Me.PhaseWinTextualViewForm.InitAfterLoading(Me)
             Me.PhaseWinTextualViewForm.Show()
-            Base.zqj(Me, Me.PhaseWinTextualViewForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, Me.PhaseWinTextualViewForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
 
@@ -2186,7 +2186,7 @@ Public Class PhaseWindowForm
             Me.PhaseWinPropertiesForm = New PhaseWinPropertiesForm()
             Me.PhaseWinPropertiesForm.InitAfterLoading(Me)
             Me.PhaseWinPropertiesForm.Show()
-            Base.zqj(Me, Me.PhaseWinPropertiesForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            Base.SetWindowPlacement(Me, Me.PhaseWinPropertiesForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
         Catch ex As Exception
 
@@ -2207,7 +2207,7 @@ Public Class PhaseWindowForm
             ' A sticky note with a saved position keeps it. Only one at 0,0 is placed at the top
             ' right.
             If (StickyNoteTop = 0 AndAlso StickyNoteLeft = 0) Then
-                Base.zqj(Me, StickyNoteForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+                Base.SetWindowPlacement(Me, StickyNoteForm, Base.eWindowPlacementMethod.cTopRightPlacement)
             End If
 
         Catch ex As Exception
@@ -2243,7 +2243,7 @@ Public Class PhaseWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2267,7 +2267,7 @@ Public Class PhaseWindowForm
                 End If
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2304,7 +2304,7 @@ Public Class PhaseWindowForm
                 SetFocusBackOnParentObsWinForm()
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2326,7 +2326,7 @@ Public Class PhaseWindowForm
                 End If
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2364,7 +2364,7 @@ Public Class PhaseWindowForm
                 SetFocusBackOnParentObsWinForm()
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2386,7 +2386,7 @@ Public Class PhaseWindowForm
                 End If
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2421,7 +2421,7 @@ Public Class PhaseWindowForm
                 SetFocusBackOnParentObsWinForm()
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2444,7 +2444,7 @@ Public Class PhaseWindowForm
                 End If
             End If
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2499,7 +2499,7 @@ Public Class PhaseWindowForm
 
                 Dim xPixCur As Integer = XAxisPixelPosition(LeftMarginCursorPhase)
 
-                If (Math.Abs(xPixCur - mouseX) < Base.zqc(8)) Then
+                If (Math.Abs(xPixCur - mouseX) < Base.ScaleX(8)) Then
                     NearMarginCursor = NearestMarginCursor.Left
                     Return True
                 End If
@@ -2509,7 +2509,7 @@ Public Class PhaseWindowForm
 
                 Dim xPixCur As Integer = XAxisPixelPosition(RightMarginCursorPhase)
 
-                If (Math.Abs(xPixCur - mouseX) < Base.zqc(8)) Then
+                If (Math.Abs(xPixCur - mouseX) < Base.ScaleX(8)) Then
                     NearMarginCursor = NearestMarginCursor.Right
                     Return True
                 End If
@@ -2535,8 +2535,8 @@ Public Class PhaseWindowForm
 
             Dim xPixCur As Integer = XAxisPixelPosition(ExtremumCursorPhase)
 
-            If (Math.Abs(xPixCur - mouseX) < Base.zqc(50)) Then
-                If (DataPicture_Height - mouseY < Base.zqd(21)) Then
+            If (Math.Abs(xPixCur - mouseX) < Base.ScaleX(50)) Then
+                If (DataPicture_Height - mouseY < Base.ScaleY(21)) Then
                     Return True
                 End If
             End If
@@ -2562,9 +2562,9 @@ Public Class PhaseWindowForm
 
     Private Sub CopytoClipboardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyToClipboardToolStripMenuItem.Click
         Dim result As String
-        result = Base.zjm(ExtremumCursorPhase, Belreno.PM.MainLevel.PhaseSignificantDigits)
+        result = Base.FormatDecimals(ExtremumCursorPhase, Belreno.PM.MainLevel.PhaseSignificantDigits)
         result &= d.xpf
-        result &= Base.zjm(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
+        result &= Base.FormatDecimals(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
         System.Windows.Forms.Clipboard.SetText(result)
     End Sub
 
@@ -2606,7 +2606,7 @@ Public Class PhaseWindowForm
 
                 Dim arrXYTag() As String = Split(PhasePointsSeries.Points(result.PointIndex).Tag, ",", , CompareMethod.Text)
 
-                X = CDbl(Base.zjj(arrXYTag(0)))
+                X = CDbl(Base.CleanNumberText(arrXYTag(0)))
                 Dim arrYTag() As String = Split(arrXYTag(1).Trim, " ", , CompareMethod.Text)
                 Y = CDbl(arrYTag(0))
 
@@ -2636,15 +2636,15 @@ Public Class PhaseWindowForm
         Dim Xend As Double
         Dim Yend As Double
         Try
-            marginX = Base.zqc(5)
-            marginY = Base.zqd(5)
+            marginX = Base.ScaleX(5)
+            marginY = Base.ScaleY(5)
             pn = New Pen(Color.Blue, 2)
             pn.DashStyle = System.Drawing.Drawing2D.DashStyle.DashDot
             begPoint = New Point(MouseDownX, MouseDownY)
 
-            highX = Base.zlb(highX, 1)
+            highX = Base.Maximum(highX, 1)
             If highX > DataPicture_Width - marginX Then highX = DataPicture_Width - marginX
-            highY = Base.zlb(highY, 1)
+            highY = Base.Maximum(highY, 1)
             If highY > DataPicture_Height - marginY Then highY = DataPicture_Height - marginY
             endPoint = New Point(highX, highY)
             ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -2676,10 +2676,10 @@ Public Class PhaseWindowForm
 
             Dim sz As SizeF = ChartAreaGraphics.MeasureString(LabelText, LabelFont)
 
-            Dim labxx As Integer = highX + Base.zqc(7)
-            Dim labyy As Integer = highY + Base.zqd(7)
-            labxx = Base.zlb(labxx, 1)
-            labyy = Base.zlb(labyy, 1)
+            Dim labxx As Integer = highX + Base.ScaleX(7)
+            Dim labyy As Integer = highY + Base.ScaleY(7)
+            labxx = Base.Maximum(labxx, 1)
+            labyy = Base.Maximum(labyy, 1)
 
             ' A label that would cross the plot's right or bottom margin is flipped to the other
             ' side of the pointer.
@@ -2709,8 +2709,8 @@ Public Class PhaseWindowForm
             RefreshPhaseWindowForm()
             ' The release point is capped at the plot's right and bottom edges before conversion
             ' to axis values.
-            Dim EndX As Integer = Base.zla(mouseX, DataPicture_Width - MouseLabelRightMargin)
-            Dim EndY As Integer = Base.zla(mouseY, DataPicture_Height - MouseLabelRightMargin)
+            Dim EndX As Integer = Base.Minimum(mouseX, DataPicture_Width - MouseLabelRightMargin)
+            Dim EndY As Integer = Base.Minimum(mouseY, DataPicture_Height - MouseLabelRightMargin)
             Dim XStart As Double = XAxisPlotValue(MouseDownX)
             Dim XEnd As Double = XAxisPlotValue(EndX)
             Dim YStart As Double = YAxisPlotValue(MouseDownY)
@@ -2814,7 +2814,7 @@ Public Class PhaseWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -2889,7 +2889,7 @@ Public Class PhaseWindowForm
             End If
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 
@@ -2918,7 +2918,7 @@ Public Class PhaseWindowForm
                 DisplayMouseLabel(eventSender, eventArgs)
             End If
         Catch ex As Exception
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -2972,7 +2972,7 @@ Public Class PhaseWindowForm
                 AddRightMarginArea()
 
             Catch ex As Exception
-                Base.zqv(ex, True)
+                Base.LogException(ex, True)
             End Try
 
         Catch ex As Exception
@@ -3081,9 +3081,9 @@ Public Class PhaseWindowForm
 
     Private Function DisplayPointTextInMouseLabel(ByVal X_perc As Double, ByVal Y_perc As Double) As String
         Dim phase_digits As Integer = Belreno.PM.MainLevel.PhaseSignificantDigits
-        Dim phase_str As String = Base.zjm(Math.Round(X_perc, phase_digits), phase_digits)
+        Dim phase_str As String = Base.FormatDecimals(Math.Round(X_perc, phase_digits), phase_digits)
         Dim bright_digits As Integer = Belreno.PM.MainLevel.BrightnessSignificantDigits
-        Dim bright_str As String = Base.zjm(Math.Round(Y_perc, bright_digits), bright_digits)
+        Dim bright_str As String = Base.FormatDecimals(Math.Round(Y_perc, bright_digits), bright_digits)
         Return "[" & phase_str & d.xpj & bright_str & "]"
     End Function
 
@@ -3167,7 +3167,7 @@ Public Class PhaseWindowForm
             Catch ex As Exception
             End Try
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
 #End Region

@@ -35,7 +35,7 @@ Public Class PreWhiteningForm
 
             Me.Dispose()
 
-            Base.zje()
+            Base.ReleaseMemory()
 
         Catch ex As Exception
 
@@ -100,7 +100,7 @@ Public Class PreWhiteningForm
 
         Catch ex As Exception
 
-            Base.zqv(ex, False)
+            Base.LogException(ex, False)
             isInitializing = False
         End Try
 
@@ -113,7 +113,7 @@ Public Class PreWhiteningForm
             ' Empty fields leave the dialog open and change nothing.
             If Start_TB.Text.Length = 0 Or End_TB.Text.Length = 0 Or Resolution_TB.Text.Length = 0 Then Exit Sub
             If WhiteningFreq_TB.Text.Length = 0 Then Exit Sub
-            Base.zqx(True)
+            Base.set_wait_cursor(True)
             whiteningFrequency = CDbl(WhiteningFreq_TB.Text)
             rangeStart = CDbl(Start_TB.Text)
             rangeEnd = CDbl(End_TB.Text)
@@ -148,7 +148,7 @@ Public Class PreWhiteningForm
             End If
             ' Paired with Base.zqx(True) above. The Catch block repeats this call, so an exception
             ' does not leave it set.
-            Base.zqx(False)
+            Base.set_wait_cursor(False)
 
             parentPerWin.PeriodStartValue = oldStartValue
             parentPerWin.PeriodEndValue = oldEndValue
@@ -158,8 +158,8 @@ Public Class PreWhiteningForm
 
         Catch ex As Exception
 
-            Base.zqv(ex, False)
-            Base.zqx(False)
+            Base.LogException(ex, False)
+            Base.set_wait_cursor(False)
 
         End Try
     End Sub

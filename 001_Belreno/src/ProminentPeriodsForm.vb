@@ -29,7 +29,7 @@ Public Class ProminentPeriodsForm
             ' Tells the parent window that this list is gone.
             ParentPerWinForm.ProminentPeriodsFormVisible = False
             Me.Dispose()
-            FreeMemory()
+            ReleaseMemory()
         Catch ex As Exception
         End Try
     End Sub
@@ -138,7 +138,7 @@ Public Class ProminentPeriodsForm
             Me.DGV.Height = Me.Height - SystemInformation.BorderSize.Height -
                 SystemInformation.FrameBorderSize.Height -
                 SystemInformation.CaptionHeight + Y(6)
-            PlaceWindow(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)  'locate pk form to top right of perwin form
+            SetWindowPlacement(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)  'locate pk form to top right of perwin form
             ' Lets the form paint before the rows are filled.
             Application.DoEvents()
             aInit = True
@@ -156,7 +156,7 @@ Public Class ProminentPeriodsForm
     Sub ProminentPeriods_FillTable(Optional SkipHideDrawFreqIndicator As Boolean = False)
         Try
             Me.Show()
-            BusyBox(True)
+            set_wait_cursor(True)
             Dim currCell As DataGridViewCell
             ' PeakMatrix is read from index 1 up to NumberOfSignificantPeriods.
             For i = 1 To ParentPerWin.NumberOfSignificantPeriods
@@ -167,7 +167,7 @@ Public Class ProminentPeriodsForm
             ' first row.
             currCell = DGV.Rows(CurrSelRowId).Cells(0)
             DGV.CurrentCell = currCell
-            BusyBox(False)
+            set_wait_cursor(False)
         Catch ex As Exception
         End Try
     End Sub
@@ -184,14 +184,14 @@ Public Class ProminentPeriodsForm
             Dim aThetaSignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.ThetaSignificantDigits
             If ParentPerWin.BaseIsDays Then
                 ' Days: Freq 0.5 shows period 1/0.5 = 2.
-                DGV.Rows(rCount).Cells(0).Value = JDE(Math.Round(kth.Freq, aFrequencySignificantDigits), aFrequencySignificantDigits)
-                DGV.Rows(rCount).Cells(1).Value = JDE(Math.Round(1 / kth.Freq, aTimeSignificantDigits), aTimeSignificantDigits)
+                DGV.Rows(rCount).Cells(0).Value = FormatDecimals(Math.Round(kth.Freq, aFrequencySignificantDigits), aFrequencySignificantDigits)
+                DGV.Rows(rCount).Cells(1).Value = FormatDecimals(Math.Round(1 / kth.Freq, aTimeSignificantDigits), aTimeSignificantDigits)
             Else
                 ' Hours: Freq 2 shows 2/24 = 0.0833 and period 24/2 = 12.
-                DGV.Rows(rCount).Cells(0).Value = JDE(Math.Round(kth.Freq / 24, aFrequencySignificantDigits), aFrequencySignificantDigits)
-                DGV.Rows(rCount).Cells(1).Value = JDE(Math.Round(1 / kth.Freq * 24, aTimeSignificantDigits), aTimeSignificantDigits)
+                DGV.Rows(rCount).Cells(0).Value = FormatDecimals(Math.Round(kth.Freq / 24, aFrequencySignificantDigits), aFrequencySignificantDigits)
+                DGV.Rows(rCount).Cells(1).Value = FormatDecimals(Math.Round(1 / kth.Freq * 24, aTimeSignificantDigits), aTimeSignificantDigits)
             End If
-            DGV.Rows(rCount).Cells(2).Value = JDE(Math.Round(kth.power, aThetaSignificantDigits), aThetaSignificantDigits)
+            DGV.Rows(rCount).Cells(2).Value = FormatDecimals(Math.Round(kth.power, aThetaSignificantDigits), aThetaSignificantDigits)
             DGV.Rows(rCount).Cells(3).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
             ' Both values are rounded to 10 places, so tiny floating-point differences still count
             ' as the same frequency.
@@ -206,7 +206,7 @@ Public Class ProminentPeriodsForm
             DGV.CurrentCell = DGV.Rows(rCount).Cells(0)
             rCount += 1
         Catch ex As Exception
-            LogError(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     '*******************************************************************************

@@ -852,9 +852,9 @@ Public Class SiLP
             If Buttons.Count < 4 Then mw = ScaleX(450)
             If Buttons.Count < 3 Then mw = ScaleX(350)
 
-            mForm.Width = CInt(MaxOf(label.Width + ScaleX(80), mw))
+            mForm.Width = CInt(Maximum(label.Width + ScaleX(80), mw))
 
-            mForm.Height = CInt(MaxOf(label.Font.Height * 2 * Mess.Count() + ScaleY(90), ScaleY(150)))
+            mForm.Height = CInt(Maximum(label.Font.Height * 2 * Mess.Count() + ScaleY(90), ScaleY(150)))
             mForm.Text = Caption
             mForm.FormBorderStyle = FormBorderStyle.FixedDialog
             mForm.StartPosition = FormStartPosition.CenterScreen
@@ -925,7 +925,7 @@ Public Class SiLP
                 mLabel.Width = textSize.Width
                 textHeihgt = textSize.Height '' Keep in mind that the labels and the corresponding fields have the same height
 
-                mLongestLabelWidth = CLng(MaxOf(mLongestLabelWidth, mLabel.Width))
+                mLongestLabelWidth = CLng(Maximum(mLongestLabelWidth, mLabel.Width))
                 mLabel.Location = New System.Drawing.Point(ScaleX(10), ScaleY(-10) + textHeihgt * 2 * (i + 1))
                 mForm.Controls.Add(mLabel)
 
@@ -940,8 +940,8 @@ Public Class SiLP
                 mForm.Controls.Add(mTextbx)
             Next
 
-            mForm.Width = CInt(MaxOf(mLongestLabelWidth + ScaleX(80), ScaleX(420)))
-            mForm.Height = CInt(MaxOf(textHeihgt * MTextb0x0.Count + ScaleY(90), ScaleY(150)))
+            mForm.Width = CInt(Maximum(mLongestLabelWidth + ScaleX(80), ScaleX(420)))
+            mForm.Height = CInt(Maximum(textHeihgt * MTextb0x0.Count + ScaleY(90), ScaleY(150)))
             mForm.Text = Titl0
             'Main form
             mForm.FormBorderStyle = FormBorderStyle.FixedDialog

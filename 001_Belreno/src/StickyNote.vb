@@ -95,8 +95,8 @@ Public Class StickyNote
     Public Sub AdjustStickyControlSizes()
         Try
             'Set the RichTextBox to an appropriate height:
-            Me.Width = CInt(Base.GetLargerValue(Base.GetLowResValue(250), Me.Width))
-            Me.Height = CInt(Base.GetLargerValue(Base.GetLowResHeightValue(80), Me.Height))
+            Me.Width = CInt(Base.Maximum(Base.ScaleX(250), Me.Width))
+            Me.Height = CInt(Base.Maximum(Base.ScaleY(80), Me.Height))
 
             Me.SN_Pnl.Width = Me.Width
             Me.SN_RichTB.Width = Me.Width
@@ -106,9 +106,9 @@ Public Class StickyNote
             ' Icons are laid out right to left: trash 20 from the right edge, then settings and
             ' minimize 5 apart. Example: Width 543, 18-wide icons and offsets of 20 and 5 give
             ' Lefts of 505, 482 and 459.
-            Me.SN_Trash_PB.Left = Me.Width - Me.SN_Trash_PB.Width - Base.GetLowResValue(20)
-            Me.SN_Settings_PB.Left = Me.SN_Trash_PB.Left - Me.SN_Settings_PB.Width - Base.GetLowResValue(5)
-            Me.SN_Minimize_PB.Left = Me.SN_Settings_PB.Left - Me.SN_Minimize_PB.Width - Base.GetLowResValue(5)
+            Me.SN_Trash_PB.Left = Me.Width - Me.SN_Trash_PB.Width - Base.ScaleX(20)
+            Me.SN_Settings_PB.Left = Me.SN_Trash_PB.Left - Me.SN_Settings_PB.Width - Base.ScaleX(5)
+            Me.SN_Minimize_PB.Left = Me.SN_Settings_PB.Left - Me.SN_Minimize_PB.Width - Base.ScaleX(5)
 
             ' The title has to be cut again because the width changed.
             Me.SetTitleLblText()
@@ -170,18 +170,18 @@ Public Class StickyNote
         Select Case mParentWinFormTypeID
             Case WindowTypeID.Obs
                 ' Every showing gets a fresh key and replaces whatever key the parent held.
-                Me.ParentObsWinForm.StickyNoteKey = Base.GetNewStickyNoteKey()
+                Me.ParentObsWinForm.StickyNoteKey = Base.GenerateRandomAlphanumericString()
                 ' The text is copied in from the parent. Edits stay in this form until
                 ' SaveStickyNote copies them back.
                 Base.CopyRichTextBox(ParentObsWinForm.StickyNoteRichTB, SN_RichTB)
             Case WindowTypeID.Per
-                Me.ParentPerWinForm.StickyNoteKey = Base.GetNewStickyNoteKey()
+                Me.ParentPerWinForm.StickyNoteKey = Base.GenerateRandomAlphanumericString()
                 Base.CopyRichTextBox(ParentPerWinForm.StickyNoteRichTB, SN_RichTB)
             Case WindowTypeID.WWZPer
-                Me.ParentWWZPerWinForm.StickyNoteKey = Base.GetNewStickyNoteKey()
+                Me.ParentWWZPerWinForm.StickyNoteKey = Base.GenerateRandomAlphanumericString()
                 Base.CopyRichTextBox(ParentWWZPerWinForm.StickyNoteRichTB, SN_RichTB)
             Case WindowTypeID.Phase
-                Me.ParentPhaseWinForm.StickyNoteKey = Base.GetNewStickyNoteKey()
+                Me.ParentPhaseWinForm.StickyNoteKey = Base.GenerateRandomAlphanumericString()
                 Base.CopyRichTextBox(ParentPhaseWinForm.StickyNoteRichTB, SN_RichTB)
         End Select
 
@@ -247,7 +247,7 @@ Public Class StickyNote
         Dim MaxNumLettersInt As Integer
 
         'Buffer left over to compensate for "DragX" label part:
-        C_TitleLblBuffer = Base.GetLowResValue(90)
+        C_TitleLblBuffer = Base.ScaleX(90)
 
         'Dynamically set the text of the window titlebar label:
         Select Case mParentWinFormTypeID
@@ -474,13 +474,13 @@ Public Class StickyNote
 
     Private Sub SN_Minimize_PB_Click(sender As Object, e As EventArgs) Handles SN_Minimize_PB.Click
         'Save if the Minimize banner is clicked:
-        Base.SetStickyNoteSaving(True)
+        Base.set_wait_cursor(True)
 
         ' Saving must happen before Close, because closing disposes the text box.
         Me.SaveStickyNote()
 
         Me.Close()
-        Base.SetStickyNoteSaving(False)
+        Base.set_wait_cursor(False)
 
     End Sub
 

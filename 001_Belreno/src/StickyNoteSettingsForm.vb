@@ -17,7 +17,7 @@ Public Class StickyNoteSettingsForm
         Try
             mParentSNForm.mStickyNoteSettingsFormVisible = False
             Me.Dispose()
-            Base.ResetSelectionMode()
+            Base.ReleaseMemory()
         Catch ex As Exception
         End Try
     End Sub
@@ -53,7 +53,7 @@ Public Class StickyNoteSettingsForm
             Color5b_PB.BackColor = Color.LightGray
 
             ' Placed next to the note before Show, so the dialog opens in its final position.
-            Call Base.WindowPlacement(mParentSNForm, Me, Base.eWindowPlacementMethod.cBottomLeftPlacement)
+            Call Base.SetWindowPlacement(mParentSNForm, Me, Base.eWindowPlacementMethod.cBottomLeftPlacement)
 
             ' Only the first colour of each pair is compared with the note. If none matches, no
             ' radio button is checked.

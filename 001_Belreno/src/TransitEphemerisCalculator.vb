@@ -43,7 +43,7 @@ Public Class TransitEphemerisCalculator
             End If
 
             MyBase.Dispose()
-            Base.UpdateWindowsMenu()
+            Base.ReleaseMemory()
 
         Catch ex As Exception
 
@@ -122,7 +122,7 @@ Public Class TransitEphemerisCalculator
                 .EditMode = DataGridViewEditMode.EditOnEnter
                 .RowHeadersVisible = False
                 .RowsDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .RowTemplate.Height = Base.ScaleToDpi(18)
+                .RowTemplate.Height = Base.ScaleY(18)
                 .SelectionMode = DataGridViewSelectionMode.CellSelect
                 .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -188,7 +188,7 @@ Public Class TransitEphemerisCalculator
 
         Catch ex As Exception
 
-            Base.ShowException(ex, False)
+            Base.LogException(ex, False)
 
         End Try
 
@@ -238,7 +238,7 @@ Public Class TransitEphemerisCalculator
                 Exit Sub
             End If
 
-            Base.SetBusyCursor(True)
+            Base.set_wait_cursor(True)
 
             DGV.Rows.Clear()
 
@@ -285,7 +285,7 @@ Public Class TransitEphemerisCalculator
             If principle > 1000 Then
                 Dim ret = MsgBox(My.Resources.str33660, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, My.Resources.str33661)
                 If ret = MsgBoxResult.No Then
-                    Base.SetBusyCursor(False)
+                    Base.set_wait_cursor(False)
                     Exit Sub
                 End If
             End If
@@ -314,12 +314,12 @@ Public Class TransitEphemerisCalculator
 
             Belreno.PM.SaveEphemSeedSettings()
 
-            Base.SetBusyCursor(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
 
-            Base.SetBusyCursor(False)
-            Base.ShowException(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
 
         End Try
 
@@ -337,7 +337,7 @@ Public Class TransitEphemerisCalculator
             ExportForm = New PerWinExportForm
             ExportForm.DoInit(Me)
             ExportForm.Show()
-            Base.PlaceForm(Me, ExportForm, Base.eWindowPlacementMethod.cBottomLeftPlacement)
+            Base.SetWindowPlacement(Me, ExportForm, Base.eWindowPlacementMethod.cBottomLeftPlacement)
 
         Catch ex As Exception
 

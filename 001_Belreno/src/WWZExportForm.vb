@@ -24,10 +24,10 @@ Public Class WWZExportForm
         ' current task are reset in one place.
         Try
             IsClosed = True
-            Base.ToggleLightCoverPanel(False)
+            Base.set_wait_cursor(False)
             ParentPerWinForm.WWZExportFormVisible = False
             Me.Dispose()
-            Base.EndCurrentTask()
+            Base.ReleaseMemory()
         Catch ex As Exception
 
         End Try
@@ -71,7 +71,7 @@ Public Class WWZExportForm
     Private Sub Export_Btn_Click(sender As Object, e As EventArgs) Handles Export_Btn.Click
 
         Try
-            Base.ToggleLightCoverPanel(True)
+            Base.set_wait_cursor(True)
             '------------------------------------- export the Full Data WWZ set into a comma delimited text file -------------------------------
             'Release 4.0.1 WWZ export split into 2 (one that has the full WWZ output and one with the MAX WWZ output)
             Dim eighththofWWZList As Integer = CInt(ParentPerWinForm.ParentPerWin.WWZStatisticList.Count / 7)
@@ -117,7 +117,7 @@ Public Class WWZExportForm
             ExportFileMax.Close()
             '------------------------------------------------------------------------------------------------------------------------------
 
-            Base.ToggleLightCoverPanel(False)
+            Base.set_wait_cursor(False)
             MsgBox("WWZ Statistics exported..", MsgBoxStyle.OkOnly)
 
             ' Closing runs FormClosing, which ends the current task.
@@ -125,8 +125,8 @@ Public Class WWZExportForm
 
         Catch ex As Exception
             ' On failure the form stays open, so another folder can be tried.
-            Base.ToggleLightCoverPanel(False)
-            Base.LogError(ex, False)
+            Base.set_wait_cursor(False)
+            Base.LogException(ex, False)
         End Try
 
     End Sub

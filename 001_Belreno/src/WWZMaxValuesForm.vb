@@ -65,13 +65,13 @@ Public Class WWZMaxValuesForm
 
             WWZMaxValuesForm_LocalCloseRequest = True
 
-            Base.SetFormSuspendUpdate(False)
+            Base.set_wait_cursor(False)
             ' Lets the parent window know this list is gone. InitWWZMaxValuesForm sets it True
             ' again.
             WWZPerWinForm.WWZMaxValuesFormVisible = False
             ' Now close and dispose the calling form, when user hit the [X]-Close-Button
             Me.Dispose()
-            Base.OnWindowClosedIdle()
+            Base.ReleaseMemory()
 
         Catch ex As Exception
             ' nothing here
@@ -296,7 +296,7 @@ Public Class WWZMaxValuesForm
             Me.Show()
             ' Updates stay suspended while rows are added. The matching False call is at the end
             ' of this method and in FormClosing.
-            Base.SetFormSuspendUpdate(True)
+            Base.set_wait_cursor(True)
 
             ' Range loop DGV
             For Each TP As PerWindow.WWZStatistic In ParentPerWin.WWZMaxStatisticList
@@ -311,7 +311,7 @@ Public Class WWZMaxValuesForm
             Dim DGVCell As DataGridViewCell = DGV.Rows(CurrentCellRow).Cells(0)
             DGV.CurrentCell = DGVCell
 
-            Base.SetFormSuspendUpdate(False)
+            Base.set_wait_cursor(False)
 
         Catch ex As Exception
 
@@ -337,18 +337,18 @@ Public Class WWZMaxValuesForm
 
             ' DGV Fill
             ' Best-fit Time
-            DGV.Rows(DGVRowCountTotal).Cells(0).Value = DSTR(Math.Round(MaximumHighBandAmp.Time, TDigits), TDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(0).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.Time, TDigits), TDigits)
             ' Best-fit Freq
-            DGV.Rows(DGVRowCountTotal).Cells(1).Value = DSTR(Math.Round(MaximumHighBandAmp.Freq, FDigits), FDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(1).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.Freq, FDigits), FDigits)
             ' Best-fit Period
-            DGV.Rows(DGVRowCountTotal).Cells(2).Value = DSTR(Math.Round(1 / MaximumHighBandAmp.Freq, k), k)
+            DGV.Rows(DGVRowCountTotal).Cells(2).Value = FormatDecimals(Math.Round(1 / MaximumHighBandAmp.Freq, k), k)
             ' Max.WWZ-Value
-            DGV.Rows(DGVRowCountTotal).Cells(3).Value = DSTR(Math.Round(MaximumHighBandAmp.WWZ, PDigits), PDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(3).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.WWZ, PDigits), PDigits)
 
             ' Amplitude, mean magnitude and degrees of freedom all use the Theta digit count.
-            DGV.Rows(DGVRowCountTotal).Cells(4).Value = DSTR(Math.Round(MaximumHighBandAmp.SemiAmpl, PDigits), PDigits)
-            DGV.Rows(DGVRowCountTotal).Cells(5).Value = DSTR(Math.Round(MaximumHighBandAmp.MeanMag, PDigits), PDigits)
-            DGV.Rows(DGVRowCountTotal).Cells(6).Value = DSTR(Math.Round(MaximumHighBandAmp.EffNbr, PDigits), PDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(4).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.SemiAmpl, PDigits), PDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(5).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.MeanMag, PDigits), PDigits)
+            DGV.Rows(DGVRowCountTotal).Cells(6).Value = FormatDecimals(Math.Round(MaximumHighBandAmp.EffNbr, PDigits), PDigits)
 
             ' show indicator ?
             DGV.Rows(DGVRowCountTotal).Cells(7).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -375,7 +375,7 @@ Public Class WWZMaxValuesForm
         Catch ex As Exception
             ' If a row fails, DGVRowCountTotal is not increased, so the next Add writes to the
             ' same row index.
-            Base.oops(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -493,7 +493,7 @@ Public Class WWZMaxValuesForm
             Dim tmpPerWinWindow As PhaseWindow
             ' add IPhaseWindow
             tmpPerWinWindow = WWZPerWinForm.ParentObsWin.PhaseWindow_Add(True)
-            tmpPerWinWindow.CreationDateJD = GetDateNowJD()
+            tmpPerWinWindow.CreationDateJD = GetJulianDateNow()
             WWZPerWinForm.WWZ_Close_AllPhaseWindows()
             ' add Phase-Windows
             WWZPerWinForm.PhaseWinForm = WWZPerWinForm.ParentObsWin.PhaseWindowForm_Add(tmpPerWinWindow, True)

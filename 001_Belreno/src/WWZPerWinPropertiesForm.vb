@@ -47,7 +47,7 @@ Public Class WWZPerWinPropertiesForm
             ' Clears the flag set in LoadProperties so the parent knows this dialog is gone.
             ParentPerWinForm.PerWinPropertiesFormVisible = False
             Dispose()
-            Base.DoEvents2()
+            Base.ReleaseMemory()
         Catch ex As Exception
         End Try
     End Sub
@@ -269,20 +269,20 @@ Public Class WWZPerWinPropertiesForm
             Dim ThetaSignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.ThetaSignificantDigits
             ' Zoom bounds are stored relative to JDMin and shown as absolute values: JDMin
             ' 2459000.5 with ZoomJDMin 0.25 shows 2459000.75. ZoomApply subtracts JDMin again.
-            XAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomJDMin + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
-            XAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomJDMax + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
+            XAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomJDMin + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
+            XAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomJDMax + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
 
             'Axe Y
             If ParentPerWinForm.YAxisLabel.Text = "Period" Then
                 Dim SignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits
-                YAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomPeriodMin, SignificantDigits), SignificantDigits)
-                YAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomPeriodMax, SignificantDigits), SignificantDigits)
+                YAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomPeriodMin, SignificantDigits), SignificantDigits)
+                YAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomPeriodMax, SignificantDigits), SignificantDigits)
             Else
                 Dim SignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits
                 ' Frequency is 1/period, so the bounds cross: periods 0.2 to 0.5 show as
                 ' frequencies 2 to 5.
-                YAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(1 / ParentPerWinForm.ZoomPeriodMax, SignificantDigits), SignificantDigits)
-                YAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(1 / ParentPerWinForm.ZoomPeriodMin, SignificantDigits), SignificantDigits)
+                YAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(1 / ParentPerWinForm.ZoomPeriodMax, SignificantDigits), SignificantDigits)
+                YAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(1 / ParentPerWinForm.ZoomPeriodMin, SignificantDigits), SignificantDigits)
             End If
         Catch ex As Exception
         End Try
@@ -298,7 +298,7 @@ Public Class WWZPerWinPropertiesForm
             ParentPerWinForm.ZoomJDMax = CDbl(XAxisScale_Max_TB.Text) - ParentPerWinForm.JDMin
             ' Lets the user type the bounds in either order.
             If ParentPerWinForm.ZoomJDMin > ParentPerWinForm.ZoomJDMax Then
-                Base.DoubleSwap(ParentPerWinForm.ZoomJDMin, ParentPerWinForm.ZoomJDMax)
+                Base.Swap(ParentPerWinForm.ZoomJDMin, ParentPerWinForm.ZoomJDMax)
             End If
 
             'Axe Y
@@ -315,7 +315,7 @@ Public Class WWZPerWinPropertiesForm
             ' The swap comes after the inversion, so it also covers frequency bounds typed in the
             ' wrong order.
             If ParentPerWinForm.ZoomPeriodMin > ParentPerWinForm.ZoomPeriodMax Then
-                Base.DoubleSwap(ParentPerWinForm.ZoomPeriodMin, ParentPerWinForm.ZoomPeriodMax)
+                Base.Swap(ParentPerWinForm.ZoomPeriodMin, ParentPerWinForm.ZoomPeriodMax)
             End If
 
         Catch ex As Exception
@@ -329,14 +329,14 @@ Public Class WWZPerWinPropertiesForm
         ' Text that is not numeric, including the blank the hint label suggests, falls back to the
         ' current bound, so that bound is kept on Apply.
         If Not IsNumeric(XAxisScale_Min_TB.Text) Then
-            XAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomJDMin + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
+            XAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomJDMin + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
         End If
     End Sub
 
     Private Sub XAxisScale_Max_TB_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles XAxisScale_Max_TB.LostFocus
         Dim TimeSignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits
         If Not IsNumeric(XAxisScale_Max_TB.Text) Then
-            XAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomJDMax + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
+            XAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomJDMax + ParentPerWinForm.JDMin, TimeSignificantDigits), TimeSignificantDigits)
         End If
     End Sub
 
@@ -345,10 +345,10 @@ Public Class WWZPerWinPropertiesForm
         If Not IsNumeric(YAxisScale_Min_TB.Text) Then
             If ParentPerWinForm.YAxisLabel.Text = "Period" Then
                 Dim TimeSignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits
-                YAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomPeriodMin, TimeSignificantDigits), TimeSignificantDigits)
+                YAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomPeriodMin, TimeSignificantDigits), TimeSignificantDigits)
             Else
                 Dim FrequencySignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits
-                YAxisScale_Min_TB.Text = Base.NumDisp(Math.Round(1 / ParentPerWinForm.ZoomPeriodMax, FrequencySignificantDigits), FrequencySignificantDigits)
+                YAxisScale_Min_TB.Text = Base.FormatDecimals(Math.Round(1 / ParentPerWinForm.ZoomPeriodMax, FrequencySignificantDigits), FrequencySignificantDigits)
             End If
         End If
     End Sub
@@ -357,10 +357,10 @@ Public Class WWZPerWinPropertiesForm
         If Not IsNumeric(YAxisScale_Max_TB.Text) Then
             If ParentPerWinForm.YAxisLabel.Text = "Period" Then
                 Dim TimeSignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits
-                YAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(ParentPerWinForm.ZoomPeriodMax, TimeSignificantDigits), TimeSignificantDigits)
+                YAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(ParentPerWinForm.ZoomPeriodMax, TimeSignificantDigits), TimeSignificantDigits)
             Else
                 Dim FrequencySignificantDigits As Integer = My.Forms.Belreno.PM.MainLevel.FrequencySignificantDigits
-                YAxisScale_Max_TB.Text = Base.NumDisp(Math.Round(1 / ParentPerWinForm.ZoomPeriodMin, FrequencySignificantDigits), FrequencySignificantDigits)
+                YAxisScale_Max_TB.Text = Base.FormatDecimals(Math.Round(1 / ParentPerWinForm.ZoomPeriodMin, FrequencySignificantDigits), FrequencySignificantDigits)
             End If
         End If
     End Sub
@@ -394,9 +394,9 @@ Public Class WWZPerWinPropertiesForm
             ' one.
             GraphFrequencyIndicatorColorComboBox = New ColorComboBox(My.Forms.Belreno.CM.GetColors("_publicColors"))
             AddHandler GraphFrequencyIndicatorColorComboBox.DropDownClosed, AddressOf GraphFrequencyIndicatorClosed
-            GraphFrequencyIndicatorColorComboBox.Size = New Size(Base.dxs(90), Base.dys(21))
-            GraphFrequencyIndicatorColorComboBox.Left = Frequency_Size_UD.Left + Base.dxs(3)
-            GraphFrequencyIndicatorColorComboBox.Top = Color_Lbl.Top - Base.dys(3)
+            GraphFrequencyIndicatorColorComboBox.Size = New Size(Base.ScaleX(90), Base.ScaleY(21))
+            GraphFrequencyIndicatorColorComboBox.Left = Frequency_Size_UD.Left + Base.ScaleX(3)
+            GraphFrequencyIndicatorColorComboBox.Top = Color_Lbl.Top - Base.ScaleY(3)
             Frequency_GB.Controls.Add(GraphFrequencyIndicatorColorComboBox)
 
             ' Five line style entries, 0 to 4. The style index is converted in
@@ -406,7 +406,7 @@ Public Class WWZPerWinPropertiesForm
             Next
 
             GraphFrequencyIndicatorStyleComboBox.Left = Frequency_Size_UD.Left
-            GraphFrequencyIndicatorStyleComboBox.Top = Style_Lbl.Top - Base.dys(3)
+            GraphFrequencyIndicatorStyleComboBox.Top = Style_Lbl.Top - Base.ScaleY(3)
             GraphFrequencyIndicatorStyleComboBox.Size = GraphFrequencyIndicatorColorComboBox.Size
             AddHandler GraphFrequencyIndicatorStyleComboBox.DropDownClosed, AddressOf GraphFrequencyIndicatorStyleComboBoxClosed
             Frequency_GB.Controls.Add(GraphFrequencyIndicatorStyleComboBox)

@@ -18,7 +18,7 @@ Public Class XmReader
             XMLFile = TheFile
 
         Catch ex As Exception
-            Base.zqv(ex)
+            Base.LogException(ex)
         End Try
     End Sub
 
@@ -29,7 +29,7 @@ Public Class XmReader
             pStream = Nothing
 
         Catch ex As Exception
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
     End Sub
     ''' <summary>
@@ -59,13 +59,13 @@ Public Class XmReader
 
         Catch ex As Exception
             ahat()
-            Base.zqv(ex, True)
+            Base.LogException(ex, True)
         End Try
 
     End Sub
 
     Public Sub ahav(Optional ElementName As String = "")
-        If Base.zqw(pStream) = True Then
+        If Base.IsValidKey(pStream) = True Then
             pStream.Close()
             pStream.Dispose()
             pStream = Nothing
@@ -103,7 +103,7 @@ Public Class XmReader
 
         Catch ex As Exception
             pStream.Close()
-            Base.zqv(ex)
+            Base.LogException(ex)
             Return 1
         End Try
     End Function

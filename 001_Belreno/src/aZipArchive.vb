@@ -42,7 +42,7 @@ Public Class aZipArchive
 
             End Using
         Catch ex As Exception
-            ErrMess(ex, False)
+            LogException(ex, False)
         End Try
 
     End Sub

@@ -48,12 +48,12 @@ Public Module cComplex
     Public Function ComplexSquareRoot(ByRef n1 As pComplex) As pComplex
         ' The imaginary part is sqrt((|z|-Re)/2), and the real part follows from Re = a²-b².
         ' Example: 3+4i gives imaginary 1 and real sqrt(3+1)=2, so 2+i.
-        ComplexSquareRoot.Imag = SafeSqrt(-0.5 * n1.Real + 0.5 * SafeSqrt(Math.Pow(n1.Imag, 2) + Math.Pow(n1.Real, 2)))
-        ComplexSquareRoot.Real = SafeSqrt(n1.Real + Math.Pow(ComplexSquareRoot.Imag, 2))
+        ComplexSquareRoot.Imag = SquareRoot(-0.5 * n1.Real + 0.5 * SquareRoot(Math.Pow(n1.Imag, 2) + Math.Pow(n1.Real, 2)))
+        ComplexSquareRoot.Real = SquareRoot(n1.Real + Math.Pow(ComplexSquareRoot.Imag, 2))
     End Function
 
     Public Function GetPowerSpectrum(ByRef n1 As pComplex) As Double
         ' Returns the modulus |z|, not its square.
-        GetPowerSpectrum = SafeSqrt(n1.Real * n1.Real + n1.Imag * n1.Imag)
+        GetPowerSpectrum = SquareRoot(n1.Real * n1.Real + n1.Imag * n1.Imag)
     End Function
 End Module

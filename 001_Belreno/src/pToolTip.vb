@@ -44,7 +44,7 @@ Public Class pToolTip
             Me.Show()
             aInit = True
             ' Keeps the remembered window above the popup.
-            If wAssigned(aRenewToolTip) Then aRenewToolTip.BringToFront()          '9-22-2023
+            If IsValidKey(aRenewToolTip) Then aRenewToolTip.BringToFront()          '9-22-2023
         End If
         ' Height leaves room for one extra line. For example, 2 lines with a 13-pixel font give 7
         ' + 13*3 = 46.
@@ -53,7 +53,7 @@ Public Class pToolTip
     Public Sub SetToolTipWinOnTop()                                     '9-22-2023
         Me.Refresh()
         Me.BringToFront()
-        If wAssigned(aRenewToolTip) Then aRenewToolTip.BringToFront()          '9-22-2023
+        If IsValidKey(aRenewToolTip) Then aRenewToolTip.BringToFront()          '9-22-2023
     End Sub
     Public Sub ClearToolTipReallocateMemory()
         ' Shrinks and parks the popup instead of closing it, so the next ShowPointInfo reuses it.

@@ -37,9 +37,9 @@ Namespace My
             ' previous setting is restored afterwards.
             My.Forms.Belreno.DebugLogger = True
             DebugLogger.Clear()
-            DebugLogger.LogAction(Base.xu("LogUnhandledException"), d.bd & source)
-            DebugLogger.LogAction(Base.xu("LogUnhandledException"), d.bf & ex.Message)
-            DebugLogger.LogAction(Base.xu("LogUnhandledException"), d.bh & ex.StackTrace)
+            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bd & source)
+            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bf & ex.Message)
+            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bh & ex.StackTrace)
             If ex.Message.Contains(d.bj) Then
                 Base.LockS()
             End If
