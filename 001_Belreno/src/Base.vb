@@ -446,9 +446,12 @@ Public Module Base
 
 #Region "Windows and drawing"
 
-    ''' <summary>Places Child over Owner: in its top-right, bottom-left or bottom-right corner, or centred.</summary>
+    ''' <summary>
+    ''' Places Child over Owner: in its top-right, bottom-left or bottom-right corner, or centred.
+    ''' MDI children are placed in their MDI client's coordinates, other forms in screen coordinates.
+    ''' </summary>
     Public Sub SetWindowPlacement(Owner As Form, Child As Form, Method As eWindowPlacementMethod)
-        Dim r As Rectangle = Owner.Bounds
+        Dim r As Rectangle = If(Owner.IsMdiChild AndAlso Owner.Parent IsNot Nothing, Owner.Parent.RectangleToScreen(Owner.Bounds), Owner.Bounds)
         Dim p As Point
         Select Case Method
             Case eWindowPlacementMethod.cTopRightPlacement : p = New Point(r.Right - Child.Width, r.Top)
@@ -456,6 +459,10 @@ Public Module Base
             Case eWindowPlacementMethod.cBottomRightPlacement : p = New Point(r.Right - Child.Width, r.Bottom - Child.Height)
             Case Else : p = New Point(r.Left + (r.Width - Child.Width) \ 2, r.Top + (r.Height - Child.Height) \ 2)
         End Select
+        If Child.MdiParent IsNot Nothing Then
+            Dim Client As MdiClient = Child.MdiParent.Controls.OfType(Of MdiClient).FirstOrDefault
+            If Client IsNot Nothing Then p = Client.PointToClient(p)
+        End If
         Child.StartPosition = FormStartPosition.Manual
         Child.Location = New Point(Math.Max(0, p.X), Math.Max(0, p.Y))
     End Sub
