@@ -43,7 +43,7 @@ Public Class AddObsSetForm
     Public ObservedStar As String = ""    'Observerd star, needed to set "variable star"-property
 
     Private Sub AddObsSetForm_Loading(sender As Object, e As EventArgs) Handles MyBase.Load
-        DebugLogger.WriteToLog(FormatMethodName("Form_Loading"), "")
+        DebugLogger.DebugLog(FormatMethodName("Form_Loading"), "")
 
         Me.StartPosition = FormStartPosition.Manual
         Dim FormPoint As New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
@@ -81,7 +81,7 @@ Public Class AddObsSetForm
     ''' </summary>
     Public Sub Initialize(cParentObsWinForm As ObsWindowForm)
         Try
-            DebugLogger.WriteToLog(FormatMethodName("Initialize"), "")
+            DebugLogger.DebugLog(FormatMethodName("Initialize"), "")
 
             ' The split button is placed relative to PasteDataBtn, DLU2PixY(34) above it, so it
             ' needs the designer layout to be in place first.
@@ -105,7 +105,7 @@ Public Class AddObsSetForm
             'column attributes of data
             Call SetListViewColumnHeaders()
 
-            DebugLogger.WriteToLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingStart)
+            DebugLogger.DebugLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingStart)
 
 
             'color personalization
@@ -224,7 +224,7 @@ Public Class AddObsSetForm
             ' so later edits are not saved to Belreno.PM.
             MagOffsetModifier_SuspendEventHandling = False     'End setting values; Activate EventHandling
 
-            DebugLogger.WriteToLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingEnd)
+            DebugLogger.DebugLog(FormatMethodName("Initialize"), cCaptions.AddObsSetForm_VerboseLoggingEnd)
         Catch ex As Exception
         End Try
     End Sub
@@ -235,7 +235,7 @@ Public Class AddObsSetForm
             Dim ColCount As Int16
             Dim LenTwoDecimal As Double      'used as index everytime a column width is re-calculated
 
-            DebugLogger.WriteToLog(FormatMethodName("SetListViewColumnHeaders"), "")
+            DebugLogger.DebugLog(FormatMethodName("SetListViewColumnHeaders"), "")
             ListView1.Columns.Clear()
 
             For ColCount = 0 To Belreno.PM.AddObsSet.NbrColumns - 1
@@ -264,7 +264,7 @@ Public Class AddObsSetForm
     'Format: None from: xxxxx. Nr columns: xx 
     Private Function BuildFormatFormLabel() As String
         Try
-            DebugLogger.WriteToLog(FormatMethodName("BuildFormatFormLabel"), "")
+            DebugLogger.DebugLog(FormatMethodName("BuildFormatFormLabel"), "")
             Dim FormatFormLabel As String = ""
 
             ' A clipboard source takes precedence over whatever file format is selected.
@@ -322,7 +322,7 @@ Public Class AddObsSetForm
 
     Private Function BuildColumnAttributesLabel() As String
         Try
-            DebugLogger.WriteToLog(FormatMethodName("BuildColumnAttributesLabel"), "")
+            DebugLogger.DebugLog(FormatMethodName("BuildColumnAttributesLabel"), "")
             Dim AttributesLabelText As String = ""
 
             If Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile AndAlso
@@ -361,7 +361,7 @@ Public Class AddObsSetForm
 
     Private Function BuildPasteDataBtnText() As String
         Try
-            DebugLogger.WriteToLog(FormatMethodName("BuildPasteDataBtnText"), "")
+            DebugLogger.DebugLog(FormatMethodName("BuildPasteDataBtnText"), "")
             Dim PasteBtnLabel As String = ""
 
             If Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cClipboard Then
@@ -458,7 +458,7 @@ Public Class AddObsSetForm
 
     Private Sub BuildModifyFormatButton()
         Try
-            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), "")
+            DebugLogger.DebugLog(FormatMethodName("BuildModifyFormatButton"), "")
 
             Dim SplitButtonMenu_Main As New ContextMenuStrip
 
@@ -536,11 +536,11 @@ Public Class AddObsSetForm
             PasteDataBtnImportDataFrom.Text = cCaptions.AddObsSetForm_FormatData_MenuItem_ImportDataButtonText
             PasteDataBtnImportDataFrom.ContextMenuStrip = SplitButtonMenu_Main
 
-            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingAssignMethod)
+            DebugLogger.DebugLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingAssignMethod)
 
             ImportData_GB.Controls.Add(PasteDataBtnImportDataFrom)
 
-            DebugLogger.WriteToLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingPresentElements)
+            DebugLogger.DebugLog(FormatMethodName("BuildModifyFormatButton"), cCaptions.AddObsSetForm_VerboseLoggingPresentElements)
 
             PasteDataBtnImportDataFrom.Show()
             PasteDataBtnImportDataFrom.BringToFront()
@@ -1499,7 +1499,7 @@ Public Class AddObsSetForm
     ''' description, main panel, offsets, buttons, then form height.
     ''' </summary>
     Private Sub CollapseZones_Redraw()
-        DebugLogger.WriteToLog(FormatMethodName("CollapseZones_Redraw"), "")
+        DebugLogger.DebugLog(FormatMethodName("CollapseZones_Redraw"), "")
         If Belreno.PM.AddObsSet.CollapseZone1_Visible Then
             Collapse_Btn1.Image = CollapseUpImage
             Description_GB.Visible = True

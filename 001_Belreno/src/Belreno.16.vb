@@ -656,13 +656,13 @@ Partial Public Class Belreno
         Try
             SetIsBusyFlag(True)   'Isbusyflag
             Dim zip As New aZipArchive
-            zip.OpenForDiskAccess(BelrenoLayoutFileName)
-            LayoutFileWriter.OpenForDiskAccess(GetLayoutFileFromZipFile(BelrenoLayoutFileName))
-            LayoutFileWriter.StartDocument()
+            zip.CreateZipArchive(BelrenoLayoutFileName)
+            LayoutFileWriter.SetAFile(GetLayoutFileFromZipFile(BelrenoLayoutFileName))
+            LayoutFileWriter.OpenXmFile()
             SaveLayoutFile()
-            LayoutFileWriter.EndDocument()
+            LayoutFileWriter.CloseXmlFile()
             SetIsBusyFlag(True)
-            zip.AddFileToArchive(GetLayoutFileFromZipFile(BelrenoLayoutFileName))
+            zip.AddFileToZipArchive(GetLayoutFileFromZipFile(BelrenoLayoutFileName))
             DeleteLayoutFile(BelrenoLayoutFileName)
             ' The window title shows the path only after the save sequence has finished.
             DisplayLayoutFileLatestSavedDate(BelrenoLayoutFileName)
@@ -678,16 +678,16 @@ Partial Public Class Belreno
             ' The file's minimum-version attribute is set to the version that wrote it. Windows
             ' are numbered from 1 in ObsWins order, and this numbering is what each window is
             ' saved under.
-            LayoutFileWriter.StartElement(cCurrentFileVersion)
-            LayoutFileWriter.WriteAttribute(cAllowedMinBelrenoVersion, BelrenoProductVersion)
-            LayoutFileWriter.WriteAttribute(cNumObsWins, ObsWins.Count)
+            LayoutFileWriter.WriteStartNode(cCurrentFileVersion)
+            LayoutFileWriter.WriteXmValue(cAllowedMinBelrenoVersion, BelrenoProductVersion)
+            LayoutFileWriter.WriteXmValue(cNumObsWins, ObsWins.Count)
             Dim ObsWinNumber As Int16 = 1
             For Each CurrObsWin As ObsWindow In ObsWins
                 SetIsBusyFlag(True)
                 CurrObsWin.SaveObsWin(ObsWinNumber)
                 ObsWinNumber += 1
             Next 'CurrObsWin
-            LayoutFileWriter.EndHeader()
+            LayoutFileWriter.WriteEndNode()
         Catch ex As Exception
             SetIsBusyFlag(False)
             LogException(ex, False)

@@ -130,15 +130,15 @@ Partial Public Class Belreno
 
     Private Sub ReadBelreno3File(FileName As String)
         Try
-            LayoutFileReader.ahas(FileName)
-            LayoutFileReader.ahau(d.nik)
+            LayoutFileReader.OpenXmlFile(FileName)
+            LayoutFileReader.MoveToSection(gNodeRoot)
 
             ' This replaces the culture of the whole thread and nothing here restores it. Every
             ' later CShort and CDbl on this thread, including the version check below, parses with
             ' it.
             Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(d.nim)
             ReadObsWindows()
-            LayoutFileReader.ahat()
+            LayoutFileReader.CloseXmlFile()
 
         Catch ex As Exception
 
@@ -148,18 +148,18 @@ Partial Public Class Belreno
     Private Sub ReadObsWindows()
         Try
             set_wait_cursor(True)
-            LayoutFileReader.ahau(d.nio)
-            BelrenoFile_CreatedWithVersion = LayoutFileReader.ahax(d.niq)
+            LayoutFileReader.MoveToSection(d.nio)
+            BelrenoFile_CreatedWithVersion = LayoutFileReader.ReadProperty(d.niq)
 
             Dim ObsWin As ObsWindow
             ' The count is parsed as a Short before being widened. A value above 32767 throws and
             ' ends the loading, and a value of 0 creates no windows.
-            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ahax(d.nis))
+            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ReadProperty(d.nis))
             ' Window sections are numbered from 1, and their names are the prefix followed by this
             ' index.
             For ObsNbr As Integer = 1 To NbrObsWindows
                 set_wait_cursor(True)
-                LayoutFileReader.ahau(d.niu & CStr(ObsNbr))
+                LayoutFileReader.MoveToSection(d.niu & CStr(ObsNbr))
                 ObsWin = zai(True, False)
                 set_wait_cursor(True)
                 ObsWin.agbq()

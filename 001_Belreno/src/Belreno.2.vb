@@ -120,8 +120,8 @@ Partial Public Class Belreno
         ' Debug logging is switched on only by the presence of the debug file, and this check has
         ' to run before InitDebugLogger.
         CheckIfDebugLoggerIsDeclared()
-        Global.Belreno.DebugLogger.InitDebugLogger()
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "Belreno loading...")
+        Global.Belreno.DebugLogger.ActivateDebugLogger()
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "Belreno loading...")
 
 
         ' Ensure Documents Belreno Folder is created
@@ -141,7 +141,7 @@ Partial Public Class Belreno
             BelrenoSettingsFile = DocumentsFolder & pvxSettingsFile
         End If
         PM.BelrenoSettingsFile = BelrenoSettingsFile
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
 
         PM.ReadBelrenoSettings()
         Sleep(180)
@@ -190,7 +190,7 @@ Partial Public Class Belreno
         InitData()
         CheckForRequests()
 
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "Belreno correctly loaded")
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "Belreno correctly loaded")
     End Sub
 
     Private Sub CheckIfDebugLoggerIsDeclared()
@@ -209,7 +209,7 @@ Partial Public Class Belreno
     Private Sub ShowAutoUpdaterInfo()
         Try
 
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ShowUpdaterInfo"), String.Empty)
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ShowUpdaterInfo"), String.Empty)
             If LE Then Exit Sub
 
             Dim oldCI As CultureInfo = Thread.CurrentThread.CurrentCulture
@@ -254,12 +254,12 @@ Partial Public Class Belreno
     Private Sub ParseCommandLineArgs()
         Try
             For Each Arg As String In My.Application.CommandLineArgs
-                Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ParseCommandLineArgs"), pvxCommandLine + Arg)
+                Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxCommandLine + Arg)
                 ' Option Compare Text makes this comparison case-insensitive.
                 If Arg = pvxDebugCommandLineArg Then
                     DebugLogger = True
-                    Global.Belreno.DebugLogger.InitDebugLogger()
-                    Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ParseCommandLineArgs"), pvxDebugIsOn)
+                    Global.Belreno.DebugLogger.ActivateDebugLogger()
+                    Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxDebugIsOn)
                 Else
                     OpenBelrenoLayoutFile(Arg, CommandList.LoadFileFromCommandLine)
 
@@ -278,7 +278,7 @@ Partial Public Class Belreno
 
     Private Sub InitMRUManager()
         Try
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("InitMRUManager"), String.Empty)
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("InitMRUManager"), String.Empty)
             MRUFileList = New howto_mru_list.MruList(cMruListName, MRUFileListToolStripMenuItem, 8)
             AddHandler MRUFileList.FileSelected, AddressOf MruList_FileSelected
         Catch ex As Exception
@@ -587,7 +587,7 @@ Partial Public Class Belreno
                 SortByToolStripMenuItem.Enabled = Not IsXLSLCActive
             End With
         Catch ex As Exception
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("UpdateMainMenuItemsAndMainToolStripItemsVisibility"), ex.ToString())
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("UpdateMainMenuItemsAndMainToolStripItemsVisibility"), ex.ToString())
             LogException(ex, False)
         End Try
     End Sub

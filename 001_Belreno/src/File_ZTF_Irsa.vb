@@ -120,11 +120,11 @@ Private isDownloadCompleted As Boolean = False
                 Dim tObsCode As String
                 Dim tJD, tmag, tdMag As Double
 
-                .ahas(ZTFxmlFile)        'instantiate class object
-                .ahau(d.enq)      'goto profiles element
+                .OpenXmlFile(ZTFxmlFile)        'instantiate class object
+                .MoveToSection(d.enq)      'goto profiles element
 
                 'Download attribute values until end of columns      
-                .ahau(d.ens)
+                .MoveToSection(d.ens)
 
                 Do While .ahaz
                     If Not NextDataAvailable Then Exit Do
@@ -180,7 +180,7 @@ Private isDownloadCompleted As Boolean = False
                     End If
 
                 Loop
-                .ahat()        'close reader
+                .CloseXmlFile()        'close reader
             End With
 
         Catch ex As Exception

@@ -209,11 +209,11 @@ Public Class GlobalSettingsForm
             Update_Lbl.Visible = True
             Belreno.AttachLogo()
             ' The label is attached so the server can show progress in it during the send.
-            Belreno.EmailServer.AttachLabel(Update_Lbl)
+            Belreno.EmailServer.Connect(Update_Lbl)
             ' The test message goes to the user name as the recipient address, using the stored
             ' settings and not the unsaved box text.
-            Belreno.EmailServer.SendEmailViaGoogle(Belreno.PM.MainLevel.EmailUserName, "Belreno test message", "Belreno test message", "", ErrorMessage)
-            Belreno.EmailServer.DetachLabel()
+            Belreno.EmailServer.SendEmail(Belreno.PM.MainLevel.EmailUserName, "Belreno test message", "Belreno test message", "", ErrorMessage)
+            Belreno.EmailServer.DisConnect()
             Update_Lbl.Text = ""
             Update_Lbl.Visible = False
             ' Success is recognised only by this exact message, compared case-insensitively. Any

@@ -15,104 +15,104 @@ Partial Public Class ObsWindow
         LoadLayoutOngoing = True
         ' This is read first because the window key is the suffix of the ObsSet, PolyFit and
         ' extremum section names read at the end.
-        Dim RefObsWindowKey As Integer = CType(Belreno.LayoutFileReader.ReadValue(d.opb), Integer)
-        CreationDateJD = CType(Belreno.LayoutFileReader.ReadValue(d.opd), Double)
+        Dim RefObsWindowKey As Integer = CType(Belreno.LayoutFileReader.ReadProperty(d.opb), Integer)
+        CreationDateJD = CType(Belreno.LayoutFileReader.ReadProperty(d.opd), Double)
         ' A zero date is taken as absent and replaced with a fresh one.
         If CreationDateJD = 0 Then CreationDateJD = GetJulianDateNow()
-        ParentObsWinCreationDateJD = CType(Belreno.LayoutFileReader.ReadValue(d.opf), Double)
+        ParentObsWinCreationDateJD = CType(Belreno.LayoutFileReader.ReadProperty(d.opf), Double)
 
-        ResidualsPolynomialDegree = CType(Belreno.LayoutFileReader.ReadValue(d.oph), Integer)
-        ObsWinForm.Top = LimitNumber(0, CType(Belreno.LayoutFileReader.ReadValue(d.opj), Integer))
-        ObsWinForm.ObsWinFormLeft = LimitNumber(0, CType(Belreno.LayoutFileReader.ReadValue(d.opl), Integer))
-        Dim MaxWidth_ = CType(Belreno.LayoutFileReader.ReadValue(d.opn), Integer)
-        Dim MaxHeight_ = CType(Belreno.LayoutFileReader.ReadValue(d.opp), Integer)
+        ResidualsPolynomialDegree = CType(Belreno.LayoutFileReader.ReadProperty(d.oph), Integer)
+        ObsWinForm.Top = LimitNumber(0, CType(Belreno.LayoutFileReader.ReadProperty(d.opj), Integer))
+        ObsWinForm.ObsWinFormLeft = LimitNumber(0, CType(Belreno.LayoutFileReader.ReadProperty(d.opl), Integer))
+        Dim MaxWidth_ = CType(Belreno.LayoutFileReader.ReadProperty(d.opn), Integer)
+        Dim MaxHeight_ = CType(Belreno.LayoutFileReader.ReadProperty(d.opp), Integer)
         ObsWinForm.Size = New Size(LimitFormWidth(MaxWidth_), LimitFormHeight(MaxHeight_))
         ' The flag is lowered just for this redraw, which uses the size set above, and raised
         ' again before the remaining values are read.
         LoadLayoutOngoing = False
         ObsWinForm.ReDrawAllGraphics(ObsWinForm.ObsWinFormLeft)
         LoadLayoutOngoing = True
-        ObsWinForm.WindowState = CType(Belreno.LayoutFileReader.ReadValue(d.opr), FormWindowState)
-        ObsWinForm.BackColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.opt))
+        ObsWinForm.WindowState = CType(Belreno.LayoutFileReader.ReadProperty(d.opr), FormWindowState)
+        ObsWinForm.BackColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.opt))
         ObsWinForm.Chart1.BackColor = ObsWinForm.BackColor
-        ObsWinForm.TitleLabel.Text = CType(Belreno.LayoutFileReader.ReadValue(d.opv), String)
-        ObsWinForm.TitleLabel.Visible = CType(Belreno.LayoutFileReader.ReadValue(d.opx), Boolean)
-        ObsWinForm.TitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadValue(d.opz), String))
-        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.oqb))
-        ObsWinForm.XAxisTitleLabelPrefix = CType(Belreno.LayoutFileReader.ReadValue(d.oqd), String)
-        ObsWinForm.XAxisTitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadValue(d.oqf), String))
-        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.oqh))
-        ObsWinForm.YAxisTitleLabelPrefix = CType(Belreno.LayoutFileReader.ReadValue(d.oqj), String)
-        ObsWinForm.YAxisTitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadValue(d.oql), String))
-        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.oqn))
-        ObsWinForm.MouseLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadValue(d.oqp), String))
-        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.oqr))
-        ZoomMode = CType(Belreno.LayoutFileReader.ReadValue(d.oqt), Boolean)
-        ObsWinForm.HideInactiveData = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.oqv), String))
-        ObsWinForm.HideObsInfoCallOut = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.oqx), String))
-        ObsWinForm.ToolStrip1.Visible = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.oqz), String))
-        ObsWinForm.ReverseYAxis = CType(Belreno.LayoutFileReader.ReadValue(d.orb), Boolean)
-        XAxisMinOvershootValue = CType(Belreno.LayoutFileReader.ReadValue(d.ord), Double)
-        XAxisMaxOvershootValue = CType(Belreno.LayoutFileReader.ReadValue(d.orf), Double)
-        YAxisMinOvershootValue = CType(Belreno.LayoutFileReader.ReadValue(d.orh), Double)
-        YAxisMaxOvershootValue = CType(Belreno.LayoutFileReader.ReadValue(d.orj), Double)
-        XAxisMinZoomValue = CType(Belreno.LayoutFileReader.ReadValue(d.orl), Double)
-        XAxisMaxZoomValue = CType(Belreno.LayoutFileReader.ReadValue(d.orn), Double)
-        YAxisMinZoomValue = CType(Belreno.LayoutFileReader.ReadValue(d.orp), Double)
-        YAxisMaxZoomValue = CType(Belreno.LayoutFileReader.ReadValue(d.orr), Double)
-        GrayScaleObs = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.ort), String))
-        ObsWinForm.ScrollButtonsVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.orv), String))
-        IsAAVSOLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.orx), String))
-        IsASASSNLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.orz), String))
-        IsAIP4Win2LightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osb), String))
-        IsAAVSOeffLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osd), String))
-        IsLPReportFileLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osf), String))
-        IsDASCHLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osh), String))
-        IsGaiaAlertsLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osj), String))
-        DASCH_AFLAGS_Filter = CType(Belreno.LayoutFileReader.ReadValue(d.osl), String)
-        DASCH_QFLAGS_Filter = CType(Belreno.LayoutFileReader.ReadValue(d.osn), String)
+        ObsWinForm.TitleLabel.Text = CType(Belreno.LayoutFileReader.ReadProperty(d.opv), String)
+        ObsWinForm.TitleLabel.Visible = CType(Belreno.LayoutFileReader.ReadProperty(d.opx), Boolean)
+        ObsWinForm.TitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadProperty(d.opz), String))
+        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.oqb))
+        ObsWinForm.XAxisTitleLabelPrefix = CType(Belreno.LayoutFileReader.ReadProperty(d.oqd), String)
+        ObsWinForm.XAxisTitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadProperty(d.oqf), String))
+        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.oqh))
+        ObsWinForm.YAxisTitleLabelPrefix = CType(Belreno.LayoutFileReader.ReadProperty(d.oqj), String)
+        ObsWinForm.YAxisTitleLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadProperty(d.oql), String))
+        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.oqn))
+        ObsWinForm.MouseLabel.Font = Base.SetFont(CType(Belreno.LayoutFileReader.ReadProperty(d.oqp), String))
+        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.oqr))
+        ZoomMode = CType(Belreno.LayoutFileReader.ReadProperty(d.oqt), Boolean)
+        ObsWinForm.HideInactiveData = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.oqv), String))
+        ObsWinForm.HideObsInfoCallOut = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.oqx), String))
+        ObsWinForm.ToolStrip1.Visible = Base.StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.oqz), String))
+        ObsWinForm.ReverseYAxis = CType(Belreno.LayoutFileReader.ReadProperty(d.orb), Boolean)
+        XAxisMinOvershootValue = CType(Belreno.LayoutFileReader.ReadProperty(d.ord), Double)
+        XAxisMaxOvershootValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orf), Double)
+        YAxisMinOvershootValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orh), Double)
+        YAxisMaxOvershootValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orj), Double)
+        XAxisMinZoomValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orl), Double)
+        XAxisMaxZoomValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orn), Double)
+        YAxisMinZoomValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orp), Double)
+        YAxisMaxZoomValue = CType(Belreno.LayoutFileReader.ReadProperty(d.orr), Double)
+        GrayScaleObs = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.ort), String))
+        ObsWinForm.ScrollButtonsVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.orv), String))
+        IsAAVSOLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.orx), String))
+        IsASASSNLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.orz), String))
+        IsAIP4Win2LightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osb), String))
+        IsAAVSOeffLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osd), String))
+        IsLPReportFileLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osf), String))
+        IsDASCHLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osh), String))
+        IsGaiaAlertsLightCurve = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osj), String))
+        DASCH_AFLAGS_Filter = CType(Belreno.LayoutFileReader.ReadProperty(d.osl), String)
+        DASCH_QFLAGS_Filter = CType(Belreno.LayoutFileReader.ReadProperty(d.osn), String)
 
         ReadObs_Layout()
 
-        ObsWinForm.LeftMarginCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osp), String))
-        ObsWinForm.RightMarginCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osr), String))
-        ObsWinForm.LeftMarginCursorJD = CType(Belreno.LayoutFileReader.ReadValue(d.ost), Double)
-        ObsWinForm.RightMarginCursorJD = CType(Belreno.LayoutFileReader.ReadValue(d.osv), Double)
+        ObsWinForm.LeftMarginCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osp), String))
+        ObsWinForm.RightMarginCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osr), String))
+        ObsWinForm.LeftMarginCursorJD = CType(Belreno.LayoutFileReader.ReadProperty(d.ost), Double)
+        ObsWinForm.RightMarginCursorJD = CType(Belreno.LayoutFileReader.ReadProperty(d.osv), Double)
         ' This keeps the toolbar buttons in step with the restored cursor visibility.
         ObsWinForm.LeftMarginCursorToolStripButton.Checked = ObsWinForm.LeftMarginCursorVisible
         ObsWinForm.RightMarginCursorToolStripButton.Checked = ObsWinForm.RightMarginCursorVisible
-        ObsWinForm.ExtremumCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadValue(d.osx), String))
-        ObsWinForm.ExtremumCursorJD = CType(Belreno.LayoutFileReader.ReadValue(d.osz), Double)
-        ObsWinForm.ExtremumCursorJDErr = CType(Belreno.LayoutFileReader.ReadValue(d.otb), Double)
+        ObsWinForm.ExtremumCursorVisible = StrToBool(CType(Belreno.LayoutFileReader.ReadProperty(d.osx), String))
+        ObsWinForm.ExtremumCursorJD = CType(Belreno.LayoutFileReader.ReadProperty(d.osz), Double)
+        ObsWinForm.ExtremumCursorJDErr = CType(Belreno.LayoutFileReader.ReadProperty(d.otb), Double)
         ' Color.FromName does not fail on an unknown name. It returns a color with all ARGB
         ' components zero, so a bad name gives a transparent grid instead of an error.
-        ObsWinForm.GridColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadValue(d.otd)))
-        ObsWinForm.GridLengthXAxis = CType(Belreno.LayoutFileReader.ReadValue(d.otf), Integer)
-        ObsWinForm.GridLengthYAxis = CType(Belreno.LayoutFileReader.ReadValue(d.oth), Integer)
+        ObsWinForm.GridColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadProperty(d.otd)))
+        ObsWinForm.GridLengthXAxis = CType(Belreno.LayoutFileReader.ReadProperty(d.otf), Integer)
+        ObsWinForm.GridLengthYAxis = CType(Belreno.LayoutFileReader.ReadProperty(d.oth), Integer)
         ' The value is read as Integer, then narrowed to Int16. A value above 32767 overflows, and
         ' On Error Resume Next then keeps the old line width.
-        ObsWinForm.GridLineWidth = CType(CType(Belreno.LayoutFileReader.ReadValue(d.otj), Integer), Int16)
-        ObsWinForm.GridLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadValue(d.otl), Integer))
-        ObsWinForm.MarginCursorColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadValue(d.otn)))
-        ObsWinForm.MarginCursorLineWidth = CType(CType(Belreno.LayoutFileReader.ReadValue(d.otp), Integer), Int16)
-        ObsWinForm.MarginCursorLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadValue(d.otr), Integer))
-        ObsWinForm.ExtremumColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadValue(d.ott)))
-        ObsWinForm.ExtremumLineWidth = CType(CType(Belreno.LayoutFileReader.ReadValue(d.otv), Integer), Int16)
-        ObsWinForm.ExtremumLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadValue(d.otx), Integer))
-        ObsWinForm.TrendlineColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadValue(d.otz)))
-        ObsWinForm.TrendlineLineWidth = CType(CType(Belreno.LayoutFileReader.ReadValue(d.oub), Integer), Int16)
-        ObsWinForm.TrendlineLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadValue(d.oud), Integer))
-        ObsWinForm.ModelFunctionColor = Color.FromName(CType(Belreno.LayoutFileReader.ReadValue(d.ouf), String))
-        ObsWinForm.ModelFunctionLineWidth = CType(Belreno.LayoutFileReader.ReadValue(d.ouh), Integer)
-        ObsWinForm.ModelFunctionLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadValue(d.ouj), Integer))
-        ObsWinForm.ResidualsColor = Color.FromName(CType(Belreno.LayoutFileReader.ReadValue(d.oul), String))
-        ObsWinForm.ResidualsLineWidth = CType(Belreno.LayoutFileReader.ReadValue(d.oun), Integer)
+        ObsWinForm.GridLineWidth = CType(CType(Belreno.LayoutFileReader.ReadProperty(d.otj), Integer), Int16)
+        ObsWinForm.GridLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadProperty(d.otl), Integer))
+        ObsWinForm.MarginCursorColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadProperty(d.otn)))
+        ObsWinForm.MarginCursorLineWidth = CType(CType(Belreno.LayoutFileReader.ReadProperty(d.otp), Integer), Int16)
+        ObsWinForm.MarginCursorLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadProperty(d.otr), Integer))
+        ObsWinForm.ExtremumColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadProperty(d.ott)))
+        ObsWinForm.ExtremumLineWidth = CType(CType(Belreno.LayoutFileReader.ReadProperty(d.otv), Integer), Int16)
+        ObsWinForm.ExtremumLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadProperty(d.otx), Integer))
+        ObsWinForm.TrendlineColor = Color.FromName(CStr(Belreno.LayoutFileReader.ReadProperty(d.otz)))
+        ObsWinForm.TrendlineLineWidth = CType(CType(Belreno.LayoutFileReader.ReadProperty(d.oub), Integer), Int16)
+        ObsWinForm.TrendlineLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadProperty(d.oud), Integer))
+        ObsWinForm.ModelFunctionColor = Color.FromName(CType(Belreno.LayoutFileReader.ReadProperty(d.ouf), String))
+        ObsWinForm.ModelFunctionLineWidth = CType(Belreno.LayoutFileReader.ReadProperty(d.ouh), Integer)
+        ObsWinForm.ModelFunctionLineStyle = IntToDashStyle(CType(Belreno.LayoutFileReader.ReadProperty(d.ouj), Integer))
+        ObsWinForm.ResidualsColor = Color.FromName(CType(Belreno.LayoutFileReader.ReadProperty(d.oul), String))
+        ObsWinForm.ResidualsLineWidth = CType(Belreno.LayoutFileReader.ReadProperty(d.oun), Integer)
         ReadSeriesOptions()
 
         ReadFinalLightCurveParameters()
         ' Only the key is read here. The note file is loaded after the ObsSets, in
         ' ReadStickyNoteContent.
-        ObsWinForm.StickyNoteKey = Belreno.LayoutFileReader.ReadValue(d.oup)
+        ObsWinForm.StickyNoteKey = Belreno.LayoutFileReader.ReadProperty(d.oup)
 
         ' Each step below calls SetMainThreadProcedure(False) in its Catch. The flag is set back
         ' to True before every step, so a failing step does not leave the later ones running with
@@ -153,7 +153,7 @@ Partial Public Class ObsWindow
             'Section ObsSet layout
             Belreno.LayoutFileReader.MoveToSection(d.our & CStr(window_key))
             ' An empty value means no ObsSets were saved for this window, so none are read.
-            Dim NbrObsSets = Belreno.LayoutFileReader.ReadValue("NbrObsSets")
+            Dim NbrObsSets = Belreno.LayoutFileReader.ReadProperty("NbrObsSets")
             If NbrObsSets <> "" Then
                 Dim NbrObsSets_ = CType(NbrObsSets, Integer)
                 ' ObsSet sections are numbered from 1, so set i is read as number i + 1.
@@ -212,7 +212,7 @@ Partial Public Class ObsWindow
             'Section CalcFit Info 
             Belreno.LayoutFileReader.MoveToSection(d.ouu & CStr(window_key))
             ' This value is the number of PolyFit sections to read. Zero adds no fits.
-            Dim NbrCoefficients_ = CType(Belreno.LayoutFileReader.ReadValue(d.ouw), Integer)
+            Dim NbrCoefficients_ = CType(Belreno.LayoutFileReader.ReadProperty(d.ouw), Integer)
             Dim polyfit_key As Short
             Dim NewPolyFit As PolyFit
             For polyfit_key = 0 To NbrCoefficients_ - 1
@@ -222,7 +222,7 @@ Partial Public Class ObsWindow
                 ReadPf_Layout(NewPolyFit, polyfit_key, window_key)
                 PolyFits.Add(NewPolyFit)
             Next
-            Dim NbrExtrema_ = CType(Belreno.LayoutFileReader.ReadValue(d.ouy), Integer)
+            Dim NbrExtrema_ = CType(Belreno.LayoutFileReader.ReadProperty(d.ouy), Integer)
             For ExtrKey As Short = 0 To NbrExtrema_ - 1
                 Dim ExtrPf As New PolyFitExtremum
                 ReadPfExtr_Layout(ExtrPf, ExtrKey, window_key)
@@ -240,37 +240,37 @@ Partial Public Class ObsWindow
         ' Section names use the 1-based fit number and the window key. For example, PolFitKey 0 in
         ' window 3 gives the suffix "1_3".
         Belreno.LayoutFileReader.MoveToSection(d.ova & CStr(PolFitKey + 1) & "_" & CStr(window_key))
-        pf.Key = CType(Belreno.LayoutFileReader.ReadValue(d.ovc), String)
-        Dim CoefLength = CType(Belreno.LayoutFileReader.ReadValue(d.ove), Integer)
+        pf.Key = CType(Belreno.LayoutFileReader.ReadProperty(d.ovc), String)
+        Dim CoefLength = CType(Belreno.LayoutFileReader.ReadProperty(d.ove), Integer)
         ' With zero coefficients the coefficient string is not read and Coef keeps its default.
         If CoefLength > 0 Then
-            Dim CoefStr As String = CType(Belreno.LayoutFileReader.ReadValue(d.ovg), String)
+            Dim CoefStr As String = CType(Belreno.LayoutFileReader.ReadProperty(d.ovg), String)
             pf.Coef = Base.GetCoefficientsFromString(CoefStr)
         End If
-        pf.JD0 = CType(Belreno.LayoutFileReader.ReadValue(d.ovi), Double)
-        pf.JDActiveMin = CType(Belreno.LayoutFileReader.ReadValue("JDActiveMin"), Double)
-        pf.JDActiveMax = CType(Belreno.LayoutFileReader.ReadValue("JDActiveMax"), Double)
-        pf.CurveSize = CType(Belreno.LayoutFileReader.ReadValue(d.ovk), Integer)
-        pf.CurveColorName = CType(Belreno.LayoutFileReader.ReadValue(d.ovm), String)
-        pf.IsVisible = StrToBool(Belreno.LayoutFileReader.ReadValue(d.ovo))
-        pf.HasExtremum = StrToBool(Belreno.LayoutFileReader.ReadValue(d.ovq))
+        pf.JD0 = CType(Belreno.LayoutFileReader.ReadProperty(d.ovi), Double)
+        pf.JDActiveMin = CType(Belreno.LayoutFileReader.ReadProperty("JDActiveMin"), Double)
+        pf.JDActiveMax = CType(Belreno.LayoutFileReader.ReadProperty("JDActiveMax"), Double)
+        pf.CurveSize = CType(Belreno.LayoutFileReader.ReadProperty(d.ovk), Integer)
+        pf.CurveColorName = CType(Belreno.LayoutFileReader.ReadProperty(d.ovm), String)
+        pf.IsVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(d.ovo))
+        pf.HasExtremum = StrToBool(Belreno.LayoutFileReader.ReadProperty(d.ovq))
         ' A value outside the Int16 range fails the cast and leaves NbrDataPoints unchanged.
-        pf.NbrDataPoints = CType(Belreno.LayoutFileReader.ReadValue(d.ovs), Int16)
+        pf.NbrDataPoints = CType(Belreno.LayoutFileReader.ReadProperty(d.ovs), Int16)
     End Sub
     Private Sub ReadPfExtr_Layout(ByRef e As PolyFitExtremum, ByVal ExtrKey As Integer, ByVal window_key As Integer)
         'Read the Extremum Information.
         On Error Resume Next
         'Section PolyFit Extremum point 
         Belreno.LayoutFileReader.MoveToSection(d.ovu & CStr(ExtrKey + 1) & "_" & CStr(window_key))
-        e.ParentPolyFitKey = CType(Belreno.LayoutFileReader.ReadValue(d.ovw), String)
-        e.ExtType = CType(Belreno.LayoutFileReader.ReadValue(d.ovy), String)
-        e.ExtX = CType(Belreno.LayoutFileReader.ReadValue(d.owa), Double)
-        e.ExtXError = CType(Belreno.LayoutFileReader.ReadValue(d.owc), Double)
-        e.ExtY = CType(Belreno.LayoutFileReader.ReadValue(d.owe), Double)
-        e.CurveSize = CType(Belreno.LayoutFileReader.ReadValue(d.owg), Integer)
-        e.CurveColorName = CType(Belreno.LayoutFileReader.ReadValue(d.owi), String)
-        e.IsVisible = StrToBool(Belreno.LayoutFileReader.ReadValue(d.owk))
-        e.NbrDataPoints = CType(Belreno.LayoutFileReader.ReadValue(d.owm), Int16)
+        e.ParentPolyFitKey = CType(Belreno.LayoutFileReader.ReadProperty(d.ovw), String)
+        e.ExtType = CType(Belreno.LayoutFileReader.ReadProperty(d.ovy), String)
+        e.ExtX = CType(Belreno.LayoutFileReader.ReadProperty(d.owa), Double)
+        e.ExtXError = CType(Belreno.LayoutFileReader.ReadProperty(d.owc), Double)
+        e.ExtY = CType(Belreno.LayoutFileReader.ReadProperty(d.owe), Double)
+        e.CurveSize = CType(Belreno.LayoutFileReader.ReadProperty(d.owg), Integer)
+        e.CurveColorName = CType(Belreno.LayoutFileReader.ReadProperty(d.owi), String)
+        e.IsVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(d.owk))
+        e.NbrDataPoints = CType(Belreno.LayoutFileReader.ReadProperty(d.owm), Int16)
     End Sub
     Private Sub ReadStickyNoteContent(ByVal StickyNoteKey As String)
         'Reads the sticky note file from the layout archive and loads its content.
@@ -281,7 +281,7 @@ Partial Public Class ObsWindow
             SetMainThreadProcedure(True)
             Dim SNltFileName As String = StickyNoteKey & d.owo
             Dim StickyNoteKeysLayout = New aZipArchive
-            StickyNoteKeysLayout.OpenZipArchive(GetZipFileName(Belreno.LayoutFileReader.XMLFile))
+            StickyNoteKeysLayout.LoadZipArchive(GetZipFileName(Belreno.LayoutFileReader.XMLFile))
             ' The folder path is made absolute and given a trailing separator, so a folder such as
             ' "C:\Lay" cannot prefix-match a file under "C:\Layouts\".
             Dim fpath As String = Path.GetFullPath(Path.GetDirectoryName(Belreno.LayoutFileReader.XMLFile))
@@ -295,19 +295,19 @@ Partial Public Class ObsWindow
             End If
             ' The note is extracted next to the layout file, loaded into the rich text box, then
             ' deleted.
-            StickyNoteKeysLayout.ExtractOneFileFromZip(sourceFileName)
+            StickyNoteKeysLayout.ExtractFileFromZipArchive(sourceFileName)
             ObsWinForm.StickyNoteRichTB.LoadFile(sourceFileName)
             System.IO.File.Delete(sourceFileName)
 
             'Reading of the StickyNote position and size
             Belreno.LayoutFileReader.MoveToSection(d.owq & ObsWinForm.StickyNoteKey)
-            ObsWinForm.StickyNoteLeft = CType(Belreno.LayoutFileReader.ReadValue(d.ows), Integer)
-            ObsWinForm.StickyNoteTop = CType(Belreno.LayoutFileReader.ReadValue(d.owu), Integer)
-            ObsWinForm.StickyNoteWidth = CType(Belreno.LayoutFileReader.ReadValue(d.oww), Integer)
-            ObsWinForm.StickyNoteHeight = CType(Belreno.LayoutFileReader.ReadValue(d.owy), Integer)
-            ObsWinForm.StickyNoteFormVisible = StrToBool(Belreno.LayoutFileReader.ReadValue(d.oxa))
-            ObsWinForm.StickyNotePanelColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue(d.oxc))
-            ObsWinForm.StickyNoteRTBColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadValue("SN_RTBColor"))
+            ObsWinForm.StickyNoteLeft = CType(Belreno.LayoutFileReader.ReadProperty(d.ows), Integer)
+            ObsWinForm.StickyNoteTop = CType(Belreno.LayoutFileReader.ReadProperty(d.owu), Integer)
+            ObsWinForm.StickyNoteWidth = CType(Belreno.LayoutFileReader.ReadProperty(d.oww), Integer)
+            ObsWinForm.StickyNoteHeight = CType(Belreno.LayoutFileReader.ReadProperty(d.owy), Integer)
+            ObsWinForm.StickyNoteFormVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(d.oxa))
+            ObsWinForm.StickyNotePanelColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(d.oxc))
+            ObsWinForm.StickyNoteRTBColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty("SN_RTBColor"))
         Catch ex As Exception
             ' Failures here are not shown to the user, and the remaining note settings are
             ' skipped.

@@ -18,56 +18,56 @@ Partial Public Class ObsWindow
         On Error Resume Next
         set_wait_cursor(True)
 
-        Belreno.LayoutFileReader2.OpenFile(Belreno.DocumentsFolder & LayoutFolderName)
-        Belreno.LayoutFileReader2.GoToLayoutSection(LayoutItemNames.Empty)
-        ObsWinForm.BackColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ObsWinColor))
+        Belreno.LayoutFileReader2.OpenXmlFile(Belreno.DocumentsFolder & LayoutFolderName)
+        Belreno.LayoutFileReader2.MoveToSection(LayoutItemNames.Empty)
+        ObsWinForm.BackColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinColor))
         ' Must follow the line above, because the chart copies the form colour that was just set.
         ObsWinForm.Chart1.BackColor = ObsWinForm.BackColor
 
-        ObsWinForm.TitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TitleLabelVisible))
-        ObsWinForm.TitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TitleLabelFont))
-        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TitleLabelColor))
+        ObsWinForm.TitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelVisible))
+        ObsWinForm.TitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelFont))
+        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelColor))
 
-        ObsWinForm.XAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.XAxisTitleLabelVisible))
-        ObsWinForm.XAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.XAxisTitleLabelFont))
-        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.XAxisTitleLabelColor))
+        ObsWinForm.XAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelVisible))
+        ObsWinForm.XAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelFont))
+        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelColor))
 
-        ObsWinForm.YAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.YAxisTitleLabelVisible))
-        ObsWinForm.YAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.YAxisTitleLabelFont))
-        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.YAxisTitleLabelColor))
+        ObsWinForm.YAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelVisible))
+        ObsWinForm.YAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelFont))
+        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelColor))
 
-        ObsWinForm.MouseLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MouseLabelVisible))
-        ObsWinForm.MouseLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MouseLabelFont))
-        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MouseLabelColor))
+        ObsWinForm.MouseLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelVisible))
+        ObsWinForm.MouseLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelFont))
+        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelColor))
 
-        ObsWinForm.ParentObsWin.ZoomMode = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ZoomMode))
+        ObsWinForm.ParentObsWin.ZoomMode = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ZoomMode))
 
-        ObsWinForm.HideInactiveData = StringToBoolean(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ObsWinHideInactiveData))
-        ObsWinForm.HideObsInfoCallOut = StringToBoolean(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.HideObsInfoCallOut))
+        ObsWinForm.HideInactiveData = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinHideInactiveData))
+        ObsWinForm.HideObsInfoCallOut = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.HideObsInfoCallOut))
 
-        ObsWinForm.ToolStrip1.Visible = StringToBoolean(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ObsChartToolBarVisible))
-        ObsWinForm.ReverseYAxis = CBool(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ReverseYAxis))
+        ObsWinForm.ToolStrip1.Visible = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsChartToolBarVisible))
+        ObsWinForm.ReverseYAxis = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ReverseYAxis))
 
-        ObsWinForm.GridColor = Color.FromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.GridColor))
-        ObsWinForm.GridLengthXAxis = CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.GridLengthXAxis))
-        ObsWinForm.GridLengthYAxis = CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.GridLengthYAxis))
+        ObsWinForm.GridColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridColor))
+        ObsWinForm.GridLengthXAxis = CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLengthXAxis))
+        ObsWinForm.GridLengthYAxis = CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLengthYAxis))
         ' CShort fails for widths outside -32768 to 32767. The width then keeps its old value.
-        ObsWinForm.GridLineWidth = CShort(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.GridLineWidth))
-        ObsWinForm.GridLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.GridLineStyle)))
+        ObsWinForm.GridLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLineWidth))
+        ObsWinForm.GridLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLineStyle)))
 
-        ObsWinForm.MarginCursorColor = Color.FromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MarginCursorColor))
-        ObsWinForm.MarginCursorLineWidth = CShort(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MarginCursorLineWidth))
-        ObsWinForm.MarginCursorLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.MarginCursorLineStyle)))
+        ObsWinForm.MarginCursorColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorColor))
+        ObsWinForm.MarginCursorLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorLineWidth))
+        ObsWinForm.MarginCursorLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorLineStyle)))
 
-        ObsWinForm.ExtremumColor = Color.FromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ExtremumColor))
-        ObsWinForm.ExtremumLineWidth = CShort(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ExtremumLineWidth))
-        ObsWinForm.ExtremumLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.ExtremumLineStyle)))
+        ObsWinForm.ExtremumColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumColor))
+        ObsWinForm.ExtremumLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumLineWidth))
+        ObsWinForm.ExtremumLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumLineStyle)))
 
-        ObsWinForm.TrendlineColor = Color.FromName(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TrendlineColor))
-        ObsWinForm.TrendlineLineWidth = CShort(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TrendlineLineWidth))
-        ObsWinForm.TrendlineLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadLnLayoutFile(LayoutItemNames.TrendlineLineStyle)))
+        ObsWinForm.TrendlineColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineColor))
+        ObsWinForm.TrendlineLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineLineWidth))
+        ObsWinForm.TrendlineLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineLineStyle)))
 
-        Belreno.LayoutFileReader2.CloseFile()
+        Belreno.LayoutFileReader2.CloseXmlFile()
         set_wait_cursor(False)
     End Sub
 
@@ -78,17 +78,17 @@ Partial Public Class ObsWindow
     Private Sub LoadLayoutAAVSOBandsFormSpecific()
         On Error Resume Next
 
-        AAVSOBandsLayoutHeader = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOBandsHeader)
-        ObsWinForm.AAVSOBandsFormVisible = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOBandsForm_Visible))
+        AAVSOBandsLayoutHeader = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsHeader)
+        ObsWinForm.AAVSOBandsFormVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsForm_Visible))
 
         ' The deferred position is read only when the bands form was visible. Otherwise the
         ' earlier Left and Top values remain.
         If ObsWinForm.AAVSOBandsFormVisible Then
-            ObsWinForm.AAVSOBandsForm_DeferredLeft = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOBandsDLeft))
-            ObsWinForm.AAVSOBandsForm_DeferredTop = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOBandsDTop))
+            ObsWinForm.AAVSOBandsForm_DeferredLeft = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsDLeft))
+            ObsWinForm.AAVSOBandsForm_DeferredTop = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsDTop))
         End If
 
-        Dim ContributorsLengthText As String = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDict_Length)
+        Dim ContributorsLengthText As String = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDict_Length)
         Dim ContributorsLength As Long
         ' An empty length counts as zero. The stored count only decides whether the dictionary
         ' line is read, so a zero count leaves the current AAVSOContributorsDict in place.
@@ -98,20 +98,20 @@ Partial Public Class ObsWindow
             ContributorsLength = CLng(ContributorsLengthText)
         End If
         If ContributorsLength > 0 Then
-            AAVSOContributorsDict = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Dictionary(Of String, AAVSOcontributor))(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDict))
+            AAVSOContributorsDict = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Dictionary(Of String, AAVSOcontributor))(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDict))
         End If
 
-        ObsWinForm.AAVSOContributorsForm_DeferredVisible = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsForm_Visible))
-        ObsWinForm.AAVSOSkipContributorsFormCreationUponOpenLayout = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOSkipContributorsFormCreationUponOpenLayout))
-        ObsWinForm.AAVSOContributorsForm_DeferredLeft = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDLeft))
-        ObsWinForm.AAVSOContributorsForm_DeferredTop = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDTop))
-        ObsWinForm.AAVSOContributorsForm_DeferredTotalVisibleObs = CLng(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDTotalVisibleObs))
+        ObsWinForm.AAVSOContributorsForm_DeferredVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsForm_Visible))
+        ObsWinForm.AAVSOSkipContributorsFormCreationUponOpenLayout = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOSkipContributorsFormCreationUponOpenLayout))
+        ObsWinForm.AAVSOContributorsForm_DeferredLeft = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDLeft))
+        ObsWinForm.AAVSOContributorsForm_DeferredTop = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDTop))
+        ObsWinForm.AAVSOContributorsForm_DeferredTotalVisibleObs = CLng(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDTotalVisibleObs))
 
         ' One variable is reused for both checkbox lines. Each line is turned into a Boolean array
         ' on its own.
-        Dim CheckBoxStates As String = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDShowCheckBoxes)
+        Dim CheckBoxStates As String = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDShowCheckBoxes)
         ObsWinForm.AAVSOContributorsForm_DeferredShowCheckBoxes = StringToBooleanArr(CheckBoxStates)
-        CheckBoxStates = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.AAVSOContributorsDHighlightCheckBoxes)
+        CheckBoxStates = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDHighlightCheckBoxes)
         ObsWinForm.AAVSOContributorsForm_DeferredHighlightCheckBoxes = StringToBooleanArr(CheckBoxStates)
     End Sub
 
@@ -120,15 +120,15 @@ Partial Public Class ObsWindow
 
         ' If the count fails to convert, numASASFilters keeps its default of 0 and the existing
         ' filter arrays are left untouched.
-        Dim numASASFilters As Short = CShort(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASFilterCount))
+        Dim numASASFilters As Short = CShort(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASFilterCount))
         If numASASFilters > 0 Then
             ' ReDim without Preserve clears the old names and sizes the array to exactly
             ' numASASFilters entries, indices 0 to count - 1.
             ReDim ASASFilterNames(numASASFilters - 1)
-            Dim dat As String = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASFilterNameArr)
+            Dim dat As String = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASFilterNameArr)
             ReadLnLayoutArr(dat, ASASFilterNames)
             ReDim ASASFilterVisibility(numASASFilters - 1)
-            dat = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASFilterVisibilityArr)
+            dat = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASFilterVisibilityArr)
             ' An empty visibility line leaves every entry at its default value rather than a
             ' stored one.
             If dat.Length > 0 Then ReadLnLayoutArr(dat, ASASFilterVisibility)
@@ -137,55 +137,55 @@ Partial Public Class ObsWindow
 
         ' These writes need ASASGradesVisible and ASASGradesColors to exist with at least four
         ' slots. Otherwise each line fails and is skipped. The slot order is AA, A, B, C.
-        ASASGradesVisible(0) = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeVisibilityAA))
-        ASASGradesVisible(1) = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeVisibilitya))
-        ASASGradesVisible(2) = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeVisibilityb))
-        ASASGradesVisible(3) = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeVisibilityc))
+        ASASGradesVisible(0) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityAA))
+        ASASGradesVisible(1) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilitya))
+        ASASGradesVisible(2) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityb))
+        ASASGradesVisible(3) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityc))
 
-        ASASGradesColors(0) = Color.FromName(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeColorAA))
-        ASASGradesColors(1) = Color.FromName(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeColora))
-        ASASGradesColors(2) = Color.FromName(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeColorb))
-        ASASGradesColors(3) = Color.FromName(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.ASASGradeColorc))
+        ASASGradesColors(0) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorAA))
+        ASASGradesColors(1) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColora))
+        ASASGradesColors(2) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorb))
+        ASASGradesColors(3) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorc))
 
     End Sub
 
     Private Sub LoadLayoutLowessFitSpecific()
         On Error Resume Next
 
-        Lowess_FitIsVisible = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_FitIsVisible))
+        Lowess_FitIsVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_FitIsVisible))
         ' When the fit is not visible, the Lowess arrays and parameters keep whatever they held
         ' before.
         If Lowess_FitIsVisible Then
             Dim data As String
             ' Read in Lowess parameters
-            Dim length As Long = CLng(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_DataLength))
+            Dim length As Long = CLng(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_DataLength))
             ' ReDim takes an upper bound, so each array gets length + 1 slots: a stored length of
             ' 50 gives indices 0 to 50. If the length line fails to convert, length stays 0 and
             ' every array holds one element.
             ReDim Lowess_X(length), Lowess_Y(length), Lowess_Ysmoothed(length)
             ReDim Lowess_Weights(length), Lowess_Residuals(length), Lowess_Outliers(length)
 
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_x)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_x)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_X)
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Y)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Y)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_Y)
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Ysmoothed)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Ysmoothed)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_Ysmoothed)
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Weights)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Weights)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_Weights)
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Residuals)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Residuals)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_Residuals)
-            data = Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Outliers)
+            data = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Outliers)
             If data.Length > 0 Then ReadLnLayoutArr(data, Lowess_Outliers)
 
-            Lowess_Parameters.Smoothing = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Smoothing))
-            Lowess_Parameters.Iterations = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_Iterations))
-            Lowess_Parameters.CurveSize = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_CurveSize))
-            Lowess_Parameters.CurveColor = Color.FromName(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_CurveColor))
-            Lowess_Parameters.EnvelopeWidth = CInt(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_EnvelopeWidth))
-            Lowess_Parameters.EnvelopeStdDev = CDbl(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_EnvelopeStdDev))
-            Lowess_Parameters.OutliersVisible = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_OutliersVisible))
-            Lowess_Parameters.OutliersDeactivated = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.Lowess_OutliersDeactivated))
+            Lowess_Parameters.Smoothing = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Smoothing))
+            Lowess_Parameters.Iterations = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_Iterations))
+            Lowess_Parameters.CurveSize = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_CurveSize))
+            Lowess_Parameters.CurveColor = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_CurveColor))
+            Lowess_Parameters.EnvelopeWidth = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_EnvelopeWidth))
+            Lowess_Parameters.EnvelopeStdDev = CDbl(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_EnvelopeStdDev))
+            Lowess_Parameters.OutliersVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersVisible))
+            Lowess_Parameters.OutliersDeactivated = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersDeactivated))
 
             data = Nothing
         End If
@@ -199,13 +199,13 @@ Partial Public Class ObsWindow
     Private Sub LoadLayoutPerWindows(ByVal Index As Integer)
         Try
             set_wait_cursor(True)
-            Belreno.LayoutFileReader.GoToLayoutSection(LayoutItemNames.PerWinSection & CStr(Index))
+            Belreno.LayoutFileReader.MoveToSection(LayoutItemNames.PerWinSection & CStr(Index))
 
             Dim NumberOfPerWins As Integer
             Try
                 ' A missing or non-numeric count ends the load quietly with no child windows, and
                 ' the cursor is reset first.
-                NumberOfPerWins = CShort(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.PerWinCount))
+                NumberOfPerWins = CShort(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.PerWinCount))
             Catch ex As Exception
                 set_wait_cursor(False)
                 Exit Sub
@@ -215,12 +215,12 @@ Partial Public Class ObsWindow
             For i As Integer = 1 To NumberOfPerWins
                 ' The subsection name joins the window index and the child number. For Index 2 and
                 ' i = 3 it ends in "2_3".
-                Belreno.LayoutFileReader.GoToLayoutSection(LayoutItemNames.PerWinSubSection & CStr(Index) & "_" & CStr(i))
+                Belreno.LayoutFileReader.MoveToSection(LayoutItemNames.PerWinSubSection & CStr(Index) & "_" & CStr(i))
                 Dim IsWWZPerWin As Boolean = False
                 ' AndAlso keeps CDbl from running on an empty version string. Files with no
                 ' version, or with a version of 3.0003 or lower, never read the WWZ flag and
                 ' always reopen a classic period window.
-                If Belreno.BelrenoFile_CreatedWithVersion.Length <> 0 AndAlso CDbl(Belreno.BelrenoFile_CreatedWithVersion) > 3.0003 Then IsWWZPerWin = StringToBoolean(Belreno.LayoutFileReader.ReadLnLayoutFile(LayoutItemNames.PerWinIs3DWWZ))
+                If Belreno.BelrenoFile_CreatedWithVersion.Length <> 0 AndAlso CDbl(Belreno.BelrenoFile_CreatedWithVersion) > 3.0003 Then IsWWZPerWin = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.PerWinIs3DWWZ))
                 set_wait_cursor(True)
                 If IsWWZPerWin Then
                     LoadLayoutWWZPerWindow(Index)

@@ -27,91 +27,91 @@ Partial Public Class ObsWindow
 
         ' The section name joins WinString and the id, e.g. NewWinID 3 gives WinString & "3"; the
         ' ObsSets and PolyFits sections reuse the same id as suffix.
-        Belreno.LayoutFileWriter.StartSection(WinString & NewWinID)
-        Belreno.LayoutFileWriter.Write(TypeString, NewWinID)
-        Belreno.LayoutFileWriter.Write(WinCreationDateJDString, CreationDateJD)
-        Belreno.LayoutFileWriter.Write(ParentWinCreationDateJDString, ParentObsWinCreationDateJD)
-        Belreno.LayoutFileWriter.Write(ResidualsPolynomialDegreeString, ResidualsPolynomialDegree)
-        Belreno.LayoutFileWriter.Write(WinLocationYString, ObsWinForm.Location.Y)
-        Belreno.LayoutFileWriter.Write(WinLocationXString, ObsWinForm.Location.X)
+        Belreno.LayoutFileWriter.WriteStartNode(WinString & NewWinID)
+        Belreno.LayoutFileWriter.WriteXmValue(TypeString, NewWinID)
+        Belreno.LayoutFileWriter.WriteXmValue(WinCreationDateJDString, CreationDateJD)
+        Belreno.LayoutFileWriter.WriteXmValue(ParentWinCreationDateJDString, ParentObsWinCreationDateJD)
+        Belreno.LayoutFileWriter.WriteXmValue(ResidualsPolynomialDegreeString, ResidualsPolynomialDegree)
+        Belreno.LayoutFileWriter.WriteXmValue(WinLocationYString, ObsWinForm.Location.Y)
+        Belreno.LayoutFileWriter.WriteXmValue(WinLocationXString, ObsWinForm.Location.X)
         ' Location is written as is, while width and height pass through ScaleWidth and
         ' ScaleHeight.
-        Belreno.LayoutFileWriter.Write(WinWidthString, ScaleX(ObsWinForm.Size.Width))
-        Belreno.LayoutFileWriter.Write(WinHightString, ScaleY(ObsWinForm.Size.Height))
-        Belreno.LayoutFileWriter.Write(WinStateString, ObsWinForm.WindowState)
-        Belreno.LayoutFileWriter.Write(WinBackColorString, Belreno.CM.ColorToHex(ObsWinForm.BackColor))
-        Belreno.LayoutFileWriter.Write(WinTitleLabelTextString, ObsWinForm.TitleLabel.Text)
-        Belreno.LayoutFileWriter.Write(WinTitleLabelVisibleString, ObsWinForm.TitleLabel.Visible)
-        Belreno.LayoutFileWriter.Write(WinTitleLabelFontString, FontToString(ObsWinForm.TitleLabel.Font))
-        Belreno.LayoutFileWriter.Write(WinTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.TitleLabel.ForeColor))
-        Belreno.LayoutFileWriter.Write(WinXAxisTitleLabelPrefixString, ObsWinForm.XAxisTitleLabelPrefix)
-        Belreno.LayoutFileWriter.Write(WinXAxisTitleLabelFontString, FontToString(ObsWinForm.XAxisTitleLabel.Font))
-        Belreno.LayoutFileWriter.Write(WinXAxisTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.XAxisTitleLabel.ForeColor))
-        Belreno.LayoutFileWriter.Write(WinYAxisTitleLabelPrefixString, ObsWinForm.YAxisTitleLabelPrefix)
-        Belreno.LayoutFileWriter.Write(WinYAxisTitleLabelFontString, FontToString(ObsWinForm.YAxisTitleLabel.Font))
-        Belreno.LayoutFileWriter.Write(WinYAxisTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.YAxisTitleLabel.ForeColor))
-        Belreno.LayoutFileWriter.Write(WinMouseLabelFontString, FontToString(ObsWinForm.MouseLabel.Font))
-        Belreno.LayoutFileWriter.Write(WinMouseLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.MouseLabelDefaultColor))
-        Belreno.LayoutFileWriter.Write(WinZoomModeString, ZoomMode)
-        Belreno.LayoutFileWriter.Write(WinHideInactiveDataString, ObsWinForm.HideInactiveData)
-        Belreno.LayoutFileWriter.Write(WinHideObsInfoCallOutString, ObsWinForm.HideObsInfoCallOut)
-        Belreno.LayoutFileWriter.Write(WinShowObsWinOptionsVisibleString, ObsWinForm.ToolStrip1.Visible)
-        Belreno.LayoutFileWriter.Write(WinReverseYAxisString, ObsWinForm.ReverseYAxis)
+        Belreno.LayoutFileWriter.WriteXmValue(WinWidthString, ScaleX(ObsWinForm.Size.Width))
+        Belreno.LayoutFileWriter.WriteXmValue(WinHightString, ScaleY(ObsWinForm.Size.Height))
+        Belreno.LayoutFileWriter.WriteXmValue(WinStateString, ObsWinForm.WindowState)
+        Belreno.LayoutFileWriter.WriteXmValue(WinBackColorString, Belreno.CM.ColorToHex(ObsWinForm.BackColor))
+        Belreno.LayoutFileWriter.WriteXmValue(WinTitleLabelTextString, ObsWinForm.TitleLabel.Text)
+        Belreno.LayoutFileWriter.WriteXmValue(WinTitleLabelVisibleString, ObsWinForm.TitleLabel.Visible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinTitleLabelFontString, FontToString(ObsWinForm.TitleLabel.Font))
+        Belreno.LayoutFileWriter.WriteXmValue(WinTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.TitleLabel.ForeColor))
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisTitleLabelPrefixString, ObsWinForm.XAxisTitleLabelPrefix)
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisTitleLabelFontString, FontToString(ObsWinForm.XAxisTitleLabel.Font))
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.XAxisTitleLabel.ForeColor))
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisTitleLabelPrefixString, ObsWinForm.YAxisTitleLabelPrefix)
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisTitleLabelFontString, FontToString(ObsWinForm.YAxisTitleLabel.Font))
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.YAxisTitleLabel.ForeColor))
+        Belreno.LayoutFileWriter.WriteXmValue(WinMouseLabelFontString, FontToString(ObsWinForm.MouseLabel.Font))
+        Belreno.LayoutFileWriter.WriteXmValue(WinMouseLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.MouseLabelDefaultColor))
+        Belreno.LayoutFileWriter.WriteXmValue(WinZoomModeString, ZoomMode)
+        Belreno.LayoutFileWriter.WriteXmValue(WinHideInactiveDataString, ObsWinForm.HideInactiveData)
+        Belreno.LayoutFileWriter.WriteXmValue(WinHideObsInfoCallOutString, ObsWinForm.HideObsInfoCallOut)
+        Belreno.LayoutFileWriter.WriteXmValue(WinShowObsWinOptionsVisibleString, ObsWinForm.ToolStrip1.Visible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinReverseYAxisString, ObsWinForm.ReverseYAxis)
 
-        Belreno.LayoutFileWriter.Write(WinXAxisMinOvershootValueString, XAxisMinOvershootValue)
-        Belreno.LayoutFileWriter.Write(WinXAxisMaxOvershootValueString, XAxisMaxOvershootValue)
-        Belreno.LayoutFileWriter.Write(WinYAxisMinOvershootValueString, YAxisMinOvershootValue)
-        Belreno.LayoutFileWriter.Write(WinYAxisMaxOvershootValueString, YAxisMaxOvershootValue)
-        Belreno.LayoutFileWriter.Write(WinXAxisMinZoomValueString, XAxisMinZoomValue)
-        Belreno.LayoutFileWriter.Write(WinXAxisMaxZoomValueString, XAxisMaxZoomValue)
-        Belreno.LayoutFileWriter.Write(WinYAxisMinZoomValueString, YAxisMinZoomValue)
-        Belreno.LayoutFileWriter.Write(WinYAxisMaxZoomValueString, YAxisMaxZoomValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisMinOvershootValueString, XAxisMinOvershootValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisMaxOvershootValueString, XAxisMaxOvershootValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisMinOvershootValueString, YAxisMinOvershootValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisMaxOvershootValueString, YAxisMaxOvershootValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisMinZoomValueString, XAxisMinZoomValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinXAxisMaxZoomValueString, XAxisMaxZoomValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisMinZoomValueString, YAxisMinZoomValue)
+        Belreno.LayoutFileWriter.WriteXmValue(WinYAxisMaxZoomValueString, YAxisMaxZoomValue)
 
-        Belreno.LayoutFileWriter.Write(WinGrayScaleObsString, GrayScaleObs)
-        Belreno.LayoutFileWriter.Write(WinScrollButtonsVisibleString, ObsWinForm.ScrollButtonsVisible)
-        Belreno.LayoutFileWriter.Write(WinIsAAVSOLightCurveString, IsAAVSOLightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsASASSNLightCurveString, IsASASSNLightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsAIP4Win2LightCurveString, IsAIP4Win2LightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsAAVSOeffLightCurveString, IsAAVSOeffLightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsLPReportFileLightCurveString, IsLPReportFileLightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsDASCHLightCurveString, IsDASCHLightCurve)
-        Belreno.LayoutFileWriter.Write(WinIsGaiaAlertsLightCurveString, IsGaiaAlertsLightCurve)
-        Belreno.LayoutFileWriter.Write(WinDASCHLCFilters_AFLAGSString, DASCH_AFLAGS_Filter)
-        Belreno.LayoutFileWriter.Write(WinDASCHLCFilters_QFLAGSString, DASCH_QFLAGS_Filter)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGrayScaleObsString, GrayScaleObs)
+        Belreno.LayoutFileWriter.WriteXmValue(WinScrollButtonsVisibleString, ObsWinForm.ScrollButtonsVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsAAVSOLightCurveString, IsAAVSOLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsASASSNLightCurveString, IsASASSNLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsAIP4Win2LightCurveString, IsAIP4Win2LightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsAAVSOeffLightCurveString, IsAAVSOeffLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsLPReportFileLightCurveString, IsLPReportFileLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsDASCHLightCurveString, IsDASCHLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinIsGaiaAlertsLightCurveString, IsGaiaAlertsLightCurve)
+        Belreno.LayoutFileWriter.WriteXmValue(WinDASCHLCFilters_AFLAGSString, DASCH_AFLAGS_Filter)
+        Belreno.LayoutFileWriter.WriteXmValue(WinDASCHLCFilters_QFLAGSString, DASCH_QFLAGS_Filter)
         ' These keys land inside this window's section, between the DASCH filter keys and the
         ' margin cursor keys.
         SaveAAVSOBandsInfo()
-        Belreno.LayoutFileWriter.Write(WinLeftMarginCursorVisibleString, ObsWinForm.LeftMarginCursorVisible)
-        Belreno.LayoutFileWriter.Write(WinRightMarginCursorVisibleString, ObsWinForm.RightMarginCursorVisible)
-        Belreno.LayoutFileWriter.Write(WinLeftMarginCursorJDString, ObsWinForm.LeftMarginCursorJD)
-        Belreno.LayoutFileWriter.Write(WinRightMarginCursorJDString, ObsWinForm.RightMarginCursorJD)
-        Belreno.LayoutFileWriter.Write(WinExtremumCursorVisibleString, ObsWinForm.ExtremumCursorVisible)
-        Belreno.LayoutFileWriter.Write(WinExtremumCursorJDString, ObsWinForm.ExtremumCursorJD)
-        Belreno.LayoutFileWriter.Write(WinExtremumCursorJDErrString, ObsWinForm.ExtremumCursorJDErr)
-        Belreno.LayoutFileWriter.Write(WinGridLineColorString, ObsWinForm.GridColor.Name)
-        Belreno.LayoutFileWriter.Write(WinGridLineLenXAxisString, ObsWinForm.GridLengthXAxis)
-        Belreno.LayoutFileWriter.Write(WinGridLineLenYAxisString, ObsWinForm.GridLengthYAxis)
-        Belreno.LayoutFileWriter.Write(WinGridLineWidthString, ObsWinForm.GridLineWidth)
-        Belreno.LayoutFileWriter.Write(WinGridLineStyleString, DashStyleToString(ObsWinForm.GridLineStyle))
-        Belreno.LayoutFileWriter.Write(WinMarginCursorLineColorString, ObsWinForm.MarginCursorColor.Name)
-        Belreno.LayoutFileWriter.Write(WinMarginCursorLineWidthString, ObsWinForm.MarginCursorLineWidth)
-        Belreno.LayoutFileWriter.Write(WinMarginCursorLineStyleString, DashStyleToString(ObsWinForm.MarginCursorLineStyle))
-        Belreno.LayoutFileWriter.Write(WinExtremumLineColorString, ObsWinForm.ExtremumColor.Name)
-        Belreno.LayoutFileWriter.Write(WinExtremumLineWidthString, ObsWinForm.ExtremumLineWidth)
-        Belreno.LayoutFileWriter.Write(WinExtremumLineStyleString, DashStyleToString(ObsWinForm.ExtremumLineStyle))
-        Belreno.LayoutFileWriter.Write(WinTrendlineColorString, ObsWinForm.TrendlineColor.Name)
-        Belreno.LayoutFileWriter.Write(WinTrendlineWidthString, ObsWinForm.TrendlineLineWidth)
-        Belreno.LayoutFileWriter.Write(WinTrendlineStyleString, DashStyleToString(ObsWinForm.TrendlineLineStyle))
-        Belreno.LayoutFileWriter.Write(WinModelFunctionColorString, ObsWinForm.ModelFunctionColor.Name)
-        Belreno.LayoutFileWriter.Write(WinModelFunctionWidthString, ObsWinForm.ModelFunctionLineWidth)
-        Belreno.LayoutFileWriter.Write(WinModelFunctionStyleString, DashStyleToString(ObsWinForm.ModelFunctionLineStyle))
-        Belreno.LayoutFileWriter.Write(WinResidualsColorString, ObsWinForm.ResidualsColor.Name)
-        Belreno.LayoutFileWriter.Write(WinResidualsWidthString, ObsWinForm.ResidualsLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinLeftMarginCursorVisibleString, ObsWinForm.LeftMarginCursorVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinRightMarginCursorVisibleString, ObsWinForm.RightMarginCursorVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinLeftMarginCursorJDString, ObsWinForm.LeftMarginCursorJD)
+        Belreno.LayoutFileWriter.WriteXmValue(WinRightMarginCursorJDString, ObsWinForm.RightMarginCursorJD)
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumCursorVisibleString, ObsWinForm.ExtremumCursorVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumCursorJDString, ObsWinForm.ExtremumCursorJD)
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumCursorJDErrString, ObsWinForm.ExtremumCursorJDErr)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGridLineColorString, ObsWinForm.GridColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGridLineLenXAxisString, ObsWinForm.GridLengthXAxis)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGridLineLenYAxisString, ObsWinForm.GridLengthYAxis)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGridLineWidthString, ObsWinForm.GridLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinGridLineStyleString, DashStyleToString(ObsWinForm.GridLineStyle))
+        Belreno.LayoutFileWriter.WriteXmValue(WinMarginCursorLineColorString, ObsWinForm.MarginCursorColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinMarginCursorLineWidthString, ObsWinForm.MarginCursorLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinMarginCursorLineStyleString, DashStyleToString(ObsWinForm.MarginCursorLineStyle))
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumLineColorString, ObsWinForm.ExtremumColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumLineWidthString, ObsWinForm.ExtremumLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinExtremumLineStyleString, DashStyleToString(ObsWinForm.ExtremumLineStyle))
+        Belreno.LayoutFileWriter.WriteXmValue(WinTrendlineColorString, ObsWinForm.TrendlineColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinTrendlineWidthString, ObsWinForm.TrendlineLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinTrendlineStyleString, DashStyleToString(ObsWinForm.TrendlineLineStyle))
+        Belreno.LayoutFileWriter.WriteXmValue(WinModelFunctionColorString, ObsWinForm.ModelFunctionColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinModelFunctionWidthString, ObsWinForm.ModelFunctionLineWidth)
+        Belreno.LayoutFileWriter.WriteXmValue(WinModelFunctionStyleString, DashStyleToString(ObsWinForm.ModelFunctionLineStyle))
+        Belreno.LayoutFileWriter.WriteXmValue(WinResidualsColorString, ObsWinForm.ResidualsColor.Name)
+        Belreno.LayoutFileWriter.WriteXmValue(WinResidualsWidthString, ObsWinForm.ResidualsLineWidth)
         SaveAAVSOContributorInfo()
         SaveAAVSOContributorForm()
         ' The key is written even when the note is empty; SaveStickyNote then writes no section
         ' and no zip entry for it.
-        Belreno.LayoutFileWriter.Write(WinStickyNoteKeyString, ObsWinForm.StickyNoteKey)
+        Belreno.LayoutFileWriter.WriteXmValue(WinStickyNoteKeyString, ObsWinForm.StickyNoteKey)
 
         ' The helpers below run after every window key is written and each opens its own section,
         ' named with NewWinID or, for the sticky note, with StickyNoteKey.
@@ -131,7 +131,7 @@ Partial Public Class ObsWindow
 
         LP = False
 
-        Belreno.LayoutFileWriter.EndSection()
+        Belreno.LayoutFileWriter.WriteEndNode()
 
     End Sub
 
@@ -145,17 +145,17 @@ Partial Public Class ObsWindow
         Try
             'Save the ObsSets' info:
 
-            Belreno.LayoutFileWriter.StartSection(ObsSetsString & CStr(a))
+            Belreno.LayoutFileWriter.WriteStartNode(ObsSetsString & CStr(a))
             ' The count is written before the entries so the set entries numbered 1..n can be
             ' enumerated.
-            Belreno.LayoutFileWriter.Write("NbrObsSets", GetNbrObsSets())
+            Belreno.LayoutFileWriter.WriteXmValue("NbrObsSets", GetNbrObsSets())
             ObsCounter = 1
             For Each Obs As ObsSet In ObsSets
                 set_wait_cursor(True)
                 Obs.SaveObsSetInfo(ObsCounter, a)
                 ObsCounter = ObsCounter + 1
             Next
-            Belreno.LayoutFileWriter.EndSection()
+            Belreno.LayoutFileWriter.WriteEndNode()
 
 
         Catch ex As Exception
@@ -177,10 +177,10 @@ Partial Public Class ObsWindow
         Try
             'Save the PolyFit's info:
 
-            Belreno.LayoutFileWriter.StartSection(PolyFitsString & CStr(a))
+            Belreno.LayoutFileWriter.WriteStartNode(PolyFitsString & CStr(a))
 
             'save the PolyFitsInfo:
-            Belreno.LayoutFileWriter.Write(NbrPolyFitsString, PolyFits.Count)
+            Belreno.LayoutFileWriter.WriteXmValue(NbrPolyFitsString, PolyFits.Count)
             PolyFitCounter = 1
             For Each PolyFit As PolyFit In PolyFits
                 SavePolyFitInfo(PolyFit, PolyFitCounter, a)
@@ -188,7 +188,7 @@ Partial Public Class ObsWindow
             Next
 
             'save the PolyFitsExtremaInfo:
-            Belreno.LayoutFileWriter.Write(NbrPolyFitsExtremaString, PolyFitsExtrema.Count)
+            Belreno.LayoutFileWriter.WriteXmValue(NbrPolyFitsExtremaString, PolyFitsExtrema.Count)
             ' Numbering restarts so extremum entries run 1..n independently of the fits; an
             ' extremum is tied to its fit by ParentPolyFitKey, not by this number.
             PolyFitCounter = 1
@@ -197,7 +197,7 @@ Partial Public Class ObsWindow
                 PolyFitCounter = PolyFitCounter + 1
             Next
 
-            Belreno.LayoutFileWriter.EndSection()
+            Belreno.LayoutFileWriter.WriteEndNode()
 
 
         Catch ex As Exception
@@ -215,23 +215,23 @@ Partial Public Class ObsWindow
 
         ' Entry sections are named by position and window id, e.g. the second fit of window 5 is
         ' PolyFitString & "2_5".
-        Belreno.LayoutFileWriter.StartSection(PolyFitString & CStr(b) & "_" & CStr(e))
-        Belreno.LayoutFileWriter.Write(PolyFitKeyString, a.Key)
-        Belreno.LayoutFileWriter.Write(NbrCoeffString, a.Coef.Count)
+        Belreno.LayoutFileWriter.WriteStartNode(PolyFitString & CStr(b) & "_" & CStr(e))
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitKeyString, a.Key)
+        Belreno.LayoutFileWriter.WriteXmValue(NbrCoeffString, a.Coef.Count)
         ' NbrCoeff is always written and the coefficient key only when there is at least one
         ' coefficient, so a count of 0 means the key is absent.
-        If a.Coef.Count > 0 Then Belreno.LayoutFileWriter.Write(PolyFitCoefString, GetArrayString(a.Coef))
-        Belreno.LayoutFileWriter.Write(PolyFitJD0String, a.JD0)
-        Belreno.LayoutFileWriter.Write("JDActiveMin", a.JDActiveMin)
-        Belreno.LayoutFileWriter.Write("JDActiveMax", a.JDActiveMax)
-        Belreno.LayoutFileWriter.Write(PolyFitCurveSizeString, a.CurveSize)
-        Belreno.LayoutFileWriter.Write(PolyFitCurveColorNameString, a.CurveColorName)
+        If a.Coef.Count > 0 Then Belreno.LayoutFileWriter.WriteXmValue(PolyFitCoefString, GetArrayString(a.Coef))
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitJD0String, a.JD0)
+        Belreno.LayoutFileWriter.WriteXmValue("JDActiveMin", a.JDActiveMin)
+        Belreno.LayoutFileWriter.WriteXmValue("JDActiveMax", a.JDActiveMax)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitCurveSizeString, a.CurveSize)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitCurveColorNameString, a.CurveColorName)
         ' These flags and the point count are written as their ToString text, e.g. "True", while
         ' the window-level flags are passed as Booleans.
-        Belreno.LayoutFileWriter.Write(PolyFitIsVisibleString, a.IsVisible.ToString)
-        Belreno.LayoutFileWriter.Write(PolyfitHasExtremumString, a.HasExtremum.ToString)
-        Belreno.LayoutFileWriter.Write(PolyFitNbrDataPointsString, a.NbrDataPoints.ToString)
-        Belreno.LayoutFileWriter.EndSection()
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitIsVisibleString, a.IsVisible.ToString)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyfitHasExtremumString, a.HasExtremum.ToString)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitNbrDataPointsString, a.NbrDataPoints.ToString)
+        Belreno.LayoutFileWriter.WriteEndNode()
 
     End Sub
 
@@ -239,17 +239,17 @@ Partial Public Class ObsWindow
 
         On Error Resume Next
 
-        Belreno.LayoutFileWriter.StartSection(PolyFitExtremumString & CStr(b) & "_" & CStr(e))
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumParentPolyFitKeyString, a.ParentPolyFitKey)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumExtTypeString, a.ExtType)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumExtXString, a.ExtX)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumExtXErrorString, a.ExtXError)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumExtYString, a.ExtY)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumCurveSizeString, a.CurveSize)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumCurveColorNameString, a.CurveColorName)
-        Belreno.LayoutFileWriter.Write(PolyfitExtremumIsVisibleString, a.IsVisible.ToString)
-        Belreno.LayoutFileWriter.Write(PolyFitExtremumNbrDataPointsString, a.NbrDataPoints.ToString)
-        Belreno.LayoutFileWriter.EndSection()
+        Belreno.LayoutFileWriter.WriteStartNode(PolyFitExtremumString & CStr(b) & "_" & CStr(e))
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumParentPolyFitKeyString, a.ParentPolyFitKey)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumExtTypeString, a.ExtType)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumExtXString, a.ExtX)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumExtXErrorString, a.ExtXError)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumExtYString, a.ExtY)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumCurveSizeString, a.CurveSize)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumCurveColorNameString, a.CurveColorName)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyfitExtremumIsVisibleString, a.IsVisible.ToString)
+        Belreno.LayoutFileWriter.WriteXmValue(PolyFitExtremumNbrDataPointsString, a.NbrDataPoints.ToString)
+        Belreno.LayoutFileWriter.WriteEndNode()
 
     End Sub
 
@@ -273,9 +273,9 @@ Partial Public Class ObsWindow
             ObsWinForm.StickyNoteRichTB.SaveFile(TempFile)
 
             Dim TempZip As New aZipArchive
-            TempZip.OpenZipFile(GetZipFilePath(Belreno.LayoutFileWriter.TheStorageFile))
+            TempZip.LoadZipArchive(GetZipFilePath(Belreno.LayoutFileWriter.TheStorageFile))
 
-            TempZip.AddFile(TempFile)
+            TempZip.AddFileToZipArchive(TempFile)
 
             ' The temp file is removed only after AddFile returns; if opening the zip or adding
             ' fails, the Catch leaves it in the temp folder and the section below is not written.
@@ -283,17 +283,17 @@ Partial Public Class ObsWindow
 
             ' This section is keyed by the note key rather than the window id, matching the
             ' StickyNoteKey value stored in the window section.
-            Belreno.LayoutFileWriter.StartSection(StickyNoteString & ObsWinForm.StickyNoteKey)
+            Belreno.LayoutFileWriter.WriteStartNode(StickyNoteString & ObsWinForm.StickyNoteKey)
 
-            Belreno.LayoutFileWriter.Write(StickyNoteLeftString, ObsWinForm.StickyNoteLeft)
-            Belreno.LayoutFileWriter.Write(StickyNoteTopString, ObsWinForm.StickyNoteTop)
-            Belreno.LayoutFileWriter.Write(StickyNoteWidthString, ObsWinForm.StickyNoteWidth)
-            Belreno.LayoutFileWriter.Write(StickyNoteHeightString, ObsWinForm.StickyNoteHeight)
-            Belreno.LayoutFileWriter.Write(StickyNoteFormVisibleString, ObsWinForm.StickyNoteFormVisible)
-            Belreno.LayoutFileWriter.Write(StickyNotePanelColorString, Belreno.CM.ColorToHex(ObsWinForm.StickyNotePanelColor))
-            Belreno.LayoutFileWriter.Write(StickyNoteRTBColorString, Belreno.CM.ColorToHex(ObsWinForm.StickyNoteRTBColor))
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteLeftString, ObsWinForm.StickyNoteLeft)
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteTopString, ObsWinForm.StickyNoteTop)
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteWidthString, ObsWinForm.StickyNoteWidth)
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteHeightString, ObsWinForm.StickyNoteHeight)
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteFormVisibleString, ObsWinForm.StickyNoteFormVisible)
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNotePanelColorString, Belreno.CM.ColorToHex(ObsWinForm.StickyNotePanelColor))
+            Belreno.LayoutFileWriter.WriteXmValue(StickyNoteRTBColorString, Belreno.CM.ColorToHex(ObsWinForm.StickyNoteRTBColor))
 
-            Belreno.LayoutFileWriter.EndSection()
+            Belreno.LayoutFileWriter.WriteEndNode()
 
         Catch ex As Exception
             ' Failures end here without ErrPrint; the window save goes on without the note.
@@ -311,46 +311,46 @@ Partial Public Class ObsWindow
 
         On Error Resume Next
 
-        Belreno.LayoutFileWriter2.StartFile(Belreno.DocumentsFolder & ObsWinLayoutAsciiFile)
-        Belreno.LayoutFileWriter2.WriteHeader()
+        Belreno.LayoutFileWriter2.SetAFile(Belreno.DocumentsFolder & ObsWinLayoutAsciiFile)
+        Belreno.LayoutFileWriter2.OpenXmFile()
 
-        Belreno.LayoutFileWriter2.Write(WinBackColorString, Belreno.CM.ColorToHex(ObsWinForm.BackColor))
-        Belreno.LayoutFileWriter2.Write(WinTitleLabelVisibleString, ObsWinForm.TitleLabel.Visible)
-        Belreno.LayoutFileWriter2.Write(WinTitleLabelFontString, FontToString(ObsWinForm.TitleLabel.Font))
-        Belreno.LayoutFileWriter2.Write(WinTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.TitleLabel.ForeColor))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinBackColorString, Belreno.CM.ColorToHex(ObsWinForm.BackColor))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTitleLabelVisibleString, ObsWinForm.TitleLabel.Visible)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTitleLabelFontString, FontToString(ObsWinForm.TitleLabel.Font))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTitleLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.TitleLabel.ForeColor))
         ' The X and Y axis title labels are stored under the LinesXAxisMinMaxLabel and
         ' LinesYAxisMinMaxLabel keys in this file, not under the WinXAxisTitleLabel keys used by
         ' SaveState.
-        Belreno.LayoutFileWriter2.Write(LinesXAxisMinMaxLabelVisibleString, ObsWinForm.XAxisTitleLabel.Visible)
-        Belreno.LayoutFileWriter2.Write(LinesXAxisMinMaxLabelFontString, FontToString(ObsWinForm.XAxisTitleLabel.Font))
-        Belreno.LayoutFileWriter2.Write(LinesXAxisMinMaxLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.XAxisTitleLabel.ForeColor))
-        Belreno.LayoutFileWriter2.Write(LinesYAxisMinMaxLabelVisibleString, ObsWinForm.YAxisTitleLabel.Visible)
-        Belreno.LayoutFileWriter2.Write(LinesYAxisMinMaxLabelFontString, FontToString(ObsWinForm.YAxisTitleLabel.Font))
-        Belreno.LayoutFileWriter2.Write(LinesYAxisMinMaxLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.YAxisTitleLabel.ForeColor))
-        Belreno.LayoutFileWriter2.Write(WinMouseLabelVisibleString, ObsWinForm.MouseLabel.Visible)
-        Belreno.LayoutFileWriter2.Write(WinMouseLabelFontString, FontToString(ObsWinForm.MouseLabel.Font))
-        Belreno.LayoutFileWriter2.Write(WinMouseLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.MouseLabelDefaultColor))
-        Belreno.LayoutFileWriter2.Write(WinZoomModeString, ObsWinForm.ParentObsWin.ZoomMode)
-        Belreno.LayoutFileWriter2.Write(WinHideInactiveDataString, ObsWinForm.HideInactiveData)
-        Belreno.LayoutFileWriter2.Write(WinHideObsInfoCallOutString, ObsWinForm.HideObsInfoCallOut)
-        Belreno.LayoutFileWriter2.Write(WinShowObsWinOptionsVisibleString, ObsWinForm.ToolStrip1.Visible)
-        Belreno.LayoutFileWriter2.Write(WinReverseYAxisString, ObsWinForm.ReverseYAxis)
-        Belreno.LayoutFileWriter2.Write(WinGridLineColorString, ObsWinForm.GridColor.Name)
-        Belreno.LayoutFileWriter2.Write(WinGridLineLenXAxisString, ObsWinForm.GridLengthXAxis)
-        Belreno.LayoutFileWriter2.Write(WinGridLineLenYAxisString, ObsWinForm.GridLengthYAxis)
-        Belreno.LayoutFileWriter2.Write(WinGridLineWidthString, ObsWinForm.GridLineWidth)
-        Belreno.LayoutFileWriter2.Write(WinGridLineStyleString, DashStyleToString(ObsWinForm.GridLineStyle))
-        Belreno.LayoutFileWriter2.Write(WinMarginCursorLineColorString, ObsWinForm.MarginCursorColor.Name)
-        Belreno.LayoutFileWriter2.Write(WinMarginCursorLineWidthString, ObsWinForm.MarginCursorLineWidth)
-        Belreno.LayoutFileWriter2.Write(WinMarginCursorLineStyleString, DashStyleToString(ObsWinForm.MarginCursorLineStyle))
-        Belreno.LayoutFileWriter2.Write(WinExtremumLineColorString, ObsWinForm.ExtremumColor.Name)
-        Belreno.LayoutFileWriter2.Write(WinExtremumLineWidthString, ObsWinForm.ExtremumLineWidth)
-        Belreno.LayoutFileWriter2.Write(WinExtremumLineStyleString, DashStyleToString(ObsWinForm.ExtremumLineStyle))
-        Belreno.LayoutFileWriter2.Write(WinTrendlineColorString, ObsWinForm.TrendlineColor.Name)
-        Belreno.LayoutFileWriter2.Write(WinTrendlineWidthString, ObsWinForm.TrendlineLineWidth)
-        Belreno.LayoutFileWriter2.Write(WinTrendlineStyleString, DashStyleToString(ObsWinForm.TrendlineLineStyle))
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesXAxisMinMaxLabelVisibleString, ObsWinForm.XAxisTitleLabel.Visible)
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesXAxisMinMaxLabelFontString, FontToString(ObsWinForm.XAxisTitleLabel.Font))
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesXAxisMinMaxLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.XAxisTitleLabel.ForeColor))
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesYAxisMinMaxLabelVisibleString, ObsWinForm.YAxisTitleLabel.Visible)
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesYAxisMinMaxLabelFontString, FontToString(ObsWinForm.YAxisTitleLabel.Font))
+        Belreno.LayoutFileWriter2.WriteXmValue(LinesYAxisMinMaxLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.YAxisTitleLabel.ForeColor))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMouseLabelVisibleString, ObsWinForm.MouseLabel.Visible)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMouseLabelFontString, FontToString(ObsWinForm.MouseLabel.Font))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMouseLabelForeColorString, Belreno.CM.ColorToHex(ObsWinForm.MouseLabelDefaultColor))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinZoomModeString, ObsWinForm.ParentObsWin.ZoomMode)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinHideInactiveDataString, ObsWinForm.HideInactiveData)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinHideObsInfoCallOutString, ObsWinForm.HideObsInfoCallOut)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinShowObsWinOptionsVisibleString, ObsWinForm.ToolStrip1.Visible)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinReverseYAxisString, ObsWinForm.ReverseYAxis)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinGridLineColorString, ObsWinForm.GridColor.Name)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinGridLineLenXAxisString, ObsWinForm.GridLengthXAxis)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinGridLineLenYAxisString, ObsWinForm.GridLengthYAxis)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinGridLineWidthString, ObsWinForm.GridLineWidth)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinGridLineStyleString, DashStyleToString(ObsWinForm.GridLineStyle))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMarginCursorLineColorString, ObsWinForm.MarginCursorColor.Name)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMarginCursorLineWidthString, ObsWinForm.MarginCursorLineWidth)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinMarginCursorLineStyleString, DashStyleToString(ObsWinForm.MarginCursorLineStyle))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinExtremumLineColorString, ObsWinForm.ExtremumColor.Name)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinExtremumLineWidthString, ObsWinForm.ExtremumLineWidth)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinExtremumLineStyleString, DashStyleToString(ObsWinForm.ExtremumLineStyle))
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTrendlineColorString, ObsWinForm.TrendlineColor.Name)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTrendlineWidthString, ObsWinForm.TrendlineLineWidth)
+        Belreno.LayoutFileWriter2.WriteXmValue(WinTrendlineStyleString, DashStyleToString(ObsWinForm.TrendlineLineStyle))
 
-        Belreno.LayoutFileWriter2.EndFile()
+        Belreno.LayoutFileWriter2.CloseXmlFile()
 
     End Sub
 
@@ -364,13 +364,13 @@ Partial Public Class ObsWindow
 
         'Save AAVSOcCurveForm settings:
 
-        Belreno.LayoutFileWriter.Write(AAVSOcCurveFormListJSONString, GetArrayString(ObsWinForm.AAVSOBandsForm.GetSelectedStarNames()))
-        Belreno.LayoutFileWriter.Write(AAVSOcCurveFormVisibleString, ObsWinForm.AAVSOBandsFormVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(AAVSOcCurveFormListJSONString, GetArrayString(ObsWinForm.AAVSOBandsForm.GetSelectedStarNames()))
+        Belreno.LayoutFileWriter.WriteXmValue(AAVSOcCurveFormVisibleString, ObsWinForm.AAVSOBandsFormVisible)
         ' Form position is written only while the form is visible, so a hidden form leaves no Left
         ' or Top keys.
         If ObsWinForm.AAVSOBandsFormVisible Then
-            Belreno.LayoutFileWriter.Write(AAVSOcCurveFormLeftString, ObsWinForm.AAVSOBandsForm.Left)
-            Belreno.LayoutFileWriter.Write(AAVSOcCurveFormTopString, ObsWinForm.AAVSOBandsForm.Top)
+            Belreno.LayoutFileWriter.WriteXmValue(AAVSOcCurveFormLeftString, ObsWinForm.AAVSOBandsForm.Left)
+            Belreno.LayoutFileWriter.WriteXmValue(AAVSOcCurveFormTopString, ObsWinForm.AAVSOBandsForm.Top)
         End If
 
         'This component saves the necessary AAVSOContributor entries:
@@ -379,21 +379,21 @@ Partial Public Class ObsWindow
         ' is left out.
         If Not IsNothing(AAVSOContributorsDict) Then AAVSOCount = AAVSOContributorsDict.Count
 
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorCountDictString, AAVSOCount)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorCountDictString, AAVSOCount)
         ' The whole dictionary goes in as one JSON string via Newtonsoft.Json, so its layout
         ' follows the serialised members of AAVSOcontributor.
-        If AAVSOCount > 0 Then Belreno.LayoutFileWriter.Write(WinAAVSOContributorDictJSONString, Newtonsoft.Json.JsonConvert.SerializeObject(AAVSOContributorsDict))
+        If AAVSOCount > 0 Then Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorDictJSONString, Newtonsoft.Json.JsonConvert.SerializeObject(AAVSOContributorsDict))
 
         'The following component saves the AAVSO contributor form info
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormVisibleString, ObsWinForm.AAVSOContributorsFormVisible)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormVisibleString, ObsWinForm.AAVSOContributorsFormVisible)
         ' The contributor form's settings are written whether or not it is visible;
         ' GetCheckBoxValues(False) feeds the show key and GetCheckBoxValues(True) the colour key.
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormAllCheckBoxesSelectedString, ObsWinForm.AAVSOContributorsForm.AllShowCheckBoxesSelected)
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormLeftString, ObsWinForm.AAVSOContributorsForm.Left)
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormTopString, ObsWinForm.AAVSOContributorsForm.Top)
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormNbrVisibleObssString, ObsWinForm.AAVSOContributorsForm.TotalNbrVisibleObs)
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormShowCheckBoxValuesString, GetArrayString(ObsWinForm.AAVSOContributorsForm.GetCheckBoxValues(False)))
-        Belreno.LayoutFileWriter.Write(WinAAVSOContributorFormColorCheckBoxValuesString, GetArrayString(ObsWinForm.AAVSOContributorsForm.GetCheckBoxValues(True)))
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormAllCheckBoxesSelectedString, ObsWinForm.AAVSOContributorsForm.AllShowCheckBoxesSelected)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormLeftString, ObsWinForm.AAVSOContributorsForm.Left)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormTopString, ObsWinForm.AAVSOContributorsForm.Top)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormNbrVisibleObssString, ObsWinForm.AAVSOContributorsForm.TotalNbrVisibleObs)
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormShowCheckBoxValuesString, GetArrayString(ObsWinForm.AAVSOContributorsForm.GetCheckBoxValues(False)))
+        Belreno.LayoutFileWriter.WriteXmValue(WinAAVSOContributorFormColorCheckBoxValuesString, GetArrayString(ObsWinForm.AAVSOContributorsForm.GetCheckBoxValues(True)))
 
     End Sub
 

@@ -285,7 +285,7 @@ Partial Public Class ObsWindowForm
     'Toolbars
     Private Sub AddObservationSetToolStripButton_Click(sender As Object, e As EventArgs) Handles AddObservationSetToolStripButton.Click
         Try
-            DebugLogger.WriteLine(FormatMethodName("AddObservationSetToolStripButton_Click"), "")
+            DebugLogger.DebugLog(FormatMethodName("AddObservationSetToolStripButton_Click"), "")
             ' Only one such form exists at a time. If it is already visible, it is brought forward
             ' instead of being created again.
             If AddObservationSetFormVisible Then

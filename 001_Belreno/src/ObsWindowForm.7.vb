@@ -747,13 +747,13 @@ Partial Public Class ObsWindowForm
             ' ASAS-SN curves use pToolTip placed in screen coordinates. The form, chart and label
             ' offsets plus the caption height convert chart pixels to screen position.
             If ParentObsWin.IsASASSNLightCurve() = True Then
-                pToolTip.SetToolTip(My.Forms.Belreno.ActiveMdiChild, Me)
+                pToolTip.SetToolTipOwner(My.Forms.Belreno.ActiveMdiChild, Me)
 
-                pToolTip.INfotext_change(MesureLargesttooltip)
+                pToolTip.ShowPointInfo(MesureLargesttooltip)
 
                 pToolTip.Location = New Point(ToolTipMouseX + Left + Chart1.Left + pToolTip.Label1.Left + ScaleX(2), ToolTipMouseY + Top + Chart1.Top + pToolTip.Label1.Top + SystemInformation.CaptionHeight + ScaleY(2))
 
-                pToolTip.ShowToolTip()
+                pToolTip.SetToolTipWinOnTop()
 
             ElseIf UseStandardToolTip() = True Then
 
@@ -818,7 +818,7 @@ Partial Public Class ObsWindowForm
             ' Picks the same tooltip path as ShowChartToolTip, so the light-curve type and
             ' MyToolTipIsActive must not change between show and hide.
             If ParentObsWin.IsASASSNLightCurve() = True Then
-                Call pToolTip.HideToolTip()
+                Call pToolTip.ClearToolTipReallocateMemory()
             ElseIf MyToolTipIsActive = True Then
                 MyToolTip.Active = False
             Else
@@ -904,7 +904,7 @@ Partial Public Class ObsWindowForm
 
             mKeyboardJammer = New KeyboardJammer
 
-            KeyboardJammer.AttachKeyboardKeyPressUpUndDown()
+            KeyboardJammer.KeyboardHook()
 
 
         Catch ex As Exception
@@ -915,7 +915,7 @@ Partial Public Class ObsWindowForm
     Private Sub Me_FormClosing(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
 
         Try
-            KeyboardJammer.DeAttachKeyboardKeyPressUpUndDown()
+            KeyboardJammer.UnhookKeyboard()
 
 
         Catch ex As Exception

@@ -506,7 +506,7 @@ Public Class Period_Anova
             Dim zero As Boolean = False
             Dim theta_sum As Double
             theta_sum = 0.0
-            Dim w As cComplex.pComplex = cComplex.Cmplx(0.0, 0.0)
+            Dim w As cComplex.pComplex = cComplex.Complex(0.0, 0.0)
             Dim wave As Double = 2.0 * Math.PI * f
             Dim temp As Double
             Dim sumc As cComplex.pComplex
@@ -521,50 +521,50 @@ Public Class Period_Anova
                 ' This method uses absolute dates rather than offsets from a(0), so the phase is
                 ' reduced modulo 2π to keep the exponential accurate.
                 temp = FloatMod(wave * ParentPerWin.a(j).jd, 2.0 * Math.PI)
-                phase(j) = cComplex.CExp(cComplex.Cmplx(0.0, temp))
-                sqphas(j) = cComplex.CConj(phase(j))
+                phase(j) = cComplex.ComplexExp(cComplex.Complex(0.0, temp))
+                sqphas(j) = cComplex.ComplexConjugate(phase(j))
                 wksp1(j) = sqphas(j)
                 temp = npoints * temp
-                wksp2(j) = cComplex.CMul(cComplex.Cmplx(ParentPerWin.a(j).mag - data_mean, 0.0), cComplex.CExp(cComplex.Cmplx(0.0, temp)))
+                wksp2(j) = cComplex.ComplexMult(cComplex.Complex(ParentPerWin.a(j).mag - data_mean, 0.0), cComplex.ComplexExp(cComplex.Complex(0.0, temp)))
             Next
             ' Each pass builds the next orthogonal polynomial from the previous one by recurrence,
             ' so wksp1, sqphas and w carry state between passes and the order matters. It runs
             ' 2·Nh+1 times, filling coef(0) to coef(m).
             For j = 0 To npoints * 2
-                sumc = cComplex.Cmplx(0.0, 0.0)
-                sumcos = cComplex.Cmplx(0.0, 0.0)
-                sumsin = cComplex.Cmplx(0.0, 0.0)
-                sums = cComplex.Cmplx(0.0, 0.0)
+                sumc = cComplex.Complex(0.0, 0.0)
+                sumcos = cComplex.Complex(0.0, 0.0)
+                sumsin = cComplex.Complex(0.0, 0.0)
+                sums = cComplex.Complex(0.0, 0.0)
                 For n = 0 To BigN
                     z = wksp1(n)
-                    c = cComplex.CMul(phase(n), z)
-                    d = cComplex.CMul(w, sqphas(n))
-                    d = cComplex.CMul(d, cComplex.CConj(z))
-                    z = cComplex.CSub(c, d)
+                    c = cComplex.ComplexMult(phase(n), z)
+                    d = cComplex.ComplexMult(w, sqphas(n))
+                    d = cComplex.ComplexMult(d, cComplex.ComplexConjugate(z))
+                    z = cComplex.ComplexSubtract(c, d)
                     wksp1(n) = z
-                    z = cComplex.CConj(z)
-                    temp = cComplex.CMul(z, cComplex.CConj(z)).Real
-                    sumsin = cComplex.CAdd(sumsin, cComplex.Cmplx(temp, 0.0))
-                    c = cComplex.CMul(wksp2(n), z)
-                    sums = cComplex.CAdd(sums, c)
-                    sqphas(n) = cComplex.CMul(sqphas(n), phase(n))
-                    c = cComplex.CMul(z, z)
-                    d = cComplex.CMul(sqphas(n), c)
-                    sumcos = cComplex.CAdd(sumcos, d)
-                    c = cComplex.CMul(phase(n), cComplex.Cmplx(temp, 0.0))
-                    sumc = cComplex.CAdd(sumc, c)
+                    z = cComplex.ComplexConjugate(z)
+                    temp = cComplex.ComplexMult(z, cComplex.ComplexConjugate(z)).Real
+                    sumsin = cComplex.ComplexAdd(sumsin, cComplex.Complex(temp, 0.0))
+                    c = cComplex.ComplexMult(wksp2(n), z)
+                    sums = cComplex.ComplexAdd(sums, c)
+                    sqphas(n) = cComplex.ComplexMult(sqphas(n), phase(n))
+                    c = cComplex.ComplexMult(z, z)
+                    d = cComplex.ComplexMult(sqphas(n), c)
+                    sumcos = cComplex.ComplexAdd(sumcos, d)
+                    c = cComplex.ComplexMult(phase(n), cComplex.Complex(temp, 0.0))
+                    sumc = cComplex.ComplexAdd(sumc, c)
                 Next
                 ' When both normalising sums are near zero, the coefficient and the recurrence
                 ' term are set to zero instead of dividing.
-                If cComplex.CAbs(sumcos) + cComplex.CAbs(sumsin) <= 0.000001 Then
-                    w = cComplex.Cmplx(0.0, 0.0)
-                    coef(j) = cComplex.Cmplx(0.0, 0.0)
+                If cComplex.GetPowerSpectrum(sumcos) + cComplex.GetPowerSpectrum(sumsin) <= 0.000001 Then
+                    w = cComplex.Complex(0.0, 0.0)
+                    coef(j) = cComplex.Complex(0.0, 0.0)
                     zero = True
                 Else
-                    w = cComplex.CDiv(sumc, sumcos)
-                    coef(j) = cComplex.CDiv(sums, cComplex.CSqrt(sumsin))
+                    w = cComplex.ComplexDiv(sumc, sumcos)
+                    coef(j) = cComplex.ComplexDiv(sums, cComplex.ComplexSquareRoot(sumsin))
                 End If
-                theta_sum += cComplex.CMul(coef(j), cComplex.CConj(coef(j))).Real
+                theta_sum += cComplex.ComplexMult(coef(j), cComplex.ComplexConjugate(coef(j))).Real
             Next
             ' theta = m1/k · explained / (total - explained). The 1e-32 floor keeps the divisor
             ' positive when the harmonics explain all the variance.

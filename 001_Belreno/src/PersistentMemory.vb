@@ -65,7 +65,7 @@ Public Class PersistentMemory
 
         Try
 
-            DebugLogger.Add(FormatMethodName("ReadMemoryFromFile"), "")
+            DebugLogger.DebugLog(FormatMethodName("ReadMemoryFromFile"), "")
 
             BelrenoSettingsFile = GetSettingValue(BelrenoSettingsFileRoot)
 
@@ -154,10 +154,10 @@ Public Class PersistentMemory
 
             End If
 
-            XmWriter.OpenXmlFile(BelrenoSettingsFile)
+            XmWriter.SetAFile(BelrenoSettingsFile)
             ' WriteHead must come before any section and WriteTail after the last, so every
             ' Start/EndParentElement pair sits between them.
-            XmWriter.WriteHead()
+            XmWriter.OpenXmFile()
 
             WriteMainLevelProperties()
 
@@ -192,7 +192,7 @@ Public Class PersistentMemory
 
             ' Closes the document opened by OpenXmlFile. Sections written after this would not be
             ' part of it.
-            XmWriter.WriteTail()
+            XmWriter.CloseXmlFile()
 
         Catch ex As Exception
 
@@ -215,7 +215,7 @@ Public Class PersistentMemory
         ' ReadMemoryFromFile, so one bad property does not stop later sections from loading.
         On Error Resume Next
 
-        XmReader.ReadElement(MainLevelRoot)
+        XmReader.MoveToSection(MainLevelRoot)
 
         MainLevel.LatestBelrenoLayoutFile = XmReader.ReadProperty(MainLevel_LatestBelrenoLayoutFile)
         MainLevel.LatestBelrenoOtherFile = XmReader.ReadProperty(MainLevel_LatestBelrenoOtherFile)
@@ -249,7 +249,7 @@ Public Class PersistentMemory
         ' The stored password is in encrypted form and is decrypted here. This call must stay
         ' paired with EncryptString in WriteMainLevelProperties, or the saved value cannot be read
         ' back.
-        MainLevel.EmailPassWord = DecryptString(XmReader.ReadProperty(MainLevel_EmailPassWord))
+        MainLevel.EmailPassWord = Decrypt(XmReader.ReadProperty(MainLevel_EmailPassWord))
         MainLevel.EmailFromAddress = XmReader.ReadProperty(MainLevel_EmailFromAddress)
         MainLevel.EmailSSLChecked = ToBooleanSafe(XmReader.ReadProperty(MainLevel_EmailSSLChecked))
         MainLevel.EmailAuthenticateChecked = ToBooleanSafe(XmReader.ReadProperty(MainLevel_EmailAuthenticateChecked))
@@ -299,10 +299,10 @@ Public Class PersistentMemory
         MainLevel.DoNotShowOutlierDeactivateUndoForm = ToBooleanSafe(XmReader.ReadProperty(MainLevel_DoNotShowOutlierDeactivateUndoForm))
         ' Same encrypted round trip as the mail password. The token is written through
         ' EncryptString and read through DecryptString.
-        MainLevel.ZTFLasairUserToken = DecryptString(XmReader.ReadProperty(MainLevel_ZTFLasairUserToken))
+        MainLevel.ZTFLasairUserToken = Decrypt(XmReader.ReadProperty(MainLevel_ZTFLasairUserToken))
         MainLevel.ByPassInternetCheck = ToBooleanSafe(XmReader.ReadProperty(MainLevel_ByPassInternetCheck))
 
-        DebugLogger.Add(FormatMethodName("ReadMemory_MainLevel"), MainLevelRoot & MainLevel.LastClockTimeJD.ToString)
+        DebugLogger.DebugLog(FormatMethodName("ReadMemory_MainLevel"), MainLevelRoot & MainLevel.LastClockTimeJD.ToString)
 
     End Sub
 
@@ -311,60 +311,60 @@ Public Class PersistentMemory
         ' section is still written. This method never raises an error to SaveMemoryNow.
         On Error Resume Next
 
-        XmWriter.StartParentElement(MainLevelRoot)
+        XmWriter.WriteStartNode(MainLevelRoot)
 
         ' The product version is written on every save but is not read back by
         ' ReadMainLevelProperties.
-        XmWriter.WriteProperty(MainLevel_VersionNbr, Belreno.BelrenoProductVersion)
+        XmWriter.WriteXmValue(MainLevel_VersionNbr, Belreno.BelrenoProductVersion)
 
-        XmWriter.WriteProperty(MainLevel_LatestBelrenoLayoutFile, MainLevel.LatestBelrenoLayoutFile)
-        XmWriter.WriteProperty(MainLevel_LatestBelrenoOtherFile, MainLevel.LatestBelrenoOtherFile)
+        XmWriter.WriteXmValue(MainLevel_LatestBelrenoLayoutFile, MainLevel.LatestBelrenoLayoutFile)
+        XmWriter.WriteXmValue(MainLevel_LatestBelrenoOtherFile, MainLevel.LatestBelrenoOtherFile)
 
         ' Booleans are written as "True"/"False" text, which ToBooleanSafe and CBool read back.
-        XmWriter.WriteProperty(MainLevel_OptimizedRendering, MainLevel.OptimizedRendering.ToString)
-        XmWriter.WriteProperty(MainLevel_OptimizedRenderingTreshold, MainLevel.OptimizedRenderingTreshold)
+        XmWriter.WriteXmValue(MainLevel_OptimizedRendering, MainLevel.OptimizedRendering.ToString)
+        XmWriter.WriteXmValue(MainLevel_OptimizedRenderingTreshold, MainLevel.OptimizedRenderingTreshold)
 
-        XmWriter.WriteProperty(MainLevel_TimeSignificantDigits, MainLevel.TimeSignificantDigits)
-        XmWriter.WriteProperty(MainLevel_PhaseSignificantDigits, MainLevel.PhaseSignificantDigits)
-        XmWriter.WriteProperty(MainLevel_FrequencySignificantDigits, MainLevel.FrequencySignificantDigits)
-        XmWriter.WriteProperty(MainLevel_BrightnessSignificantDigits, MainLevel.BrightnessSignificantDigits)
-        XmWriter.WriteProperty(MainLevel_ThetaSignificantDigits, MainLevel.ThetaSignificantDigits)
+        XmWriter.WriteXmValue(MainLevel_TimeSignificantDigits, MainLevel.TimeSignificantDigits)
+        XmWriter.WriteXmValue(MainLevel_PhaseSignificantDigits, MainLevel.PhaseSignificantDigits)
+        XmWriter.WriteXmValue(MainLevel_FrequencySignificantDigits, MainLevel.FrequencySignificantDigits)
+        XmWriter.WriteXmValue(MainLevel_BrightnessSignificantDigits, MainLevel.BrightnessSignificantDigits)
+        XmWriter.WriteXmValue(MainLevel_ThetaSignificantDigits, MainLevel.ThetaSignificantDigits)
 
-        XmWriter.WriteProperty(MainLevel_EmailSMTP, MainLevel.EmailSMTP)
-        XmWriter.WriteProperty(MainLevel_EmailPort, MainLevel.EmailPort)
-        XmWriter.WriteProperty(MainLevel_EmailUserName, MainLevel.EmailUserName)
-        XmWriter.WriteProperty(MainLevel_EmailPassWord, EncryptString(MainLevel.EmailPassWord))
-        XmWriter.WriteProperty(MainLevel_EmailFromAddress, MainLevel.EmailFromAddress)
-        XmWriter.WriteProperty(MainLevel_EmailSSLChecked, MainLevel.EmailSSLChecked)
-        XmWriter.WriteProperty(MainLevel_EmailAuthenticateChecked, MainLevel.EmailAuthenticateChecked)
+        XmWriter.WriteXmValue(MainLevel_EmailSMTP, MainLevel.EmailSMTP)
+        XmWriter.WriteXmValue(MainLevel_EmailPort, MainLevel.EmailPort)
+        XmWriter.WriteXmValue(MainLevel_EmailUserName, MainLevel.EmailUserName)
+        XmWriter.WriteXmValue(MainLevel_EmailPassWord, Encrypt(MainLevel.EmailPassWord))
+        XmWriter.WriteXmValue(MainLevel_EmailFromAddress, MainLevel.EmailFromAddress)
+        XmWriter.WriteXmValue(MainLevel_EmailSSLChecked, MainLevel.EmailSSLChecked)
+        XmWriter.WriteXmValue(MainLevel_EmailAuthenticateChecked, MainLevel.EmailAuthenticateChecked)
 
-        XmWriter.WriteProperty(MainLevel_LatestDaschAflagsHide, MainLevel.LatestDaschAflagsHide)
-        XmWriter.WriteProperty(MainLevel_LatestDaschQflagsHide, MainLevel.LatestDaschQflagsHide)
-        XmWriter.WriteProperty(MainLevel_OIFilterIndex, MainLevel.OFDFilterIndex)
+        XmWriter.WriteXmValue(MainLevel_LatestDaschAflagsHide, MainLevel.LatestDaschAflagsHide)
+        XmWriter.WriteXmValue(MainLevel_LatestDaschQflagsHide, MainLevel.LatestDaschQflagsHide)
+        XmWriter.WriteXmValue(MainLevel_OIFilterIndex, MainLevel.OFDFilterIndex)
 
         ' Must stay the inverse of the Deserialize call in ReadMainLevelProperties, which fills
         ' the same Integer array.
-        XmWriter.WriteProperty(MainLevel_ColorDialogCustomColors, Serialize(MainLevel.ColorDialogCustomColors))
+        XmWriter.WriteXmValue(MainLevel_ColorDialogCustomColors, Serialize(MainLevel.ColorDialogCustomColors))
 
-        XmWriter.WriteProperty(MainLevel_PhaseWinNbrBins, MainLevel.PhaseWinNbrBins)
-        XmWriter.WriteProperty(MainLevel_PhaseWinNbrCovers, MainLevel.PhaseWinNbrCovers)
+        XmWriter.WriteXmValue(MainLevel_PhaseWinNbrBins, MainLevel.PhaseWinNbrBins)
+        XmWriter.WriteXmValue(MainLevel_PhaseWinNbrCovers, MainLevel.PhaseWinNbrCovers)
 
-        XmWriter.WriteProperty(MainLevel_ObsInfoCallOutTimeFormatIsDecimals, MainLevel.ObsInfoCallOutTimeFormatIsDecimals)
+        XmWriter.WriteXmValue(MainLevel_ObsInfoCallOutTimeFormatIsDecimals, MainLevel.ObsInfoCallOutTimeFormatIsDecimals)
 
-        XmWriter.WriteProperty(MainLevel_DotSize, MainLevel.DotSize)
-        XmWriter.WriteProperty(MainLevel_UseDotSize, MainLevel.UseDotSize)
-        XmWriter.WriteProperty(MainLevel_CloseWithoutConfirmation, MainLevel.CloseWithoutConfirmation)
-        XmWriter.WriteProperty(MainLevel_BrightnessBlackBorder, MainLevel.BrightnessBlackBorder)
+        XmWriter.WriteXmValue(MainLevel_DotSize, MainLevel.DotSize)
+        XmWriter.WriteXmValue(MainLevel_UseDotSize, MainLevel.UseDotSize)
+        XmWriter.WriteXmValue(MainLevel_CloseWithoutConfirmation, MainLevel.CloseWithoutConfirmation)
+        XmWriter.WriteXmValue(MainLevel_BrightnessBlackBorder, MainLevel.BrightnessBlackBorder)
         ' The 2450000 offset is removed before saving, and the result is rounded to 5 decimals,
         ' which is 0.00001 day or about 0.86 s. A JD of 2459876.543214 is saved as "9876.54321".
         ' The read side adds the same offset back.
-        XmWriter.WriteProperty(MainLevel_LastClockTimeJD, Round(MainLevel.LastClockTimeJD - 2450000.0#, 5).ToString)
+        XmWriter.WriteXmValue(MainLevel_LastClockTimeJD, Round(MainLevel.LastClockTimeJD - 2450000.0#, 5).ToString)
 
-        XmWriter.WriteProperty(MainLevel_DoNotShowOutlierDeactivateUndoForm, MainLevel.DoNotShowOutlierDeactivateUndoForm)
-        XmWriter.WriteProperty(MainLevel_ZTFLasairUserToken, EncryptString(MainLevel.ZTFLasairUserToken))
-        XmWriter.WriteProperty(MainLevel_ByPassInternetCheck, MainLevel.ByPassInternetCheck)
+        XmWriter.WriteXmValue(MainLevel_DoNotShowOutlierDeactivateUndoForm, MainLevel.DoNotShowOutlierDeactivateUndoForm)
+        XmWriter.WriteXmValue(MainLevel_ZTFLasairUserToken, Encrypt(MainLevel.ZTFLasairUserToken))
+        XmWriter.WriteXmValue(MainLevel_ByPassInternetCheck, MainLevel.ByPassInternetCheck)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -372,7 +372,7 @@ Public Class PersistentMemory
     Private Sub ReadApplicationFormGeometry()
         On Error Resume Next
 
-        XmReader.ReadElement(GeometryRoot)
+        XmReader.MoveToSection(GeometryRoot)
 
         Geometry.Top = XmReader.ReadProperty(Geometry_Top)
         Geometry.Left = XmReader.ReadProperty(Geometry_Left)
@@ -386,22 +386,22 @@ Public Class PersistentMemory
     Private Sub WriteApplicationFormGeometry()
         On Error Resume Next
 
-        XmWriter.StartParentElement(GeometryRoot)
+        XmWriter.WriteStartNode(GeometryRoot)
 
-        XmWriter.WriteProperty(Geometry_Top, Geometry.Top)
-        XmWriter.WriteProperty(Geometry_Left, Geometry.Left)
-        XmWriter.WriteProperty(Geometry_Width, Geometry.Width)
-        XmWriter.WriteProperty(Geometry_Height, Geometry.Height)
-        XmWriter.WriteProperty(Geometry_WindowState, Geometry.WindowState)
+        XmWriter.WriteXmValue(Geometry_Top, Geometry.Top)
+        XmWriter.WriteXmValue(Geometry_Left, Geometry.Left)
+        XmWriter.WriteXmValue(Geometry_Width, Geometry.Width)
+        XmWriter.WriteXmValue(Geometry_Height, Geometry.Height)
+        XmWriter.WriteXmValue(Geometry_WindowState, Geometry.WindowState)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadLCWBProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(LCWBpropertiesRoot)
+        XmReader.MoveToSection(LCWBpropertiesRoot)
 
         LCWB.MagColorName = XmReader.ReadProperty(LCWB_MagColorName)
         LCWB.MagErrorColorName = XmReader.ReadProperty(LCWB_MagErrorColorName)
@@ -433,39 +433,39 @@ Public Class PersistentMemory
     Private Sub WriteLCWBProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(LCWBpropertiesRoot)
+        XmWriter.WriteStartNode(LCWBpropertiesRoot)
 
-        XmWriter.WriteProperty(LCWB_MagColorName, LCWB.MagColorName)
-        XmWriter.WriteProperty(LCWB_MagErrorColorName, LCWB.MagErrorColorName)
-        XmWriter.WriteProperty(LCWB_MagDotSize, LCWB.MagDotSize)
-        XmWriter.WriteProperty(LCWB_ShowMagErrorBars, LCWB.ShowMagErrorBars.ToString)
+        XmWriter.WriteXmValue(LCWB_MagColorName, LCWB.MagColorName)
+        XmWriter.WriteXmValue(LCWB_MagErrorColorName, LCWB.MagErrorColorName)
+        XmWriter.WriteXmValue(LCWB_MagDotSize, LCWB.MagDotSize)
+        XmWriter.WriteXmValue(LCWB_ShowMagErrorBars, LCWB.ShowMagErrorBars.ToString)
 
-        XmWriter.WriteProperty(LCWB_BinSize, LCWB.BinSize)
-        XmWriter.WriteProperty(LCWB_BinSizeUnitIndex, LCWB.BinSizeUnitIndex)
-        XmWriter.WriteProperty(LCWB_BinEach, LCWB.BinEach.ToString)
+        XmWriter.WriteXmValue(LCWB_BinSize, LCWB.BinSize)
+        XmWriter.WriteXmValue(LCWB_BinSizeUnitIndex, LCWB.BinSizeUnitIndex)
+        XmWriter.WriteXmValue(LCWB_BinEach, LCWB.BinEach.ToString)
 
-        XmWriter.WriteProperty(LCWB_GrayOutObsSets, LCWB.GrayOutObsSets.ToString)
+        XmWriter.WriteXmValue(LCWB_GrayOutObsSets, LCWB.GrayOutObsSets.ToString)
 
-        XmWriter.WriteProperty(LCWB_PolyDegree, LCWB.PolyDegree)
-        XmWriter.WriteProperty(LCWB_PolyCurveSize, LCWB.PolyCurveSize)
-        XmWriter.WriteProperty(LCWB_PolyColorName, LCWB.PolyColorName.ToString)
+        XmWriter.WriteXmValue(LCWB_PolyDegree, LCWB.PolyDegree)
+        XmWriter.WriteXmValue(LCWB_PolyCurveSize, LCWB.PolyCurveSize)
+        XmWriter.WriteXmValue(LCWB_PolyColorName, LCWB.PolyColorName.ToString)
 
-        XmWriter.WriteProperty(LCWB_LowessColorName, LCWB.LowessColorName.ToString)
-        XmWriter.WriteProperty(LCWB_LowessF, LCWB.LowessF)
-        XmWriter.WriteProperty(LCWB_LowessNSteps, LCWB.LowessNSteps)
-        XmWriter.WriteProperty(LCWB_LowessCurveSize, LCWB.LowessCurveSize)
-        XmWriter.WriteProperty(LCWB_LowessConfidence, LCWB.LowessConfidence)
+        XmWriter.WriteXmValue(LCWB_LowessColorName, LCWB.LowessColorName.ToString)
+        XmWriter.WriteXmValue(LCWB_LowessF, LCWB.LowessF)
+        XmWriter.WriteXmValue(LCWB_LowessNSteps, LCWB.LowessNSteps)
+        XmWriter.WriteXmValue(LCWB_LowessCurveSize, LCWB.LowessCurveSize)
+        XmWriter.WriteXmValue(LCWB_LowessConfidence, LCWB.LowessConfidence)
 
-        XmWriter.WriteProperty(LCWB_SelectedTabPageIndex, LCWB.SelectedTabPageIndex)
+        XmWriter.WriteXmValue(LCWB_SelectedTabPageIndex, LCWB.SelectedTabPageIndex)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadFALCWBProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(FALCWBpropertiesRoot)
+        XmReader.MoveToSection(FALCWBpropertiesRoot)
 
         FALCWB.FALCType = XmReader.ReadProperty(FALCWB_FALCType)
         FALCWB.Order = XmReader.ReadProperty(FALCWB_Order)
@@ -482,25 +482,25 @@ Public Class PersistentMemory
     Private Sub WriteFALCWBProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(FALCWBpropertiesRoot)
+        XmWriter.WriteStartNode(FALCWBpropertiesRoot)
 
-        XmWriter.WriteProperty(FALCWB_FALCType, FALCWB.FALCType)
-        XmWriter.WriteProperty(FALCWB_Order, FALCWB.Order)
+        XmWriter.WriteXmValue(FALCWB_FALCType, FALCWB.FALCType)
+        XmWriter.WriteXmValue(FALCWB_Order, FALCWB.Order)
 
-        XmWriter.WriteProperty(FALCWB_MinPeriod, FALCWB.MinPeriod)
-        XmWriter.WriteProperty(FALCWB_Increment, FALCWB.Increment)
-        XmWriter.WriteProperty(FALCWB_Steps, FALCWB.Steps)
+        XmWriter.WriteXmValue(FALCWB_MinPeriod, FALCWB.MinPeriod)
+        XmWriter.WriteXmValue(FALCWB_Increment, FALCWB.Increment)
+        XmWriter.WriteXmValue(FALCWB_Steps, FALCWB.Steps)
 
-        XmWriter.WriteProperty(FALCWB_DefaultMagError, FALCWB.DefaultMagError)
+        XmWriter.WriteXmValue(FALCWB_DefaultMagError, FALCWB.DefaultMagError)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadAddObsSet()
         On Error Resume Next
 
-        XmReader.ReadElement(AddObsSetRoot)
+        XmReader.MoveToSection(AddObsSetRoot)
         ' The count key is a literal "NbrColumns" and must match WriteAddObsSet exactly.
         AddObsSet.NbrColumns = XmReader.ReadProperty("NbrColumns")
         ' When NbrColumns is missing it converts to nothing and stays 0. This ReDim then gives an
@@ -562,47 +562,47 @@ Public Class PersistentMemory
     Private Sub WriteAddObsSet()
         On Error Resume Next
 
-        XmWriter.StartParentElement(AddObsSetRoot)
-        XmWriter.WriteProperty("NbrColumns", AddObsSet.NbrColumns)
+        XmWriter.WriteStartNode(AddObsSetRoot)
+        XmWriter.WriteXmValue("NbrColumns", AddObsSet.NbrColumns)
         For I As Int16 = 0 To CShort(AddObsSet.NbrColumns - 1)
             ' Column attributes are saved through GetStringFromAttribute, not as enum numbers.
             ' Reading them back depends on GetAttributeFromString mapping each of those strings
             ' back to the same member.
-            XmWriter.WriteProperty(AddObsSet_ColumnAttributes & CStr(I), AddObsSet.GetStringFromAttribute(AddObsSet.ColumnAttributes(I)))
+            XmWriter.WriteXmValue(AddObsSet_ColumnAttributes & CStr(I), AddObsSet.GetStringFromAttribute(AddObsSet.ColumnAttributes(I)))
         Next I
-        XmWriter.WriteProperty(AddObsSet_ModifyFormatDataSource, AddObsSet.ModifyFormatDataSource)
-        XmWriter.WriteProperty(AddObsSet_ModifyFormatSelectedFormat, AddObsSet.ModifyFormatSelectedFormat)
-        XmWriter.WriteProperty(AddObsSet_ModifyFormatFixedFormat, AddObsSet.ModifyFormatFixedFormat)
-        XmWriter.WriteProperty(AddObsSet_DelimiterIndex, AddObsSet.DelimiterIndex)
-        XmWriter.WriteProperty(AddObsSet_LinuxFile, AddObsSet.LinuxFile.ToString)
-        XmWriter.WriteProperty(AddObsSet_SkipRows, AddObsSet.SkipRows.ToString)
-        XmWriter.WriteProperty(AddObsSet_SkipRowsNbr, AddObsSet.SkipRowsNbr)
-        XmWriter.WriteProperty(AddObsSet_SkipStartingWith, AddObsSet.SkipStartingWith)
-        XmWriter.WriteProperty(AddObsSet_SkipStartingWithText, AddObsSet.SkipStartingWithText)
+        XmWriter.WriteXmValue(AddObsSet_ModifyFormatDataSource, AddObsSet.ModifyFormatDataSource)
+        XmWriter.WriteXmValue(AddObsSet_ModifyFormatSelectedFormat, AddObsSet.ModifyFormatSelectedFormat)
+        XmWriter.WriteXmValue(AddObsSet_ModifyFormatFixedFormat, AddObsSet.ModifyFormatFixedFormat)
+        XmWriter.WriteXmValue(AddObsSet_DelimiterIndex, AddObsSet.DelimiterIndex)
+        XmWriter.WriteXmValue(AddObsSet_LinuxFile, AddObsSet.LinuxFile.ToString)
+        XmWriter.WriteXmValue(AddObsSet_SkipRows, AddObsSet.SkipRows.ToString)
+        XmWriter.WriteXmValue(AddObsSet_SkipRowsNbr, AddObsSet.SkipRowsNbr)
+        XmWriter.WriteXmValue(AddObsSet_SkipStartingWith, AddObsSet.SkipStartingWith)
+        XmWriter.WriteXmValue(AddObsSet_SkipStartingWithText, AddObsSet.SkipStartingWithText)
 
-        XmWriter.WriteProperty(AddObsSet_CollapseZone1_Visible, AddObsSet.CollapseZone1_Visible.ToString)
-        XmWriter.WriteProperty(AddObsSet_CollapseZone2_Visible, AddObsSet.CollapseZone2_Visible.ToString)
+        XmWriter.WriteXmValue(AddObsSet_CollapseZone1_Visible, AddObsSet.CollapseZone1_Visible.ToString)
+        XmWriter.WriteXmValue(AddObsSet_CollapseZone2_Visible, AddObsSet.CollapseZone2_Visible.ToString)
 
-        XmWriter.WriteProperty(AddObsSet_LatestImportFile, AddObsSet.LatestImportFile)
-        XmWriter.WriteProperty(AddObsSet_Description, AddObsSet.Description)
-        XmWriter.WriteProperty(AddObsSet_Observer, AddObsSet.Observer)
+        XmWriter.WriteXmValue(AddObsSet_LatestImportFile, AddObsSet.LatestImportFile)
+        XmWriter.WriteXmValue(AddObsSet_Description, AddObsSet.Description)
+        XmWriter.WriteXmValue(AddObsSet_Observer, AddObsSet.Observer)
 
-        XmWriter.WriteProperty(AddObsSet_MagColorName, AddObsSet.MagColorName)
-        XmWriter.WriteProperty(AddObsSet_MagErrorColorName, AddObsSet.MagErrorColorName)
+        XmWriter.WriteXmValue(AddObsSet_MagColorName, AddObsSet.MagColorName)
+        XmWriter.WriteXmValue(AddObsSet_MagErrorColorName, AddObsSet.MagErrorColorName)
 
-        XmWriter.WriteProperty(AddObsSet_MagDotSize, AddObsSet.MagDotSize)
-        XmWriter.WriteProperty(AddObsSet_ShowMagErrorBars, AddObsSet.ShowMagErrorBars)
+        XmWriter.WriteXmValue(AddObsSet_MagDotSize, AddObsSet.MagDotSize)
+        XmWriter.WriteXmValue(AddObsSet_ShowMagErrorBars, AddObsSet.ShowMagErrorBars)
 
-        XmWriter.WriteProperty(AddObsSet_VariableStarName, AddObsSet.VariableStarName)
+        XmWriter.WriteXmValue(AddObsSet_VariableStarName, AddObsSet.VariableStarName)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadAddMultiObsSet()
         On Error Resume Next
 
-        XmReader.ReadElement(AddMultiObsSet_Root)
+        XmReader.MoveToSection(AddMultiObsSet_Root)
 
         AddMultiObsSet.DataSource = XmReader.ReadProperty(AddMultiObsSet_DataSource)
 
@@ -625,30 +625,30 @@ Public Class PersistentMemory
     Private Sub WriteAddMultiObsSet()
         On Error Resume Next
 
-        XmWriter.StartParentElement(AddMultiObsSet_Root)
+        XmWriter.WriteStartNode(AddMultiObsSet_Root)
 
-        XmWriter.WriteProperty(AddMultiObsSet_DataSource, AddMultiObsSet.DataSource)
+        XmWriter.WriteXmValue(AddMultiObsSet_DataSource, AddMultiObsSet.DataSource)
 
-        XmWriter.WriteProperty(AddMultiObsSet_ColumnFormat, AddMultiObsSet.ColumnFormat)
-        XmWriter.WriteProperty(AddMultiObsSet_SkipFirstChecked, AddMultiObsSet.SkipFirstChecked)
-        XmWriter.WriteProperty(AddMultiObsSet_SkipStartingWithChecked, AddMultiObsSet.SkipStartingWithChecked)
+        XmWriter.WriteXmValue(AddMultiObsSet_ColumnFormat, AddMultiObsSet.ColumnFormat)
+        XmWriter.WriteXmValue(AddMultiObsSet_SkipFirstChecked, AddMultiObsSet.SkipFirstChecked)
+        XmWriter.WriteXmValue(AddMultiObsSet_SkipStartingWithChecked, AddMultiObsSet.SkipStartingWithChecked)
 
-        XmWriter.WriteProperty(AddMultiObsSet_SkipFirstUD, AddMultiObsSet.SkipFirstUD)
-        XmWriter.WriteProperty(AddMultiObsSet_SkipStartingWithTB, AddMultiObsSet.SkipStartingWithTB)
-        XmWriter.WriteProperty(AddMultiObsSet_SkipCriterium, AddMultiObsSet.SkipCriterium)
-        XmWriter.WriteProperty(AddMultiObsSet_GapSize, AddMultiObsSet.GapSize)
-        XmWriter.WriteProperty(AddMultiObsSet_ChangeValueColumnUD, AddMultiObsSet.ChangeValueColumnUD)
-        XmWriter.WriteProperty(AddMultiObsSet_DelimiterIndex, AddMultiObsSet.DelimiterIndex)
+        XmWriter.WriteXmValue(AddMultiObsSet_SkipFirstUD, AddMultiObsSet.SkipFirstUD)
+        XmWriter.WriteXmValue(AddMultiObsSet_SkipStartingWithTB, AddMultiObsSet.SkipStartingWithTB)
+        XmWriter.WriteXmValue(AddMultiObsSet_SkipCriterium, AddMultiObsSet.SkipCriterium)
+        XmWriter.WriteXmValue(AddMultiObsSet_GapSize, AddMultiObsSet.GapSize)
+        XmWriter.WriteXmValue(AddMultiObsSet_ChangeValueColumnUD, AddMultiObsSet.ChangeValueColumnUD)
+        XmWriter.WriteXmValue(AddMultiObsSet_DelimiterIndex, AddMultiObsSet.DelimiterIndex)
 
-        XmWriter.WriteProperty(AddMultiObsSet_HelioCorrected, AddMultiObsSet.HelioCorrected)
-        XmWriter.WriteProperty(AddMultiObsSet_LinuxFile, AddMultiObsSet.LinuxFile)
+        XmWriter.WriteXmValue(AddMultiObsSet_HelioCorrected, AddMultiObsSet.HelioCorrected)
+        XmWriter.WriteXmValue(AddMultiObsSet_LinuxFile, AddMultiObsSet.LinuxFile)
 
     End Sub
 
     Private Sub ReadAAVSOlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(AAVSOlcgRoot)
+        XmReader.MoveToSection(AAVSOlcgRoot)
 
         AAVSOlcg.StarName = XmReader.ReadProperty(AAVSOlcg_StarName)
         AAVSOlcg.FromDate = XmReader.ReadProperty(AAVSOlcg_FromDate)
@@ -673,29 +673,29 @@ Public Class PersistentMemory
     Private Sub WriteAAVSOlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(AAVSOlcgRoot)
+        XmWriter.WriteStartNode(AAVSOlcgRoot)
 
-        XmWriter.WriteProperty(AAVSOlcg_StarName, AAVSOlcg.StarName)
-        XmWriter.WriteProperty(AAVSOlcg_FromDate, AAVSOlcg.FromDate)
-        XmWriter.WriteProperty(AAVSOlcg_ToDate, AAVSOlcg.ToDate)
-        XmWriter.WriteProperty(AAVSOlcg_ObsCodeFilter, AAVSOlcg.ObsCodeFilter)
-        XmWriter.WriteProperty(AAVSOlcg_BandsFilter, AAVSOlcg.BandsFilter)
+        XmWriter.WriteXmValue(AAVSOlcg_StarName, AAVSOlcg.StarName)
+        XmWriter.WriteXmValue(AAVSOlcg_FromDate, AAVSOlcg.FromDate)
+        XmWriter.WriteXmValue(AAVSOlcg_ToDate, AAVSOlcg.ToDate)
+        XmWriter.WriteXmValue(AAVSOlcg_ObsCodeFilter, AAVSOlcg.ObsCodeFilter)
+        XmWriter.WriteXmValue(AAVSOlcg_BandsFilter, AAVSOlcg.BandsFilter)
 
-        XmWriter.WriteProperty(AAVSOlcg_ShowMagErrorBars, AAVSOlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(AAVSOlcg_MarkerSize, AAVSOlcg.MarkerSize)
+        XmWriter.WriteXmValue(AAVSOlcg_ShowMagErrorBars, AAVSOlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(AAVSOlcg_MarkerSize, AAVSOlcg.MarkerSize)
         ' Written with String.Join and a comma separator to match the Split(","c) in
         ' ReadAAVSOlcgProperties. Changing the separator on one side only would merge or split
         ' names on the next load.
-        XmWriter.WriteProperty(AAVSOlcg_UsedStarNamesList, String.Join(",", AAVSOlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(AAVSOlcg_UsedStarNamesList, String.Join(",", AAVSOlcg.UsedStarNamesList))
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadZTFlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(ZTFlcgRoot)
+        XmReader.MoveToSection(ZTFlcgRoot)
 
         ZTFlcg.StarName = XmReader.ReadProperty(ZTFlcg_StarName)
         ZTFlcg.IrsaIsSource = ToBooleanSafe(XmReader.ReadProperty(ZTFlcg_IrsaIsSource))
@@ -727,33 +727,33 @@ Public Class PersistentMemory
     Private Sub WriteZTFlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(ZTFlcgRoot)
+        XmWriter.WriteStartNode(ZTFlcgRoot)
 
-        XmWriter.WriteProperty(ZTFlcg_StarName, ZTFlcg.StarName)
-        XmWriter.WriteProperty(ZTFlcg_IrsaIsSource, ZTFlcg.IrsaIsSource)
-        XmWriter.WriteProperty(ZTFlcg_DiffMag, ZTFlcg.DiffMag)
-        XmWriter.WriteProperty(ZTFlcg_rFilter, ZTFlcg.rFilter)
-        XmWriter.WriteProperty(ZTFlcg_gFilter, ZTFlcg.gFilter)
-        XmWriter.WriteProperty(ZTFlcg_iFilter, ZTFlcg.iFilter)
-        XmWriter.WriteProperty(ZTFlcg_rLasairFilter, ZTFlcg.rLasairFilter)
-        XmWriter.WriteProperty(ZTFlcg_gLasairFilter, ZTFlcg.gLasairFilter)
-        XmWriter.WriteProperty(ZTFlcg_ShowMagErrorBars, ZTFlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(ZTFlcg_ShowMagErrorBarsLasair, ZTFlcg.ShowMagErrorBarsLasair)
-        XmWriter.WriteProperty(ZTFlcg_MarkerSize, ZTFlcg.MarkerSize)
-        XmWriter.WriteProperty(ZTFlcg_MarkerSizeLasair, ZTFlcg.MarkerSizeLasair)
+        XmWriter.WriteXmValue(ZTFlcg_StarName, ZTFlcg.StarName)
+        XmWriter.WriteXmValue(ZTFlcg_IrsaIsSource, ZTFlcg.IrsaIsSource)
+        XmWriter.WriteXmValue(ZTFlcg_DiffMag, ZTFlcg.DiffMag)
+        XmWriter.WriteXmValue(ZTFlcg_rFilter, ZTFlcg.rFilter)
+        XmWriter.WriteXmValue(ZTFlcg_gFilter, ZTFlcg.gFilter)
+        XmWriter.WriteXmValue(ZTFlcg_iFilter, ZTFlcg.iFilter)
+        XmWriter.WriteXmValue(ZTFlcg_rLasairFilter, ZTFlcg.rLasairFilter)
+        XmWriter.WriteXmValue(ZTFlcg_gLasairFilter, ZTFlcg.gLasairFilter)
+        XmWriter.WriteXmValue(ZTFlcg_ShowMagErrorBars, ZTFlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(ZTFlcg_ShowMagErrorBarsLasair, ZTFlcg.ShowMagErrorBarsLasair)
+        XmWriter.WriteXmValue(ZTFlcg_MarkerSize, ZTFlcg.MarkerSize)
+        XmWriter.WriteXmValue(ZTFlcg_MarkerSizeLasair, ZTFlcg.MarkerSizeLasair)
 
-        XmWriter.WriteProperty(ZTFlcg_UsedStarNamesList, String.Join(",", ZTFlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(ZTFlcg_UsedStarNamesList, String.Join(",", ZTFlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(ZTFlcg_SearchRadius, ZTFlcg.SearchRadius)
+        XmWriter.WriteXmValue(ZTFlcg_SearchRadius, ZTFlcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadNSVSlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(NSVSlcgRoot)
+        XmReader.MoveToSection(NSVSlcgRoot)
 
         NSVSlcg.StarName = XmReader.ReadProperty(NSVSlcg_StarName)
         NSVSlcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(NSVSlcg_ShowMagErrorBars))
@@ -780,20 +780,20 @@ Public Class PersistentMemory
     Private Sub WriteNSVSlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(NSVSlcgRoot)
+        XmWriter.WriteStartNode(NSVSlcgRoot)
 
-        XmWriter.WriteProperty(NSVSlcg_StarName, NSVSlcg.StarName)
-        XmWriter.WriteProperty(NSVSlcg_ShowMagErrorBars, NSVSlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(NSVSlcg_MarkerSize, NSVSlcg.MarkerSize)
+        XmWriter.WriteXmValue(NSVSlcg_StarName, NSVSlcg.StarName)
+        XmWriter.WriteXmValue(NSVSlcg_ShowMagErrorBars, NSVSlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(NSVSlcg_MarkerSize, NSVSlcg.MarkerSize)
 
-        XmWriter.WriteProperty(NSVSlcg_UsedStarNamesList, String.Join(",", NSVSlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(NSVSlcg_UsedStarNamesList, String.Join(",", NSVSlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(NSVSlcg_SearchRadius, NSVSlcg.SearchRadius)
+        XmWriter.WriteXmValue(NSVSlcg_SearchRadius, NSVSlcg.SearchRadius)
 
-        XmWriter.WriteProperty(NSVSlcg_DefaultQuality, NSVSlcg.DefaultQuality)
-        XmWriter.WriteProperty(NSVSlcg_OteroQuality, NSVSlcg.OteroQuality)
+        XmWriter.WriteXmValue(NSVSlcg_DefaultQuality, NSVSlcg.DefaultQuality)
+        XmWriter.WriteXmValue(NSVSlcg_OteroQuality, NSVSlcg.OteroQuality)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -801,7 +801,7 @@ Public Class PersistentMemory
     Private Sub ReadPanSTARRSlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(PanSTARRSlcgRoot)
+        XmReader.MoveToSection(PanSTARRSlcgRoot)
 
         PanSTARRSlcg.StarName = XmReader.ReadProperty(PanSTARRSlcg_StarName)
         PanSTARRSlcg.gFilter = ToBooleanSafe(XmReader.ReadProperty(PanSTARRSlcg_gFilter))
@@ -827,21 +827,21 @@ Public Class PersistentMemory
     Private Sub WritePanSTARRSlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(PanSTARRSlcgRoot)
+        XmWriter.WriteStartNode(PanSTARRSlcgRoot)
 
-        XmWriter.WriteProperty(PanSTARRSlcg_StarName, PanSTARRSlcg.StarName)
-        XmWriter.WriteProperty(PanSTARRSlcg_gFilter, PanSTARRSlcg.gFilter)
-        XmWriter.WriteProperty(PanSTARRSlcg_rFilter, PanSTARRSlcg.rFilter)
-        XmWriter.WriteProperty(PanSTARRSlcg_iFilter, PanSTARRSlcg.iFilter)
-        XmWriter.WriteProperty(PanSTARRSlcg_zFilter, PanSTARRSlcg.zFilter)
-        XmWriter.WriteProperty(PanSTARRSlcg_yFilter, PanSTARRSlcg.yFilter)
-        XmWriter.WriteProperty(PanSTARRSlcg_ShowMagErrorBars, PanSTARRSlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(PanSTARRSlcg_MarkerSize, PanSTARRSlcg.MarkerSize)
-        XmWriter.WriteProperty(PanSTARRSlcg_Quality, PanSTARRSlcg.Quality)
-        XmWriter.WriteProperty(PanSTARRSlcg_UsedStarNamesList, String.Join(",", PanSTARRSlcg.UsedStarNamesList))
-        XmWriter.WriteProperty(PanSTARRSlcg_SearchRadius, PanSTARRSlcg.SearchRadius)
+        XmWriter.WriteXmValue(PanSTARRSlcg_StarName, PanSTARRSlcg.StarName)
+        XmWriter.WriteXmValue(PanSTARRSlcg_gFilter, PanSTARRSlcg.gFilter)
+        XmWriter.WriteXmValue(PanSTARRSlcg_rFilter, PanSTARRSlcg.rFilter)
+        XmWriter.WriteXmValue(PanSTARRSlcg_iFilter, PanSTARRSlcg.iFilter)
+        XmWriter.WriteXmValue(PanSTARRSlcg_zFilter, PanSTARRSlcg.zFilter)
+        XmWriter.WriteXmValue(PanSTARRSlcg_yFilter, PanSTARRSlcg.yFilter)
+        XmWriter.WriteXmValue(PanSTARRSlcg_ShowMagErrorBars, PanSTARRSlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(PanSTARRSlcg_MarkerSize, PanSTARRSlcg.MarkerSize)
+        XmWriter.WriteXmValue(PanSTARRSlcg_Quality, PanSTARRSlcg.Quality)
+        XmWriter.WriteXmValue(PanSTARRSlcg_UsedStarNamesList, String.Join(",", PanSTARRSlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(PanSTARRSlcg_SearchRadius, PanSTARRSlcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -849,7 +849,7 @@ Public Class PersistentMemory
     Private Sub ReadSkyMapperlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(SkyMapperlcgRoot)
+        XmReader.MoveToSection(SkyMapperlcgRoot)
 
         SkyMapperlcg.StarName = XmReader.ReadProperty(SkyMapperlcg_StarName)
         SkyMapperlcg.uFilter = ToBooleanSafe(XmReader.ReadProperty(SkyMapperlcg_uFilter))
@@ -875,31 +875,31 @@ Public Class PersistentMemory
     Private Sub WriteSkyMapperlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(SkyMapperlcgRoot)
+        XmWriter.WriteStartNode(SkyMapperlcgRoot)
 
-        XmWriter.WriteProperty(SkyMapperlcg_StarName, SkyMapperlcg.StarName)
-        XmWriter.WriteProperty(SkyMapperlcg_uFilter, SkyMapperlcg.uFilter)
-        XmWriter.WriteProperty(SkyMapperlcg_vFilter, SkyMapperlcg.vFilter)
-        XmWriter.WriteProperty(SkyMapperlcg_gFilter, SkyMapperlcg.gFilter)
-        XmWriter.WriteProperty(SkyMapperlcg_rFilter, SkyMapperlcg.rFilter)
-        XmWriter.WriteProperty(SkyMapperlcg_iFilter, SkyMapperlcg.iFilter)
-        XmWriter.WriteProperty(SkyMapperlcg_zFilter, SkyMapperlcg.zFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_StarName, SkyMapperlcg.StarName)
+        XmWriter.WriteXmValue(SkyMapperlcg_uFilter, SkyMapperlcg.uFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_vFilter, SkyMapperlcg.vFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_gFilter, SkyMapperlcg.gFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_rFilter, SkyMapperlcg.rFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_iFilter, SkyMapperlcg.iFilter)
+        XmWriter.WriteXmValue(SkyMapperlcg_zFilter, SkyMapperlcg.zFilter)
 
-        XmWriter.WriteProperty(SkyMapperlcg_ShowMagErrorBars, SkyMapperlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(SkyMapperlcg_MarkerSize, SkyMapperlcg.MarkerSize)
+        XmWriter.WriteXmValue(SkyMapperlcg_ShowMagErrorBars, SkyMapperlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(SkyMapperlcg_MarkerSize, SkyMapperlcg.MarkerSize)
 
-        XmWriter.WriteProperty(SkyMapperlcg_UsedStarNamesList, String.Join(",", SkyMapperlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(SkyMapperlcg_UsedStarNamesList, String.Join(",", SkyMapperlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(SkyMapperlcg_SearchRadius, SkyMapperlcg.SearchRadius)
+        XmWriter.WriteXmValue(SkyMapperlcg_SearchRadius, SkyMapperlcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadCSDR2lcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(CSDR2lcgRoot)
+        XmReader.MoveToSection(CSDR2lcgRoot)
 
         CSDR2lcg.StarName = XmReader.ReadProperty(CSDR2lcg_StarName)
         CSDR2lcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(CSDR2lcg_ShowMagErrorBars))
@@ -921,25 +921,25 @@ Public Class PersistentMemory
     Private Sub WriteCSDR2lcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(CSDR2lcgRoot)
+        XmWriter.WriteStartNode(CSDR2lcgRoot)
 
-        XmWriter.WriteProperty(CSDR2lcg_StarName, CSDR2lcg.StarName)
-        XmWriter.WriteProperty(CSDR2lcg_ShowMagErrorBars, CSDR2lcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(CSDR2lcg_StarName, CSDR2lcg.StarName)
+        XmWriter.WriteXmValue(CSDR2lcg_ShowMagErrorBars, CSDR2lcg.ShowMagErrorBars)
 
-        XmWriter.WriteProperty(CSDR2lcg_MarkerSize, CSDR2lcg.MarkerSize)
+        XmWriter.WriteXmValue(CSDR2lcg_MarkerSize, CSDR2lcg.MarkerSize)
 
-        XmWriter.WriteProperty(CSDR2lcg_UsedStarNamesList, String.Join(",", CSDR2lcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(CSDR2lcg_UsedStarNamesList, String.Join(",", CSDR2lcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(CSDR2lcg_SearchRadius, CSDR2lcg.SearchRadius)
+        XmWriter.WriteXmValue(CSDR2lcg_SearchRadius, CSDR2lcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadWASPlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(WASPlcgRoot)
+        XmReader.MoveToSection(WASPlcgRoot)
 
         WASPlcg.StarName = XmReader.ReadProperty(WASPlcg_StarName)
         WASPlcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(WASPlcg_ShowMagErrorBars))
@@ -958,25 +958,25 @@ Public Class PersistentMemory
     Private Sub WriteWASPlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(WASPlcgRoot)
+        XmWriter.WriteStartNode(WASPlcgRoot)
 
-        XmWriter.WriteProperty(WASPlcg_StarName, WASPlcg.StarName)
-        XmWriter.WriteProperty(WASPlcg_ShowMagErrorBars, WASPlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(WASPlcg_StarName, WASPlcg.StarName)
+        XmWriter.WriteXmValue(WASPlcg_ShowMagErrorBars, WASPlcg.ShowMagErrorBars)
 
-        XmWriter.WriteProperty(WASPlcg_MarkerSize, WASPlcg.MarkerSize)
+        XmWriter.WriteXmValue(WASPlcg_MarkerSize, WASPlcg.MarkerSize)
 
-        XmWriter.WriteProperty(WASPlcg_UsedStarNamesList, String.Join(",", WASPlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(WASPlcg_UsedStarNamesList, String.Join(",", WASPlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(WASPlcg_SearchRadius, WASPlcg.SearchRadius)
+        XmWriter.WriteXmValue(WASPlcg_SearchRadius, WASPlcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadHIPlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(HIPlcgRoot)
+        XmReader.MoveToSection(HIPlcgRoot)
 
         HIPlcg.StarName = XmReader.ReadProperty(HIPlcg_StarName)
         HIPlcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(HIPlcg_ShowMagErrorBars))
@@ -995,24 +995,24 @@ Public Class PersistentMemory
     Private Sub WriteHIPlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(HIPlcgRoot)
+        XmWriter.WriteStartNode(HIPlcgRoot)
 
-        XmWriter.WriteProperty(HIPlcg_StarName, HIPlcg.StarName)
-        XmWriter.WriteProperty(HIPlcg_ShowMagErrorBars, HIPlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(HIPlcg_MarkerSize, HIPlcg.MarkerSize)
+        XmWriter.WriteXmValue(HIPlcg_StarName, HIPlcg.StarName)
+        XmWriter.WriteXmValue(HIPlcg_ShowMagErrorBars, HIPlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(HIPlcg_MarkerSize, HIPlcg.MarkerSize)
 
-        XmWriter.WriteProperty(HIPlcg_UsedStarNamesList, String.Join(",", HIPlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(HIPlcg_UsedStarNamesList, String.Join(",", HIPlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(HIPlcg_SearchRadius, HIPlcg.SearchRadius)
+        XmWriter.WriteXmValue(HIPlcg_SearchRadius, HIPlcg.SearchRadius)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadKepler1lcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(Kepler1lcgRoot)
+        XmReader.MoveToSection(Kepler1lcgRoot)
 
         Kepler1lcg.StarName = XmReader.ReadProperty(Kepler1lcg_StarName)
         Kepler1lcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(Kepler1lcg_ShowMagErrorBars))
@@ -1036,22 +1036,22 @@ Public Class PersistentMemory
     Private Sub WriteKepler1lcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(Kepler1lcgRoot)
+        XmWriter.WriteStartNode(Kepler1lcgRoot)
 
-        XmWriter.WriteProperty(Kepler1lcg_StarName, Kepler1lcg.StarName)
-        XmWriter.WriteProperty(Kepler1lcg_ShowMagErrorBars, Kepler1lcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(Kepler1lcg_MarkerSize, Kepler1lcg.MarkerSize)
+        XmWriter.WriteXmValue(Kepler1lcg_StarName, Kepler1lcg.StarName)
+        XmWriter.WriteXmValue(Kepler1lcg_ShowMagErrorBars, Kepler1lcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(Kepler1lcg_MarkerSize, Kepler1lcg.MarkerSize)
 
-        XmWriter.WriteProperty(Kepler1lcg_UsedStarNamesList, String.Join(",", Kepler1lcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(Kepler1lcg_UsedStarNamesList, String.Join(",", Kepler1lcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(Kepler1lcg_SearchRadius, Kepler1lcg.SearchRadius)
+        XmWriter.WriteXmValue(Kepler1lcg_SearchRadius, Kepler1lcg.SearchRadius)
 
-        XmWriter.WriteProperty(Kepler1lcg_CorrectedFlux, Kepler1lcg.CorrectedFlux)
-        XmWriter.WriteProperty(Kepler1lcg_RawFlux, Kepler1lcg.RawFlux)
-        XmWriter.WriteProperty(Kepler1lcg_BrightnessMag, Kepler1lcg.BrightnessMag)
-        XmWriter.WriteProperty(Kepler1lcg_BrightnessFlux, Kepler1lcg.BrightnessFlux)
+        XmWriter.WriteXmValue(Kepler1lcg_CorrectedFlux, Kepler1lcg.CorrectedFlux)
+        XmWriter.WriteXmValue(Kepler1lcg_RawFlux, Kepler1lcg.RawFlux)
+        XmWriter.WriteXmValue(Kepler1lcg_BrightnessMag, Kepler1lcg.BrightnessMag)
+        XmWriter.WriteXmValue(Kepler1lcg_BrightnessFlux, Kepler1lcg.BrightnessFlux)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -1059,7 +1059,7 @@ Public Class PersistentMemory
     Private Sub ReadTESSlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(TESSlcgRoot)
+        XmReader.MoveToSection(TESSlcgRoot)
 
         TESSlcg.StarName = XmReader.ReadProperty(TESSlcg_StarName)
         TESSlcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(TESSlcg_ShowMagErrorBars))
@@ -1085,22 +1085,22 @@ Public Class PersistentMemory
     Private Sub WriteTESSlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(TESSlcgRoot)
+        XmWriter.WriteStartNode(TESSlcgRoot)
 
-        XmWriter.WriteProperty(TESSlcg_StarName, TESSlcg.StarName)
-        XmWriter.WriteProperty(TESSlcg_ShowMagErrorBars, TESSlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(TESSlcg_MarkerSize, TESSlcg.MarkerSize)
+        XmWriter.WriteXmValue(TESSlcg_StarName, TESSlcg.StarName)
+        XmWriter.WriteXmValue(TESSlcg_ShowMagErrorBars, TESSlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(TESSlcg_MarkerSize, TESSlcg.MarkerSize)
 
-        XmWriter.WriteProperty(TESSlcg_UsedStarNamesList, String.Join(",", TESSlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(TESSlcg_UsedStarNamesList, String.Join(",", TESSlcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(TESSlcg_SearchRadius, TESSlcg.SearchRadius)
+        XmWriter.WriteXmValue(TESSlcg_SearchRadius, TESSlcg.SearchRadius)
 
-        XmWriter.WriteProperty(TESSlcg_CorrectedFlux, TESSlcg.CorrectedFlux)
-        XmWriter.WriteProperty(TESSlcg_RawFlux, TESSlcg.RawFlux)
-        XmWriter.WriteProperty(TESSlcg_BrightnessMag, TESSlcg.BrightnessMag)
-        XmWriter.WriteProperty(TESSlcg_BrightnessType, TESSlcg.BrightnessType)
+        XmWriter.WriteXmValue(TESSlcg_CorrectedFlux, TESSlcg.CorrectedFlux)
+        XmWriter.WriteXmValue(TESSlcg_RawFlux, TESSlcg.RawFlux)
+        XmWriter.WriteXmValue(TESSlcg_BrightnessMag, TESSlcg.BrightnessMag)
+        XmWriter.WriteXmValue(TESSlcg_BrightnessType, TESSlcg.BrightnessType)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -1108,7 +1108,7 @@ Public Class PersistentMemory
     Private Sub ReadGaialcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(GaialcgRoot)
+        XmReader.MoveToSection(GaialcgRoot)
 
         Gaialcg.StarName = XmReader.ReadProperty(Gaialcg_StarName)
         Gaialcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(Gaialcg_ShowMagErrorBars))
@@ -1132,29 +1132,29 @@ Public Class PersistentMemory
     Private Sub WriteGaialcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(GaialcgRoot)
+        XmWriter.WriteStartNode(GaialcgRoot)
 
-        XmWriter.WriteProperty(Gaialcg_StarName, Gaialcg.StarName)
-        XmWriter.WriteProperty(Gaialcg_ShowMagErrorBars, Gaialcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(Gaialcg_MarkerSize, Gaialcg.MarkerSize)
+        XmWriter.WriteXmValue(Gaialcg_StarName, Gaialcg.StarName)
+        XmWriter.WriteXmValue(Gaialcg_ShowMagErrorBars, Gaialcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(Gaialcg_MarkerSize, Gaialcg.MarkerSize)
 
-        XmWriter.WriteProperty(Gaialcg_UsedStarNamesList, String.Join(",", Gaialcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(Gaialcg_UsedStarNamesList, String.Join(",", Gaialcg.UsedStarNamesList))
 
-        XmWriter.WriteProperty(Gaialcg_SearchRadius, Gaialcg.SearchRadius)
+        XmWriter.WriteXmValue(Gaialcg_SearchRadius, Gaialcg.SearchRadius)
 
-        XmWriter.WriteProperty(Gaialcg_SourceDR2, Gaialcg.SourceDR2)
-        XmWriter.WriteProperty(Gaialcg_SourceEDR3, Gaialcg.SourceEDR3)
-        XmWriter.WriteProperty(Gaialcg_BrightnessMag, Gaialcg.BrightnessMag)
-        XmWriter.WriteProperty(Gaialcg_BrightnessFlux, Gaialcg.BrightnessFlux)
+        XmWriter.WriteXmValue(Gaialcg_SourceDR2, Gaialcg.SourceDR2)
+        XmWriter.WriteXmValue(Gaialcg_SourceEDR3, Gaialcg.SourceEDR3)
+        XmWriter.WriteXmValue(Gaialcg_BrightnessMag, Gaialcg.BrightnessMag)
+        XmWriter.WriteXmValue(Gaialcg_BrightnessFlux, Gaialcg.BrightnessFlux)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadASASlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(ASASlcgRoot)
+        XmReader.MoveToSection(ASASlcgRoot)
 
         ASASlcg.StarName = XmReader.ReadProperty(ASAS_StarName)
         ASASlcg.ShowMagErrorBars = ToBooleanSafe(XmReader.ReadProperty(ASAS_ShowMagErrorBars))
@@ -1172,21 +1172,21 @@ Public Class PersistentMemory
     Private Sub WriteASASlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(ASASlcgRoot)
+        XmWriter.WriteStartNode(ASASlcgRoot)
 
-        XmWriter.WriteProperty(ASAS_StarName, ASASlcg.StarName)
-        XmWriter.WriteProperty(ASAS_ShowMagErrorBars, ASASlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(ASAS_MarkerSize, ASASlcg.MarkerSize)
+        XmWriter.WriteXmValue(ASAS_StarName, ASASlcg.StarName)
+        XmWriter.WriteXmValue(ASAS_ShowMagErrorBars, ASASlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(ASAS_MarkerSize, ASASlcg.MarkerSize)
 
-        XmWriter.WriteProperty(ASAS_UsedStarNamesList, String.Join(",", ASASlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(ASAS_UsedStarNamesList, String.Join(",", ASASlcg.UsedStarNamesList))
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
     Private Sub ReadASASSNlcgProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(ASASSNlcgRoot)
+        XmReader.MoveToSection(ASASSNlcgRoot)
 
         ASASSNlcg.StarName = XmReader.ReadProperty(ASASSN_StarName)
         ' This search radius is a Double with fallback 0.1, so fractional radii survive. Most
@@ -1206,23 +1206,23 @@ Public Class PersistentMemory
     Private Sub WriteASASSNlcgProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(ASASSNlcgRoot)
+        XmWriter.WriteStartNode(ASASSNlcgRoot)
 
-        XmWriter.WriteProperty(ASASSN_StarName, ASASSNlcg.StarName)
-        XmWriter.WriteProperty(ASASSN_SearchRadius, ASASSNlcg.SearchRadius)
-        XmWriter.WriteProperty(ASASSN_ShowMagErrorBars, ASASSNlcg.ShowMagErrorBars)
-        XmWriter.WriteProperty(ASASSN_MarkerSize, ASASSNlcg.MarkerSize)
+        XmWriter.WriteXmValue(ASASSN_StarName, ASASSNlcg.StarName)
+        XmWriter.WriteXmValue(ASASSN_SearchRadius, ASASSNlcg.SearchRadius)
+        XmWriter.WriteXmValue(ASASSN_ShowMagErrorBars, ASASSNlcg.ShowMagErrorBars)
+        XmWriter.WriteXmValue(ASASSN_MarkerSize, ASASSNlcg.MarkerSize)
 
-        XmWriter.WriteProperty(ASASSN_UsedStarNamesList, String.Join(",", ASASSNlcg.UsedStarNamesList))
+        XmWriter.WriteXmValue(ASASSN_UsedStarNamesList, String.Join(",", ASASSNlcg.UsedStarNamesList))
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadExportProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(ExportFormRoot)
+        XmReader.MoveToSection(ExportFormRoot)
 
         ExportForm.ExportObsSelectorRB = XmReader.ReadProperty(ExportObsSelectorRB)
         ExportForm.ExportObsFilePath = XmReader.ReadProperty(ExportObsFilePath)
@@ -1245,33 +1245,33 @@ Public Class PersistentMemory
     Private Sub WriteExportFormProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(ExportFormRoot)
+        XmWriter.WriteStartNode(ExportFormRoot)
 
-        XmWriter.WriteProperty(ExportObsSelectorRB, ExportForm.ExportObsSelectorRB)
-        XmWriter.WriteProperty(ExportObsFilePath, ExportForm.ExportObsFilePath)
-        XmWriter.WriteProperty(ExportPerFilePath, ExportForm.ExportPerfilePath)
-        XmWriter.WriteProperty(ExportSeparator, ExportForm.ExportSeparator)
-        XmWriter.WriteProperty(ExportPerSeparator, ExportForm.ExportPerSeparator)
-        XmWriter.WriteProperty(ExportSkipFainterThan, ExportForm.ExportSkipFainterThan)
+        XmWriter.WriteXmValue(ExportObsSelectorRB, ExportForm.ExportObsSelectorRB)
+        XmWriter.WriteXmValue(ExportObsFilePath, ExportForm.ExportObsFilePath)
+        XmWriter.WriteXmValue(ExportPerFilePath, ExportForm.ExportPerfilePath)
+        XmWriter.WriteXmValue(ExportSeparator, ExportForm.ExportSeparator)
+        XmWriter.WriteXmValue(ExportPerSeparator, ExportForm.ExportPerSeparator)
+        XmWriter.WriteXmValue(ExportSkipFainterThan, ExportForm.ExportSkipFainterThan)
 
-        XmWriter.WriteProperty(ExportField1Index, ExportForm.ExportField1Index)
-        XmWriter.WriteProperty(ExportField2Index, ExportForm.ExportField2Index)
-        XmWriter.WriteProperty(ExportField3Index, ExportForm.ExportField3Index)
-        XmWriter.WriteProperty(ExportField4Index, ExportForm.ExportField4Index)
-        XmWriter.WriteProperty(ExportField5Index, ExportForm.ExportField5Index)
-        XmWriter.WriteProperty(ExportField6Index, ExportForm.ExportField6Index)
+        XmWriter.WriteXmValue(ExportField1Index, ExportForm.ExportField1Index)
+        XmWriter.WriteXmValue(ExportField2Index, ExportForm.ExportField2Index)
+        XmWriter.WriteXmValue(ExportField3Index, ExportForm.ExportField3Index)
+        XmWriter.WriteXmValue(ExportField4Index, ExportForm.ExportField4Index)
+        XmWriter.WriteXmValue(ExportField5Index, ExportForm.ExportField5Index)
+        XmWriter.WriteXmValue(ExportField6Index, ExportForm.ExportField6Index)
 
-        XmWriter.WriteProperty(ExportWWZFolder, ExportForm.WWZExportFolder)
+        XmWriter.WriteXmValue(ExportWWZFolder, ExportForm.WWZExportFolder)
 
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadCleanReportFiles()
         On Error Resume Next
 
-        XmReader.ReadElement(CleanReportLevelRoot)
+        XmReader.MoveToSection(CleanReportLevelRoot)
 
         CleanReportFiles.CommentField = XmReader.ReadProperty(CommentField)
         ' "MarkFileAsCleaned" and CommentField are used as keys under both CleanReportLevelRoot
@@ -1284,21 +1284,21 @@ Public Class PersistentMemory
     Private Sub WriteCleanReportFiles()
         On Error Resume Next
 
-        XmWriter.StartParentElement(CleanReportLevelRoot)
+        XmWriter.WriteStartNode(CleanReportLevelRoot)
 
-        XmWriter.WriteProperty(CommentField, CleanReportFiles.CommentField)
+        XmWriter.WriteXmValue(CommentField, CleanReportFiles.CommentField)
         ' Same literal key as in ReadCleanReportFiles. Renaming it on one side only makes the flag
         ' read back as missing.
-        XmWriter.WriteProperty("MarkFileAsCleaned", CleanReportFiles.MarkFileAsCleaned)
+        XmWriter.WriteXmValue("MarkFileAsCleaned", CleanReportFiles.MarkFileAsCleaned)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadCleanAllReportFiles()
         On Error Resume Next
 
-        XmReader.ReadElement(CleanAllReportLevelRoot)
+        XmReader.MoveToSection(CleanAllReportLevelRoot)
 
         CleanAllReportFiles.CommentField = XmReader.ReadProperty(CommentField)
         CleanAllReportFiles.MarkFileAsCleaned = ToBooleanSafe(XmReader.ReadProperty("MarkFileAsCleaned"))
@@ -1309,20 +1309,20 @@ Public Class PersistentMemory
     Private Sub WriteCleanAllReportFiles()
         On Error Resume Next
 
-        XmWriter.StartParentElement(CleanAllReportLevelRoot)
+        XmWriter.WriteStartNode(CleanAllReportLevelRoot)
 
-        XmWriter.WriteProperty(CommentField, CleanAllReportFiles.CommentField)
-        XmWriter.WriteProperty("MarkFileAsCleaned", CleanAllReportFiles.MarkFileAsCleaned)
-        XmWriter.WriteProperty(CloseObsWinWhenCleaned, CleanAllReportFiles.CloseObsWinWhenCleaned)
+        XmWriter.WriteXmValue(CommentField, CleanAllReportFiles.CommentField)
+        XmWriter.WriteXmValue("MarkFileAsCleaned", CleanAllReportFiles.MarkFileAsCleaned)
+        XmWriter.WriteXmValue(CloseObsWinWhenCleaned, CleanAllReportFiles.CloseObsWinWhenCleaned)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadMailObsFileProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(MailLevelRoot)
+        XmReader.MoveToSection(MailLevelRoot)
 
         MailObsFile.Recipient1Checked = ToBooleanSafe(XmReader.ReadProperty(Recipient1Checked))
         MailObsFile.Recipient2Checked = ToBooleanSafe(XmReader.ReadProperty(Recipient2Checked))
@@ -1342,26 +1342,26 @@ Public Class PersistentMemory
     Private Sub WriteMailObsFileProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(MailLevelRoot)
+        XmWriter.WriteStartNode(MailLevelRoot)
 
-        XmWriter.WriteProperty(Recipient1Checked, MailObsFile.Recipient1Checked)
-        XmWriter.WriteProperty(Recipient2Checked, MailObsFile.Recipient2Checked)
-        XmWriter.WriteProperty(Recipient3Checked, MailObsFile.Recipient3Checked)
-        XmWriter.WriteProperty(Recipient1Address, MailObsFile.Recipient1Address)
-        XmWriter.WriteProperty(Recipient2Address, MailObsFile.Recipient2Address)
-        XmWriter.WriteProperty(Recipient3Address, MailObsFile.Recipient3Address)
-        XmWriter.WriteProperty(Subject, MailObsFile.Subject)
-        XmWriter.WriteProperty(Body, MailObsFile.Body)
-        XmWriter.WriteProperty("MarkFileAsMailed", MailObsFile.MarkFileAsMailed)
+        XmWriter.WriteXmValue(Recipient1Checked, MailObsFile.Recipient1Checked)
+        XmWriter.WriteXmValue(Recipient2Checked, MailObsFile.Recipient2Checked)
+        XmWriter.WriteXmValue(Recipient3Checked, MailObsFile.Recipient3Checked)
+        XmWriter.WriteXmValue(Recipient1Address, MailObsFile.Recipient1Address)
+        XmWriter.WriteXmValue(Recipient2Address, MailObsFile.Recipient2Address)
+        XmWriter.WriteXmValue(Recipient3Address, MailObsFile.Recipient3Address)
+        XmWriter.WriteXmValue(Subject, MailObsFile.Subject)
+        XmWriter.WriteXmValue(Body, MailObsFile.Body)
+        XmWriter.WriteXmValue("MarkFileAsMailed", MailObsFile.MarkFileAsMailed)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadPeriodMethodProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(PeriodMethodFormRoot)
+        XmReader.MoveToSection(PeriodMethodFormRoot)
 
         PeriodMethodForm.BaseSelectorRB = XmReader.ReadProperty(PeriodMethod_BaseSelectorRB)
         PeriodMethodForm.UnitSelectorRB = XmReader.ReadProperty(PeriodMethod_UnitSelectorRB)
@@ -1393,39 +1393,39 @@ Public Class PersistentMemory
     Private Sub WritePeriodMethodProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(PeriodMethodFormRoot)
+        XmWriter.WriteStartNode(PeriodMethodFormRoot)
 
-        XmWriter.WriteProperty(PeriodMethod_BaseSelectorRB, PeriodMethodForm.BaseSelectorRB)
-        XmWriter.WriteProperty(PeriodMethod_UnitSelectorRB, PeriodMethodForm.UnitSelectorRB)
-        XmWriter.WriteProperty(PeriodMethod_MethodSelectorRB, PeriodMethodForm.MethodSelectorRB)
+        XmWriter.WriteXmValue(PeriodMethod_BaseSelectorRB, PeriodMethodForm.BaseSelectorRB)
+        XmWriter.WriteXmValue(PeriodMethod_UnitSelectorRB, PeriodMethodForm.UnitSelectorRB)
+        XmWriter.WriteXmValue(PeriodMethod_MethodSelectorRB, PeriodMethodForm.MethodSelectorRB)
 
-        XmWriter.WriteProperty(PeriodMethod_RangeStartTB, PeriodMethodForm.RangeStartTB)
-        XmWriter.WriteProperty(PeriodMethod_RangeEndTB, PeriodMethodForm.RangeEndTB)
-        XmWriter.WriteProperty(PeriodMethod_RangeResolutionTB, PeriodMethodForm.RangeResolutionTB)
+        XmWriter.WriteXmValue(PeriodMethod_RangeStartTB, PeriodMethodForm.RangeStartTB)
+        XmWriter.WriteXmValue(PeriodMethod_RangeEndTB, PeriodMethodForm.RangeEndTB)
+        XmWriter.WriteXmValue(PeriodMethod_RangeResolutionTB, PeriodMethodForm.RangeResolutionTB)
 
-        XmWriter.WriteProperty(PeriodMethod_RangeStart_DaysTime, PeriodMethodForm.RangeStart_DaysTime)
-        XmWriter.WriteProperty(PeriodMethod_RangeEnd_DaysTime, PeriodMethodForm.RangeEnd_DaysTime)
+        XmWriter.WriteXmValue(PeriodMethod_RangeStart_DaysTime, PeriodMethodForm.RangeStart_DaysTime)
+        XmWriter.WriteXmValue(PeriodMethod_RangeEnd_DaysTime, PeriodMethodForm.RangeEnd_DaysTime)
 
-        XmWriter.WriteProperty(PeriodMethod_Nb, PeriodMethodForm.Nb)
-        XmWriter.WriteProperty(PeriodMethod_Nc, PeriodMethodForm.Nc)
-        XmWriter.WriteProperty(PeriodMethod_AoVNb, PeriodMethodForm.AoVNb)
-        XmWriter.WriteProperty(PeriodMethod_AoVNc, PeriodMethodForm.AoVNc)
-        XmWriter.WriteProperty(PeriodMethod_AoVTrNb, PeriodMethodForm.AoVTrNb)
-        XmWriter.WriteProperty(PeriodMethod_AoVTrNc, PeriodMethodForm.AoVTrNc)
+        XmWriter.WriteXmValue(PeriodMethod_Nb, PeriodMethodForm.Nb)
+        XmWriter.WriteXmValue(PeriodMethod_Nc, PeriodMethodForm.Nc)
+        XmWriter.WriteXmValue(PeriodMethod_AoVNb, PeriodMethodForm.AoVNb)
+        XmWriter.WriteXmValue(PeriodMethod_AoVNc, PeriodMethodForm.AoVNc)
+        XmWriter.WriteXmValue(PeriodMethod_AoVTrNb, PeriodMethodForm.AoVTrNb)
+        XmWriter.WriteXmValue(PeriodMethod_AoVTrNc, PeriodMethodForm.AoVTrNc)
 
-        XmWriter.WriteProperty(PeriodMethod_NbrHarmonics, PeriodMethodForm.NbrHarmonics)
-        XmWriter.WriteProperty(PeriodMethod_FALCNbrHarmonics, PeriodMethodForm.FALCNbrHarmonics)
-        XmWriter.WriteProperty(PeriodMethod_FALCObsMagError, PeriodMethodForm.FALCObsMagError)
-        XmWriter.WriteProperty(PeriodMethod_RensonDm, PeriodMethodForm.RensonDm)
+        XmWriter.WriteXmValue(PeriodMethod_NbrHarmonics, PeriodMethodForm.NbrHarmonics)
+        XmWriter.WriteXmValue(PeriodMethod_FALCNbrHarmonics, PeriodMethodForm.FALCNbrHarmonics)
+        XmWriter.WriteXmValue(PeriodMethod_FALCObsMagError, PeriodMethodForm.FALCObsMagError)
+        XmWriter.WriteXmValue(PeriodMethod_RensonDm, PeriodMethodForm.RensonDm)
 
-        XmWriter.WriteProperty(PeriodMethod_EEBLSNb, PeriodMethodForm.EEBLSNb)
-        XmWriter.WriteProperty(PeriodMethod_MinFrac, PeriodMethodForm.MinFrac)
-        XmWriter.WriteProperty(PeriodMethod_MaxFrac, PeriodMethodForm.MaxFrac)
-        XmWriter.WriteProperty(PeriodMethod_DecayConstant, PeriodMethodForm.DecayConstant)
-        XmWriter.WriteProperty(PeriodMethod_TimeDivisions, PeriodMethodForm.TimeDivisions)
-        XmWriter.WriteProperty(PeriodMethod_RayleighHarmonic, PeriodMethodForm.RayleighHarmonic)
+        XmWriter.WriteXmValue(PeriodMethod_EEBLSNb, PeriodMethodForm.EEBLSNb)
+        XmWriter.WriteXmValue(PeriodMethod_MinFrac, PeriodMethodForm.MinFrac)
+        XmWriter.WriteXmValue(PeriodMethod_MaxFrac, PeriodMethodForm.MaxFrac)
+        XmWriter.WriteXmValue(PeriodMethod_DecayConstant, PeriodMethodForm.DecayConstant)
+        XmWriter.WriteXmValue(PeriodMethod_TimeDivisions, PeriodMethodForm.TimeDivisions)
+        XmWriter.WriteXmValue(PeriodMethod_RayleighHarmonic, PeriodMethodForm.RayleighHarmonic)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
@@ -1433,7 +1433,7 @@ Public Class PersistentMemory
     Private Sub ReadTransitCalculatorProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(TransitCalculatorRoot)
+        XmReader.MoveToSection(TransitCalculatorRoot)
 
         TransitCalculatorForm.StartDate = XmReader.ReadProperty(TransitCalcuatorStartDate)
         TransitCalculatorForm.StartTime = XmReader.ReadProperty(TransitCalcuatorStartTime)
@@ -1452,26 +1452,26 @@ Public Class PersistentMemory
     Private Sub WriteTransitCalculatorProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(TransitCalculatorRoot)
+        XmWriter.WriteStartNode(TransitCalculatorRoot)
 
-        XmWriter.WriteProperty(TransitCalcuatorStartDate, TransitCalculatorForm.StartDate)
-        XmWriter.WriteProperty(TransitCalcuatorStartTime, TransitCalculatorForm.StartTime)
-        XmWriter.WriteProperty(TransitCalcuatorEndDate, TransitCalculatorForm.EndDate)
-        XmWriter.WriteProperty(TransitCalcuatorEndTime, TransitCalculatorForm.EndTime)
-        XmWriter.WriteProperty(TransitCalculatorObjectName, TransitCalculatorForm.ObjectName)
+        XmWriter.WriteXmValue(TransitCalcuatorStartDate, TransitCalculatorForm.StartDate)
+        XmWriter.WriteXmValue(TransitCalcuatorStartTime, TransitCalculatorForm.StartTime)
+        XmWriter.WriteXmValue(TransitCalcuatorEndDate, TransitCalculatorForm.EndDate)
+        XmWriter.WriteXmValue(TransitCalcuatorEndTime, TransitCalculatorForm.EndTime)
+        XmWriter.WriteXmValue(TransitCalculatorObjectName, TransitCalculatorForm.ObjectName)
 
         ' Must produce the format that DeserializeEphemObjects in ReadTransitCalculatorProperties
         ' expects.
-        XmWriter.WriteProperty(TransitCalculatorDataSource, SerializeEphemObjects(TransitCalculatorForm.UsedObjects))
+        XmWriter.WriteXmValue(TransitCalculatorDataSource, SerializeEphemObjects(TransitCalculatorForm.UsedObjects))
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 
     Private Sub ReadCLEANestWBProperties()
         On Error Resume Next
 
-        XmReader.ReadElement(CLEANestWBFormRoot)
+        XmReader.MoveToSection(CLEANestWBFormRoot)
 
 
         CLEANestWBForm.AddFixedPeriodValue = XmReader.ReadProperty(AddFixedPeriodValue)
@@ -1482,13 +1482,13 @@ Public Class PersistentMemory
     Private Sub WriteCLEANestWBProperties()
         On Error Resume Next
 
-        XmWriter.StartParentElement(CLEANestWBFormRoot)
+        XmWriter.WriteStartNode(CLEANestWBFormRoot)
 
-        XmWriter.WriteProperty(AddFixedPeriodValue, CLEANestWBForm.AddFixedPeriodValue)
-        XmWriter.WriteProperty(AddFixedPeriodBaseIsDays, CLEANestWBForm.AddFixedPeriodBaseIsDays)
-        XmWriter.WriteProperty(AddFixedPeriodUnitIsFreq, CLEANestWBForm.AddFixedPeriodUnitIsFreq)
+        XmWriter.WriteXmValue(AddFixedPeriodValue, CLEANestWBForm.AddFixedPeriodValue)
+        XmWriter.WriteXmValue(AddFixedPeriodBaseIsDays, CLEANestWBForm.AddFixedPeriodBaseIsDays)
+        XmWriter.WriteXmValue(AddFixedPeriodUnitIsFreq, CLEANestWBForm.AddFixedPeriodUnitIsFreq)
 
-        XmWriter.EndParentElement()
+        XmWriter.WriteEndNode()
 
     End Sub
 

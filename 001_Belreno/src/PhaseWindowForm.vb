@@ -560,15 +560,15 @@ Public Class PhaseWindowForm
     Public Function CopyChartAndLabelsToBmp() As Bitmap
         Dim result As Bitmap = Nothing
         Try
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmd)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmf & SystemInformation.FrameBorderSize.Width.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmh & SystemInformation.FrameBorderSize.Height.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmj & SystemInformation.CaptionHeight.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xml & SystemInformation.BorderSize.Width.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmn & SystemInformation.BorderSize.Height.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmp & ToolStrip1.Height.ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmr & Base.ScaleX(3).ToString)
-            DebugLogger.zik(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmt & Base.ScaleY(3).ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmd)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmf & SystemInformation.FrameBorderSize.Width.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmh & SystemInformation.FrameBorderSize.Height.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmj & SystemInformation.CaptionHeight.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xml & SystemInformation.BorderSize.Width.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmn & SystemInformation.BorderSize.Height.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmp & ToolStrip1.Height.ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmr & Base.ScaleX(3).ToString)
+            DebugLogger.DebugLog(Base.FormatMethodName("CopyChartAndLabelsToBmp"), d.xmt & Base.ScaleY(3).ToString)
 
             Dim MouseLabelWasVisible As Boolean = MouseLabel.Visible
             MouseLabel.Visible = False

@@ -212,7 +212,7 @@ Public Class SiLP
         Try
             ErrorMess = mErrorBadErr
             mLEJD = Math.Round(mLEJD, 0)
-            Dim sLEJD As String = Encryption.JSC0(mLEJD.ToString() & "." & BaPT1_(0, 999).ToString())
+            Dim sLEJD As String = Encryption.Encrypt(mLEJD.ToString() & "." & BaPT1_(0, 999).ToString())
             Dim SerPtsp As String() = CrSerN(mHWFP).Split("-"c)
             Dim sLEJDR As Integer = BaPT1_(0, 9)
             Dim sSplitted As String() = SplitStringEveryXChars(sLEJD & sLEJDR.ToString(), 5).ToArray()
@@ -228,7 +228,7 @@ Public Class SiLP
     ''' </summary>
     Private Sub GSnDfRK(RK As String, ByRef HWFP As String, ByRef LEJD As Double)
         Try
-            DebugLogger.EnterInSubRoutine(d.bmp, d.bmr)
+            DebugLogger.DebugLog(d.bmp, d.bmr)
             Dim rkc(7) As String
             rkc(0) = Mid(RK, 1, 5)
             rkc(1) = Mid(RK, 7, 5)
@@ -240,14 +240,14 @@ Public Class SiLP
             rkc(6) = Mid(rkc(6), 1, 4)
 
             Dim tr6s As String = rkc(0) & rkc(1) & rkc(3) & rkc(4) & rkc(6)
-            tr6s = Encryption.J6KID(tr6s)
+            tr6s = Encryption.Decrypt(tr6s)
             LEJD = BaTn1(CDbl(tr6s))
             Dim serialString As String = rkc(2) & "-" & rkc(5)
             HWFP = DCSN(serialString)
-            DebugLogger.EnterInSubRoutine(d.bmt, d.bmv)
+            DebugLogger.DebugLog(d.bmt, d.bmv)
             ErrorMess = mErrorBadErr
         Catch
-            DebugLogger.EnterInSubRoutine(d.bmx, d.bmz)
+            DebugLogger.DebugLog(d.bmx, d.bmz)
             ErrorMess = mErrorFailedToReadKey
         End Try
     End Sub
@@ -272,32 +272,32 @@ Public Class SiLP
     ''' </summary>
     Private Function CheckNumberWithAlgorithm(Optional ByRef LEJD As Double = -1, Optional ByRef rkErr As String = "invalid") As Integer
         Try
-            DebugLogger.EnterInSubRoutine(d.bnb, d.bnd)
+            DebugLogger.DebugLog(d.bnb, d.bnd)
             Dim mRKey As String = ReadRegKey()
             If ErrorMess <> mErrorBadErr Then
-                DebugLogger.EnterInSubRoutine("", d.bnf)
+                DebugLogger.DebugLog("", d.bnf)
                 Return -1
             End If
             GSnDfRK(mRKey, rkErr, LEJD)
             If ErrorMess <> mErrorBadErr Then
-                DebugLogger.EnterInSubRoutine("", d.bnh)
+                DebugLogger.DebugLog("", d.bnh)
                 Return -1
             End If
             Dim SerNum As String = GetRegestry()
             If SerNum <> rkErr Then
-                DebugLogger.EnterInSubRoutine("", d.bnj)
+                DebugLogger.DebugLog("", d.bnj)
                 Return -1
             End If
 
             If Not IsDate(ConLE5tConv(LEJD)) Then
-                DebugLogger.EnterInSubRoutine("", d.bnl)
+                DebugLogger.DebugLog("", d.bnl)
                 Return -1
             End If
 
-            DebugLogger.EnterInSubRoutine(d.bnn, d.bnp)
+            DebugLogger.DebugLog(d.bnn, d.bnp)
             Return 0
         Catch
-            DebugLogger.EnterInSubRoutine(d.bnr, d.bnt)
+            DebugLogger.DebugLog(d.bnr, d.bnt)
             Return -1
         End Try
 
@@ -421,9 +421,9 @@ Public Class SiLP
     ''' This procedure shows the registration message if the stored registration key can't be read.
     ''' </summary>
     Private Sub CheckeTAll()
-        DebugLogger.EnterInSubRoutine(d.bnx, d.bnz)
+        DebugLogger.DebugLog(d.bnx, d.bnz)
         If FirstTimeUser Then
-            DebugLogger.EnterInSubRoutine("", d.bob)
+            DebugLogger.DebugLog("", d.bob)
         Else
             Dim ErrorMessage As String
             Dim dtr As Double = -1
@@ -431,14 +431,14 @@ Public Class SiLP
             ErrorMessage = CStr(CheckNumberWithAlgorithm(dtr, rkErr))
 
             If ErrorMess = mErrorBadErr Then
-                DebugLogger.EnterInSubRoutine("", d.bof)
+                DebugLogger.DebugLog("", d.bof)
             Else
                 Dim mCaptionArray As String() = {mReturnRunProg, mReturnContinueTrial, mCPErrIncorrectSNFormat, mCPErrIncorrectSN}
                 Dim mButtonArray As String() = {mCPMess11, mCPMess12, mCPMess13}
                 Dim mCaptionP As String = mCPMess14
-                DebugLogger.EnterInSubRoutine("", d.boh)
+                DebugLogger.DebugLog("", d.boh)
                 MyMessageBox(mCaptionP, mCaptionArray, mButtonArray, MessageBoxIcon.Error, mCPMess15)
-                DebugLogger.EnterInSubRoutine(d.boj, d.bol)
+                DebugLogger.DebugLog(d.boj, d.bol)
             End If
         End If
     End Sub
@@ -449,26 +449,26 @@ Public Class SiLP
     Private Function RetDaysBeforeTrialPrOrQu() As String
         Dim NumMaxDays As Integer, NumRemoved As Integer, NumGDBTPe As Integer
         Try
-            DebugLogger.EnterInSubRoutine(d.bon, d.bop)
+            DebugLogger.DebugLog(d.bon, d.bop)
             Dim dtr As Double = -1
 
             Dim ErrorMessage As String = d.bor
             Dim mIDM As Boolean = (CheckNumberWithAlgorithm(dtr, ErrorMessage) = 0)
             If mIDM Then
-                DebugLogger.EnterInSubRoutine(d.bot, d.bov)
+                DebugLogger.DebugLog(d.bot, d.bov)
                 FirstTimeUser = False
                 GetInitialDaysNum(NumMaxDays, NumRemoved, NumGDBTPe)
                 Dim mODK1 As Boolean = (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GenSeTi())
                 Dim mODK2 As Boolean = ((Not mODK1) AndAlso (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GenSeTi() + 20))
 
-                DebugLogger.EnterInSubRoutine("", d.box & mODK1.ToString())
+                DebugLogger.DebugLog("", d.box & mODK1.ToString())
 
                 If mODK1 AndAlso Not ChUptT2D() Then
-                    If ErrorMess = mMediaCap Then DebugLogger.EnterInSubRoutine(d.boz, d.bpb)
+                    If ErrorMess = mMediaCap Then DebugLogger.DebugLog(d.boz, d.bpb)
                 End If
 
                 If mODK2 Then
-                    DebugLogger.EnterInSubRoutine("", d.bpd)
+                    DebugLogger.DebugLog("", d.bpd)
                     WritoR0TiTI(False)
                     Dim mDaysLeft As Integer = CInt(GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GenSeTi())
                     Dim MessageArray As String() = {mCPMess21 & mDaysLeft.ToString() & mCPMess22, mCPMess23, mCPMess24, mCPMess25, mCPC31, mCPC32}
@@ -478,7 +478,7 @@ Public Class SiLP
                     Return mErrorBadErr
                 End If
                 If mODK1 Then
-                    DebugLogger.EnterInSubRoutine("", d.bpf)
+                    DebugLogger.DebugLog("", d.bpf)
                     WritoR0TiTI(True)
                     Dim MessageArray As String() = {mCPC40, mCPC41, mCPMess24, mCPMess25, mCPC31, mCPC32}
                     Dim ButtonArray As String() = {mCPC33, mCPMess11, mCPMess12, mErrorUserPressedOK}
@@ -487,18 +487,18 @@ Public Class SiLP
                     Return mErrorBadErr
                 End If
                 If (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GenSeTi()) > 500 Then
-                    DebugLogger.EnterInSubRoutine("", d.bph)
+                    DebugLogger.DebugLog("", d.bph)
                     MsgBox(mCPC42, MsgBoxStyle.Critical, mErrorQuit)
                     Return mErrorQuit
                 End If
                 WritoR0TiTI(False)
-                DebugLogger.EnterInSubRoutine(d.bpj, d.bpl)
+                DebugLogger.DebugLog(d.bpj, d.bpl)
                 Return mErrorBadErr
             End If
-            DebugLogger.EnterInSubRoutine("", d.bpn)
+            DebugLogger.DebugLog("", d.bpn)
             RetDaysBeforeTrialPrOrQu = mErrorUserPressedOK
         Catch
-            DebugLogger.EnterInSubRoutine(d.bpp, d.bpr)
+            DebugLogger.DebugLog(d.bpp, d.bpr)
         End Try
     End Function
 
@@ -541,7 +541,7 @@ Public Class SiLP
     ''' </summary>
     Private Function ChUptT2D() As Boolean
         Try
-            DebugLogger.EnterInSubRoutine(d.bqt, d.bqv)
+            DebugLogger.DebugLog(d.bqt, d.bqv)
             Dim wetfp As String = GetPsDlgVl(mCPReMess10)
             If String.IsNullOrEmpty(wetfp) Then
                 If ErrorMess = mMediaCap Then
@@ -551,18 +551,18 @@ Public Class SiLP
             End If
             Dim WetFp2v As Double = CDbl(wetfp)
             If (My.Forms.Belreno.BelrenoProductVersion > WetFp2v) Then
-                DebugLogger.EnterInSubRoutine("", d.bqx & My.Forms.Belreno.BelrenoProductVersion.ToString())
-                DebugLogger.EnterInSubRoutine("", d.bqz & WetFp2v.ToString())
+                DebugLogger.DebugLog("", d.bqx & My.Forms.Belreno.BelrenoProductVersion.ToString())
+                DebugLogger.DebugLog("", d.bqz & WetFp2v.ToString())
                 Dim MessArr3 As String() = {mCPReMess20, mCPRePMess20, mCPRePMess21, mCPMess25, mCPC31}
                 Dim ButtonArr3 As String() = {mCPC33, mCPMess11, mCPMess12}
                 Dim Caption3 As String = mErrorBadErr2
                 MyMessageBox(Caption3, MessArr3, ButtonArr3, MessageBoxIcon.Error, mCPMess15)
                 Return False
             End If
-            DebugLogger.EnterInSubRoutine(d.brb, d.brd)
+            DebugLogger.DebugLog(d.brb, d.brd)
             Return True
         Catch
-            DebugLogger.EnterInSubRoutine(d.brf, d.brh)
+            DebugLogger.DebugLog(d.brf, d.brh)
             Return False
         End Try
     End Function
@@ -573,12 +573,12 @@ Public Class SiLP
     Private Sub ChekComputaUpT()
         Dim NumMaxDays As Integer, NumRemoved As Integer
         Try
-            DebugLogger.EnterInSubRoutine(d.brj, d.brl)
+            DebugLogger.DebugLog(d.brj, d.brl)
             GetDaysNumBeforeExpire(NumMaxDays, NumRemoved)
             If NumMaxDays > 0 Then
-                DebugLogger.EnterInSubRoutine("", d.brn)
+                DebugLogger.DebugLog("", d.brn)
                 If NumRemoved <= 0 Then
-                    DebugLogger.EnterInSubRoutine("", d.brp)
+                    DebugLogger.DebugLog("", d.brp)
                     Dim MessArray As String() = {mErrorBadErr3, mCPMess25, mCPC31}
                     Dim ButtonArray As String() = {mCPC33, mCPMess11, mCPMess12, mCPMess13}
                     Dim Caption2 As String = mCPReMess31
@@ -597,9 +597,9 @@ Public Class SiLP
 
                 End If
             End If
-            DebugLogger.EnterInSubRoutine(d.brr, d.brt)
+            DebugLogger.DebugLog(d.brr, d.brt)
         Catch
-            DebugLogger.EnterInSubRoutine(d.brv, d.brx)
+            DebugLogger.DebugLog(d.brv, d.brx)
         End Try
     End Sub
 
@@ -618,7 +618,7 @@ Public Class SiLP
             Dim mRegKeyText As String = ReadRegKey()
 
             If IDLT = 0 Then
-                DebugLogger.EnterInSubRoutine(d.bpt, d.bpv)
+                DebugLogger.DebugLog(d.bpt, d.bpv)
                 GetInitialDaysNum(ExpYear, ExpMonth, ExpDay)
                 If ExpYear = 0 Then
                     ExpDate = mCPReMess12
@@ -628,15 +628,15 @@ Public Class SiLP
                         HWFP = mErrorUserPressedCancel
                     End If
                     RegKeyStr = mErrorUserPressedCancel
-                    DebugLogger.EnterInSubRoutine(d.bpx, d.bpz)
+                    DebugLogger.DebugLog(d.bpx, d.bpz)
                 Else
                     ExpDate = ExpYear.ToString() & " " & LocalMonthName(ExpMonth) & " " & ExpDay.ToString()
                     HWFP = ErrorMessage
                     RegKeyStr = mRegKeyText
-                    DebugLogger.EnterInSubRoutine(d.bqb, d.bqd)
+                    DebugLogger.DebugLog(d.bqb, d.bqd)
                 End If
             Else
-                DebugLogger.EnterInSubRoutine(d.bqf, d.bqh)
+                DebugLogger.DebugLog(d.bqf, d.bqh)
                 GetDaysNumBeforeExpire(NumDays, NumRemoved)
                 If NumDays > 0 Then
                     If NumRemoved > 0 Then
@@ -650,12 +650,12 @@ Public Class SiLP
                 HWFP = mErrorUserPressedCancel
                 RegKeyStr = mErrorUserPressedCancel
             End If
-            DebugLogger.EnterInSubRoutine(d.bqj, d.bql)
+            DebugLogger.DebugLog(d.bqj, d.bql)
         Catch
             ExpDate = mCPReMess12
             HWFP = mErrorUserPressedCancel
             RegKeyStr = mErrorUserPressedCancel
-            DebugLogger.EnterInSubRoutine(d.bqn, d.bqp)
+            DebugLogger.DebugLog(d.bqn, d.bqp)
         End Try
     End Sub
 
@@ -668,7 +668,7 @@ Public Class SiLP
     ''' </summary>
     Private Function ClH25LKey() As String
         Try
-            DebugLogger.EnterInSubRoutine(d.bsd, d.bsf)
+            DebugLogger.DebugLog(d.bsd, d.bsf)
 
             Dim device As ManagementObject = New ManagementObject(mCPCPRTMess16)
             Dim DriveModel As String = CStr(device(mCPCPRTMess17))
@@ -698,17 +698,17 @@ Public Class SiLP
                         InStr(typ, mHardwareID, CompareMethod.Text) = 0 AndAlso
                         InStr(typ, mMediaCaptM, CompareMethod.Text) = 0) OrElse
                         InStr(typ, mMediaSN, CompareMethod.Text) <> 0 Then
-                    DebugLogger.EnterInSubRoutine(d.bsh, d.bsj)
+                    DebugLogger.DebugLog(d.bsh, d.bsj)
                     Return info.Trim()
                 End If
             Next
 
-            DebugLogger.EnterInSubRoutine(d.bsl, d.bsn)
+            DebugLogger.DebugLog(d.bsl, d.bsn)
             Return mWin32DiskDrive
 
         Catch
 
-            DebugLogger.EnterInSubRoutine(d.bsp, d.bsr)
+            DebugLogger.DebugLog(d.bsp, d.bsr)
             Return mWin32DiskDrive
         End Try
     End Function
@@ -717,9 +717,9 @@ Public Class SiLP
     Public Sub WreUu(mRegKey As String, mValue As String)
         Try
             My.Computer.Registry.CurrentUser.CreateSubKey(mSwBelreno)
-            My.Computer.Registry.SetValue(mDefaultKey, mRegKey, Encryption.JSC0(mValue))
+            My.Computer.Registry.SetValue(mDefaultKey, mRegKey, Encryption.Encrypt(mValue))
         Catch ex As Exception
-            DebugLogger.EnterInSubRoutine("", "SISL outEx")
+            DebugLogger.DebugLog("", "SISL outEx")
         End Try
 
     End Sub
@@ -728,10 +728,10 @@ Public Class SiLP
     Public Function GetPsDlgVl(mRegKey As String) As String
         Try
             ErrorMess = mErrorBadErr
-            Return Encryption.J6KID(CStr(My.Computer.Registry.GetValue(mDefaultKey, mRegKey, 0)))
+            Return Encryption.Decrypt(CStr(My.Computer.Registry.GetValue(mDefaultKey, mRegKey, 0)))
         Catch ex As Exception
             ErrorMess = mMediaCap
-            DebugLogger.EnterInSubRoutine("", "LFSL outEx")
+            DebugLogger.DebugLog("", "LFSL outEx")
             Return ""
         End Try
     End Function

@@ -12,7 +12,7 @@ Public Class XmReader
     Public XMLFile As String
     Private LastElementName As String
 
-    Public Sub ahas(TheFile As String)      'instantiate class
+    Public Sub OpenXmlFile(TheFile As String)      'instantiate class
         Try
             pRe.CloseInput = True
             XMLFile = TheFile
@@ -22,7 +22,7 @@ Public Class XmReader
         End Try
     End Sub
 
-    Public Sub ahat()       'close reader
+    Public Sub CloseXmlFile()       'close reader
         Try
             pStream.Close()
             pStream.Dispose()
@@ -36,7 +36,7 @@ Public Class XmReader
     ''' Stops at the first start element with this name and remembers the name for
     ''' ReinitializeAtLastElement. If no match is found, the reader is left at end of file.
     ''' </summary>
-    Public Sub ahau(ElementName As String)        'initialize reader at given element
+    Public Sub MoveToSection(ElementName As String)        'initialize reader at given element
         ahav()
 
         pStream = XmlReader.Create(XMLFile, pRe)
@@ -58,7 +58,7 @@ Public Class XmReader
             Loop
 
         Catch ex As Exception
-            ahat()
+            CloseXmlFile()
             Base.LogException(ex, True)
         End Try
 
@@ -74,11 +74,11 @@ Public Class XmReader
     End Sub
     Private Sub ReinitializeAtLastElement()       'reposition reader to last element name specified
 
-        ahau(LastElementName)
+        MoveToSection(LastElementName)
 
 
     End Sub
-    Public Function ahax(ElementString As String) As String     'read XML element string or reinit position if not found
+    Public Function ReadProperty(ElementString As String) As String     'read XML element string or reinit position if not found
 
         Try
 
@@ -116,16 +116,16 @@ Public Class XmReader
         Dim ctlt As Type = AttrCtl.GetType          'get control type
         Dim tname As String = ctlt.Name.ToLower
 
-        If tname = d.ybf Then
-            CType(AttrCtl, System.Windows.Forms.CheckBox).CheckState = ahax(AttrName)
-        ElseIf tname = d.ybh Then
-            CType(AttrCtl, System.Windows.Forms.TextBox).Text = ahax(AttrName)
-        ElseIf tname = d.ybj Then
-            CType(AttrCtl, System.Windows.Forms.RadioButton).Checked = ahax(AttrName)
-        ElseIf tname = d.ybl Then
-            CType(AttrCtl, System.Windows.Forms.ComboBox).SelectedIndex = ahax(AttrName)
-        ElseIf tname = d.ybn Then
-            CType(AttrCtl, System.Windows.Forms.NumericUpDown).Value = CInt(ahax(AttrName))
+        If tname = gCheckBox Then
+            CType(AttrCtl, System.Windows.Forms.CheckBox).CheckState = ReadProperty(AttrName)
+        ElseIf tname = gTextBox Then
+            CType(AttrCtl, System.Windows.Forms.TextBox).Text = ReadProperty(AttrName)
+        ElseIf tname = gRadioButton Then
+            CType(AttrCtl, System.Windows.Forms.RadioButton).Checked = ReadProperty(AttrName)
+        ElseIf tname = gComboBox Then
+            CType(AttrCtl, System.Windows.Forms.ComboBox).SelectedIndex = ReadProperty(AttrName)
+        ElseIf tname = gNumUpDown Then
+            CType(AttrCtl, System.Windows.Forms.NumericUpDown).Value = CInt(ReadProperty(AttrName))
         End If
     End Sub
     Public Function ahaz() As Boolean        'read single element of tag

@@ -100,3 +100,17 @@ Public Class XmWriter
 
 
 End Class
+
+''' <summary>
+''' Element name of the document root, and the lower-cased control type names that XmWriter.WriteXmNode
+''' and XmReader.ahay compare with GetType.Name.ToLower.
+''' </summary>
+Module XmKeys
+    Public Const gNodeRoot As String = "Belreno"
+    Public Const gCheckBox As String = "checkbox"
+    Public Const gTextBox As String = "textbox"
+    Public Const gNumUpDown As String = "numericupdown"
+    Public Const gComboBox As String = "combobox"
+    Public Const gGroupBox As String = "groupbox"
+    Public Const gRadioButton As String = "radiobutton"
+End Module

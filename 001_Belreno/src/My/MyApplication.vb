@@ -37,9 +37,9 @@ Namespace My
             ' previous setting is restored afterwards.
             My.Forms.Belreno.DebugLogger = True
             DebugLogger.Clear()
-            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bd & source)
-            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bf & ex.Message)
-            DebugLogger.LogAction(Base.FormatMethodName("LogUnhandledException"), d.bh & ex.StackTrace)
+            DebugLogger.DebugLog(Base.FormatMethodName("LogUnhandledException"), d.bd & source)
+            DebugLogger.DebugLog(Base.FormatMethodName("LogUnhandledException"), d.bf & ex.Message)
+            DebugLogger.DebugLog(Base.FormatMethodName("LogUnhandledException"), d.bh & ex.StackTrace)
             If ex.Message.Contains(d.bj) Then
                 Base.LockS()
             End If
