@@ -60,16 +60,4 @@ Public Class pToolTip
         Me.Size = New Size(0, 0)
         Me.Location = New Point(-300, -300)
     End Sub
-    Public Sub SetToolTipOwner(mActiveControl As Control, ParentObsWinForm As ObsWindowForm)
-        ' The cast is made only when the name marks an ObsWindowForm.
-        If mActiveControl.Name = cObsWinForm Then
-            ' The same window, matched by CreationDateJD and title, needs no raising, so nothing
-            ' is remembered.
-            If DirectCast(mActiveControl, ObsWindowForm).ParentObsWin.CreationDateJD = ParentObsWinForm.ParentObsWin.CreationDateJD AndAlso DirectCast(mActiveControl, ObsWindowForm).Text = ParentObsWinForm.Text Then
-                aRenewToolTip = Nothing
-                Exit Sub
-            End If
-        End If
-        aRenewToolTip = mActiveControl
-    End Sub
 End Class
