@@ -100,13 +100,13 @@ Public Class PeriodMethodForm
             Me.Text = Belreno.PMethodStr + LObsWinForm.Text
             ProgrammaticChangeInControl = True
 
-            If Belreno.PM.PeriodMethodForm.BaseSelectorRB = Belreno.BaseHoursStr Then
+            If Belreno.PM.PeriodMethodForm.BaseSelectorRB = BaseHoursStr Then
                 BaseHours_RB.Checked = True
             Else
                 BaseDays_RB.Checked = True
             End If
 
-            If Belreno.PM.PeriodMethodForm.UnitSelectorRB = Belreno.UnitFreqStr Then
+            If Belreno.PM.PeriodMethodForm.UnitSelectorRB = UnitFreqStr Then
                 UnitFreq_RB.Checked = True
             Else
                 UnitTime_RB.Checked = True

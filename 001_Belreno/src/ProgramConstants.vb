@@ -6,7 +6,7 @@ Public Module ProgramConstants
     Public Const pvxExeName As String = "\Belreno"
     Public Const pvxSettingsFile As String = "\Belreno.set"
     Public Const pvxDebugFile As String = "\Belreno.debug"
-    Public Const pvxCodingCultureInfo As String = "en-US"
+    Public Const pvxCodingCultureInfo As String = "fr-FR"
     Public Const pvxCommandLine As String = "Command line argument: "
     Public Const pvxDebugCommandLineArg As String = "/debug"
     Public Const pvxDebugIsOn As String = "Debug logging is on"

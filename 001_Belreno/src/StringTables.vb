@@ -1,5 +1,3 @@
-Imports System.Collections.Generic
-
 ''' <summary>
 ''' Holds the StringTable, so it is reachable both as Lang.StringTable and as StringTable.
 ''' </summary>
