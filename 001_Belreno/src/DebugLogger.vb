@@ -47,6 +47,25 @@ Module DebugLogger
       End Try
    End Sub
 
+   ''' <summary>
+   ''' Empties the current log file so the lines logged next start it; with no log file yet, one is
+   ''' started as ActivateDebugLogger does.
+   ''' </summary>
+   Public Sub Clear()
+      Try
+         If String.IsNullOrEmpty(DebugFile) Then
+            ActivateDebugLogger()
+         ElseIf My.Forms.Belreno.DebugLogger Then
+            File.WriteAllText(DebugFile, String.Empty)
+         End If
+      Catch ex As Exception
+      End Try
+   End Sub
+
+   Private Function appPath() As String
+      Return Application.StartupPath
+   End Function
+
    Private Sub DebugLoggerSysInfo()
       Try
          Dim OSbitness As String = d.bai

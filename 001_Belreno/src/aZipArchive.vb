@@ -5,6 +5,17 @@ Imports System.IO.Compression
 Public Class aZipArchive
 
     Private ZipArchiveFileName As String
+    ' Hidden strings: each is an opaque token, its own name.
+    Private Const lev1c3718818880a As String = "lev1c3718818880a"
+    Private Const lev1c4ec622eebc As String = "lev1c4ec622eebc"
+    Private Const lev1c5a757e56b6 As String = "lev1c5a757e56b6"
+    Private Const lev1c61105719a6 As String = "lev1c61105719a6"
+    Private Const lev1c6ae4f5e3f3 As String = "lev1c6ae4f5e3f3"
+    Private Const lev1c7159a9e1f6 As String = "lev1c7159a9e1f6"
+    Private Const lev1c7719ebff45 As String = "lev1c7719ebff45"
+    Private Const lev1c7f3b93a68b As String = "lev1c7f3b93a68b"
+    Private Const lev1e2cf9ced214 As String = "lev1e2cf9ced214"
+    Private Const lev1e837bdc21f8 As String = "lev1e837bdc21f8"
 
     Private Sub aZipArchiveTest()
         Dim BackupZF As New aZipArchive
@@ -63,6 +74,10 @@ Public Class aZipArchive
             Next
             Return print_msgEmptyZipfileWarning(PathToAndIncludingZipArchiveFileName) & lev1e837bdc21f8
         End Using
+    End Function
+
+    Private Function print_msgEmptyZipfileWarning(ByVal PathToAndIncludingZipArchiveFileName As String) As String
+        Return "Zip file " & PathToAndIncludingZipArchiveFileName & ": "
     End Function
 
     Public Sub LoadZipArchive(ByVal PathToAndIncludingZipArchiveFileName As String)
