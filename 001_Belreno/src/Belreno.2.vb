@@ -24,17 +24,11 @@ Partial Public Class Belreno
     Dim BelrenoProductVersion As Double = 3.044
 
     ' Debugging
-    Public DebugLogger As Boolean = False
     Public DebugMode As Boolean = False
 
     Dim TM As Boolean = False
     Dim LE As Boolean = False
 
-    ''' <summary>
-    ''' pvxExeName is appended directly with no separator added, and the settings and debug file
-    ''' names are appended the same way.
-    ''' </summary>
-    Public DocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & pvxExeName
     Public ObsWins As New List(Of ObsWindow)
     Public ObsWinCounter As Integer = 0
 

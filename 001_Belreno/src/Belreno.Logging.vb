@@ -1,0 +1,12 @@
+' Fields of the main form that DebugLogger reads; kept in a part of the form that builds now.
+Partial Public Class Belreno
+
+    Public DebugLogger As Boolean = False
+
+    ''' <summary>
+    ''' pvxExeName is appended directly with no separator added, and the settings and debug file
+    ''' names are appended the same way.
+    ''' </summary>
+    Public DocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & pvxExeName
+
+End Class
