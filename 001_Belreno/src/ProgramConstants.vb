@@ -146,6 +146,20 @@ Public Module ProgramConstants
     Public Const MSG_GENERAL144 As String = "Starred"
     Public Const MSG_GENERAL146 As String = "FainterThan"
 
+    ' Numbered messages of the e-mail sender.
+    Private ReadOnly Messages As New Dictionary(Of Integer, String) From {
+        {1406, "Connecting to the mail server..."},
+        {1407, "Connected to the mail server."},
+        {1408, "The connection to the mail server failed."},
+        {1409, "Not connected to a mail server."},
+        {1410, "The e-mail was sent."},
+        {1411, "No internet connection: the e-mail was not sent."},
+        {1412, "The e-mail could not be sent."}}
+
+    Public Function msg(Number As Integer) As String
+        Return Messages(Number)
+    End Function
+
     Public Enum CommandList
         LoadFile
         LoadFileFromCommandLine
