@@ -359,7 +359,6 @@ Friend NotInheritable Class d
     Public Const nie As String = "nie"
     Public Const nig As String = "nig"
     Public Const nii As String = "nii"
-    Public Const nik As String = "nik"
     Public Const nim As String = "nim"
     Public Const nio As String = "nio"
     Public Const niq As String = "niq"
@@ -563,9 +562,4 @@ Friend NotInheritable Class d
     Public Const xpf As String = "xpf"
     Public Const xph As String = "xph"
     Public Const xpj As String = "xpj"
-    Public Const ybf As String = "ybf"
-    Public Const ybh As String = "ybh"
-    Public Const ybj As String = "ybj"
-    Public Const ybl As String = "ybl"
-    Public Const ybn As String = "ybn"
 End Class
