@@ -250,8 +250,8 @@ Public NotInheritable Class cCaptions
     Public Const AddObsSetForm_PasteBtnText_ImportAllAll_Filter_ASASSN_TextFile As String = "CSV files (*.csv)|*.csv|Text files (*.txt)|*.txt|All files (*.*)|*.*"
     Public Const AddObsSetForm_PasteBtnText_ImportAllAll_Filter_Free_TextFile As String = "Text files (*.txt)|*.txt|CSV files (*.csv)|*.csv|All files (*.*)|*.*"
     Public Const AddObsSetForm_PasteBtnText_ImportAllAll_Filter_SelectorList_TextFile As String = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
-    Public Const AddObsSetForm_ReplaceTextAfter_CF As String = vbLf
-    Public Const AddObsSetForm_ReplaceTextAfter_CR_LF As String = vbLf
+    Public Const AddObsSetForm_ReplaceTextAfter_CF As String = ","
+    Public Const AddObsSetForm_ReplaceTextAfter_CR_LF As String = ","
     Public Const AddObsSetForm_ReplaceTextBefore_CR As String = vbCr
     Public Const AddObsSetForm_ReplaceTextBefore_CR_LF As String = vbCrLf
     Public Const AddObsSetForm_ReplaceTextBefore_CommaColon As String = ";"
