@@ -105,7 +105,7 @@ End Class
 ''' Element name of the document root, and the lower-cased control type names that XmWriter.WriteXmNode
 ''' and XmReader.ahay compare with GetType.Name.ToLower.
 ''' </summary>
-Module XmKeys
+Public Module XmKeys
     Public Const gNodeRoot As String = "Belreno"
     Public Const gCheckBox As String = "checkbox"
     Public Const gTextBox As String = "textbox"
