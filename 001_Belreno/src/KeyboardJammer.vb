@@ -77,6 +77,7 @@ Public Class KeyboardJammer
 
     Public Shared Sub UnhookKeyboard()
         UnhookWindowsHookEx(mHookHandle)
+        mHookHandle = 0
 
     End Sub
 
