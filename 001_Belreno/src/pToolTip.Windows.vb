@@ -2,6 +2,7 @@ Option Compare Text
 
 ' Out of the build until ObsWindowForm and Base.Windows (ScaleX) compile.
 Partial Public Class pToolTip
+    Private Const cObsWinForm As String = "ObsWindowForm"      'the Name the designer gives every ObsWindowForm
     Public Sub ShowPointInfo(ByVal mLabel As String)                'update the point data information in the pointer tool tip win
         Dim labelSize As Size
         Dim maxWidth As Integer = -1
