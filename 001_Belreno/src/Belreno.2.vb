@@ -24,17 +24,11 @@ Partial Public Class Belreno
     Dim BelrenoProductVersion As Double = 3.044
 
     ' Debugging
-    Public DebugLogger As Boolean = False
     Public DebugMode As Boolean = False
 
     Dim TM As Boolean = False
     Dim LE As Boolean = False
 
-    ''' <summary>
-    ''' pvxExeName is appended directly with no separator added, and the settings and debug file
-    ''' names are appended the same way.
-    ''' </summary>
-    Public DocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & pvxExeName
     Public ObsWins As New List(Of ObsWindow)
     Public ObsWinCounter As Integer = 0
 
@@ -89,7 +83,7 @@ Partial Public Class Belreno
     Private Sub InitData()
         Try
         Catch ex As Exception
-            Base.error_report(ex, False)
+            Base.LogException(ex, False)
         End Try
     End Sub
 
@@ -120,8 +114,8 @@ Partial Public Class Belreno
         ' Debug logging is switched on only by the presence of the debug file, and this check has
         ' to run before InitDebugLogger.
         CheckIfDebugLoggerIsDeclared()
-        Global.Belreno.DebugLogger.InitDebugLogger()
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "Belreno loading...")
+        Global.Belreno.DebugLogger.ActivateDebugLogger()
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "Belreno loading...")
 
 
         ' Ensure Documents Belreno Folder is created
@@ -141,7 +135,7 @@ Partial Public Class Belreno
             BelrenoSettingsFile = DocumentsFolder & pvxSettingsFile
         End If
         PM.BelrenoSettingsFile = BelrenoSettingsFile
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
 
         PM.ReadBelrenoSettings()
         Sleep(180)
@@ -158,16 +152,16 @@ Partial Public Class Belreno
         InitMRUManager()
 
         '===============================================
-        Dim l As Integer = CInt(MaxOf(PM.Geometry.Left, 0))
-        Dim t As Integer = CInt(MaxOf(PM.Geometry.Top, 0))
+        Dim l As Integer = CInt(Maximum(PM.Geometry.Left, 0))
+        Dim t As Integer = CInt(Maximum(PM.Geometry.Top, 0))
         If l > Screen.PrimaryScreen.Bounds.Width Then l = 0
         If t > Screen.PrimaryScreen.Bounds.Height Then t = 0
         Me.Location = New Drawing.Point(l, t)
 
         ' Width is kept between 818 and the primary screen width. A stored 500 gives 818, and a
         ' stored 3000 on a 1920-wide screen gives 1920.
-        Dim w As Integer = CInt(MinOf(MaxOf(818, PM.Geometry.Width), Screen.PrimaryScreen.Bounds.Width))
-        Dim h As Integer = CInt(MinOf(MaxOf(583, PM.Geometry.Height), Screen.PrimaryScreen.Bounds.Height))
+        Dim w As Integer = CInt(Minimum(Maximum(818, PM.Geometry.Width), Screen.PrimaryScreen.Bounds.Width))
+        Dim h As Integer = CInt(Minimum(Maximum(583, PM.Geometry.Height), Screen.PrimaryScreen.Bounds.Height))
         Me.Size = New Drawing.Size(w, h)
         ' Applied after Location and Size so that a maximised window keeps these as its normal
         ' bounds.
@@ -190,7 +184,7 @@ Partial Public Class Belreno
         InitData()
         CheckForRequests()
 
-        Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("MainForm_Load"), "Belreno correctly loaded")
+        Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "Belreno correctly loaded")
     End Sub
 
     Private Sub CheckIfDebugLoggerIsDeclared()
@@ -209,7 +203,7 @@ Partial Public Class Belreno
     Private Sub ShowAutoUpdaterInfo()
         Try
 
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ShowUpdaterInfo"), String.Empty)
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ShowUpdaterInfo"), String.Empty)
             If LE Then Exit Sub
 
             Dim oldCI As CultureInfo = Thread.CurrentThread.CurrentCulture
@@ -254,12 +248,12 @@ Partial Public Class Belreno
     Private Sub ParseCommandLineArgs()
         Try
             For Each Arg As String In My.Application.CommandLineArgs
-                Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ParseCommandLineArgs"), pvxCommandLine + Arg)
+                Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxCommandLine + Arg)
                 ' Option Compare Text makes this comparison case-insensitive.
                 If Arg = pvxDebugCommandLineArg Then
                     DebugLogger = True
-                    Global.Belreno.DebugLogger.InitDebugLogger()
-                    Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("ParseCommandLineArgs"), pvxDebugIsOn)
+                    Global.Belreno.DebugLogger.ActivateDebugLogger()
+                    Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxDebugIsOn)
                 Else
                     OpenBelrenoLayoutFile(Arg, CommandList.LoadFileFromCommandLine)
 
@@ -278,7 +272,7 @@ Partial Public Class Belreno
 
     Private Sub InitMRUManager()
         Try
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("InitMRUManager"), String.Empty)
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("InitMRUManager"), String.Empty)
             MRUFileList = New howto_mru_list.MruList(cMruListName, MRUFileListToolStripMenuItem, 8)
             AddHandler MRUFileList.FileSelected, AddressOf MruList_FileSelected
         Catch ex As Exception
@@ -322,7 +316,7 @@ Partial Public Class Belreno
             Application.Exit()
         Catch ex As Exception
             Thread.CurrentThread.CurrentCulture = myCultureInfo
-            error_report(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -374,7 +368,7 @@ Partial Public Class Belreno
     ''' </summary>
     Public Function CreateNewObsWin(Optional ShowWin As Boolean = True, Optional LoadDefaults As Boolean = False) As ObsWindow
         Try
-            AssignWaitCursor(True)
+            set_wait_cursor(True)
             CreationNewObsWinOngoing = True
 
             'create an instance of the obs window
@@ -403,11 +397,11 @@ Partial Public Class Belreno
             ' the list.
             ObsWins.Add(NewObsWin)
             CreationNewObsWinOngoing = False
-            AssignWaitCursor(False)
+            set_wait_cursor(False)
             Return NewObsWin
         Catch ex As Exception
-            AssignWaitCursor(False)
-            error_report(ex, False)
+            set_wait_cursor(False)
+            LogException(ex, False)
             CreationNewObsWinOngoing = False
         End Try
     End Function
@@ -587,8 +581,8 @@ Partial Public Class Belreno
                 SortByToolStripMenuItem.Enabled = Not IsXLSLCActive
             End With
         Catch ex As Exception
-            Global.Belreno.DebugLogger.DebugLogLine(FormatMethodName("UpdateMainMenuItemsAndMainToolStripItemsVisibility"), ex.ToString())
-            error_report(ex, False)
+            Global.Belreno.DebugLogger.DebugLog(FormatMethodName("UpdateMainMenuItemsAndMainToolStripItemsVisibility"), ex.ToString())
+            LogException(ex, False)
         End Try
     End Sub
 

@@ -21,7 +21,7 @@ Module DebugLogger
    Public Sub ActivateDebugLogger()
       Try
          If Not My.Forms.Belreno.DebugLogger Then Exit Sub
-         DebugFile = My.Forms.Belreno.DocumentsFolder & d.azy & Math.Round(TimeJDNow(), 3).ToString & d.baa
+         DebugFile = My.Forms.Belreno.DocumentsFolder & d.azy & Math.Round(GetJulianDateNow(), 3).ToString & d.baa
          ' ToolActivated is never reset, so system details are written only on the first
          ' activation in a process.
          If ToolActivated = False Then Call DebugLoggerSysInfo() : ToolActivated = True
@@ -46,6 +46,25 @@ Module DebugLogger
          DL.Close()
       End Try
    End Sub
+
+   ''' <summary>
+   ''' Empties the current log file so the lines logged next start it; with no log file yet, one is
+   ''' started as ActivateDebugLogger does.
+   ''' </summary>
+   Public Sub Clear()
+      Try
+         If String.IsNullOrEmpty(DebugFile) Then
+            ActivateDebugLogger()
+         ElseIf My.Forms.Belreno.DebugLogger Then
+            File.WriteAllText(DebugFile, String.Empty)
+         End If
+      Catch ex As Exception
+      End Try
+   End Sub
+
+   Private Function appPath() As String
+      Return Application.StartupPath
+   End Function
 
    Private Sub DebugLoggerSysInfo()
       Try

@@ -28,15 +28,15 @@ Private isDownloadCompleted As Boolean = False
 
             'Build online query command
             Dim QueryString As String = d.emu + ObjectName.Trim
-            If Base.zqw(rObsSet.Key) = True Then
+            If Base.IsValidKey(rObsSet.Key) = True Then
                 QueryString += d.emw
-                If Base.zqw(gObsSet.Key) = True Then QueryString += d.emy
+                If Base.IsValidKey(gObsSet.Key) = True Then QueryString += d.emy
             End If
-            If Base.zqw(iObsSet.Key) = True Then QueryString += d.ena
+            If Base.IsValidKey(iObsSet.Key) = True Then QueryString += d.ena
             QueryString += d.enc
 
 
-            Base.zqy(True, d.ene, mParentObsWin, "")
+            Base.show_wait_cursor(True, d.ene, mParentObsWin, "")
 
             Dim client As WebClient = New WebClient
             ' This sets the TLS version for the whole process, not just this client. It has to be
@@ -47,33 +47,33 @@ Private isDownloadCompleted As Boolean = False
             ' cleared before the new request starts.
             isDownloadCompleted = False
 
-            Base.znw(600)
+            Base.set_wait_time(600)
             client.DownloadStringAsync(New Uri(QueryString))
 
             ' A failed or cancelled download never sets isDownloadCompleted. The loop then runs
             ' until Base.zny() turns false or the user cancels.
-            Do While (Not isDownloadCompleted) AndAlso Base.zny() AndAlso Not mParentObsWin.CircularWaitCursorCanceled
-                Base.zra(0.1, False)
+            Do While (Not isDownloadCompleted) AndAlso Base.circular_wait_cursor() AndAlso Not mParentObsWin.CircularWaitCursorCanceled
+                Base.wait(0.1, False)
             Loop
 
-            If Not Base.zny() Then      'if request timed out
-                Base.zqy(False, "", Nothing, "")
+            If Not Base.circular_wait_cursor() Then      'if request timed out
+                Base.show_wait_cursor(False, "", Nothing, "")
                 MsgBox(d.eng, MsgBoxStyle.Critical, d.eni)
                 Return False
             End If
 
-            Base.znx()      'close timer thread
+            Base.hide_wait_cursor()      'close timer thread
             If mParentObsWin.CircularWaitCursorCanceled Then
-                Base.zqy(False, "", Nothing, "")
+                Base.show_wait_cursor(False, "", Nothing, "")
                 MsgBox(d.enk, MsgBoxStyle.Critical, d.enm)
                 Return False
             End If
 
 
-            Base.zqy(False, "", Nothing, "")
-            Base.zqx(True)
+            Base.show_wait_cursor(False, "", Nothing, "")
+            Base.set_wait_cursor(True)
             ' GetTempPath ends with a separator, so plain concatenation gives a valid path.
-            Dim pathName As String = IO.Path.Combine({IO.Path.GetTempPath}) + Base.zkk + d.eno       'temporary data file
+            Dim pathName As String = IO.Path.Combine({IO.Path.GetTempPath}) + Base.GenerateRandomAlphanumericString + d.eno       'temporary data file
             IO.File.WriteAllText(pathName, SvyXmlString)
             ahak(pathName, rObsSet, gObsSet, iObsSet)
 
@@ -83,14 +83,14 @@ Private isDownloadCompleted As Boolean = False
             Catch ex As Exception
             End Try
 
-            Base.zqx(False)
-            Base.zqy(False, "", Nothing, "")
+            Base.set_wait_cursor(False)
+            Base.show_wait_cursor(False, "", Nothing, "")
             Return True
 
         Catch ex As Exception
-            Base.zqy(False, "", Nothing, "")
-            Base.zqx(False)
-            Base.zqv(ex)
+            Base.show_wait_cursor(False, "", Nothing, "")
+            Base.set_wait_cursor(False)
+            Base.LogException(ex)
             Return False
         End Try
     End Function
@@ -110,21 +110,21 @@ Private isDownloadCompleted As Boolean = False
 
         Try
 
-            If Base.zqw(gObsSet.Key) Then      'initialize arrays
+            If Base.IsValidKey(gObsSet.Key) Then      'initialize arrays
                 ReDim gObsSet.obs(0)
-                If Base.zqw(rObsSet.Key) Then ReDim rObsSet.obs(0)
+                If Base.IsValidKey(rObsSet.Key) Then ReDim rObsSet.obs(0)
             End If
-            If Base.zqw(iObsSet.Key) Then ReDim iObsSet.obs(0)
+            If Base.IsValidKey(iObsSet.Key) Then ReDim iObsSet.obs(0)
 
             With pXmR
                 Dim tObsCode As String
                 Dim tJD, tmag, tdMag As Double
 
-                .ahas(ZTFxmlFile)        'instantiate class object
-                .ahau(d.enq)      'goto profiles element
+                .OpenXmlFile(ZTFxmlFile)        'instantiate class object
+                .MoveToSection(d.enq)      'goto profiles element
 
                 'Download attribute values until end of columns      
-                .ahau(d.ens)
+                .MoveToSection(d.ens)
 
                 Do While .ahaz
                     If Not NextDataAvailable Then Exit Do
@@ -132,7 +132,7 @@ Private isDownloadCompleted As Boolean = False
                     NextDataAvailable = ReadNextObservation(tObsCode, tJD, tmag, tdMag, tBand)   'get col values
 
                     'Update g array
-                    If (tBand = d.enu) AndAlso Base.zqw(gObsSet.Key) Then
+                    If (tBand = d.enu) AndAlso Base.IsValidKey(gObsSet.Key) Then
 
                         ' Grow first, then write at count-1, which leaves the new last slot spare.
                         ReDim Preserve gObsSet.obs(gObsCount)
@@ -149,7 +149,7 @@ Private isDownloadCompleted As Boolean = False
                         gObsCount += 1      'set next array pointer
                         '
                         'Update r array
-                    ElseIf (tBand = d.eny) AndAlso Base.zqw(rObsSet.Key) Then
+                    ElseIf (tBand = d.eny) AndAlso Base.IsValidKey(rObsSet.Key) Then
 
                         ReDim Preserve rObsSet.obs(rObsCount)
                         rObsSet.obs(rObsCount - 1).jd = tJD
@@ -163,7 +163,7 @@ Private isDownloadCompleted As Boolean = False
                         rObsSet.agsr(tJD)
                         rObsSet.agss(tmag)
                         rObsCount += 1      'set next array pointer
-                    ElseIf (tBand = d.eoc) AndAlso Base.zqw(iObsSet.Key) Then
+                    ElseIf (tBand = d.eoc) AndAlso Base.IsValidKey(iObsSet.Key) Then
 
                         ReDim Preserve iObsSet.obs(iObsCount)
                         iObsSet.obs(iObsCount - 1).jd = tJD
@@ -180,23 +180,23 @@ Private isDownloadCompleted As Boolean = False
                     End If
 
                 Loop
-                .ahat()        'close reader
+                .CloseXmlFile()        'close reader
             End With
 
         Catch ex As Exception
         End Try
 
-        If Base.zqw(rObsSet.Key) Then
+        If Base.IsValidKey(rObsSet.Key) Then
             ' Trims the spare slot. With 3 observations the count is 4 and the upper bound is 3,
             ' so obs(2) keeps exactly 3. With none, the count is 1, obs(-1) gives an empty array.
             ReDim Preserve rObsSet.obs(rObsCount - 2)
             rObsSet.Observer = d.eog
         End If
-        If Base.zqw(gObsSet.Key) Then
+        If Base.IsValidKey(gObsSet.Key) Then
             ReDim Preserve gObsSet.obs(gObsCount - 2)
             gObsSet.Observer = d.eoi
         End If
-        If Base.zqw(iObsSet.Key) Then
+        If Base.IsValidKey(iObsSet.Key) Then
             ReDim Preserve iObsSet.obs(iObsCount - 2)
             iObsSet.Observer = d.eok
         End If
@@ -283,140 +283,3 @@ Private isDownloadCompleted As Boolean = False
         End If
     End Sub
 End Module
-''' <summary>
-''' Forward-only wrapper around one XmlReader at a time. Each repositioning closes the reader and
-''' reopens the file.
-''' </summary>
-Public Class XmReader
-    Private pRe As XmlReaderSettings = New XmlReaderSettings With {.CloseInput = True}
-    Private pStream As XmlReader
-    Public XMLFile As String
-    Private LastElementName As String
-
-    Public Sub ahas(TheFile As String)      'instantiate class
-        Try
-            pRe.CloseInput = True
-            XMLFile = TheFile
-
-        Catch ex As Exception
-            Base.zqv(ex)
-        End Try
-    End Sub
-
-    Public Sub ahat()       'close reader
-        Try
-            pStream.Close()
-            pStream.Dispose()
-            pStream = Nothing
-
-        Catch ex As Exception
-            Base.zqv(ex, True)
-        End Try
-    End Sub
-    ''' <summary>
-    ''' Stops at the first start element with this name and remembers the name for
-    ''' ReinitializeAtLastElement. If no match is found, the reader is left at end of file.
-    ''' </summary>
-    Public Sub ahau(ElementName As String)        'initialize reader at given element
-        ahav()
-
-        pStream = XmlReader.Create(XMLFile, pRe)
-
-        Try
-
-            ' Under Option Compare Text the name match ignores case.
-            Do While pStream.Read
-                If (pStream.NodeType = XmlNodeType.EndElement) Then      'skip end elements
-
-                    '
-                    'See if this is a start element with given name
-                ElseIf (pStream.NodeType = XmlNodeType.Element) AndAlso
-                    (pStream.Name = ElementName) Then
-
-                    LastElementName = ElementName
-                    Exit Sub
-                End If
-            Loop
-
-        Catch ex As Exception
-            ahat()
-            Base.zqv(ex, True)
-        End Try
-
-    End Sub
-
-    Public Sub ahav(Optional ElementName As String = "")
-        If Base.zqw(pStream) = True Then
-            pStream.Close()
-            pStream.Dispose()
-            pStream = Nothing
-        End If
-
-    End Sub
-    Private Sub ReinitializeAtLastElement()       'reposition reader to last element name specified
-
-        ahau(LastElementName)
-
-
-    End Sub
-    Public Function ahax(ElementString As String) As String     'read XML element string or reinit position if not found
-
-        Try
-
-            Do While pStream.Read
-                If (pStream.NodeType = XmlNodeType.EndElement) Then      'skip end elements
-
-                    '
-                    'See if this is a start element with given name
-                ElseIf (pStream.NodeType = XmlNodeType.Element) And
-                    (pStream.Name = ElementString) Then
-
-                    Dim retValue As String = pStream.ReadElementString
-                    Return retValue
-
-                End If
-            Loop
-
-            ' Reading past the end leaves the reader unusable, so it is re-seeked to the last
-            ' named element before returning an empty string.
-            ReinitializeAtLastElement()      'Read pointer past EOF so reinitialize pointer
-            Return ""
-
-        Catch ex As Exception
-            pStream.Close()
-            Base.zqv(ex)
-            Return 1
-        End Try
-    End Function
-
-
-
-    Public Sub ahay(AttrName As String, ByRef AttrCtl As System.Windows.Forms.Control)      'assign string to control
-        ' Control types are matched by their lower-cased type name. The element text is converted
-        ' implicitly to each property's type.
-        Dim ctlt As Type = AttrCtl.GetType          'get control type
-        Dim tname As String = ctlt.Name.ToLower
-
-        If tname = d.ybf Then
-            CType(AttrCtl, System.Windows.Forms.CheckBox).CheckState = ahax(AttrName)
-        ElseIf tname = d.ybh Then
-            CType(AttrCtl, System.Windows.Forms.TextBox).Text = ahax(AttrName)
-        ElseIf tname = d.ybj Then
-            CType(AttrCtl, System.Windows.Forms.RadioButton).Checked = ahax(AttrName)
-        ElseIf tname = d.ybl Then
-            CType(AttrCtl, System.Windows.Forms.ComboBox).SelectedIndex = ahax(AttrName)
-        ElseIf tname = d.ybn Then
-            CType(AttrCtl, System.Windows.Forms.NumericUpDown).Value = CInt(ahax(AttrName))
-        End If
-    End Sub
-    Public Function ahaz() As Boolean        'read single element of tag
-        Return pStream.Read
-    End Function
-    Public Function ahba() As String
-        Return pStream.Value
-    End Function
-    Public Function ahbb() As String
-        Return pStream.Name
-    End Function
-
-End Class
