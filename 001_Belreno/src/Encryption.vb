@@ -64,7 +64,6 @@ Module Encryption
 
             'Convert strings into byte arrays.
             Dim initVectorBytes() As Byte = Encoding.ASCII.GetBytes(initVector)
-            ReDim Preserve initVectorBytes(15)      'the IV must fill one 16-byte block
             ' ASCII encoding turns any non-ASCII character into '?', so salt and IV strings that
             ' differ only in such characters give the same bytes.
             Dim saltValueBytes() As Byte = Encoding.ASCII.GetBytes(saltValue)
@@ -80,8 +79,6 @@ Module Encryption
                                                     saltValueBytes,
                                                     hashAlgorithm,
                                                     passwordIterations)
-            ' A hash name CryptoConfig does not know falls back to the default hash of PasswordDeriveBytes.
-            If CryptoConfig.CreateFromName(hashAlgorithm) Is Nothing Then password = New PasswordDeriveBytes(passPhrase, saltValueBytes) With {.IterationCount = passwordIterations}
 
             'Use the password to generate pseudo-random bytes for the key.
             Dim keyBytes() As Byte = password.GetBytes(CInt(keySize / 8))
@@ -143,7 +140,6 @@ Module Encryption
             'If strings include Unicode characters, use Unicode, UTF7, or UTF8
             'encoding.
             Dim initVectorBytes() As Byte = Encoding.ASCII.GetBytes(initVector)
-            ReDim Preserve initVectorBytes(15)      'the IV must fill one 16-byte block
             ' Must build exactly the same salt, IV and key bytes as Encrypt does, or padding
             ' removal fails.
             Dim saltValueBytes() As Byte = Encoding.ASCII.GetBytes(saltValue)
@@ -160,8 +156,6 @@ Module Encryption
                                                     saltValueBytes,
                                                     hashAlgorithm,
                                                     passwordIterations)
-            ' A hash name CryptoConfig does not know falls back to the default hash of PasswordDeriveBytes.
-            If CryptoConfig.CreateFromName(hashAlgorithm) Is Nothing Then password = New PasswordDeriveBytes(passPhrase, saltValueBytes) With {.IterationCount = passwordIterations}
 
             'Use the password to generate pseudo-random bytes for the key.
             Dim keyBytes() As Byte = password.GetBytes(CInt(keySize / 8))

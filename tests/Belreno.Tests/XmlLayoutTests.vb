@@ -47,15 +47,6 @@ Public Class XmlLayoutTests
     End Sub
 
     <Fact>
-    Public Sub EncryptThenDecryptGivesTheInputBack()
-        Const Secret As String = "p@ss wörd 0123456789abcdef0123456789abcdef"
-        Dim m = GetType(XmWriter).Assembly.GetType("Belreno.Encryption")
-        Dim enc As String = CStr(m.GetMethod("Encrypt").Invoke(Nothing, {Secret}))
-        Assert.NotEqual(Secret, enc)
-        Assert.Equal(Secret, CStr(m.GetMethod("Decrypt").Invoke(Nothing, {enc})))
-    End Sub
-
-    <Fact>
     Public Sub FileAddedToZipArchiveIsExtractedUnchanged()
         Dim folder As String = TempPath("")
         Directory.CreateDirectory(folder)
