@@ -39,26 +39,26 @@ Namespace Microsoft.Office.Interop.Excel
                     rows.Add(cells)
                 End While
             End Using
-            Sheets.Add(New Worksheet(name, rows))
+            Sheets.List.Add(New Worksheet(name, rows))
         End Sub
 
         Public Sub Close()
-            Sheets.Clear()
+            Sheets.List.Clear()
         End Sub
     End Class
 
     Public Class Sheets
-        Inherits List(Of Worksheet)
+        Friend ReadOnly List As New List(Of Worksheet)
 
         ' index: a sheet name (case-insensitive) or a 1-based number.
-        Default Public Overloads ReadOnly Property Item(index As Object) As Worksheet
+        Default Public ReadOnly Property Item(index As Object) As Worksheet
             Get
                 If TypeOf index Is String Then
-                    Dim s As Worksheet = Find(Function(w) String.Equals(w.Name, CStr(index), StringComparison.OrdinalIgnoreCase))
+                    Dim s As Worksheet = List.Find(Function(w) String.Equals(w.Name, CStr(index), StringComparison.OrdinalIgnoreCase))
                     If s Is Nothing Then Throw New ArgumentException("No sheet named '" & CStr(index) & "'.")
                     Return s
                 End If
-                Return MyBase.Item(CInt(index) - 1)
+                Return List(CInt(index) - 1)
             End Get
         End Property
     End Class
@@ -76,13 +76,15 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Range(address As String) As Global.Microsoft.Office.Interop.Excel.Range
             Get
                 Dim parts As String() = address.Replace("$", "").Split(":"c)
+                If parts.Length > 2 Then Throw New ArgumentException("Not a range address: '" & address & "'.")
                 Dim r1, c1, r2, c2 As Integer
-                ParseCell(parts(0), r1, c1, 1)
-                ParseCell(parts(parts.Length - 1), r2, c2, 1048576)
+                ParseCell(parts(0), r1, c1, If(parts.Length = 2, 1, 0))
+                ParseCell(parts(parts.Length - 1), r2, c2, If(parts.Length = 2, 1048576, 0))
                 Return New Global.Microsoft.Office.Interop.Excel.Range(Me, Math.Min(r1, r2), Math.Min(c1, c2), Math.Max(r1, r2), Math.Max(c1, c2))
             End Get
         End Property
 
+        ' wholeColumnRow: the row a column-only part stands for (0 where none is allowed).
         Private Shared Sub ParseCell(cell As String, ByRef row As Integer, ByRef col As Integer, wholeColumnRow As Integer)
             Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(cell.Trim(), "^([A-Za-z]{1,3})([0-9]*)$")
             If Not m.Success Then Throw New ArgumentException("Not a cell address: '" & cell & "'.")
@@ -91,6 +93,7 @@ Namespace Microsoft.Office.Interop.Excel
                 col = col * 26 + (AscW(ch) - AscW("A"c) + 1)
             Next
             row = If(m.Groups(2).Value = "", wholeColumnRow, CInt(m.Groups(2).Value))
+            If row < 1 Then Throw New ArgumentException("Not a cell address: '" & cell & "'.")
         End Sub
     End Class
 
