@@ -224,34 +224,42 @@ Namespace OxyPlot.WindowsForms
         Public Overrides Sub DrawImage(source As OxyImage, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, destX As Double, destY As Double, destWidth As Double, destHeight As Double, opacity As Double, interpolate As Boolean)
             Dim dest As New Rectangle(CInt(Math.Round(destX)), CInt(Math.Round(destY)), CInt(Math.Round(destWidth)), CInt(Math.Round(destHeight)))
             If dest.Width <= 0 OrElse dest.Height <= 0 OrElse srcWidth <= 0 OrElse srcHeight <= 0 Then Return
-            Using ms As New MemoryStream(source.GetData()), img As New Bitmap(ms), attributes As New Drawing.Imaging.ImageAttributes()
+            ' libgdiplus ignores InterpolationMode and fades the edges of scaled images, so the
+            ' image is scaled here and drawn unscaled.
+            Using ms As New MemoryStream(source.GetData()), img As New Bitmap(ms), scaled As Bitmap = ScaleImage(img, srcX, srcY, srcWidth, srcHeight, dest.Size, interpolate), attributes As New Drawing.Imaging.ImageAttributes()
                 If opacity < 1 Then attributes.SetColorMatrix(New Drawing.Imaging.ColorMatrix() With {.Matrix33 = CSng(opacity)})
-                attributes.SetWrapMode(Drawing2D.WrapMode.TileFlipXY)
-                If interpolate Then
-                    g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear
-                    g.DrawImage(img, dest, CSng(srcX), CSng(srcY), CSng(srcWidth), CSng(srcHeight), GraphicsUnit.Pixel, attributes)
-                Else
-                    ' libgdiplus smooths scaled images whatever the InterpolationMode, so each
-                    ' source pixel is copied to a block of the unscaled destination bitmap here.
-                    Using scaled As Bitmap = ScaleNearest(img, srcX, srcY, srcWidth, srcHeight, dest.Size)
-                        g.DrawImage(scaled, dest, 0, 0, dest.Width, dest.Height, GraphicsUnit.Pixel, attributes)
-                    End Using
-                End If
+                g.DrawImage(scaled, dest, 0, 0, dest.Width, dest.Height, GraphicsUnit.Pixel, attributes)
             End Using
         End Sub
 
-        Private Shared Function ScaleNearest(img As Bitmap, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, size As Size) As Bitmap
+        ' Nearest pixel, or bilinear between the four nearest pixels when interpolate is set.
+        Private Shared Function ScaleImage(img As Bitmap, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, size As Size, interpolate As Boolean) As Bitmap
             Dim fmt As Drawing.Imaging.PixelFormat = Drawing.Imaging.PixelFormat.Format32bppArgb
-            Dim src(img.Width * img.Height - 1) As Integer
-            Dim data As Drawing.Imaging.BitmapData = img.LockBits(New Rectangle(0, 0, img.Width, img.Height), Drawing.Imaging.ImageLockMode.ReadOnly, fmt)
+            Dim iw As Integer = img.Width, ih As Integer = img.Height
+            Dim src(iw * ih - 1) As Integer
+            Dim data As Drawing.Imaging.BitmapData = img.LockBits(New Rectangle(0, 0, iw, ih), Drawing.Imaging.ImageLockMode.ReadOnly, fmt)
             Runtime.InteropServices.Marshal.Copy(data.Scan0, src, 0, src.Length)
             img.UnlockBits(data)
             Dim dst(size.Width * size.Height - 1) As Integer
             For y As Integer = 0 To size.Height - 1
-                Dim sy As Integer = Math.Min(img.Height - 1, CInt(Math.Floor(srcY + (y + 0.5) * srcHeight / size.Height)))
+                Dim fy As Double = srcY + (y + 0.5) * srcHeight / size.Height
                 For x As Integer = 0 To size.Width - 1
-                    Dim sx As Integer = Math.Min(img.Width - 1, CInt(Math.Floor(srcX + (x + 0.5) * srcWidth / size.Width)))
-                    dst(y * size.Width + x) = src(sy * img.Width + sx)
+                    Dim fx As Double = srcX + (x + 0.5) * srcWidth / size.Width
+                    If Not interpolate Then
+                        dst(y * size.Width + x) = src(Math.Min(ih - 1, CInt(Math.Floor(fy))) * iw + Math.Min(iw - 1, CInt(Math.Floor(fx))))
+                        Continue For
+                    End If
+                    Dim cx As Double = Math.Max(0, Math.Min(iw - 1, fx - 0.5)), cy As Double = Math.Max(0, Math.Min(ih - 1, fy - 0.5))
+                    Dim x0 As Integer = CInt(Math.Floor(cx)), y0 As Integer = CInt(Math.Floor(cy))
+                    Dim x1 As Integer = Math.Min(iw - 1, x0 + 1), y1 As Integer = Math.Min(ih - 1, y0 + 1)
+                    Dim tx As Double = cx - x0, ty As Double = cy - y0
+                    Dim argb As Integer = 0
+                    For shift As Integer = 0 To 24 Step 8
+                        Dim top As Double = ((src(y0 * iw + x0) >> shift) And 255) * (1 - tx) + ((src(y0 * iw + x1) >> shift) And 255) * tx
+                        Dim bottom As Double = ((src(y1 * iw + x0) >> shift) And 255) * (1 - tx) + ((src(y1 * iw + x1) >> shift) And 255) * tx
+                        argb = argb Or (CInt(top * (1 - ty) + bottom * ty) << shift)
+                    Next
+                    dst(y * size.Width + x) = argb
                 Next
             Next
             Dim scaled As New Bitmap(size.Width, size.Height, fmt)
