@@ -41,8 +41,12 @@ Namespace OxyPlot.WindowsForms
             Dim m As IPlotModel = mModel
             m.Update(mUpdateData)
             mUpdateData = False
-            If Not m.Background.IsInvisible() Then e.Graphics.Clear(GraphicsRenderContext.ToColor(m.Background))
-            Dim rc As New GraphicsRenderContext(e.Graphics)
+            If Not m.Background.IsInvisible() Then
+                Using b As New SolidBrush(GraphicsRenderContext.ToColor(m.Background))
+                    e.Graphics.FillRectangle(b, ClientRectangle)
+                End Using
+            End If
+            Dim rc As New GraphicsRenderContext(e.Graphics, ClientRectangle)
             m.Render(rc, New OxyRect(0, 0, ClientSize.Width, ClientSize.Height))
         End Sub
 
@@ -93,9 +97,14 @@ Namespace OxyPlot.WindowsForms
         Inherits ClippingRenderContext
 
         Private ReadOnly g As Graphics
+        Private ReadOnly mBounds As Rectangle
+        Private mVisible As Rectangle
 
-        Public Sub New(graphics As Graphics)
+        ' bounds: the area of the Graphics that is shown.
+        Public Sub New(graphics As Graphics, bounds As Rectangle)
             g = graphics
+            mBounds = bounds
+            mVisible = bounds
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         End Sub
 
@@ -118,8 +127,8 @@ Namespace OxyPlot.WindowsForms
         Private Function CreatePen(stroke As OxyColor, thickness As Double, Optional dashArray As Double() = Nothing, Optional lineJoin As LineJoin = LineJoin.Miter) As Pen
             Dim pen As New Pen(ToColor(stroke), CSng(thickness))
             If dashArray IsNot Nothing AndAlso dashArray.Length > 0 Then
-                ' GDI+ dash lengths are multiples of the pen width.
-                pen.DashPattern = Array.ConvertAll(dashArray, Function(d) CSng(Math.Max(d, 0.1)))
+                ' OxyPlot gives dash lengths in pixels, GDI+ takes multiples of the pen width.
+                pen.DashPattern = Array.ConvertAll(dashArray, Function(d) CSng(Math.Max(d / thickness, 0.1)))
             End If
             Select Case lineJoin
                 Case LineJoin.Round : pen.LineJoin = Drawing2D.LineJoin.Round
@@ -223,17 +232,20 @@ Namespace OxyPlot.WindowsForms
 
         Public Overrides Sub DrawImage(source As OxyImage, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, destX As Double, destY As Double, destWidth As Double, destHeight As Double, opacity As Double, interpolate As Boolean)
             Dim dest As New Rectangle(CInt(Math.Round(destX)), CInt(Math.Round(destY)), CInt(Math.Round(destWidth)), CInt(Math.Round(destHeight)))
-            If dest.Width <= 0 OrElse dest.Height <= 0 OrElse srcWidth <= 0 OrElse srcHeight <= 0 Then Return
+            Dim visible As Rectangle = Rectangle.Intersect(dest, mVisible)
+            If visible.Width <= 0 OrElse visible.Height <= 0 OrElse srcWidth <= 0 OrElse srcHeight <= 0 Then Return
             ' libgdiplus ignores InterpolationMode and fades the edges of scaled images, so the
-            ' image is scaled here and drawn unscaled.
-            Using ms As New MemoryStream(source.GetData()), img As New Bitmap(ms), scaled As Bitmap = ScaleImage(img, srcX, srcY, srcWidth, srcHeight, dest.Size, interpolate), attributes As New Drawing.Imaging.ImageAttributes()
+            ' visible part of the image is scaled here and drawn unscaled.
+            Using ms As New MemoryStream(source.GetData()), img As New Bitmap(ms), scaled As Bitmap = ScaleImage(img, srcX, srcY, srcWidth, srcHeight, dest, visible, interpolate), attributes As New Drawing.Imaging.ImageAttributes()
                 If opacity < 1 Then attributes.SetColorMatrix(New Drawing.Imaging.ColorMatrix() With {.Matrix33 = CSng(opacity)})
-                g.DrawImage(scaled, dest, 0, 0, dest.Width, dest.Height, GraphicsUnit.Pixel, attributes)
+                g.DrawImage(scaled, visible, 0, 0, visible.Width, visible.Height, GraphicsUnit.Pixel, attributes)
             End Using
         End Sub
 
-        ' Nearest pixel, or bilinear between the four nearest pixels when interpolate is set.
-        Private Shared Function ScaleImage(img As Bitmap, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, size As Size, interpolate As Boolean) As Bitmap
+        ' The part visible of the source rectangle scaled to dest: nearest pixel, or bilinear
+        ' between the four nearest pixels when interpolate is set.
+        Private Shared Function ScaleImage(img As Bitmap, srcX As Double, srcY As Double, srcWidth As Double, srcHeight As Double, dest As Rectangle, visible As Rectangle, interpolate As Boolean) As Bitmap
+            Dim size As Size = visible.Size
             Dim fmt As Drawing.Imaging.PixelFormat = Drawing.Imaging.PixelFormat.Format32bppArgb
             Dim iw As Integer = img.Width, ih As Integer = img.Height
             Dim src(iw * ih - 1) As Integer
@@ -242,9 +254,9 @@ Namespace OxyPlot.WindowsForms
             img.UnlockBits(data)
             Dim dst(size.Width * size.Height - 1) As Integer
             For y As Integer = 0 To size.Height - 1
-                Dim fy As Double = srcY + (y + 0.5) * srcHeight / size.Height
+                Dim fy As Double = srcY + (y + visible.Y - dest.Y + 0.5) * srcHeight / dest.Height
                 For x As Integer = 0 To size.Width - 1
-                    Dim fx As Double = srcX + (x + 0.5) * srcWidth / size.Width
+                    Dim fx As Double = srcX + (x + visible.X - dest.X + 0.5) * srcWidth / dest.Width
                     If Not interpolate Then
                         dst(y * size.Width + x) = src(Math.Min(ih - 1, CInt(Math.Floor(fy))) * iw + Math.Min(iw - 1, CInt(Math.Floor(fx))))
                         Continue For
@@ -271,10 +283,12 @@ Namespace OxyPlot.WindowsForms
 
         Protected Overrides Sub SetClip(clippingRectangle As OxyRect)
             g.SetClip(ToRectangle(clippingRectangle))
+            mVisible = Rectangle.Intersect(mBounds, Rectangle.Ceiling(ToRectangle(clippingRectangle)))
         End Sub
 
         Protected Overrides Sub ResetClip()
             g.ResetClip()
+            mVisible = mBounds
         End Sub
 
     End Class
