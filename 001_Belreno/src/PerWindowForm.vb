@@ -2559,7 +2559,7 @@ Public Class PerWindowForm
             CLibExitMsg = ""
 
             Try
-                KweeVanWoerden.GetFrequency(LeftFreqs.Count - 2, FreqZero, Times, RightFreqs, True,
+                KweeVanWoerden.UNIFIED_EXTREMUM_FIND(LeftFreqs.Count - 2, FreqZero, Times, RightFreqs, True,
                                             CLibExitMsg, ExtremumFreq, ExtremumFreqERR)
                 ' A call counts as successful only when it returns an exit message of length 0. An
                 ' exception counts as a failure.
@@ -2578,7 +2578,7 @@ Public Class PerWindowForm
                 Next
 
                 Try
-                    KweeVanWoerden.GetFrequency(LeftFreqs.Count - 2, FreqZero, Times,
+                    KweeVanWoerden.UNIFIED_EXTREMUM_FIND(LeftFreqs.Count - 2, FreqZero, Times,
                                                 RightFreqs, True, CLibExitMsg,
                                                 ExtremumFreq, ExtremumFreqERR)
                     Success = CLibExitMsg.Length = 0

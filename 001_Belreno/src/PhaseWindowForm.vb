@@ -2100,7 +2100,7 @@ Public Class PhaseWindowForm
             found = False
             msg = ""
             Try
-                KweeVanWoerden.agiy(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
+                KweeVanWoerden.UNIFIED_EXTREMUM_FIND(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
                 ' An empty msg means agiy found an extremum. Any text is the reason it did not.
                 found = (msg.Length = 0)
             Catch ex As Exception
@@ -2115,7 +2115,7 @@ Public Class PhaseWindowForm
                     pMags(indx) = -pMags(indx)
                 Next
                 Try
-                    KweeVanWoerden.agiy(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
+                    KweeVanWoerden.UNIFIED_EXTREMUM_FIND(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
                     found = (msg.Length = 0)
                 Catch ex As Exception
                     msg = d.xop
