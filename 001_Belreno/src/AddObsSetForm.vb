@@ -1449,7 +1449,7 @@ Public Class AddObsSetForm
             'configure grid
             Dim ElementIndex As Long
 
-            For ElementIndex = 0 To (NewObsSet.TotalObsInTOm - 1)
+            For ElementIndex = 0 To (NewObsSet.GetObservationsCount - 1)
                 LineObs = New ListViewItem(CStr(NewObsSet.obs(ElementIndex).jd))
                 ' FainterThan is written as the "<" prefix that the validation and offset code
                 ' expect.

@@ -163,7 +163,7 @@ Module File_AAVSOaid
                 obsset1.obs = Obs
                 obsset1.MinJD = MinJD
                 obsset1.MaxJD = MaxJD
-                obsset1.agrl()
+                obsset1.SetCenterPoints()
 
                 obsset1.StarName = ObservedStar
                 If (ObservedStar <> "") Then ObsWin.ObsWinForm.TitleLabel.Text = ObservedStar.Trim

@@ -135,8 +135,8 @@ Module File_ASASSNlcg
                     ObsSet.obs(CInt(NumberOfObservations - 1)).ObsCode = d.btt & ProjectName_P & "]"
                     ObsSet.obs(CInt(NumberOfObservations - 1)).ObsSetKey = ObsSet.Key
 
-                    ObsSet.agsr(CDbl(fields(0)))
-                    ObsSet.agss(CDbl(fields(1)))
+                    ObsSet.SetMinMaxJD(CDbl(fields(0)))
+                    ObsSet.SetMinMaxMag(CDbl(fields(1)))
 
                     NumberOfObservations += 1
                 End If

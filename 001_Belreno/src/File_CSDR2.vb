@@ -183,8 +183,8 @@ Module File_CSDR2
 				gObsSet.obs(poffs - 1).FainterThan = False
 				gObsSet.obs(poffs - 1).ObsCode = d.fpx
 				gObsSet.obs(poffs - 1).ObsSetKey = gObsSet.Key
-				gObsSet.agsr(CDbl(item.mjd) + 2400000.5)
-				gObsSet.agss(item.mag)
+				gObsSet.SetMinMaxJD(CDbl(item.mjd) + 2400000.5)
+				gObsSet.SetMinMaxMag(item.mag)
 				poffs = poffs + 1
 			Next
 			ReDim Preserve gObsSet.obs(CLng(poffs - 2))

@@ -225,7 +225,7 @@ Module File_DASCH
                 RedObsset.obs = RedObs
                 RedObsset.MinJD = MinJD
                 RedObsset.MaxJD = MaxJD
-                RedObsset.agrl()
+                RedObsset.SetCenterPoints()
                 RedObsset.MarkerColor = Color.White
                 RedObsset.Description = d.fsr
                 RedObsset.StarName = ObservedStar
@@ -253,7 +253,7 @@ Module File_DASCH
                     BlackObset.obs = BlackObs
                     BlackObset.MinJD = MinJD
                     BlackObset.MaxJD = MaxJD
-                    BlackObset.agrl()
+                    BlackObset.SetCenterPoints()
                     BlackObset.MarkerColor = Color.LimeGreen
                     BlackObset.Description = d.fsx
                     BlackObset.StarName = ObservedStar

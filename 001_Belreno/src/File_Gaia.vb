@@ -128,8 +128,8 @@ Module File_Gaia
                     o.obs(i - 1).ObsCode = ObsCodeName
                     o.obs(i - 1).ObsSetKey = o.Key
 
-                    o.AddJd(strArr2(0))
-                    o.AddMag(strArr2(1))
+                    o.SetMinMaxJD(strArr2(0))
+                    o.SetMinMaxMag(strArr2(1))
 
                     i += 1
                 End If

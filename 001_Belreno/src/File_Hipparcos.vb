@@ -124,8 +124,8 @@ Module File_Hipparcos
 				mObsSet.obs(offs - 1).ObsCode = d.cfp
 				mObsSet.obs(offs - 1).ObsSetKey = mObsSet.Key
 				' Compute primary and secondary key
-				mObsSet.agsr(CDbl(arr(0)) + 2440000.0)
-				mObsSet.agss(arr(1))
+				mObsSet.SetMinMaxJD(CDbl(arr(0)) + 2440000.0)
+				mObsSet.SetMinMaxMag(arr(1))
 				offs = offs + 1
 			Next
 			arr = Nothing

@@ -127,8 +127,8 @@ Module File_PanSTARRS
                     g_ObsSet.obs(g_index - 1).ObsCode = Lang.StringTable.PanSTARRS_code & nameParts(0) & "]"
                     g_ObsSet.obs(g_index - 1).ObsSetKey = g_ObsSet.Key
 
-                    g_ObsSet.addMinJD(psObs(j).jd)
-                    g_ObsSet.addMaxMag(psObs(j).mag)
+                    g_ObsSet.SetMinMaxJD(psObs(j).jd)
+                    g_ObsSet.SetMinMaxMag(psObs(j).mag)
                     g_index += 1
                 ElseIf psObs(j).Filter = "r" AndAlso IsWriteable(r_ObsSet.Key) Then
                     ReDim Preserve r_ObsSet.obs(r_index)
@@ -142,8 +142,8 @@ Module File_PanSTARRS
                     r_ObsSet.obs(r_index - 1).ObsCode = Lang.StringTable.PanSTARRS_code & nameParts(0) & "]"
                     r_ObsSet.obs(r_index - 1).ObsSetKey = r_ObsSet.Key
 
-                    r_ObsSet.addMinJD(psObs(j).jd)
-                    r_ObsSet.addMaxMag(psObs(j).mag)
+                    r_ObsSet.SetMinMaxJD(psObs(j).jd)
+                    r_ObsSet.SetMinMaxMag(psObs(j).mag)
                     r_index += 1
                 ElseIf psObs(j).Filter = "i" AndAlso IsWriteable(i_ObsSet.Key) Then
                     ReDim Preserve i_ObsSet.obs(i_index)
@@ -157,8 +157,8 @@ Module File_PanSTARRS
                     i_ObsSet.obs(i_index - 1).ObsCode = Lang.StringTable.PanSTARRSi_code & nameParts(0) & "]"
                     i_ObsSet.obs(i_index - 1).ObsSetKey = i_ObsSet.Key
 
-                    i_ObsSet.addMinJD(psObs(j).jd)
-                    i_ObsSet.addMaxMag(psObs(j).mag)
+                    i_ObsSet.SetMinMaxJD(psObs(j).jd)
+                    i_ObsSet.SetMinMaxMag(psObs(j).mag)
                     i_index += 1
                 ElseIf psObs(j).Filter = "z" AndAlso IsWriteable(z_ObsSet.Key) Then
                     ReDim Preserve z_ObsSet.obs(z_index)
@@ -172,8 +172,8 @@ Module File_PanSTARRS
                     z_ObsSet.obs(z_index - 1).ObsCode = Lang.StringTable.PanSTARRSz_code & nameParts(0) & "]"
                     z_ObsSet.obs(z_index - 1).ObsSetKey = z_ObsSet.Key
 
-                    z_ObsSet.addMinJD(psObs(j).jd)
-                    z_ObsSet.addMaxMag(psObs(j).mag)
+                    z_ObsSet.SetMinMaxJD(psObs(j).jd)
+                    z_ObsSet.SetMinMaxMag(psObs(j).mag)
                     z_index += 1
                 ElseIf psObs(j).Filter = "y" AndAlso IsWriteable(y_ObsSet.Key) Then
                     ReDim Preserve y_ObsSet.obs(y_index)
@@ -187,8 +187,8 @@ Module File_PanSTARRS
                     y_ObsSet.obs(y_index - 1).ObsCode = Lang.StringTable.PanSTARRSy_code & nameParts(0) & "]"
                     y_ObsSet.obs(y_index - 1).ObsSetKey = y_ObsSet.Key
 
-                    y_ObsSet.addMinJD(psObs(j).jd)
-                    y_ObsSet.addMaxMag(psObs(j).mag)
+                    y_ObsSet.SetMinMaxJD(psObs(j).jd)
+                    y_ObsSet.SetMinMaxMag(psObs(j).mag)
                     y_index += 1
                 End If
             Next

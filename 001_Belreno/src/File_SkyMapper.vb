@@ -166,8 +166,8 @@ Module File_SkyMapper
                         g.obs(gi - 1).ObsCode = gUserInteraction_Panama_SkyMapper_ServerInfo_str & Titel & "]"
                         g.obs(gi - 1).ObsSetKey = g.Key
 
-                        g.AddJd(strArr2(0))
-                        g.AddMag(strArr2(1))
+                        g.SetMinMaxJD(strArr2(0))
+                        g.SetMinMaxMag(strArr2(1))
 
                         gi += 1
 
@@ -184,8 +184,8 @@ Module File_SkyMapper
                         r.obs(ri - 1).ObsCode = gUserInteraction_Panama_SkyMapper_ServerInfo_str & Titel & "]"
                         r.obs(ri - 1).ObsSetKey = r.Key
 
-                        r.AddJd(strArr2(0))
-                        r.AddMag(strArr2(1))
+                        r.SetMinMaxJD(strArr2(0))
+                        r.SetMinMaxMag(strArr2(1))
 
                         ri += 1
 
@@ -202,8 +202,8 @@ Module File_SkyMapper
                         i.obs(ii - 1).ObsCode = gUserInteraction_Panama_WPTools_ObsCodeSkyMapper3_str & Titel & "]"
                         i.obs(ii - 1).ObsSetKey = i.Key
 
-                        i.AddJd(strArr2(0))
-                        i.AddMag(strArr2(1))
+                        i.SetMinMaxJD(strArr2(0))
+                        i.SetMinMaxMag(strArr2(1))
 
                         ii += 1
 
@@ -220,8 +220,8 @@ Module File_SkyMapper
                         z.obs(zi - 1).ObsCode = gUserInteraction_Panama_WPTools_ObsCodeSkyMapper4_str & Titel & "]"
                         z.obs(zi - 1).ObsSetKey = z.Key
 
-                        z.AddJd(strArr2(0))
-                        z.AddMag(strArr2(1))
+                        z.SetMinMaxJD(strArr2(0))
+                        z.SetMinMaxMag(strArr2(1))
 
                         zi += 1
 
@@ -238,8 +238,8 @@ Module File_SkyMapper
                         u.obs(ui - 1).ObsCode = gUserInteraction_Panama_WPTools_ObsCodeSkyMapper1_str & Titel & "]"
                         u.obs(ui - 1).ObsSetKey = u.Key
 
-                        u.AddJd(strArr2(0))
-                        u.AddMag(strArr2(1))
+                        u.SetMinMaxJD(strArr2(0))
+                        u.SetMinMaxMag(strArr2(1))
 
                         ui += 1
 
@@ -256,8 +256,8 @@ Module File_SkyMapper
                         v.obs(vi - 1).ObsCode = gUserInteraction_Panama_WPTools_ObsCodeSkyMapper2_str & Titel & "]"
                         v.obs(vi - 1).ObsSetKey = v.Key
 
-                        v.AddJd(strArr2(0))
-                        v.AddMag(strArr2(1))
+                        v.SetMinMaxJD(strArr2(0))
+                        v.SetMinMaxMag(strArr2(1))
 
                         vi += 1
 

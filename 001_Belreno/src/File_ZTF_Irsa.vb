@@ -144,8 +144,8 @@ Private isDownloadCompleted As Boolean = False
                         gObsSet.obs(gObsCount - 1).FainterThan = False
                         gObsSet.obs(gObsCount - 1).ObsCode = d.enw + tObsCode + "]"
                         gObsSet.obs(gObsCount - 1).ObsSetKey = gObsSet.Key
-                        gObsSet.agsr(tJD)
-                        gObsSet.agss(tmag)
+                        gObsSet.SetMinMaxJD(tJD)
+                        gObsSet.SetMinMaxMag(tmag)
                         gObsCount += 1      'set next array pointer
                         '
                         'Update r array
@@ -160,8 +160,8 @@ Private isDownloadCompleted As Boolean = False
                         rObsSet.obs(rObsCount - 1).FainterThan = False
                         rObsSet.obs(rObsCount - 1).ObsCode = d.eoa + tObsCode + "]"
                         rObsSet.obs(rObsCount - 1).ObsSetKey = rObsSet.Key
-                        rObsSet.agsr(tJD)
-                        rObsSet.agss(tmag)
+                        rObsSet.SetMinMaxJD(tJD)
+                        rObsSet.SetMinMaxMag(tmag)
                         rObsCount += 1      'set next array pointer
                     ElseIf (tBand = d.eoc) AndAlso Base.zqw(iObsSet.Key) Then
 
@@ -174,8 +174,8 @@ Private isDownloadCompleted As Boolean = False
                         iObsSet.obs(iObsCount - 1).FainterThan = False
                         iObsSet.obs(iObsCount - 1).ObsCode = d.eoe + tObsCode + "]"
                         iObsSet.obs(iObsCount - 1).ObsSetKey = iObsSet.Key
-                        iObsSet.agsr(tJD)
-                        iObsSet.agss(tmag)
+                        iObsSet.SetMinMaxJD(tJD)
+                        iObsSet.SetMinMaxMag(tmag)
                         iObsCount += 1      'set next array pointer
                     End If
 

@@ -301,8 +301,8 @@ Module File_ZTF_Lasair
                             gObsSet.obs(gPointCount - 1).FainterThan = mFaintMag
                             gObsSet.obs(gPointCount - 1).ObsCode = gbp
                             gObsSet.obs(gPointCount - 1).ObsSetKey = gObsSet.Key
-                            gObsSet.agsr(myJD)
-                            gObsSet.agss(mMag)
+                            gObsSet.SetMinMaxJD(myJD)
+                            gObsSet.SetMinMaxMag(mMag)
                             gPointCount += 1
                         ElseIf fid = "2" AndAlso JD_NotAssigned(rObsSet.Key) Then
                             If ApparentMags Then ZTF_CalcMagNew(2, mFlux, mFluxErr, mFlux_orig_ZP, mFluxErr_orig_ZP, mMagZP, magkey, mMag, mMagErr)
@@ -316,8 +316,8 @@ Module File_ZTF_Lasair
                             rObsSet.obs(rPointCount - 1).FainterThan = mFaintMag
                             rObsSet.obs(rPointCount - 1).ObsCode = gbr
                             rObsSet.obs(rPointCount - 1).ObsSetKey = rObsSet.Key
-                            rObsSet.agsr(myJD)
-                            rObsSet.agss(mMag)
+                            rObsSet.SetMinMaxJD(myJD)
+                            rObsSet.SetMinMaxMag(mMag)
                             rPointCount += 1
                         End If
                     Next

@@ -127,7 +127,7 @@ Partial Public Class ObsWindow
         Dim counter As Long
 
         For Each script In ObsSets
-            counter += script.GetObsCount
+            counter += script.GetObservationsCount
         Next
 
         Return counter

@@ -24,7 +24,7 @@ Partial Public Class ObsWindow
 
         Try
             ' An empty ObsSets throws here, so the bounds are not recomputed.
-            ObsSets(0).agsi()
+            ObsSets(0).CalculateExtremumValuesDataOnly()
             agbd()
         Catch ex As Exception
 
@@ -344,8 +344,8 @@ Partial Public Class ObsWindow
             Dim JD_Start As Double = mObsSet.MinJD
             Dim JD_End As Double = mObsSet.MaxJD
 
-            Dim Mag_Start As Double = mObsSet.agri()
-            Dim Mag_End As Double = mObsSet.agrj()
+            Dim Mag_Start As Double = mObsSet.MinMagnitude()
+            Dim Mag_End As Double = mObsSet.MaxMagnitude()
 
             ' A single point or flat series is widened by 0.1 on each side, then gets a 10%
             ' margin. For example, JD 100 to 100 gives 99.9 to 100.1, then 99.88 to 100.12.
@@ -541,8 +541,8 @@ Partial Public Class ObsWindow
         Try
             Dim mMaxMag As Double = -9.99E+101
             For Each itSet In ObsSets
-                If itSet.agrj() > mMaxMag Then
-                    mMaxMag = itSet.agrj()
+                If itSet.MaxMagnitude() > mMaxMag Then
+                    mMaxMag = itSet.MaxMagnitude()
                 End If
             Next
             Return mMaxMag
@@ -554,8 +554,8 @@ Partial Public Class ObsWindow
         Try
             Dim mMinMag As Double = 9.99E+101
             For Each itSet In ObsSets
-                If itSet.agri() < mMinMag Then
-                    mMinMag = itSet.agri()
+                If itSet.MinMagnitude() < mMinMag Then
+                    mMinMag = itSet.MinMagnitude()
                 End If
             Next
             Return mMinMag
