@@ -1452,14 +1452,14 @@ Module File_Belreno2
 
         mPerWin.NbrFrequencies = myPerWinFormS.NbrPeriods
         If mPerWin.NbrFrequencies > 0 Then
-            ReDim mPerWin.Aarray(myPerWinFormS.NbrPeriods)
+            ReDim mPerWin.a(myPerWinFormS.NbrPeriods)
             ' Pre-whitened windows keep the residual points from the file; all other windows run
             ' the method's PrepareObservations instead.
             If myPerWinFormS.PreWhitened Then
                 ' Count-2 drops the spare slot: 5 points stored in 6 slots become a 5-element
                 ' array, and 5 points are copied.
-                ReDim mPerWin.Aarray(myPerWinFormS.Aarray.Count - 2)
-                Array.Copy(myPerWinFormS.Aarray, 0, mPerWin.Aarray, 0, myPerWinFormS.Aarray.Count - 1)
+                ReDim mPerWin.a(myPerWinFormS.Aarray.Count - 2)
+                Array.Copy(myPerWinFormS.Aarray, 0, mPerWin.a, 0, myPerWinFormS.Aarray.Count - 1)
             Else
                 OpenBelrenoLayout_CreatePeriodInstance(mPerWin.PeriodAnalysisMethod)
             End If

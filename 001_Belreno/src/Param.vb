@@ -208,7 +208,7 @@ Public Class Period_LombScargle
             ' least the one before it and above the current one, the previous frequency is a local
             ' maximum and goes to sort_peak.
             If norm_val < norm_val1 And norm_val1 >= norm_val2 Then
-                ParentPerWin.sort_peak(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
             End If
             norm_val2 = norm_val1
             norm_val1 = norm_val
@@ -308,7 +308,7 @@ Public Class Period_LombScargleGLS
             ' variance reduction, 1 for a perfect sine fit.
             Chi_var = (SS2_fit * YC_fit * YC_fit + YY_fit * YS_fit * YS_fit - 2.0 * CS_fit * YC_fit * YS_fit) / (sum_weigh_YY * ssq_CS_fit)
             If Chi_var < norm_val And norm_val >= norm_val1 Then
-                ParentPerWin.sort_peak(f_best, norm_val, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val, PerWindow.SortOrder.SortAscending)
             End If
             norm_val1 = norm_val
             norm_val = Chi_var
@@ -399,7 +399,7 @@ Public Class Period_Bloomfield
             End If
 
             If chi_var < norm_val And norm_val >= norm_val1 Then
-                ParentPerWin.sort_peak(f_best, norm_val, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val, PerWindow.SortOrder.SortAscending)
             End If
             norm_val1 = norm_val
             norm_val = chi_var
@@ -442,7 +442,7 @@ Public Class Period_Deeming
 
 
             If norm_val < norm_val1 And norm_val1 >= norm_val2 Then
-                ParentPerWin.sort_peak(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
             End If
             norm_val2 = norm_val1
             norm_val1 = norm_val
@@ -570,7 +570,7 @@ Public Class Period_Anova
             ' positive when the harmonics explain all the variance.
             theta_sum = m1 * theta_sum / (k * Maximum(avesq - theta_sum, 1.0E-32))
             If theta_sum < norm_val AndAlso norm_val >= norm_val1 Then
-                ParentPerWin.sort_peak(f_best, norm_val, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val, PerWindow.SortOrder.SortAscending)
             End If
             norm_val1 = norm_val
             norm_val = theta_sum
@@ -624,7 +624,7 @@ Public Class Period_Jurkewich
             norm_val = norm_val * Math.PI / BigN
 
             If norm_val < norm_val1 And norm_val1 >= norm_val2 Then
-                ParentPerWin.sort_peak(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
             End If
             norm_val2 = norm_val1
             norm_val1 = norm_val
@@ -667,7 +667,7 @@ Public Class Period_Dworetsky
             ' frequency is recorded when its value is below both neighbours, and peaks are sorted
             ' descending.
             If (norm_val > norm_val1 And norm_val1 < norm_val2) Then
-                ParentPerWin.sort_peak(f_best, norm_val1, PerWindow.SortOrder.SortDescending)
+                ParentPerWin.FindPeakEnd(f_best, norm_val1, PerWindow.SortOrder.SortDescending)
             End If
             norm_val2 = norm_val1
             norm_val1 = norm_val

@@ -516,7 +516,7 @@ Public Class PerWindowForm
             ' Leaves zoom mode and resets the range through ParentPerWin.ahgy. True keeps the
             ' current form layout.
             ParentPerWin.ZoomMode = False
-            ParentPerWin.ahgy()
+            ParentPerWin.SetOvershootValuesToZoomValues()
 
             ClearGridAndTickLabels()
 
@@ -2379,8 +2379,8 @@ Public Class PerWindowForm
                 Exit Sub
             End If
 
-            ' A new frequency cursor starts at ParentPerWin.ahgp().
-            FrequencyIndicatorFreq = ParentPerWin.ahgp()
+            ' A new frequency cursor starts at ParentPerWin.GetActiveFreq().
+            FrequencyIndicatorFreq = ParentPerWin.GetActiveFreq()
 
             FrequencyIndicatorVisible = True
 
@@ -2533,11 +2533,11 @@ Public Class PerWindowForm
             ' Under UnitIsTime the cursors hold periods, so they are inverted to frequencies
             ' before ahgn and ahgo are called.
             If ParentPerWin.UnitIsTime Then
-                LeftFreqs = ParentPerWin.ahgn(1.0 / LeftFreq, 1.0 / RightFreq)
-                RightFreqs = ParentPerWin.ahgo(1.0 / LeftFreq, 1.0 / RightFreq)
+                LeftFreqs = ParentPerWin.GetFrequenciesInRange(1.0 / LeftFreq, 1.0 / RightFreq)
+                RightFreqs = ParentPerWin.GetThetasInRange(1.0 / LeftFreq, 1.0 / RightFreq)
             Else
-                LeftFreqs = ParentPerWin.ahgn(LeftFreq, RightFreq)
-                RightFreqs = ParentPerWin.ahgo(LeftFreq, RightFreq)
+                LeftFreqs = ParentPerWin.GetFrequenciesInRange(LeftFreq, RightFreq)
+                RightFreqs = ParentPerWin.GetThetasInRange(LeftFreq, RightFreq)
             End If
 
             ' An empty result makes LeftFreqs(0) throw. The outer Catch then returns with the
@@ -3231,7 +3231,7 @@ Public Class PerWindowForm
 
             If DraggingRectSelection Then
                 ParentPerWin.ZoomMode = True
-                ParentPerWin.ahgx(XStartValue, XEndValue, YStartValue, YEndValue)
+                ParentPerWin.SetOvershootValues(XStartValue, XEndValue, YStartValue, YEndValue)
                 ' True keeps the current layout, so only the axes and the grid change.
                 RefreshFormForParameters(True)
                 RefreshChart()
@@ -3266,7 +3266,7 @@ Public Class PerWindowForm
                 Abs(ParentPerWin.XAxisMaxOvershootValue) > 1.0E+102 OrElse
                 Abs(ParentPerWin.YAxisMaxOvershootValue) > 1.0E+102 Then
 
-                ParentPerWin.ahgy()
+                ParentPerWin.SetOvershootValuesToZoomValues()
 
                 ParentPerWin.ZoomMode = True
 
@@ -3283,14 +3283,14 @@ Public Class PerWindowForm
             ' to 3. The zoom is centred on the view, not on the pointer.
             If e.Delta > 0 Then
                 ' Here the Y bounds are passed to ahgx maximum first, as in Chart1_DoubleClick.
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue - XTDistance,
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue - XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue + XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue + YADistance,
                                   ParentPerWin.YAxisMinOvershootValue - YADistance)
             Else
                 XTDistance /= ZoomFactor
                 YADistance /= ZoomFactor
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue + XTDistance,
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue + XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue - XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue - YADistance,
                                   ParentPerWin.YAxisMinOvershootValue + YADistance)
@@ -3583,7 +3583,7 @@ Public Class PerWindowForm
                     Abs(ParentPerWin.XAxisMaxOvershootValue) > 1.0E+102 OrElse
                     Abs(ParentPerWin.YAxisMaxOvershootValue) > 1.0E+102 Then
 
-                    ParentPerWin.ahgy()
+                    ParentPerWin.SetOvershootValuesToZoomValues()
 
                     ParentPerWin.ZoomMode = True
 
@@ -3597,7 +3597,7 @@ Public Class PerWindowForm
 
                 ' A double-click away from the frequency cursor zooms out like a forward wheel
                 ' step: a span of 0 to 4 becomes -2 to 6.
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue - XTDistance,
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue - XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue + XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue + YADistance,
                                   ParentPerWin.YAxisMinOvershootValue - YADistance)

@@ -63,21 +63,21 @@ Public Class PeriodSignificanceForm
                 If mParentPerWin.UnitIsTime = True Then
                     ' GetProperPeriod is taken as a frequency here, e.g. 0.5 per day gives a
                     ' period of 2 d.
-                    SigPeriod_TB.Text = Math.Round(1 / mParentPerWin.GetProperPeriod, Belreno.PM.MainLevel.TimeSignificantDigits)
+                    SigPeriod_TB.Text = Math.Round(1 / mParentPerWin.GetActiveFreq, Belreno.PM.MainLevel.TimeSignificantDigits)
                     Unit_Lbl.Text = "d"
                 Else
-                    SigPeriod_TB.Text = Math.Round(mParentPerWin.GetProperPeriod, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                    SigPeriod_TB.Text = Math.Round(mParentPerWin.GetActiveFreq, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Unit_Lbl.Text = "1/d"
                 End If
             Else
                 If mParentPerWin.UnitIsTime = True Then
                     ' For hours the period is scaled by 24, e.g. 0.5 per day gives 48 h.
-                    SigPeriod_TB.Text = Math.Round(1 / mParentPerWin.GetProperPeriod * 24, Belreno.PM.MainLevel.TimeSignificantDigits)
+                    SigPeriod_TB.Text = Math.Round(1 / mParentPerWin.GetActiveFreq * 24, Belreno.PM.MainLevel.TimeSignificantDigits)
                     Unit_Lbl.Text = "h"
                 Else
                     ' For 1/h the frequency is divided by 24, e.g. 2 per day gives about 0.083
                     ' 1/h.
-                    SigPeriod_TB.Text = Math.Round(mParentPerWin.GetProperPeriod / 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
+                    SigPeriod_TB.Text = Math.Round(mParentPerWin.GetActiveFreq / 24, Belreno.PM.MainLevel.FrequencySignificantDigits)
                     Unit_Lbl.Text = "1/h"
                 End If
             End If

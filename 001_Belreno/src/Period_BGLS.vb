@@ -139,7 +139,7 @@ Public Class Period_BGLS
                 ParentPerWin.Thetas(FreqCounter + 1) = E
 
                 'check previous E value
-                If E < beste And beste >= besteold Then Call ParentPerWin.ahgs(bestf, beste, PerWindow.SortOrder.SortAscending)
+                If E < beste And beste >= besteold Then Call ParentPerWin.FindPeakEnd(bestf, beste, PerWindow.SortOrder.SortAscending)
 
                 ' As in the other methods, the previous frequency is reported when E falls
                 ' after not falling.

@@ -108,7 +108,7 @@ Public Class Period_ConditionalEntropy
             ' example, scores 0.8, 0.5, 0.7 report the middle frequency with 0.5. The fields
             ' start at 0, so no peak can appear before the third call.
             If sum > m_chisquare AndAlso m_chisquare < m_lastchisquare Then
-                ParentPerWin.NewGuidePeak(m_firstFreq, m_chisquare, PerWindow.SortOrder.SortDescending)
+                ParentPerWin.FindPeakEnd(m_firstFreq, m_chisquare, PerWindow.SortOrder.SortDescending)
             End If
             ' The history shifts one step per call, whatever frequency was passed.
             m_lastchisquare = m_chisquare

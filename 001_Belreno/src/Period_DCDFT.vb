@@ -79,7 +79,7 @@ Public Class Period_DCDFT
             NbrSin = NbrCos + 1
 
             'now find theta based on peak
-            If thisamp < beste AndAlso beste >= besteold Then Call ParentPerWin.ahgs(bestf, bestp, PerWindow.SortOrder.SortAscending)
+            If thisamp < beste AndAlso beste >= besteold Then Call ParentPerWin.FindPeakEnd(bestf, bestp, PerWindow.SortOrder.SortAscending)
 
             ' The test above reports the previous frequency when the amplitude falls after not
             ' falling, so that frequency was a local maximum. Shifting beste into besteold has

@@ -86,7 +86,7 @@ Public Class Period_EASolver
             theta = 1.0# / SumT
 
             'check previous value
-            If theta < beste And beste >= besteold Then Call ParentPerWin.ahgs(bestf, beste, PerWindow.SortOrder.SortAscending)
+            If theta < beste And beste >= besteold Then Call ParentPerWin.FindPeakEnd(bestf, beste, PerWindow.SortOrder.SortAscending)
 
             besteold = beste
             beste = theta

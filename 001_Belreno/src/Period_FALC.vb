@@ -199,7 +199,7 @@ Public Class Period_FALC
 			' Reports a local minimum: for thetas 0.8, 0.5, 0.6 in a row, the frequency of 0.5 is
 			' passed to ahgs.
 			If theta > lastTheta AndAlso lastTheta < prevTheta Then
-				ParentPerWin.ahgs(lastFreq, lastTheta, PerWindow.SortOrder.SortDescending)
+				ParentPerWin.FindPeakEnd(lastFreq, lastTheta, PerWindow.SortOrder.SortDescending)
 			End If
 			prevTheta = lastTheta
 			lastTheta = theta

@@ -10,7 +10,7 @@ Public Class Period_ModifiedRayleigh
             Dim r As Double = CalcAllHarmonics(1 / f, Harmonic)
             ' Reports the previous trial when it is at least the one before and above the current
             ' one, so reports lag one frequency step.
-            If (r < lastTheta And lastTheta >= prevTheta) Then ParentPerWin.ahgs(lastFreq, lastTheta, PerWindow.SortOrder.SortAscending)
+            If (r < lastTheta And lastTheta >= prevTheta) Then ParentPerWin.FindPeakEnd(lastFreq, lastTheta, PerWindow.SortOrder.SortAscending)
             prevTheta = lastTheta
             lastTheta = r
             lastFreq = f

@@ -9,7 +9,7 @@ Public Class Period_ModifiedZ
         Try
 
             Dim r As Double
-            If (r < lastTheta And lastTheta >= prevTheta) Then ParentPerWin.ahgs(lastFreq, lastTheta, PerWindow.SortOrder.SortAscending)
+            If (r < lastTheta And lastTheta >= prevTheta) Then ParentPerWin.FindPeakEnd(lastFreq, lastTheta, PerWindow.SortOrder.SortAscending)
             ' Shift before storing r, so prevTheta receives the old lastTheta.
             prevTheta = lastTheta
             lastTheta = r

@@ -121,7 +121,7 @@ Public Class Period_CLEANest
 			h = j
 			For i = 1 To NbrFrequencies
 				freq = 1 / a1(i)
-				ParentPerWin.ahgs(freq, h, PerWindow.SortOrder.SortAscending)
+				ParentPerWin.FindPeakEnd(freq, h, PerWindow.SortOrder.SortAscending)
 			Next
 
 			ahjt(NbrFrequencies, j, amp2)		'for the last time

@@ -1620,8 +1620,8 @@ Public Class PhaseWindowForm
             Else
                 InEclipseLevel = OutOfEclipseLevel + ParentPerWin.depth
             End If
-            Dim in_eclipse_start As Double = ParentPerWin.GetEEBLS_transit_duration()
-            Dim in_eclipse_end As Double = ParentPerWin.GetEEBLS_in_eclipse_end()
+            Dim in_eclipse_start As Double = ParentPerWin.GetIngressPhase()
+            Dim in_eclipse_end As Double = ParentPerWin.GetEgressPhase()
             Dim period As Double = ParentPerWin.GetEEBLS_period()
             Dim eclipse_start_phase As Double = AdoptLookingForJDrelativeToEpoch(ParentPerWin.GetEpoch(), ParentPerWin.a(0).jd, period, in_eclipse_start)
             Dim eclipse_end_phase As Double = AdoptLookingForJDrelativeToEpoch(ParentPerWin.GetEpoch(), ParentPerWin.a(0).jd, period, in_eclipse_end)

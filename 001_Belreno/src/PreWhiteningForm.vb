@@ -62,7 +62,7 @@ Public Class PreWhiteningForm
             rangeStart = parentPerWin.RangeStart
             rangeEnd = parentPerWin.RangeEnd
             rangeSteps = parentPerWin.RangeSteps
-            whiteningFrequency = parentPerWin.ahgp()
+            whiteningFrequency = parentPerWin.GetActiveFreq()
             If parentPerWin.BaseIsDays Then
                 If parentPerWin.UnitIsTime Then
                     Freq_GB.Text = "Period"
@@ -132,18 +132,18 @@ Public Class PreWhiteningForm
                 If parentPerWin.UnitIsTime Then
                     ' ahhr takes frequencies, so period bounds are inverted and swapped. Start
                     ' 0.25 d and end 1 d give 1 to 4 c/d.
-                    parentPerWin.ahhr(1 / whiteningFrequency, 1 / rangeEnd, 1 / rangeStart, CInt(rangeSteps), False)
+                    parentPerWin.RunAnalysisFromPerWin(1 / whiteningFrequency, 1 / rangeEnd, 1 / rangeStart, CInt(rangeSteps), False)
                 Else
-                    parentPerWin.ahhr(whiteningFrequency, rangeStart, rangeEnd, CInt(rangeSteps), False)
+                    parentPerWin.RunAnalysisFromPerWin(whiteningFrequency, rangeStart, rangeEnd, CInt(rangeSteps), False)
                 End If
             Else
                 If parentPerWin.UnitIsTime Then
                     ' Hours become days before inverting: 12 h gives 0.5 d, then 2 c/d.
-                    parentPerWin.ahhr(1 / (whiteningFrequency / 24), 1 / (rangeEnd / 24), 1 / (rangeStart / 24), CInt(rangeSteps), False)
+                    parentPerWin.RunAnalysisFromPerWin(1 / (whiteningFrequency / 24), 1 / (rangeEnd / 24), 1 / (rangeStart / 24), CInt(rangeSteps), False)
                 Else
                     ' Cycles per hour become cycles per day: 0.1 c/h gives 10 h, then 0.4167 d,
                     ' then 2.4 c/d.
-                    parentPerWin.ahhr(1 / ((1 / whiteningFrequency) / 24), 1 / ((1 / rangeEnd) / 24), 1 / ((1 / rangeStart) / 24), CInt(rangeSteps), False)
+                    parentPerWin.RunAnalysisFromPerWin(1 / ((1 / whiteningFrequency) / 24), 1 / ((1 / rangeEnd) / 24), 1 / ((1 / rangeStart) / 24), CInt(rangeSteps), False)
                 End If
             End If
             ' Paired with Base.zqx(True) above. The Catch block repeats this call, so an exception
