@@ -206,7 +206,7 @@ Public Class Period_LombScargle
             norm_val *= sum_ycw * sum_ycw / sum_cc + sum_yw * sum_yw / sum_ss
             ' Static locals keep the last two powers between calls. When the previous value is at
             ' least the one before it and above the current one, the previous frequency is a local
-            ' maximum and goes to sort_peak.
+            ' maximum and goes to FindPeakEnd.
             If norm_val < norm_val1 And norm_val1 >= norm_val2 Then
                 ParentPerWin.FindPeakEnd(f_best, norm_val1, PerWindow.SortOrder.SortAscending)
             End If

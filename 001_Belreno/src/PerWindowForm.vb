@@ -513,7 +513,7 @@ Public Class PerWindowForm
 
             Base.zqx(True)
 
-            ' Leaves zoom mode and resets the range through ParentPerWin.ahgy. True keeps the
+            ' Leaves zoom mode and resets the range through ParentPerWin.SetOvershootValuesToZoomValues. True keeps the
             ' current form layout.
             ParentPerWin.ZoomMode = False
             ParentPerWin.SetOvershootValuesToZoomValues()
@@ -2531,7 +2531,7 @@ Public Class PerWindowForm
             RightFreq = Base.zlb(LeftMarginCursorFreq, RightMarginCursorFreq)
 
             ' Under UnitIsTime the cursors hold periods, so they are inverted to frequencies
-            ' before ahgn and ahgo are called.
+            ' before GetFrequenciesInRange and GetThetasInRange are called.
             If ParentPerWin.UnitIsTime Then
                 LeftFreqs = ParentPerWin.GetFrequenciesInRange(1.0 / LeftFreq, 1.0 / RightFreq)
                 RightFreqs = ParentPerWin.GetThetasInRange(1.0 / LeftFreq, 1.0 / RightFreq)
@@ -3260,7 +3260,7 @@ Public Class PerWindowForm
             ParentPerWin.ZoomMode = True
 
             ' If both maxima are zero or either is beyond 1.0E+102, the range is reset through
-            ' ParentPerWin.ahgy before zooming, and ZoomMode is set again afterwards.
+            ' ParentPerWin.SetOvershootValuesToZoomValues before zooming, and ZoomMode is set again afterwards.
             If (ParentPerWin.XAxisMaxOvershootValue = 0 AndAlso
                 ParentPerWin.YAxisMaxOvershootValue = 0) OrElse
                 Abs(ParentPerWin.XAxisMaxOvershootValue) > 1.0E+102 OrElse
@@ -3282,7 +3282,7 @@ Public Class PerWindowForm
             ' becomes -2 to 6. A backward step moves each side in by a quarter: 0 to 4 becomes 1
             ' to 3. The zoom is centred on the view, not on the pointer.
             If e.Delta > 0 Then
-                ' Here the Y bounds are passed to ahgx maximum first, as in Chart1_DoubleClick.
+                ' Here the Y bounds are passed to SetOvershootValues maximum first, as in Chart1_DoubleClick.
                 ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue - XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue + XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue + YADistance,

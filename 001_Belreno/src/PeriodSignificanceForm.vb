@@ -61,7 +61,7 @@ Public Class PeriodSignificanceForm
             ShowTips()
             If mParentPerWin.BaseIsDays = True Then
                 If mParentPerWin.UnitIsTime = True Then
-                    ' GetProperPeriod is taken as a frequency here, e.g. 0.5 per day gives a
+                    ' GetActiveFreq is taken as a frequency here, e.g. 0.5 per day gives a
                     ' period of 2 d.
                     SigPeriod_TB.Text = Math.Round(1 / mParentPerWin.GetActiveFreq, Belreno.PM.MainLevel.TimeSignificantDigits)
                     Unit_Lbl.Text = "d"

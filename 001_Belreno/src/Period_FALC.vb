@@ -197,7 +197,7 @@ Public Class Period_FALC
 			mBackgroundConstraint = z
 			theta = theta / 2
 			' Reports a local minimum: for thetas 0.8, 0.5, 0.6 in a row, the frequency of 0.5 is
-			' passed to ahgs.
+			' passed to FindPeakEnd.
 			If theta > lastTheta AndAlso lastTheta < prevTheta Then
 				ParentPerWin.FindPeakEnd(lastFreq, lastTheta, PerWindow.SortOrder.SortDescending)
 			End If

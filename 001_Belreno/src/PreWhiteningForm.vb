@@ -68,7 +68,7 @@ Public Class PreWhiteningForm
                     Freq_GB.Text = "Period"
                     FrequencyLabel.Text = "Period to be whitened"
                     significantDigits = My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits
-                    ' ahgp is read as cycles per day here: 2 c/d shows as a period of 0.5 days.
+                    ' GetActiveFreq is read as cycles per day here: 2 c/d shows as a period of 0.5 days.
                     WhiteningFreq_TB.Text = Math.Round((1 / whiteningFrequency), significantDigits)
                 Else
                     Freq_GB.Text = "Frequency"
@@ -130,7 +130,7 @@ Public Class PreWhiteningForm
 
             If parentPerWin.BaseIsDays Then
                 If parentPerWin.UnitIsTime Then
-                    ' ahhr takes frequencies, so period bounds are inverted and swapped. Start
+                    ' RunAnalysisFromPerWin takes frequencies, so period bounds are inverted and swapped. Start
                     ' 0.25 d and end 1 d give 1 to 4 c/d.
                     parentPerWin.RunAnalysisFromPerWin(1 / whiteningFrequency, 1 / rangeEnd, 1 / rangeStart, CInt(rangeSteps), False)
                 Else
