@@ -513,10 +513,10 @@ Public Class PerWindowForm
 
             Base.set_wait_cursor(True)
 
-            ' Leaves zoom mode and resets the range through ParentPerWin.ahgy. True keeps the
+            ' Leaves zoom mode and resets the range through ParentPerWin.SetOvershootValuesToZoomValues. True keeps the
             ' current form layout.
             ParentPerWin.ZoomMode = False
-            ParentPerWin.ahgy()
+            ParentPerWin.SetOvershootValuesToZoomValues()
 
             ClearGridAndTickLabels()
 
@@ -2379,8 +2379,8 @@ Public Class PerWindowForm
                 Exit Sub
             End If
 
-            ' A new frequency cursor starts at ParentPerWin.ahgp().
-            FrequencyIndicatorFreq = ParentPerWin.ahgp()
+            ' A new frequency cursor starts at ParentPerWin.GetActiveFreq().
+            FrequencyIndicatorFreq = ParentPerWin.GetActiveFreq()
 
             FrequencyIndicatorVisible = True
 
@@ -2531,13 +2531,13 @@ Public Class PerWindowForm
             RightFreq = Base.Maximum(LeftMarginCursorFreq, RightMarginCursorFreq)
 
             ' Under UnitIsTime the cursors hold periods, so they are inverted to frequencies
-            ' before ahgn and ahgo are called.
+            ' before GetFrequenciesInRange and GetThetasInRange are called.
             If ParentPerWin.UnitIsTime Then
-                LeftFreqs = ParentPerWin.ahgn(1.0 / LeftFreq, 1.0 / RightFreq)
-                RightFreqs = ParentPerWin.ahgo(1.0 / LeftFreq, 1.0 / RightFreq)
+                LeftFreqs = ParentPerWin.GetFrequenciesInRange(1.0 / LeftFreq, 1.0 / RightFreq)
+                RightFreqs = ParentPerWin.GetThetasInRange(1.0 / LeftFreq, 1.0 / RightFreq)
             Else
-                LeftFreqs = ParentPerWin.ahgn(LeftFreq, RightFreq)
-                RightFreqs = ParentPerWin.ahgo(LeftFreq, RightFreq)
+                LeftFreqs = ParentPerWin.GetFrequenciesInRange(LeftFreq, RightFreq)
+                RightFreqs = ParentPerWin.GetThetasInRange(LeftFreq, RightFreq)
             End If
 
             ' An empty result makes LeftFreqs(0) throw. The outer Catch then returns with the
@@ -2559,7 +2559,7 @@ Public Class PerWindowForm
             CLibExitMsg = ""
 
             Try
-                KweeVanWoerden.GetFrequency(LeftFreqs.Count - 2, FreqZero, Times, RightFreqs, True,
+                KweeVanWoerden.UNIFIED_EXTREMUM_FIND(LeftFreqs.Count - 2, FreqZero, Times, RightFreqs, True,
                                             CLibExitMsg, ExtremumFreq, ExtremumFreqERR)
                 ' A call counts as successful only when it returns an exit message of length 0. An
                 ' exception counts as a failure.
@@ -2578,7 +2578,7 @@ Public Class PerWindowForm
                 Next
 
                 Try
-                    KweeVanWoerden.GetFrequency(LeftFreqs.Count - 2, FreqZero, Times,
+                    KweeVanWoerden.UNIFIED_EXTREMUM_FIND(LeftFreqs.Count - 2, FreqZero, Times,
                                                 RightFreqs, True, CLibExitMsg,
                                                 ExtremumFreq, ExtremumFreqERR)
                     Success = CLibExitMsg.Length = 0
@@ -3231,7 +3231,7 @@ Public Class PerWindowForm
 
             If DraggingRectSelection Then
                 ParentPerWin.ZoomMode = True
-                ParentPerWin.ahgx(XStartValue, XEndValue, YStartValue, YEndValue)
+                ParentPerWin.SetOvershootValues(XStartValue, XEndValue, YStartValue, YEndValue)
                 ' True keeps the current layout, so only the axes and the grid change.
                 RefreshFormForParameters(True)
                 RefreshChart()
@@ -3260,13 +3260,13 @@ Public Class PerWindowForm
             ParentPerWin.ZoomMode = True
 
             ' If both maxima are zero or either is beyond 1.0E+102, the range is reset through
-            ' ParentPerWin.ahgy before zooming, and ZoomMode is set again afterwards.
+            ' ParentPerWin.SetOvershootValuesToZoomValues before zooming, and ZoomMode is set again afterwards.
             If (ParentPerWin.XAxisMaxOvershootValue = 0 AndAlso
                 ParentPerWin.YAxisMaxOvershootValue = 0) OrElse
                 Abs(ParentPerWin.XAxisMaxOvershootValue) > 1.0E+102 OrElse
                 Abs(ParentPerWin.YAxisMaxOvershootValue) > 1.0E+102 Then
 
-                ParentPerWin.ahgy()
+                ParentPerWin.SetOvershootValuesToZoomValues()
 
                 ParentPerWin.ZoomMode = True
 
@@ -3282,15 +3282,15 @@ Public Class PerWindowForm
             ' becomes -2 to 6. A backward step moves each side in by a quarter: 0 to 4 becomes 1
             ' to 3. The zoom is centred on the view, not on the pointer.
             If e.Delta > 0 Then
-                ' Here the Y bounds are passed to ahgx maximum first, as in Chart1_DoubleClick.
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue - XTDistance,
+                ' Here the Y bounds are passed to SetOvershootValues maximum first, as in Chart1_DoubleClick.
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue - XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue + XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue + YADistance,
                                   ParentPerWin.YAxisMinOvershootValue - YADistance)
             Else
                 XTDistance /= ZoomFactor
                 YADistance /= ZoomFactor
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue + XTDistance,
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue + XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue - XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue - YADistance,
                                   ParentPerWin.YAxisMinOvershootValue + YADistance)
@@ -3583,7 +3583,7 @@ Public Class PerWindowForm
                     Abs(ParentPerWin.XAxisMaxOvershootValue) > 1.0E+102 OrElse
                     Abs(ParentPerWin.YAxisMaxOvershootValue) > 1.0E+102 Then
 
-                    ParentPerWin.ahgy()
+                    ParentPerWin.SetOvershootValuesToZoomValues()
 
                     ParentPerWin.ZoomMode = True
 
@@ -3597,7 +3597,7 @@ Public Class PerWindowForm
 
                 ' A double-click away from the frequency cursor zooms out like a forward wheel
                 ' step: a span of 0 to 4 becomes -2 to 6.
-                ParentPerWin.ahgx(ParentPerWin.XAxisMinOvershootValue - XTDistance,
+                ParentPerWin.SetOvershootValues(ParentPerWin.XAxisMinOvershootValue - XTDistance,
                                   ParentPerWin.XAxisMaxOvershootValue + XTDistance,
                                   ParentPerWin.YAxisMaxOvershootValue + YADistance,
                                   ParentPerWin.YAxisMinOvershootValue - YADistance)

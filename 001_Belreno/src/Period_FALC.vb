@@ -197,9 +197,9 @@ Public Class Period_FALC
 			mBackgroundConstraint = z
 			theta = theta / 2
 			' Reports a local minimum: for thetas 0.8, 0.5, 0.6 in a row, the frequency of 0.5 is
-			' passed to ahgs.
+			' passed to FindPeakEnd.
 			If theta > lastTheta AndAlso lastTheta < prevTheta Then
-				ParentPerWin.ahgs(lastFreq, lastTheta, PerWindow.SortOrder.SortDescending)
+				ParentPerWin.FindPeakEnd(lastFreq, lastTheta, PerWindow.SortOrder.SortDescending)
 			End If
 			prevTheta = lastTheta
 			lastTheta = theta

@@ -1620,8 +1620,8 @@ Public Class PhaseWindowForm
             Else
                 InEclipseLevel = OutOfEclipseLevel + ParentPerWin.depth
             End If
-            Dim in_eclipse_start As Double = ParentPerWin.GetEEBLS_transit_duration()
-            Dim in_eclipse_end As Double = ParentPerWin.GetEEBLS_in_eclipse_end()
+            Dim in_eclipse_start As Double = ParentPerWin.GetIngressPhase()
+            Dim in_eclipse_end As Double = ParentPerWin.GetEgressPhase()
             Dim period As Double = ParentPerWin.GetEEBLS_period()
             Dim eclipse_start_phase As Double = AdoptLookingForJDrelativeToEpoch(ParentPerWin.GetEpoch(), ParentPerWin.a(0).jd, period, in_eclipse_start)
             Dim eclipse_end_phase As Double = AdoptLookingForJDrelativeToEpoch(ParentPerWin.GetEpoch(), ParentPerWin.a(0).jd, period, in_eclipse_end)
@@ -2100,7 +2100,7 @@ Public Class PhaseWindowForm
             found = False
             msg = ""
             Try
-                KweeVanWoerden.agiy(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
+                KweeVanWoerden.UNIFIED_EXTREMUM_FIND(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
                 ' An empty msg means agiy found an extremum. Any text is the reason it did not.
                 found = (msg.Length = 0)
             Catch ex As Exception
@@ -2115,7 +2115,7 @@ Public Class PhaseWindowForm
                     pMags(indx) = -pMags(indx)
                 Next
                 Try
-                    KweeVanWoerden.agiy(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
+                    KweeVanWoerden.UNIFIED_EXTREMUM_FIND(mxArrLen - 1, ost, pPointsShifted, pMags, True, msg, pMax, pErr)
                     found = (msg.Length = 0)
                 Catch ex As Exception
                     msg = d.xop
