@@ -73,7 +73,7 @@ Public Class PersistentMemory
             ' the settings file name in the documents folder.
             If BelrenoSettingsFile = Nothing OrElse Not FileIO.FileSystem.FileExists(BelrenoSettingsFile) Then
 
-                BelrenoSettingsFile = Belreno.DocumentsFolder & BelrenoSettingsFileName
+                BelrenoSettingsFile = Belreno.DocumentsFolder & pvxSettingsFile
 
             End If
 
@@ -150,7 +150,7 @@ Public Class PersistentMemory
             ' documents-folder file is written instead.
             If BelrenoSettingsFile = Nothing OrElse Not FileIO.FileSystem.FileExists(BelrenoSettingsFile) Then
 
-                BelrenoSettingsFile = Belreno.DocumentsFolder & BelrenoSettingsFileName
+                BelrenoSettingsFile = Belreno.DocumentsFolder & pvxSettingsFile
 
             End If
 
@@ -257,10 +257,10 @@ Public Class PersistentMemory
         ' An empty value is replaced by the DaschAflagsHide constant. As a result, clearing the
         ' field and saving does not persist an empty filter; it reverts to the constant on the
         ' next start.
-        If MainLevel.LatestDaschAflagsHide = "" Then MainLevel.LatestDaschAflagsHide = DaschAflagsHide
+        If MainLevel.LatestDaschAflagsHide = "" Then MainLevel.LatestDaschAflagsHide = Belreno.DaschAflagsHideDefault
 
         MainLevel.LatestDaschQflagsHide = XmReader.ReadProperty(MainLevel_LatestDaschQflagsHide)
-        If MainLevel.LatestDaschQflagsHide = "" Then MainLevel.LatestDaschQflagsHide = DaschQflagsHide
+        If MainLevel.LatestDaschQflagsHide = "" Then MainLevel.LatestDaschQflagsHide = Belreno.DaschQflagsHideDefault
 
         MainLevel.OFDFilterIndex = XmReader.ReadProperty(MainLevel_OIFilterIndex)
 
@@ -2008,5 +2008,384 @@ Public Class PersistentMemory
         cHarmonic = 2
         cAutomatic = 3
     End Enum
+
+    ''' <summary>
+    ''' Section and property keys of the settings file. Each value is the key's own name; the Write
+    ''' and Read method of a section use the same constant, so each key is spelled in one place.
+    ''' </summary>
+    Private Const MainLevelRoot As String = "MainLevelRoot"
+    Private Const MainLevel_LatestBelrenoLayoutFile As String = "MainLevel_LatestBelrenoLayoutFile"
+    Private Const MainLevel_LatestBelrenoOtherFile As String = "MainLevel_LatestBelrenoOtherFile"
+    Private Const MainLevel_OptimizedRendering As String = "MainLevel_OptimizedRendering"
+    Private Const MainLevel_OptimizedRenderingTreshold As String = "MainLevel_OptimizedRenderingTreshold"
+    Private Const MainLevel_TimeSignificantDigits As String = "MainLevel_TimeSignificantDigits"
+    Private Const MainLevel_PhaseSignificantDigits As String = "MainLevel_PhaseSignificantDigits"
+    Private Const MainLevel_FrequencySignificantDigits As String = "MainLevel_FrequencySignificantDigits"
+    Private Const MainLevel_BrightnessSignificantDigits As String = "MainLevel_BrightnessSignificantDigits"
+    Private Const MainLevel_ThetaSignificantDigits As String = "MainLevel_ThetaSignificantDigits"
+    Private Const MainLevel_EmailSMTP As String = "MainLevel_EmailSMTP"
+    Private Const MainLevel_EmailPort As String = "MainLevel_EmailPort"
+    Private Const MainLevel_EmailUserName As String = "MainLevel_EmailUserName"
+    Private Const MainLevel_EmailPassWord As String = "MainLevel_EmailPassWord"
+    Private Const MainLevel_EmailFromAddress As String = "MainLevel_EmailFromAddress"
+    Private Const MainLevel_EmailSSLChecked As String = "MainLevel_EmailSSLChecked"
+    Private Const MainLevel_EmailAuthenticateChecked As String = "MainLevel_EmailAuthenticateChecked"
+    Private Const MainLevel_LatestDaschAflagsHide As String = "MainLevel_LatestDaschAflagsHide"
+    Private Const MainLevel_LatestDaschQflagsHide As String = "MainLevel_LatestDaschQflagsHide"
+    Private Const MainLevel_OIFilterIndex As String = "MainLevel_OIFilterIndex"
+    Private Const MainLevel_ColorDialogCustomColors As String = "MainLevel_ColorDialogCustomColors"
+    Private Const MainLevel_ObsSetPropertiesFormTabPageSelectedIndex As String = "MainLevel_ObsSetPropertiesFormTabPageSelectedIndex"
+    Private Const MainLevel_PhaseWinNbrBins As String = "MainLevel_PhaseWinNbrBins"
+    Private Const MainLevel_PhaseWinNbrCovers As String = "MainLevel_PhaseWinNbrCovers"
+    Private Const MainLevel_ObsInfoCallOutTimeFormatIsDecimals As String = "MainLevel_ObsInfoCallOutTimeFormatIsDecimals"
+    Private Const MainLevel_DotSize As String = "MainLevel_DotSize"
+    Private Const MainLevel_UseDotSize As String = "MainLevel_UseDotSize"
+    Private Const MainLevel_CloseWithoutConfirmation As String = "MainLevel_CloseWithoutConfirmation"
+    Private Const MainLevel_BrightnessBlackBorder As String = "MainLevel_BrightnessBlackBorder"
+    Private Const MainLevel_LastClockTimeJD As String = "MainLevel_LastClockTimeJD"
+    Private Const MainLevel_DoNotShowOutlierDeactivateUndoForm As String = "MainLevel_DoNotShowOutlierDeactivateUndoForm"
+    Private Const MainLevel_ZTFLasairUserToken As String = "MainLevel_ZTFLasairUserToken"
+    Private Const MainLevel_ByPassInternetCheck As String = "MainLevel_ByPassInternetCheck"
+    Private Const MainLevel_VersionNbr As String = "MainLevel_VersionNbr"
+
+    Private Const GeometryRoot As String = "GeometryRoot"
+    Private Const Geometry_Top As String = "Geometry_Top"
+    Private Const Geometry_Left As String = "Geometry_Left"
+    Private Const Geometry_Width As String = "Geometry_Width"
+    Private Const Geometry_Height As String = "Geometry_Height"
+    Private Const Geometry_WindowState As String = "Geometry_WindowState"
+
+    Private Const LCWBpropertiesRoot As String = "LCWBpropertiesRoot"
+    Private Const LCWB_MagColorName As String = "LCWB_MagColorName"
+    Private Const LCWB_MagErrorColorName As String = "LCWB_MagErrorColorName"
+    Private Const LCWB_MagDotSize As String = "LCWB_MagDotSize"
+    Private Const LCWB_ShowMagErrorBars As String = "LCWB_ShowMagErrorBars"
+    Private Const LCWB_BinSize As String = "LCWB_BinSize"
+    Private Const LCWB_BinSizeUnitIndex As String = "LCWB_BinSizeUnitIndex"
+    Private Const LCWB_BinEach As String = "LCWB_BinEach"
+    Private Const LCWB_GrayOutObsSets As String = "LCWB_GrayOutObsSets"
+    Private Const LCWB_PolyDegree As String = "LCWB_PolyDegree"
+    Private Const LCWB_PolyCurveSize As String = "LCWB_PolyCurveSize"
+    Private Const LCWB_PolyColorName As String = "LCWB_PolyColorName"
+    Private Const LCWB_LowessColorName As String = "LCWB_LowessColorName"
+    Private Const LCWB_LowessF As String = "LCWB_LowessF"
+    Private Const LCWB_LowessNSteps As String = "LCWB_LowessNSteps"
+    Private Const LCWB_LowessCurveSize As String = "LCWB_LowessCurveSize"
+    Private Const LCWB_LowessConfidence As String = "LCWB_LowessConfidence"
+    Private Const LCWB_SelectedTabPageIndex As String = "LCWB_SelectedTabPageIndex"
+
+    Private Const FALCWBpropertiesRoot As String = "FALCWBpropertiesRoot"
+    Private Const FALCWB_FALCType As String = "FALCWB_FALCType"
+    Private Const FALCWB_Order As String = "FALCWB_Order"
+    Private Const FALCWB_MinPeriod As String = "FALCWB_MinPeriod"
+    Private Const FALCWB_Increment As String = "FALCWB_Increment"
+    Private Const FALCWB_Steps As String = "FALCWB_Steps"
+    Private Const FALCWB_DefaultMagError As String = "FALCWB_DefaultMagError"
+
+    Private Const AddObsSetRoot As String = "AddObsSetRoot"
+    Private Const AddObsSet_ColumnAttributes As String = "AddObsSet_ColumnAttributes"
+    Private Const AddObsSet_ModifyFormatDataSource As String = "AddObsSet_ModifyFormatDataSource"
+    Private Const AddObsSet_ModifyFormatSelectedFormat As String = "AddObsSet_ModifyFormatSelectedFormat"
+    Private Const AddObsSet_ModifyFormatFixedFormat As String = "AddObsSet_ModifyFormatFixedFormat"
+    Private Const AddObsSet_DelimiterIndex As String = "AddObsSet_DelimiterIndex"
+    Private Const AddObsSet_LinuxFile As String = "AddObsSet_LinuxFile"
+    Private Const AddObsSet_SkipRows As String = "AddObsSet_SkipRows"
+    Private Const AddObsSet_SkipRowsNbr As String = "AddObsSet_SkipRowsNbr"
+    Private Const AddObsSet_SkipStartingWith As String = "AddObsSet_SkipStartingWith"
+    Private Const AddObsSet_SkipStartingWithText As String = "AddObsSet_SkipStartingWithText"
+    Private Const AddObsSet_CollapseZone1_Visible As String = "AddObsSet_CollapseZone1_Visible"
+    Private Const AddObsSet_CollapseZone2_Visible As String = "AddObsSet_CollapseZone2_Visible"
+    Private Const AddObsSet_LatestImportFile As String = "AddObsSet_LatestImportFile"
+    Private Const AddObsSet_Description As String = "AddObsSet_Description"
+    Private Const AddObsSet_Observer As String = "AddObsSet_Observer"
+    Private Const AddObsSet_MagColorName As String = "AddObsSet_MagColorName"
+    Private Const AddObsSet_MagErrorColorName As String = "AddObsSet_MagErrorColorName"
+    Private Const AddObsSet_MagDotSize As String = "AddObsSet_MagDotSize"
+    Private Const AddObsSet_ShowMagErrorBars As String = "AddObsSet_ShowMagErrorBars"
+    Private Const AddObsSet_VariableStarName As String = "AddObsSet_VariableStarName"
+
+    Private Const AddMultiObsSet_Root As String = "AddMultiObsSet_Root"
+    Private Const AddMultiObsSet_DataSource As String = "AddMultiObsSet_DataSource"
+    Private Const AddMultiObsSet_ColumnFormat As String = "AddMultiObsSet_ColumnFormat"
+    Private Const AddMultiObsSet_SkipFirstChecked As String = "AddMultiObsSet_SkipFirstChecked"
+    Private Const AddMultiObsSet_SkipStartingWithChecked As String = "AddMultiObsSet_SkipStartingWithChecked"
+    Private Const AddMultiObsSet_SkipFirstUD As String = "AddMultiObsSet_SkipFirstUD"
+    Private Const AddMultiObsSet_SkipStartingWithTB As String = "AddMultiObsSet_SkipStartingWithTB"
+    Private Const AddMultiObsSet_SkipCriterium As String = "AddMultiObsSet_SkipCriterium"
+    Private Const AddMultiObsSet_GapSize As String = "AddMultiObsSet_GapSize"
+    Private Const AddMultiObsSet_ChangeValueColumnUD As String = "AddMultiObsSet_ChangeValueColumnUD"
+    Private Const AddMultiObsSet_DelimiterIndex As String = "AddMultiObsSet_DelimiterIndex"
+    Private Const AddMultiObsSet_HelioCorrected As String = "AddMultiObsSet_HelioCorrected"
+    Private Const AddMultiObsSet_LinuxFile As String = "AddMultiObsSet_LinuxFile"
+
+    Private Const AAVSOlcgRoot As String = "AAVSOlcgRoot"
+    Private Const AAVSOlcg_StarName As String = "AAVSOlcg_StarName"
+    Private Const AAVSOlcg_FromDate As String = "AAVSOlcg_FromDate"
+    Private Const AAVSOlcg_ToDate As String = "AAVSOlcg_ToDate"
+    Private Const AAVSOlcg_ObsCodeFilter As String = "AAVSOlcg_ObsCodeFilter"
+    Private Const AAVSOlcg_BandsFilter As String = "AAVSOlcg_BandsFilter"
+    Private Const AAVSOlcg_ShowMagErrorBars As String = "AAVSOlcg_ShowMagErrorBars"
+    Private Const AAVSOlcg_MarkerSize As String = "AAVSOlcg_MarkerSize"
+    Private Const AAVSOlcg_UsedStarNamesList As String = "AAVSOlcg_UsedStarNamesList"
+
+    Private Const ZTFlcgRoot As String = "ZTFlcgRoot"
+    Private Const ZTFlcg_StarName As String = "ZTFlcg_StarName"
+    Private Const ZTFlcg_IrsaIsSource As String = "ZTFlcg_IrsaIsSource"
+    Private Const ZTFlcg_DiffMag As String = "ZTFlcg_DiffMag"
+    Private Const ZTFlcg_rFilter As String = "ZTFlcg_rFilter"
+    Private Const ZTFlcg_gFilter As String = "ZTFlcg_gFilter"
+    Private Const ZTFlcg_iFilter As String = "ZTFlcg_iFilter"
+    Private Const ZTFlcg_rLasairFilter As String = "ZTFlcg_rLasairFilter"
+    Private Const ZTFlcg_gLasairFilter As String = "ZTFlcg_gLasairFilter"
+    Private Const ZTFlcg_ShowMagErrorBars As String = "ZTFlcg_ShowMagErrorBars"
+    Private Const ZTFlcg_ShowMagErrorBarsLasair As String = "ZTFlcg_ShowMagErrorBarsLasair"
+    Private Const ZTFlcg_MarkerSize As String = "ZTFlcg_MarkerSize"
+    Private Const ZTFlcg_MarkerSizeLasair As String = "ZTFlcg_MarkerSizeLasair"
+    Private Const ZTFlcg_UsedStarNamesList As String = "ZTFlcg_UsedStarNamesList"
+    Private Const ZTFlcg_SearchRadius As String = "ZTFlcg_SearchRadius"
+
+    Private Const NSVSlcgRoot As String = "NSVSlcgRoot"
+    Private Const NSVSlcg_StarName As String = "NSVSlcg_StarName"
+    Private Const NSVSlcg_ShowMagErrorBars As String = "NSVSlcg_ShowMagErrorBars"
+    Private Const NSVSlcg_MarkerSize As String = "NSVSlcg_MarkerSize"
+    Private Const NSVSlcg_UsedStarNamesList As String = "NSVSlcg_UsedStarNamesList"
+    Private Const NSVSlcg_SearchRadius As String = "NSVSlcg_SearchRadius"
+    Private Const NSVSlcg_DefaultQuality As String = "NSVSlcg_DefaultQuality"
+    Private Const NSVSlcg_OteroQuality As String = "NSVSlcg_OteroQuality"
+
+    Private Const PanSTARRSlcgRoot As String = "PanSTARRSlcgRoot"
+    Private Const PanSTARRSlcg_StarName As String = "PanSTARRSlcg_StarName"
+    Private Const PanSTARRSlcg_gFilter As String = "PanSTARRSlcg_gFilter"
+    Private Const PanSTARRSlcg_rFilter As String = "PanSTARRSlcg_rFilter"
+    Private Const PanSTARRSlcg_iFilter As String = "PanSTARRSlcg_iFilter"
+    Private Const PanSTARRSlcg_zFilter As String = "PanSTARRSlcg_zFilter"
+    Private Const PanSTARRSlcg_yFilter As String = "PanSTARRSlcg_yFilter"
+    Private Const PanSTARRSlcg_ShowMagErrorBars As String = "PanSTARRSlcg_ShowMagErrorBars"
+    Private Const PanSTARRSlcg_MarkerSize As String = "PanSTARRSlcg_MarkerSize"
+    Private Const PanSTARRSlcg_Quality As String = "PanSTARRSlcg_Quality"
+    Private Const PanSTARRSlcg_UsedStarNamesList As String = "PanSTARRSlcg_UsedStarNamesList"
+    Private Const PanSTARRSlcg_SearchRadius As String = "PanSTARRSlcg_SearchRadius"
+
+    Private Const SkyMapperlcgRoot As String = "SkyMapperlcgRoot"
+    Private Const SkyMapperlcg_StarName As String = "SkyMapperlcg_StarName"
+    Private Const SkyMapperlcg_uFilter As String = "SkyMapperlcg_uFilter"
+    Private Const SkyMapperlcg_vFilter As String = "SkyMapperlcg_vFilter"
+    Private Const SkyMapperlcg_gFilter As String = "SkyMapperlcg_gFilter"
+    Private Const SkyMapperlcg_rFilter As String = "SkyMapperlcg_rFilter"
+    Private Const SkyMapperlcg_iFilter As String = "SkyMapperlcg_iFilter"
+    Private Const SkyMapperlcg_zFilter As String = "SkyMapperlcg_zFilter"
+    Private Const SkyMapperlcg_ShowMagErrorBars As String = "SkyMapperlcg_ShowMagErrorBars"
+    Private Const SkyMapperlcg_MarkerSize As String = "SkyMapperlcg_MarkerSize"
+    Private Const SkyMapperlcg_UsedStarNamesList As String = "SkyMapperlcg_UsedStarNamesList"
+    Private Const SkyMapperlcg_SearchRadius As String = "SkyMapperlcg_SearchRadius"
+
+    Private Const CSDR2lcgRoot As String = "CSDR2lcgRoot"
+    Private Const CSDR2lcg_StarName As String = "CSDR2lcg_StarName"
+    Private Const CSDR2lcg_ShowMagErrorBars As String = "CSDR2lcg_ShowMagErrorBars"
+    Private Const CSDR2lcg_MarkerSize As String = "CSDR2lcg_MarkerSize"
+    Private Const CSDR2lcg_UsedStarNamesList As String = "CSDR2lcg_UsedStarNamesList"
+    Private Const CSDR2lcg_SearchRadius As String = "CSDR2lcg_SearchRadius"
+
+    Private Const WASPlcgRoot As String = "WASPlcgRoot"
+    Private Const WASPlcg_StarName As String = "WASPlcg_StarName"
+    Private Const WASPlcg_ShowMagErrorBars As String = "WASPlcg_ShowMagErrorBars"
+    Private Const WASPlcg_MarkerSize As String = "WASPlcg_MarkerSize"
+    Private Const WASPlcg_UsedStarNamesList As String = "WASPlcg_UsedStarNamesList"
+    Private Const WASPlcg_SearchRadius As String = "WASPlcg_SearchRadius"
+
+    Private Const HIPlcgRoot As String = "HIPlcgRoot"
+    Private Const HIPlcg_StarName As String = "HIPlcg_StarName"
+    Private Const HIPlcg_ShowMagErrorBars As String = "HIPlcg_ShowMagErrorBars"
+    Private Const HIPlcg_MarkerSize As String = "HIPlcg_MarkerSize"
+    Private Const HIPlcg_UsedStarNamesList As String = "HIPlcg_UsedStarNamesList"
+    Private Const HIPlcg_SearchRadius As String = "HIPlcg_SearchRadius"
+
+    Private Const Kepler1lcgRoot As String = "Kepler1lcgRoot"
+    Private Const Kepler1lcg_StarName As String = "Kepler1lcg_StarName"
+    Private Const Kepler1lcg_ShowMagErrorBars As String = "Kepler1lcg_ShowMagErrorBars"
+    Private Const Kepler1lcg_MarkerSize As String = "Kepler1lcg_MarkerSize"
+    Private Const Kepler1lcg_UsedStarNamesList As String = "Kepler1lcg_UsedStarNamesList"
+    Private Const Kepler1lcg_SearchRadius As String = "Kepler1lcg_SearchRadius"
+    Private Const Kepler1lcg_CorrectedFlux As String = "Kepler1lcg_CorrectedFlux"
+    Private Const Kepler1lcg_RawFlux As String = "Kepler1lcg_RawFlux"
+    Private Const Kepler1lcg_BrightnessMag As String = "Kepler1lcg_BrightnessMag"
+    Private Const Kepler1lcg_BrightnessFlux As String = "Kepler1lcg_BrightnessFlux"
+
+    Private Const TESSlcgRoot As String = "TESSlcgRoot"
+    Private Const TESSlcg_StarName As String = "TESSlcg_StarName"
+    Private Const TESSlcg_ShowMagErrorBars As String = "TESSlcg_ShowMagErrorBars"
+    Private Const TESSlcg_MarkerSize As String = "TESSlcg_MarkerSize"
+    Private Const TESSlcg_UsedStarNamesList As String = "TESSlcg_UsedStarNamesList"
+    Private Const TESSlcg_SearchRadius As String = "TESSlcg_SearchRadius"
+    Private Const TESSlcg_CorrectedFlux As String = "TESSlcg_CorrectedFlux"
+    Private Const TESSlcg_RawFlux As String = "TESSlcg_RawFlux"
+    Private Const TESSlcg_BrightnessMag As String = "TESSlcg_BrightnessMag"
+    Private Const TESSlcg_BrightnessType As String = "TESSlcg_BrightnessType"
+
+    Private Const GaialcgRoot As String = "GaialcgRoot"
+    Private Const Gaialcg_StarName As String = "Gaialcg_StarName"
+    Private Const Gaialcg_ShowMagErrorBars As String = "Gaialcg_ShowMagErrorBars"
+    Private Const Gaialcg_MarkerSize As String = "Gaialcg_MarkerSize"
+    Private Const Gaialcg_UsedStarNamesList As String = "Gaialcg_UsedStarNamesList"
+    Private Const Gaialcg_SearchRadius As String = "Gaialcg_SearchRadius"
+    Private Const Gaialcg_SourceDR2 As String = "Gaialcg_SourceDR2"
+    Private Const Gaialcg_SourceEDR3 As String = "Gaialcg_SourceEDR3"
+    Private Const Gaialcg_BrightnessMag As String = "Gaialcg_BrightnessMag"
+    Private Const Gaialcg_BrightnessFlux As String = "Gaialcg_BrightnessFlux"
+
+    Private Const ASASlcgRoot As String = "ASASlcgRoot"
+    Private Const ASAS_StarName As String = "ASAS_StarName"
+    Private Const ASAS_ShowMagErrorBars As String = "ASAS_ShowMagErrorBars"
+    Private Const ASAS_MarkerSize As String = "ASAS_MarkerSize"
+    Private Const ASAS_UsedStarNamesList As String = "ASAS_UsedStarNamesList"
+
+    Private Const ASASSNlcgRoot As String = "ASASSNlcgRoot"
+    Private Const ASASSN_StarName As String = "ASASSN_StarName"
+    Private Const ASASSN_SearchRadius As String = "ASASSN_SearchRadius"
+    Private Const ASASSN_ShowMagErrorBars As String = "ASASSN_ShowMagErrorBars"
+    Private Const ASASSN_MarkerSize As String = "ASASSN_MarkerSize"
+    Private Const ASASSN_UsedStarNamesList As String = "ASASSN_UsedStarNamesList"
+
+    Private Const ExportFormRoot As String = "ExportFormRoot"
+    Private Const ExportObsSelectorRB As String = "ExportObsSelectorRB"
+    Private Const ExportObsFilePath As String = "ExportObsFilePath"
+    Private Const ExportPerFilePath As String = "ExportPerFilePath"
+    Private Const ExportSeparator As String = "ExportSeparator"
+    Private Const ExportPerSeparator As String = "ExportPerSeparator"
+    Private Const ExportSkipFainterThan As String = "ExportSkipFainterThan"
+    Private Const ExportField1Index As String = "ExportField1Index"
+    Private Const ExportField2Index As String = "ExportField2Index"
+    Private Const ExportField3Index As String = "ExportField3Index"
+    Private Const ExportField4Index As String = "ExportField4Index"
+    Private Const ExportField5Index As String = "ExportField5Index"
+    Private Const ExportField6Index As String = "ExportField6Index"
+    Private Const ExportWWZFolder As String = "ExportWWZFolder"
+
+    Private Const CleanReportLevelRoot As String = "CleanReportLevelRoot"
+    Private Const CommentField As String = "CommentField"
+
+    Private Const CleanAllReportLevelRoot As String = "CleanAllReportLevelRoot"
+    Private Const CloseObsWinWhenCleaned As String = "CloseObsWinWhenCleaned"
+
+    Private Const MailLevelRoot As String = "MailLevelRoot"
+    Private Const Recipient1Checked As String = "Recipient1Checked"
+    Private Const Recipient2Checked As String = "Recipient2Checked"
+    Private Const Recipient3Checked As String = "Recipient3Checked"
+    Private Const Recipient1Address As String = "Recipient1Address"
+    Private Const Recipient2Address As String = "Recipient2Address"
+    Private Const Recipient3Address As String = "Recipient3Address"
+    Private Const Subject As String = "Subject"
+    Private Const Body As String = "Body"
+
+    Private Const PeriodMethodFormRoot As String = "PeriodMethodFormRoot"
+    Private Const PeriodMethod_BaseSelectorRB As String = "PeriodMethod_BaseSelectorRB"
+    Private Const PeriodMethod_UnitSelectorRB As String = "PeriodMethod_UnitSelectorRB"
+    Private Const PeriodMethod_MethodSelectorRB As String = "PeriodMethod_MethodSelectorRB"
+    Private Const PeriodMethod_RangeStartTB As String = "PeriodMethod_RangeStartTB"
+    Private Const PeriodMethod_RangeEndTB As String = "PeriodMethod_RangeEndTB"
+    Private Const PeriodMethod_RangeResolutionTB As String = "PeriodMethod_RangeResolutionTB"
+    Private Const PeriodMethod_RangeStart_DaysTime As String = "PeriodMethod_RangeStart_DaysTime"
+    Private Const PeriodMethod_RangeEnd_DaysTime As String = "PeriodMethod_RangeEnd_DaysTime"
+    Private Const PeriodMethod_Nb As String = "PeriodMethod_Nb"
+    Private Const PeriodMethod_Nc As String = "PeriodMethod_Nc"
+    Private Const PeriodMethod_AoVNb As String = "PeriodMethod_AoVNb"
+    Private Const PeriodMethod_AoVNc As String = "PeriodMethod_AoVNc"
+    Private Const PeriodMethod_AoVTrNb As String = "PeriodMethod_AoVTrNb"
+    Private Const PeriodMethod_AoVTrNc As String = "PeriodMethod_AoVTrNc"
+    Private Const PeriodMethod_NbrHarmonics As String = "PeriodMethod_NbrHarmonics"
+    Private Const PeriodMethod_FALCNbrHarmonics As String = "PeriodMethod_FALCNbrHarmonics"
+    Private Const PeriodMethod_FALCObsMagError As String = "PeriodMethod_FALCObsMagError"
+    Private Const PeriodMethod_RensonDm As String = "PeriodMethod_RensonDm"
+    Private Const PeriodMethod_EEBLSNb As String = "PeriodMethod_EEBLSNb"
+    Private Const PeriodMethod_MinFrac As String = "PeriodMethod_MinFrac"
+    Private Const PeriodMethod_MaxFrac As String = "PeriodMethod_MaxFrac"
+    Private Const PeriodMethod_DecayConstant As String = "PeriodMethod_DecayConstant"
+    Private Const PeriodMethod_TimeDivisions As String = "PeriodMethod_TimeDivisions"
+    Private Const PeriodMethod_RayleighHarmonic As String = "PeriodMethod_RayleighHarmonic"
+
+    Private Const TransitCalculatorRoot As String = "TransitCalculatorRoot"
+    Private Const TransitCalcuatorStartDate As String = "TransitCalcuatorStartDate"
+    Private Const TransitCalcuatorStartTime As String = "TransitCalcuatorStartTime"
+    Private Const TransitCalcuatorEndDate As String = "TransitCalcuatorEndDate"
+    Private Const TransitCalcuatorEndTime As String = "TransitCalcuatorEndTime"
+    Private Const TransitCalculatorObjectName As String = "TransitCalculatorObjectName"
+    Private Const TransitCalculatorDataSource As String = "TransitCalculatorDataSource"
+
+    Private Const CLEANestWBFormRoot As String = "CLEANestWBFormRoot"
+    Private Const AddFixedPeriodValue As String = "AddFixedPeriodValue"
+    Private Const AddFixedPeriodBaseIsDays As String = "AddFixedPeriodBaseIsDays"
+    Private Const AddFixedPeriodUnitIsFreq As String = "AddFixedPeriodUnitIsFreq"
+
+    ''' <summary>
+    ''' The registry value holding the settings file path, under HKEY_CURRENT_USER.
+    ''' </summary>
+    Private Const SettingsRegistryKey As String = "HKEY_CURRENT_USER\Software\Belreno"
+    Private Const BelrenoSettingsFileRoot As String = "Belreno_Latest_SettingsFilePath"
+    ''' <summary>
+    ''' Culture with a point as decimal separator, used while the settings are written.
+    ''' </summary>
+    Private Const NeutralCulture As String = "en-US"
+
+    ''' <summary>
+    ''' Reads a text value from the program's registry key. A missing key or value gives Nothing.
+    ''' </summary>
+    Public Shared Function GetSettingValue(ValueName As String) As String
+        Return CStr(Microsoft.Win32.Registry.GetValue(SettingsRegistryKey, ValueName, Nothing))
+    End Function
+
+    ''' <summary>
+    ''' "True"/"False" as written by Boolean.ToString; an empty or other text gives False.
+    ''' </summary>
+    Private Function ToBooleanSafe(Text As String) As Boolean
+        Dim Result As Boolean
+        Return Boolean.TryParse(Text, Result) AndAlso Result
+    End Function
+
+    ''' <summary>
+    ''' A stored 0 means "not set yet" and is replaced by DefaultValue.
+    ''' </summary>
+    Private Function ApplyDefault(DefaultValue As Double, Value As Double) As Double
+        If Value = 0 Then Return DefaultValue
+        Return Value
+    End Function
+
+    ''' <summary>
+    ''' Comma-joined values; Deserialize reads them back.
+    ''' </summary>
+    Private Function Serialize(Values As Integer()) As String
+        Return String.Join(",", Values)
+    End Function
+
+    ''' <summary>
+    ''' Fills Values in place from a Serialize string; entries beyond either length are left alone.
+    ''' </summary>
+    Private Sub Deserialize(Text As String, Values As Integer())
+        Dim Items As String() = Text.Split(","c)
+        For I As Integer = 0 To Min(Items.Length, Values.Length) - 1
+            Values(I) = CInt(Items(I))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' One "Name|Epoch|E|E2" entry per object, entries separated by ";". Numbers use the invariant
+    ''' culture so the text reads back on any system.
+    ''' </summary>
+    Private Function SerializeEphemObjects(Objects As List(Of EphemObject)) As String
+        Dim Inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Return String.Join(";", Objects.Select(Function(o) String.Join("|", o.Name, o.Epoch.ToString("R", Inv), o.E.ToString("R", Inv), o.E2.ToString("R", Inv))))
+    End Function
+
+    ''' <summary>
+    ''' Inverse of SerializeEphemObjects; an empty text gives an empty list.
+    ''' </summary>
+    Private Function DeserializeEphemObjects(Text As String) As List(Of EphemObject)
+        Dim Inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim Objects As New List(Of EphemObject)
+        For Each Entry As String In Text.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim Fields As String() = Entry.Split("|"c)
+            Objects.Add(New EphemObject With {.Name = Fields(0), .Epoch = Double.Parse(Fields(1), Inv), .E = Double.Parse(Fields(2), Inv), .E2 = Double.Parse(Fields(3), Inv)})
+        Next
+        Return Objects
+    End Function
 
 End Class
