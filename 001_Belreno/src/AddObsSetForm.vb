@@ -59,7 +59,7 @@ Public Class AddObsSetForm
         If StarIDFormVisible Then StarIDForm.Close()
 
         ' The session is saved while the controls still exist, before Dispose.
-        Belreno.PM.SaveSession()             'save UI elements
+        Belreno.PM.SaveMemoryNow()             'save UI elements
         ' The collapse images belong to this form; CollapseZones_Redraw must not run after this
         ' point.
         CollapseUpImage.Dispose()
@@ -95,7 +95,7 @@ Public Class AddObsSetForm
             ' while this flag is True they do not write the values back into Belreno.PM.
             MagOffsetModifier_SuspendEventHandling = True     'Indicates manual change of MagOffset_M - skip EventHandler
 
-            Belreno.PM.SetProgressBar()                       'set progress bar
+            Belreno.PM.ReadMemoryFromFile()                       'set progress bar
 
             Text = cCaptions.AddObsSetForm_Title + ParentObsWinForm.Text    'Set form titlebar text
 
@@ -239,7 +239,7 @@ Public Class AddObsSetForm
             ListView1.Columns.Clear()
 
             For ColCount = 0 To Belreno.PM.AddObsSet.NbrColumns - 1
-                ListView1.Columns.Add(Belreno.PM.AddObsSet.Columns_GetUserIdText(Belreno.PM.AddObsSet.ColumnAttributes(ColCount)))
+                ListView1.Columns.Add(Belreno.PM.AddObsSet.GetStringFromAttribute(Belreno.PM.AddObsSet.ColumnAttributes(ColCount)))
             Next
 
             For ColCount = 0 To Belreno.PM.AddObsSet.NbrColumns - 1
@@ -335,7 +335,7 @@ Public Class AddObsSetForm
                 Dim Col_Cnt As Int16
 
                 For Col_Cnt = 0 To (Belreno.PM.AddObsSet.NbrColumns - 1)
-                    AttributesLabelText = AttributesLabelText + Belreno.PM.AddObsSet.Columns_GetUserIdText(Belreno.PM.AddObsSet.Columns_GetAttributeIndex(Col_Cnt)) + ", "
+                    AttributesLabelText = AttributesLabelText + Belreno.PM.AddObsSet.GetStringFromAttribute(Belreno.PM.AddObsSet.GetColumnAttribute(Col_Cnt)) + ", "
                 Next
 
                 'text truncation
@@ -401,7 +401,7 @@ Public Class AddObsSetForm
             ' Error bars are requested only when some column carries the MagError attribute;
             ' without such a column the check box is ignored and False is passed.
             For ColumnID = 0 To Belreno.PM.AddObsSet.NbrColumns - 1
-                If Belreno.PM.AddObsSet.Columns_GetAttributeIndex(ColumnID) = PersistentMemory.cAddObsSet.eColumnAttribute.cMagError Then
+                If Belreno.PM.AddObsSet.GetColumnAttribute(ColumnID) = PersistentMemory.cAddObsSet.eColumnAttribute.cMagError Then
                     MagErrorBars_Requested = True
                     Exit For
                 End If
@@ -429,7 +429,7 @@ Public Class AddObsSetForm
 
             ' Settings are saved here before the form is disposed, since this path ends with
             ' Dispose instead of Close.
-            Belreno.PM.SaveSession()
+            Belreno.PM.SaveMemoryNow()
 
             set_wait_cursor(False)
 
@@ -623,7 +623,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cAIP4Win2
-            Belreno.PM.AddObsSet.SetNbrColumns(5)     'JD-mag-mage-obs_code-Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(5)     'JD-mag-mage-obs_code-Filter
 
             SetListViewColumnHeaders()                'presents on form
 
@@ -648,7 +648,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cLPAAVSO
-            Belreno.PM.AddObsSet.SetNbrColumns(5)     'JD-mag-mage-obs_code-Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(5)     'JD-mag-mage-obs_code-Filter
 
             SetListViewColumnHeaders()          'presents on form
 
@@ -674,7 +674,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cLPCBA
-            Belreno.PM.AddObsSet.SetNbrColumns(4)     'JD-mag-mage-obs_code
+            Belreno.PM.AddObsSet.SetDefaultColumns(4)     'JD-mag-mage-obs_code
 
             SetListViewColumnHeaders()          'presents on form
 
@@ -737,7 +737,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cASASSN_Precomputed
-            Belreno.PM.AddObsSet.SetNbrColumns(3)      'JD, mag, mag error
+            Belreno.PM.AddObsSet.SetDefaultColumns(3)      'JD, mag, mag error
             MarkerColorCB.Enabled = False       'default state. The state could end up as True depending on config
             MagErrorColorCB.Enabled = False
             MagColor_Lbl.Enabled = False
@@ -761,7 +761,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cASASSN_V
-            Belreno.PM.AddObsSet.SetNbrColumns(4)      'JD, mag, mag error, Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(4)      'JD, mag, mag error, Filter
 
             MarkerColorCB.Enabled = False       'default state. The state could end up as True depending on config
             MagErrorColorCB.Enabled = False
@@ -791,7 +791,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cASASSN_g
-            Belreno.PM.AddObsSet.SetNbrColumns(4)     'JD, mag, mag error, Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(4)     'JD, mag, mag error, Filter
 
             MarkerColorCB.Enabled = False       'default state. The state could end up as True depending on config
             MagErrorColorCB.Enabled = False
@@ -820,7 +820,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cASASSN_Vg
-            Belreno.PM.AddObsSet.SetNbrColumns(4)      'JD, mag, mag error, Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(4)      'JD, mag, mag error, Filter
             MarkerColorCB.Enabled = False       'default state. The state could end up as True depending on config
             MagErrorColorCB.Enabled = False
             MagColor_Lbl.Enabled = False
@@ -850,7 +850,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cAAVSODownload
-            Belreno.PM.AddObsSet.SetNbrColumns(4)     'JD, mag, mag error, Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(4)     'JD, mag, mag error, Filter
             MarkerColorCB.Enabled = False       'default state. The state could end up as True depending on config
             MagErrorColorCB.Enabled = False
             MagColor_Lbl.Enabled = False
@@ -875,7 +875,7 @@ Public Class AddObsSetForm
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
             Belreno.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
             Belreno.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cAAVSOEFF
-            Belreno.PM.AddObsSet.SetNbrColumns(5)     'JD-mag-mage-obs_code-Filter
+            Belreno.PM.AddObsSet.SetDefaultColumns(5)     'JD-mag-mage-obs_code-Filter
 
             SetListViewColumnHeaders()          'presents on form
 

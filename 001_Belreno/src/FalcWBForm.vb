@@ -77,7 +77,7 @@ Public Class FalcWBForm
             ' Update Parent visibility
             iParentObsWinForm.FalcWBFormVisible = False
 
-            Belreno.PM.SaveSetupChanges()
+            Belreno.PM.SaveMemoryNow()
             breakLoop = True
 
             Base.set_wait_cursor(False)
@@ -683,7 +683,7 @@ Public Class FalcWBForm
             Order_TB.Text = Math.Abs(CInt(Order_TB.Text))
             Increment_TB.Text = Math.Abs(CDbl(Increment_TB.Text))
 
-            Belreno.PM.SaveSetupChanges()
+            Belreno.PM.SaveMemoryNow()
 
         Catch ex As Exception
 
@@ -706,7 +706,7 @@ Public Class FalcWBForm
             ' Harmonic mode keeps the order positive and the increment negative.
             Increment_TB.Text = -Math.Abs(CDbl(Increment_TB.Text))
 
-            Belreno.PM.SaveSetupChanges()
+            Belreno.PM.SaveMemoryNow()
 
         Catch ex As Exception
 
@@ -730,7 +730,7 @@ Public Class FalcWBForm
             Order_TB.Text = -Math.Abs(CInt(Order_TB.Text))
             Increment_TB.Text = Math.Abs(CDbl(Increment_TB.Text))
 
-            Belreno.PM.SaveSetupChanges()
+            Belreno.PM.SaveMemoryNow()
 
         Catch ex As Exception
 

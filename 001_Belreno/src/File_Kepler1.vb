@@ -70,7 +70,7 @@ Module File_Kepler1
                 Else
                     gObsWin.ResetObservationSetStyle(False)
                     Belreno.PM.Kepler1lcg.UsedStarNamesList.Add(Belreno.PM.Kepler1lcg.StarName)
-                    Belreno.PM.WriteConfiguration()
+                    Belreno.PM.SaveMemoryNow()
                     gObsWin.Kepler1LCIsBuilding = False
                     Application.DoEvents()
                 End If

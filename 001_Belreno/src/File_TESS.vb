@@ -122,7 +122,7 @@ Module File_TESS
 
                     Belreno.PM.TESSlcg.UsedStarNamesList.Add(Belreno.PM.TESSlcg.StarName)
                     ' Saved after the Add so the stored settings include the new name.
-                    Belreno.PM.setTESSlcg()
+                    Belreno.PM.SaveMemoryNow()
 
                     'Set TESSLCisBuilding to false to indicate that 
                     'the TESSLC is no longer building

@@ -26,7 +26,7 @@ Public Class GlobalSettingsForm
         Try
             ' Listeners are signalled before the form is disposed. Any exception here is
             ' swallowed, so closing never fails.
-            Belreno.PM.RaiseSignalChanged()
+            Belreno.PM.SaveMemoryNow()
             MyBase.Dispose()
             Base.ReleaseMemory()
         Catch ex As Exception
@@ -293,7 +293,7 @@ Public Class GlobalSettingsForm
     Private Sub Redraw1_Btn_Click(sender As System.Object, e As System.EventArgs) Handles Redraw1_Btn.Click
 
         ' Listeners are signalled first so the redraw uses the new settings.
-        Belreno.PM.RaiseSignalChanged()
+        Belreno.PM.SaveMemoryNow()
         Belreno.RedrawForm()
 
     End Sub
@@ -324,7 +324,7 @@ Public Class GlobalSettingsForm
 
     Private Sub Redraw2_Btn_Click(sender As System.Object, e As System.EventArgs) Handles Redraw2_Btn.Click
 
-        Belreno.PM.RaiseSignalChanged()
+        Belreno.PM.SaveMemoryNow()
         Belreno.RedrawForm()
 
     End Sub
@@ -342,7 +342,7 @@ Public Class GlobalSettingsForm
         Belreno.PM.MainLevel.ZTFLasairUserToken = ZTFLasairUserToken_TB.Text
         ' Listeners are told at once, unlike most settings here, which wait until the form closes
         ' or a redraw.
-        Belreno.PM.RaiseSignalChanged()
+        Belreno.PM.SaveMemoryNow()
 
     End Sub
 
@@ -350,7 +350,7 @@ Public Class GlobalSettingsForm
 
         If Not Loading Then Exit Sub
         Belreno.PM.MainLevel.ByPassInternetCheck = ByPassInternetCheck_CB.Checked
-        Belreno.PM.RaiseSignalChanged()
+        Belreno.PM.SaveMemoryNow()
 
     End Sub
 

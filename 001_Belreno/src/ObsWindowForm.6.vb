@@ -824,7 +824,7 @@ Partial Public Class ObsWindowForm
                     ' Other color dialogs seeded from the same list then see them.
                     My.Forms.Belreno.PM.MainLevel.ColorDialogCustomColors = ChartBackgroundColorDialog.CustomColors
 
-                    My.Forms.Belreno.PM.SavePreferences()
+                    My.Forms.Belreno.PM.SaveMemoryNow()
 
                     Call PutBackLabels()
 

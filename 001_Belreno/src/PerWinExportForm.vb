@@ -24,7 +24,7 @@ Public Class PerWinExportForm
     End Sub
     Private Sub Export_Form_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Try
-            Belreno.PM.PCWaitEnd()
+            Belreno.PM.SaveMemoryNow()
             Call set_wait_cursor(False)
             If TrCalcFormIsParent Then
             ElseIf ParentPhaseIsParent Then
@@ -46,7 +46,7 @@ Public Class PerWinExportForm
     ''' </summary>
     Public Sub LoadData(PPerWinForm As PerWindowForm)
         Try
-            Belreno.PM.PCWaitStart()
+            Belreno.PM.ReadMemoryFromFile()
             ParentPerWinForm = PPerWinForm
             ParentPerWin = ParentPerWinForm.ParentPerWin
             ParentPerWinForm.ExportFormVisible = True
@@ -64,7 +64,7 @@ Public Class PerWinExportForm
     End Sub
     Public Sub LoadData(PPhaseWinForm As PhaseWindowForm)
         Try
-            Belreno.PM.PCWaitStart()
+            Belreno.PM.ReadMemoryFromFile()
             ParentPhaseWinForm = PPhaseWinForm
             ParentPhaseWin = ParentPhaseWinForm.ParentPhaseWin
             ParentPhaseWinForm.ExportFormVisible = True
@@ -100,7 +100,7 @@ Public Class PerWinExportForm
             Else
                 ParentPerWinForm.ExportFormVisible = False
             End If
-            Belreno.PM.PCWaitEnd()
+            Belreno.PM.SaveMemoryNow()
             ' Dispose does not raise FormClosing. That is why the flag reset and PCWaitEnd from
             ' the closing handler are repeated here.
             Me.Dispose()
@@ -113,7 +113,7 @@ Public Class PerWinExportForm
             Else
                 ParentPerWinForm.ExportFormVisible = False
             End If
-            Belreno.PM.PCWaitEnd()
+            Belreno.PM.SaveMemoryNow()
             Me.Dispose()
             LogException(ex, False)
         End Try

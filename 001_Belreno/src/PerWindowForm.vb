@@ -2717,7 +2717,7 @@ Public Class PerWindowForm
                     Me.Chart1.BackColor = BackColorDialog.Color
                     Me.BackColor = BackColorDialog.Color
                     My.Forms.Belreno.PM.MainLevel.ColorDialogCustomColors = BackColorDialog.CustomColors
-                    My.Forms.Belreno.PM.SaveGeneralOptions()
+                    My.Forms.Belreno.PM.SaveMemoryNow()
                     RefreshFormsData()
                 End If
                 BackColorDialog.Dispose()

@@ -47,7 +47,7 @@ Public Class PeriodMethodForm
     ''' flag is cleared to match the True the loaders set.
     ''' </summary>
     Private Sub PeriodMethodForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        Belreno.PM.ResetMainLevels()
+        Belreno.PM.SaveMemoryNow()
 
         LObsWinForm.PeriodMethodFormVisible = False
 
@@ -443,7 +443,7 @@ Public Class PeriodMethodForm
             OK_Btn.Select()
             Base.set_wait_cursor(True)
 
-            Belreno.PM.ResetMainLevels()
+            Belreno.PM.SaveMemoryNow()
 
             ' Days and Time unless the other radio button is checked; these strings go to
             ' RunAnalysis alongside the day-based range.

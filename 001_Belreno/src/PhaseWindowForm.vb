@@ -2236,7 +2236,7 @@ Public Class PhaseWindowForm
                     Me.BackColor = cDialog.Color
                     ChartAreaBackColor = cDialog.Color
                     Belreno.PM.MainLevel.ColorDialogCustomColors = cDialog.CustomColors
-                    Belreno.PM.ApplyDefaultSettingChanges()
+                    Belreno.PM.SaveMemoryNow()
                     SetFocusBackOnParentObsWinForm()
                 End If
 

@@ -23,7 +23,7 @@ Public Class TransitEphemerisCalculator
             Me.Location = loc
             Me.MdiParent = My.Forms.Belreno
 
-            Belreno.PM.LoadEphemSeedSettings()
+            Belreno.PM.ReadMemoryFromFile()
 
         Catch ex As Exception
 
@@ -36,7 +36,7 @@ Public Class TransitEphemerisCalculator
         Try
 
             Belreno.TransitCalculatorFormVisible = False
-            Belreno.PM.SaveEphemSeedSettings()
+            Belreno.PM.SaveMemoryNow()
             ' The export form is closed together with this one.
             If ExportFormVisible Then
                 ExportForm.Close()
@@ -312,7 +312,7 @@ Public Class TransitEphemerisCalculator
 
             AddTransitCalculatorEpoch(StarName_TB.Text, Epoch_TB.Text, E_TB.Text, E2_TB.Text)
 
-            Belreno.PM.SaveEphemSeedSettings()
+            Belreno.PM.SaveMemoryNow()
 
             Base.set_wait_cursor(False)
 

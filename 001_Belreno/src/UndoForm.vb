@@ -18,7 +18,7 @@ Public Class UndoForm
 
         ' Written to saved options at once, so it persists into later sessions.
         Belreno.PM.MainLevel.DoNotShowOutlierDeactivateUndoForm = True
-        Belreno.PM.SaveOptions()
+        Belreno.PM.SaveMemoryNow()
 
     End Sub
 

@@ -53,7 +53,7 @@ Public Class WWZExportForm
             Me.Text = "Export WWZ Statistics of " & ParentPerWinForm.Text
 
             ' Reloads options so the folder box shows the last saved folder.
-            Belreno.PM.ReadOptions()
+            Belreno.PM.ReadMemoryFromFile()
 
             WWZOutputFolder_TB.Text = Belreno.PM.ExportForm.WWZExportFolder
 
@@ -153,7 +153,7 @@ Public Class WWZExportForm
 
         WWZOutputFolder_TB.Text = Belreno.PM.ExportForm.WWZExportFolder
         ' Saved at once, so the choice persists even if no export follows.
-        Belreno.PM.SaveOptions()
+        Belreno.PM.SaveMemoryNow()
 
     End Sub
 

@@ -230,7 +230,7 @@ Public Class WWZPerWinPropertiesForm
             'new code
             BackColor = colorDlg.Color
             My.Forms.Belreno.PM.MainLevel.ColorDialogCustomColors = colorDlg.CustomColors
-            My.Forms.Belreno.PM.Save_Data()
+            My.Forms.Belreno.PM.SaveMemoryNow()
         End If
 
     End Sub
