@@ -109,9 +109,9 @@ Public Class AddObsSetForm
 
 
             'color personalization
-            MarkerColorCB = New ColorComboBox(Belreno.CM.GetLastColorIndex(cCaptions.AddObsSetForm_ColorType_MagDotColor))
+            MarkerColorCB = New ColorComboBox(Belreno.CM.GetColors(cCaptions.AddObsSetForm_ColorType_MagDotColor))
             AddHandler MarkerColorCB.DropDownClosed, AddressOf MarkerColorCB_OnDropDownClosed
-            MagErrorColorCB = New ColorComboBox(Belreno.CM.GetLastColorIndex(cCaptions.AddObsSetForm_ColorType_MagDotErrorColor))
+            MagErrorColorCB = New ColorComboBox(Belreno.CM.GetColors(cCaptions.AddObsSetForm_ColorType_MagDotErrorColor))
             AddHandler MagErrorColorCB.DropDownClosed, AddressOf MagErrorColorCB_OnDropDownClosed
 
             Description_GB.Controls.Add(MarkerColorCB)

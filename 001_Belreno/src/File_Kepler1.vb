@@ -115,9 +115,9 @@ Module File_Kepler1
             Call NoEvents(True)
             Dim ObsSetA As New ObsSet
             If IsK2LightCurve Then
-                mObsWin.Import_StarData_to_Observation(ObsSetA, K2_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.GetNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
+                mObsWin.Import_StarData_to_Observation(ObsSetA, K2_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
             Else
-                mObsWin.Import_StarData_to_Observation(ObsSetA, KEPLER1_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.GetNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
+                mObsWin.Import_StarData_to_Observation(ObsSetA, KEPLER1_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
             End If
             ObsSetA.ParentObsWin = mObsWin
             ObsSetA.ParentObsWin.ObsWinForm = gObsWin

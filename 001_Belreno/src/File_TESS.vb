@@ -299,7 +299,7 @@ Module File_TESS
             Dim TESSObsSet As New ObsSet()
 
             Call ParentObsWin.Add_ObserverSet(TESSObsSet,
-                                          Loc.JSONObserverName, "", Belreno.CM.GetNewMarker(),
+                                          Loc.JSONObserverName, "", Belreno.CM.ChooseNextColor(),
                                           Belreno.PM.TESSlcg.MarkerSize, Color.Silver, Belreno.PM.TESSlcg.ShowMagErrorBars, False)
 
             TESSObsSet.ParentObsWin = ParentObsWin

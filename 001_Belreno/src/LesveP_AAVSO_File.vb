@@ -423,7 +423,7 @@ Module LesveP_AAVSO_File
                     ' StarName is shared by all filters, so the title shows the name read last.
                     NewObsSet.StarName = StarName
                     NewObsSet.SetReportTransit()
-                    NewObsSet.MarkerColor = Belreno.CM.GetFilterColor(Lop.cfmFilter, nextfilter)
+                    NewObsSet.MarkerColor = Belreno.CM.GetColor(Lop.cfmFilter, nextfilter)
 
                     If StarName <> "" Then
                         theParentObsWin.ObsWinForm.TitleLabel.Text = StarName.Trim

@@ -20,25 +20,25 @@ Partial Public Class ObsWindow
 
         Belreno.LayoutFileReader2.OpenXmlFile(Belreno.DocumentsFolder & LayoutFolderName)
         Belreno.LayoutFileReader2.MoveToSection(LayoutItemNames.Empty)
-        ObsWinForm.BackColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinColor))
+        ObsWinForm.BackColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinColor))
         ' Must follow the line above, because the chart copies the form colour that was just set.
         ObsWinForm.Chart1.BackColor = ObsWinForm.BackColor
 
         ObsWinForm.TitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelVisible))
         ObsWinForm.TitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelFont))
-        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelColor))
+        ObsWinForm.TitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelColor))
 
         ObsWinForm.XAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelVisible))
         ObsWinForm.XAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelFont))
-        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelColor))
+        ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelColor))
 
         ObsWinForm.YAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelVisible))
         ObsWinForm.YAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelFont))
-        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelColor))
+        ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelColor))
 
         ObsWinForm.MouseLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelVisible))
         ObsWinForm.MouseLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelFont))
-        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.GetColorFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelColor))
+        ObsWinForm.MouseLabelDefaultColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelColor))
 
         ObsWinForm.ParentObsWin.ZoomMode = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ZoomMode))
 

@@ -625,7 +625,7 @@ Partial Public Class ObsWindowForm
 			SplitMultiObsSet.RemoveThisObsSetAt(mIntJD)
 			mSingleObsSet.RemoveOtherThanThisObsSetAt(mIntJD)
 
-			My.Forms.Belreno.CM.GetSmallestNumberOfReferences(My.Forms.Belreno.CM.GetDictionaryOfObsSetMarkedColorSorted(d.qel, mSingleObsSet.MarkerColor.Name))
+			My.Forms.Belreno.CM.GetSmallestNumberOfReferences(My.Forms.Belreno.CM.GetDictionaryOfObsSetMarkedColorSorted(cCaptions.AddObsSetForm_ColorType_MagDotColor, mSingleObsSet.MarkerColor.Name))
 			mSingleObsSet.MarkerColor = My.Forms.Belreno.CM.ChooseNextColor()
 			' A second colour is drawn if the first matches the source set, so the two halves stay
 			' apart on the chart.

@@ -457,7 +457,7 @@ skipPoint:
          End If
 
          If obs.FainterThan Then
-            DrawGeneralPoint(obs, MarkerSize - 1, Belreno.CM.GetObsColor(GR_C_LABEL09, GR_C_LABEL10), False, MagErrorColor)
+            DrawGeneralPoint(obs, MarkerSize - 1, Belreno.CM.GetColor(GR_C_LABEL09, GR_C_LABEL10), False, MagErrorColor)
          Else
             DrawGeneralPoint(obs, MarkerSize - 1, MarkerColor, MagErrorVisible, MagErrorColor)
          End If

@@ -430,7 +430,7 @@ Public Class WWZPerWinPropertiesForm
     End Sub
 
     Private Sub GraphFrequencyIndicatorApply()
-        ParentPerWinForm.WWZIndicatorColor = My.Forms.Belreno.CM.GetColorFromName(My.Forms.Belreno.CM.GetColorName("_publicColors", GraphFrequencyIndicatorColorComboBox.SelectedIndex))
+        ParentPerWinForm.WWZIndicatorColor = My.Forms.Belreno.CM.StrToColor(My.Forms.Belreno.CM.GetColorName("_publicColors", GraphFrequencyIndicatorColorComboBox.SelectedIndex))
         ParentPerWinForm.WWZIndicatorLineStyle = Base.AFL2LSC_DLG_CB(GraphFrequencyIndicatorStyleComboBox.SelectedIndex)
         ParentPerWinForm.WWZIndicatorLineWidth = Frequency_Size_UD.Value
     End Sub
