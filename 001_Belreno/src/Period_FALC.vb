@@ -494,7 +494,7 @@ ER:
 				previoustheta = theta
 				theta = Component1(freq)
 				If ThetaError Then ' Theta Error ?
-					ProgressBarForm.adjb()
+					ProgressBarForm.CloseProgressBarForm()
 					Exit Sub
 				End If
 				AddMinThetas(freq, theta, ofo)
@@ -507,7 +507,7 @@ ER:
 
 				If Not SignificanceCalcOngoing Then
 					If Not FalcWorkbenchHarmonic Then
-						ProgressBarForm.adiz(FreqCounter, True)
+						ProgressBarForm.UpdateProgressBar(FreqCounter, True)
 					End If
 				End If
 				tho = FrequencyPerHour(freq)
