@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Weighted wavelet Z-transform (Foster 1996). For each time shift tau and frequency the points
 ''' are weighted by exp(-c*w²*(t-tau)²) and fitted with 1, cos and sin; the fit gives the Z
-''' statistic, the amplitude and the mean. The result is shown in a WWZ window.
+''' statistic, the amplitude and the mean (PerWindow.WWZStatisticList, times in JD). The result
+''' is shown in a WWZ window.
 ''' </summary>
 Public Class Period_WWZ
     Inherits Period_Base
@@ -20,16 +21,14 @@ Public Class Period_WWZ
             For k As Integer = 0 To n
                 Taus(k) = t0 + k * dt
             Next
-            ParentPerWin.WWZStatisticList = New List(Of PerWindow.WWZStatistic)
-            ParentPerWin.WWZMaxStatisticList = New List(Of PerWindow.WWZStatistic)
+            ParentPerWin.WWZStatisticList.Clear()
         Catch ex As Exception
             LogException(ex, False)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Adds one statistic per time shift at frequency f, keeps the largest Z per time shift and
-    ''' returns the largest Z over all time shifts.
+    ''' Adds one statistic per time shift at frequency f and returns the largest Z among them.
     ''' </summary>
     Public Overrides Function Component1(ByRef f As Double) As Double
         Try
@@ -37,12 +36,6 @@ Public Class Period_WWZ
             For k As Integer = 0 To Taus.Length - 1
                 Dim stat As PerWindow.WWZStatistic = CalculateWWZ(Taus(k), f)
                 ParentPerWin.WWZStatisticList.Add(stat)
-                ' FreqCounter is 0 on the first frequency, which starts the list of maxima.
-                If FreqCounter = 0 Then
-                    ParentPerWin.WWZMaxStatisticList.Add(stat)
-                ElseIf stat.WWZ > ParentPerWin.WWZMaxStatisticList(k).WWZ Then
-                    ParentPerWin.WWZMaxStatisticList(k) = stat
-                End If
                 best = Math.Max(best, stat.WWZ)
             Next
             Return best
@@ -112,13 +105,13 @@ Public Class Period_WWZ
         Try
             If SignificanceCalcOngoing Then Exit Sub
             ProgressBarForm.CloseProgressBarForm()
+            ' WWZPerWindowFormCreateNew links the new form to ParentPerWin as a 3D WWZ window.
             Dim ow As ObsWindow = ParentObsWinForm.ParentObsWin
-            ParentPerWin.Is3DWWZPerWin = True
-            ParentPerWin.WWZPerWinForm = ow.WWZPerWindowFormCreateNew(ParentPerWin)
-            ParentPerWin.WWZPerWinForm.ParentObsWin = ow
-            ParentPerWin.WWZPerWinForm.Text = ParentPerWinForm.Text
-            ParentPerWin.WWZPerWinForm.TitleLabel.Text = ParentObsWinForm.TitleLabel.Text
-            ParentPerWin.WWZPerWinForm.Show()
+            Dim wf As WWZPerWindowForm = ow.WWZPerWindowFormCreateNew(ParentPerWin)
+            wf.ParentObsWin = ow
+            wf.Text = ParentPerWinForm.Text
+            wf.TitleLabel.Text = ParentObsWinForm.TitleLabel.Text
+            wf.Show()
             ParentPerWin.AddPeriodWindowToBrowserControl()
         Catch ex As Exception
             LogException(ex, False)
