@@ -137,7 +137,7 @@ Partial Public Class Belreno
         PM.BelrenoSettingsFile = BelrenoSettingsFile
         Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
 
-        PM.ReadBelrenoSettings()
+        PM.ReadMemoryFromFile()
         Sleep(180)
         ' Double.ToString uses the culture forced above, so this is "3.044" or "3,044" depending
         ' on CultureUsed.
@@ -308,7 +308,7 @@ Partial Public Class Belreno
             PM.Geometry.Width = CShort(Me.Width)
             PM.Geometry.Height = CShort(Me.Height)
             PM.Geometry.WindowState = Me.WindowState
-            PM.WriteBelrenoSettings()
+            PM.SaveMemoryNow()
             Thread.CurrentThread.CurrentCulture = myCultureInfo
             CloseCachingFiles()
             ' Application.Exit raises FormClosing, which calls QuitScript again when quitting from
