@@ -138,7 +138,7 @@ Partial Public Class Belreno
             End If
             ObsWinForm.FalcWBForm = New FalcWBForm
             ObsWinForm.FalcWBFormVisible = True
-            ObsWinForm.FalcWBForm.InitializeForm(ObsWinForm)
+            ObsWinForm.FalcWBForm.showFalcWBForm(ObsWinForm)
             ObsWinForm.FalcWBForm.Show()
             ' Placed after Show, to the top right of its own observation window rather than the
             ' main window.

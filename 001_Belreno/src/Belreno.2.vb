@@ -355,7 +355,7 @@ Partial Public Class Belreno
             Dim cPW As PerWindowForm = CType(Me.ActiveMdiChild, PerWindowForm)
             ' Make sure the current active window is per-win window before using the following instruction "frmPerWin." !
             If cPW.FrequencyIndicatorVisible Then
-                cPW.ChangeOrIncrementFrequency(NextFreq, IncrementFrequency)
+                cPW.MoveFrequencyCursor(NextFreq, IncrementFrequency)
             End If
         Catch ex As Exception
 

@@ -767,7 +767,7 @@ Partial Public Class Belreno
          Else
             tCurPerWinForm.FreqCursorValueForm = New FrequencyCursorValueForm()
             ' The new form is bound to its period window before Show and placed after it.
-            tCurPerWinForm.FreqCursorValueForm.spyPerWinForm(tCurPerWinForm)
+            tCurPerWinForm.FreqCursorValueForm.LoadForm(tCurPerWinForm)
             tCurPerWinForm.FreqCursorValueForm.Show()
             SetWindowPlacement(tCurPerWinForm, tCurPerWinForm.FreqCursorValueForm, eWindowPlacementMethod.cTopRightPlacement)
          End If

@@ -468,7 +468,7 @@ Partial Public Class Belreno
         Try
             winForm.ExportForm = New PerWinExportForm()
             winForm.ExportFormVisible = True
-            winForm.ExportForm.Initialize_Form(winForm)
+            winForm.ExportForm.LoadData(winForm)
             winForm.ExportForm.Show()
             SetWindowPlacement(winForm, winForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 
@@ -484,7 +484,7 @@ Partial Public Class Belreno
             ' phase window.
             phaseWinForm.ExportForm = New PerWinExportForm()
             phaseWinForm.ExportFormVisible = True
-            phaseWinForm.ExportForm.Initialize_Form(phaseWinForm)
+            phaseWinForm.ExportForm.LoadData(phaseWinForm)
             phaseWinForm.ExportForm.Show()
             SetWindowPlacement(phaseWinForm, phaseWinForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 

@@ -856,7 +856,7 @@ Module File_Belreno2
             Coefficients = New List(Of Double)
             ' The degree comes from JDActiveMin, where Layout_OpenOverlay stored Degree. The
             ' returned coefficients stand in for the coefficient lines skipped in the file.
-            Coefficients = Fitter.Fit(Points, CInt(LayoutPolyFit.JDActiveMin))
+            Coefficients = Fitter.PolynomialLeastSquaresFit(Points, CInt(LayoutPolyFit.JDActiveMin))
             Points = Nothing
             NewPolyFit.Coef = Coefficients
             mObsWin.PolyFits.Add(NewPolyFit)

@@ -838,7 +838,7 @@ Partial Public Class ObsWindowForm
             For i = PFit.JDActiveMin To PFit.JDActiveMax Step aScreenCount
 
                 ' The polynomial is evaluated at the offset from JD0, not at the raw JD.
-                Dim YValue = PFPolynomial.ahqk(PFit.Coef, i - PFit.JD0)
+                Dim YValue = PFPolynomial.Polynomial(PFit.Coef, i - PFit.JD0)
 
                 If aFirst = True Then
 

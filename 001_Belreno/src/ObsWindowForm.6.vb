@@ -105,7 +105,7 @@ Partial Public Class ObsWindowForm
                 PeriodMethodForm = New PeriodMethodForm
                 ' The parent must be set before Show, so the form can reach this window when it
                 ' loads.
-                PeriodMethodForm.SetParentObsWindowForm(Me)
+                PeriodMethodForm.ActualizePeriodMethods(Me)
 
                 'This form is a modeless form. Show it:
                 PeriodMethodForm.Show()

@@ -213,11 +213,11 @@ Public Class Period_LombScargle
             norm_val2 = norm_val1
             norm_val1 = norm_val
             f_best = f
-            Theta = norm_val
+            Component1 = norm_val
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofLombScargle)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
     End Function
 End Class
@@ -313,11 +313,11 @@ Public Class Period_LombScargleGLS
             norm_val1 = norm_val
             norm_val = Chi_var
             f_best = f
-            Theta = Chi_var
+            Component1 = Chi_var
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofLombScargleGLS)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
 
     End Function
@@ -404,11 +404,11 @@ Public Class Period_Bloomfield
             norm_val1 = norm_val
             norm_val = chi_var
             f_best = f
-            Theta = chi_var
+            Component1 = chi_var
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofBloomfield)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
 
 
@@ -447,11 +447,11 @@ Public Class Period_Deeming
             norm_val2 = norm_val1
             norm_val1 = norm_val
             f_best = f
-            Theta = norm_val
+            Component1 = norm_val
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofDeeming)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
 
     End Function
@@ -575,11 +575,11 @@ Public Class Period_Anova
             norm_val1 = norm_val
             norm_val = theta_sum
             f_best = f
-            Theta = theta_sum
+            Component1 = theta_sum
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofAnovaLinear)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
     End Function
 End Class
@@ -629,11 +629,11 @@ Public Class Period_Jurkewich
             norm_val2 = norm_val1
             norm_val1 = norm_val
             f_best = f
-            Theta = norm_val
+            Component1 = norm_val
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofJurkewich)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
 
 
@@ -650,11 +650,11 @@ Public Class Period_Dworetsky
             Dim norm_val As Double
             Dim j As Long
             For j = 0 To BigN
-                ParentPerWin.a(j).phi = InvTime(ParentPerWin.a(j).jd, f)
+                ParentPerWin.a(j).phi = CalculatePhase(ParentPerWin.a(j).jd, f)
             Next
             ' sortByPhase reorders ParentPerWin.a in place, so from here on a(0) is the point of
             ' smallest phase, not necessarily the earliest observation.
-            sortByPhase(0, BigN)
+            HeapSort(0, BigN)
             ' The string starts with the segment from the last to the first point in phase,
             ' closing the loop across phase 1 to 0. epsilon weights phase gaps against magnitude
             ' gaps.
@@ -672,11 +672,11 @@ Public Class Period_Dworetsky
             norm_val2 = norm_val1
             norm_val1 = norm_val
             f_best = f
-            Theta = norm_val
+            Component1 = norm_val
         Catch e As Exception
             MsgBox(ResStrings.ErrorinCalculatingThetaofDworetsky)
             ThetaError = True
-            Theta = -1
+            Component1 = -1
         End Try
 
     End Function

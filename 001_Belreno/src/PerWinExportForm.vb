@@ -175,7 +175,7 @@ Public Class PerWinExportForm
             set_wait_cursor(True)
             For i As Int64 = 0 To ParentTrCalcForm.TransitEpochs.Count - 2
                 LineJD = ParentTrCalcForm.TransitEpochs(i)
-                LineTime = FormatDateTime(LineJD)
+                LineTime = JDToDate(LineJD)
                 LineString = LineTime.Date.ToShortDateString() & CharSep & LineTime.TimeOfDay.ToString() & CharSep & FormatDecimals(Math.Round(LineJD, TRRound), CShort(TRRound))
                 Call FILE_NAME.WriteLine(LineString.Trim)
             Next
@@ -243,6 +243,22 @@ Public Class PerWinExportForm
     Private Sub ExportFileName_TB_LostFocus(sender As Object, e As EventArgs) Handles ExportFileName_TB.LostFocus
         If FillingData = True Then Exit Sub
         Belreno.PM.ExportForm.ExportPerfilePath = ExportFileName_TB.Text
+    End Sub
+
+    ''' <summary>
+    ''' The character a stored separator name (the Delimiter_CB items) stands for; a space for
+    ''' anything else.
+    ''' </summary>
+    Public Shared Function Separator_Selector(ByVal SeparatorName As String) As String
+        Select Case SeparatorName
+            Case "TAB" : Return vbTab
+            Case "Comma" : Return ","
+            Case "Semicolon" : Return ";"
+            Case Else : Return " "
+        End Select
+    End Function
+    Private Sub W_ResetWaitCursor()
+        Cursor.Current = Cursors.Default
     End Sub
 
 End Class

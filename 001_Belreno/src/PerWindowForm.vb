@@ -1061,12 +1061,12 @@ Public Class PerWindowForm
             ' window and the phase window are refreshed each time. Callers pass
             ' SkipRefreshProminentPeriodsTable to leave the table alone.
             If ProminentPeriodsFormVisible AndAlso Not SkipRefreshProminentPeriodsTable Then
-                ProminentPeriodsForm.aevj()
-                ProminentPeriodsForm.aevk(True)
+                ProminentPeriodsForm.Prominent_Periods_AddRow()
+                ProminentPeriodsForm.ProminentPeriods_FillTable(True)
             End If
 
             If FreqCursorValueFormVisible Then
-                FreqCursorValueForm.abpw()
+                FreqCursorValueForm.LoadFFTCursorValue()
             End If
 
             If PhaseWinFormVisible Then
@@ -1086,8 +1086,8 @@ Public Class PerWindowForm
             RefreshChart()
 
             If ProminentPeriodsFormVisible AndAlso Not SkipRefreshProminentPeriodsTable Then
-                ProminentPeriodsForm.aevj()
-                ProminentPeriodsForm.aevk(True)
+                ProminentPeriodsForm.Prominent_Periods_AddRow()
+                ProminentPeriodsForm.ProminentPeriods_FillTable(True)
             End If
 
             If FreqCursorValueFormVisible Then
@@ -2336,7 +2336,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             PerWinInfoForm = New PerWinInfoForm
-            PerWinInfoForm.LinkPerWinInfoFormToPerWinForm(Me)
+            PerWinInfoForm.InitPerInfo(Me)
 
             PerWinInfoForm.Show()
             Base.SetWindowPlacement(Me, PerWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
@@ -2374,7 +2374,7 @@ Public Class PerWindowForm
                 UnsetFrequencyCursor(False)
 
                 If PhaseWinFormVisible AndAlso PhaseWinForm.PhaseWinInfoFormVisible Then
-                    PhaseWinForm.PhaseWinInfoForm.UpdateForm()
+                    PhaseWinForm.PhaseWinInfoForm.UpdateWindow()
                 End If
                 Exit Sub
             End If
@@ -2396,7 +2396,7 @@ Public Class PerWindowForm
             Application.DoEvents()
 
             If PhaseWinFormVisible AndAlso PhaseWinForm.PhaseWinInfoFormVisible Then
-                PhaseWinForm.PhaseWinInfoForm.UpdateForm()
+                PhaseWinForm.PhaseWinInfoForm.UpdateWindow()
             End If
 
         Catch ex As Exception
@@ -2413,7 +2413,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             ProminentPeriodsForm = New ProminentPeriodsForm
-            ProminentPeriodsForm.Link_ProminentPeriodsForm(Me)
+            ProminentPeriodsForm.ProminentPeriodsForm_Init(Me)
 
             ProminentPeriodsForm.Show()
             Base.SetWindowPlacement(Me, ProminentPeriodsForm, Base.eWindowPlacementMethod.cTopRightPlacement)
@@ -2463,7 +2463,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             PerWinTextualViewForm = New PerWinTextualViewForm
-            PerWinTextualViewForm.LinkDataTextualViewFormToPerWin(Me)
+            PerWinTextualViewForm.ShowPerWinTextualViewWnd(Me)
 
             PerWinTextualViewForm.Show()
             Base.SetWindowPlacement(Me, PerWinTextualViewForm, Base.eWindowPlacementMethod.cTopRightPlacement)
@@ -2482,7 +2482,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             PeriodSignificanceForm = New PeriodSignificanceForm
-            PeriodSignificanceForm.Link_PeriodSignificanceForm(Me)
+            PeriodSignificanceForm.Init(Me)
 
             PeriodSignificanceForm.Show()
             Base.SetWindowPlacement(Me, PeriodSignificanceForm, Base.eWindowPlacementMethod.cTopRightPlacement)
@@ -3524,7 +3524,7 @@ Public Class PerWindowForm
                     PhaseWinForm.FitCurveToolStripButton.Checked = False
 
                     If PhaseWinForm.PhaseWinInfoFormVisible Then
-                        PhaseWinForm.PhaseWinInfoForm.UpdateForm()
+                        PhaseWinForm.PhaseWinInfoForm.UpdateWindow()
                     End If
                 End If
 
@@ -3719,7 +3719,7 @@ Public Class PerWindowForm
         Try
 
             ParentObsWin.ObsWinForm.PeriodToolStripButton.PerformClick()
-            ParentObsWin.ObsWinForm.PeriodMethodForm.adlw(ParentObsWin.ObsWinForm,
+            ParentObsWin.ObsWinForm.PeriodMethodForm.StartPeriodAnalysis(ParentObsWin.ObsWinForm,
                                                           ParentPerWin.PeriodAnalysisMethod,
                                                           ParentPerWin)
 

@@ -396,7 +396,7 @@ Public Class PeriodMethodForm
 
     ' The sub to call for applied methods if you want to avoid changes in paramenters
     ' ****************************************************************************************************
-    Public Sub ActualizePerPeriodMethodsNoParam(PObsWinForm As ObsWindowForm, PM As Base.PMethod, Optional ParentPerWin As PerWindow = Nothing)
+    Public Sub StartPeriodAnalysis(PObsWinForm As ObsWindowForm, PM As Base.PMethod, Optional ParentPerWin As PerWindow = Nothing)
         ' Shows only base, unit, range and parameters for the fixed method PM; the method group is
         ' hidden and the form narrowed. With ParentPerWin the applied window's values are shown,
         ' and without it the stored settings.

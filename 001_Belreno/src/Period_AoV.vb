@@ -157,9 +157,9 @@ Public Class Period_AoV
                 ' A between-group sum at or above the total sum of squares would give a negative
                 ' or infinite ratio, so 0 is returned.
                 If ssq1 <= bla2 Then
-                    Analysis = 0
+                    Component1 = 0
                 Else
-                    Analysis = bla2 / (ssq1 - bla2) * (BigN - 2)
+                    Component1 = bla2 / (ssq1 - bla2) * (BigN - 2)
                 End If
             Else
                 bla2 = 0
@@ -169,23 +169,23 @@ Public Class Period_AoV
                 ' Every point lies in TrNc overlapping windows, so the sum is divided by TrNc.
                 bla2 /= TrNc
                 If ssq1 <= bla2 Then
-                    Analysis = 0
+                    Component1 = 0
                 Else
                     ' F-ratio of between-bin variance per TrNb-1 degrees of freedom to within-bin
                     ' variance per BigN-TrNb.
-                    Analysis = bla2 / (TrNb - 1) / (ssq1 - bla2) * (BigN - TrNb)
+                    Component1 = bla2 / (TrNb - 1) / (ssq1 - bla2) * (BigN - TrNb)
                 End If
             End If
 
             ''' for frequency search
-            If Analysis < bestaov1 And bestaov1 >= bestaov2 Then
+            If Component1 < bestaov1 And bestaov1 >= bestaov2 Then
                 ParentPerWin.FindPeakEnd(bestfreq1, bestaov1, PerWindow.SortOrder.SortAscending)
 
             End If
             bestaov2 = bestaov1
-            bestaov1 = Analysis
+            bestaov1 = Component1
             bestfreq1 = f
-            Return Analysis
+            Return Component1
 
 
         Catch ex As Exception

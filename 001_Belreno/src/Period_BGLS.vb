@@ -67,7 +67,7 @@ Public Class Period_BGLS
                 CalcBGLS(f, ym(FreqCounter), c(FreqCounter))
 
                 If ThetaError Then
-                    ProgressBarForm.adjb()
+                    ProgressBarForm.CloseProgressBarForm()
                     Exit Sub
                 End If
 
@@ -85,9 +85,9 @@ Public Class Period_BGLS
 
 
                     If SignificanceCalcOngoing Then
-                        ParentPerWinForm.PeriodSignificanceForm.adps(FreqCounter, CInt(Len))
+                        ParentPerWinForm.PeriodSignificanceForm.ShowStatusSignificanceCalculations(FreqCounter, CInt(Len))
                     Else
-                        ProgressBarForm.adiz(FreqCounter, False)
+                        ProgressBarForm.UpdateProgressBar(FreqCounter, False)
                         If (FreqCounter Mod 50) = 0 Then ProgressBarForm.Refresh()
                     End If
                 End If

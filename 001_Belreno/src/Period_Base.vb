@@ -193,7 +193,7 @@ Public Class Period_Base
                         ProgressBarForm = CreateNewProgressBarForm(CInt(resolution))
                     End If
                     If SignificanceCalcOngoing Then
-                        ParentPerWinForm.PeriodSignificanceForm.UpdateStatus(FreqCounter, CInt(bitread))
+                        ParentPerWinForm.PeriodSignificanceForm.ShowStatusSignificanceCalculations(FreqCounter, CInt(bitread))
                     Else
                         ProgressBarForm.UpdateProgressBar(FreqCounter, True)
                     End If
@@ -507,4 +507,26 @@ Public Class Period_Base
         Catch ex As Exception
         End Try
     End Sub
+    ''' <summary>
+    ''' Reads the observations of the parent window into ParentPerWin and computes their statistics.
+    ''' </summary>
+    Public Sub PrepareObservations()
+        GetDataAndSort()
+        PreCalcStatistics()
+    End Sub
+    Public Shared Function FloorToLong(ByVal x As Double) As Long
+        Return CLng(Math.Floor(x))
+    End Function
+    Public Shared Function FloorToInt(ByVal x As Double) As Integer
+        Return CInt(Math.Floor(x))
+    End Function
+    ''' <summary>
+    ''' x modulo m, in [0, m) also for negative x.
+    ''' </summary>
+    Public Shared Function FloatMod(ByVal x As Double, ByVal m As Double) As Double
+        Return x - m * Math.Floor(x / m)
+    End Function
+    Public Shared Function ArcTan2(ByVal y As Double, ByVal x As Double) As Double
+        Return Math.Atan2(y, x)
+    End Function
 End Class

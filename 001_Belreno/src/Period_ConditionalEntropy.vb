@@ -37,9 +37,9 @@ Public Class Period_ConditionalEntropy
 
             'determine the minimum and maximum mags in the array
             For j = 0 To BigN
-                tempscal(j) = phase(ParentPerWin.a(j).jd * f)
-                mincount = CD_Min(mincount, ParentPerWin.a(j).mag)
-                maxcount = CD_Max(maxcount, ParentPerWin.a(j).mag)
+                tempscal(j) = Frac(ParentPerWin.a(j).jd * f)
+                mincount = Minimum(mincount, ParentPerWin.a(j).mag)
+                maxcount = Maximum(maxcount, ParentPerWin.a(j).mag)
             Next
             'normalize the magnitudes
             maxcount = maxcount - mincount
@@ -126,4 +126,5 @@ Public Class Period_ConditionalEntropy
 
     End Sub
 
+    Private Const grs As String = "grs"
 End Class

@@ -113,7 +113,7 @@ Public Class Period_EASolver
                 previoustheta = thetas
                 thetas = Component1(mdeltaFreq)
                 If ThetaError Then
-                    ProgressBarForm.adjb()
+                    ProgressBarForm.CloseProgressBarForm()
                     Exit Sub 'Exit if error
                 End If
 
@@ -129,9 +129,9 @@ Public Class Period_EASolver
                     End If
 
                     If SignificanceCalcOngoing Then
-                        ParentPerWinForm.PeriodSignificanceForm.adps(FreqCounter, CInt(Len))
+                        ParentPerWinForm.PeriodSignificanceForm.ShowStatusSignificanceCalculations(FreqCounter, CInt(Len))
                     Else
-                        ProgressBarForm.adiz(FreqCounter, True)
+                        ProgressBarForm.UpdateProgressBar(FreqCounter, True)
                     End If
                 End If
                 ' Each pass adds one cycle, shortening timespan/N until it reaches

@@ -92,7 +92,7 @@ Public Class Period_EEBLS
             Next kbin
             s = SquareRoot(s)
             newbls = False
-            Analysis = s
+            Component1 = s
             ' best persists over the whole search until BeforeAnalysis resets it, so the box
             ' fields below are updated only for the best frequency so far.
             If s >= best Then
@@ -122,12 +122,12 @@ Public Class Period_EEBLS
             End If
 
             ''' for frequency search
-            If Analysis < bestdefuse1 And bestdefuse1 >= bestdefuse2 Then
+            If Component1 < bestdefuse1 And bestdefuse1 >= bestdefuse2 Then
                 ParentPerWin.FindPeakEnd(bestfreq1, bestdefuse1, PerWindow.SortOrder.SortAscending)
 
             End If
             bestdefuse2 = bestdefuse1
-            bestdefuse1 = Analysis
+            bestdefuse1 = Component1
             bestfreq1 = f
 
         Catch ex As Exception

@@ -84,7 +84,7 @@ Public Class Period_FALC
 			' The weighted mean JD is sum(jd*w)/sum(w), passed through zmd with a half-day shift
 			' on each side. Subtracting it keeps the reduced times small, so the phase t/P keeps
 			' more significant digits.
-			mJDZero = zmd(mJDZero / mSumWeights + 0.5) - 0.5
+			mJDZero = FloorToLong(mJDZero / mSumWeights + 0.5) - 0.5
 
 			For j = 1 To BigN + 1
 				mReducedJD(j) = ParentPerWin.a(j - 1).jd - mJDZero
@@ -160,7 +160,7 @@ Public Class Period_FALC
 					' A band column is nonzero only on rows of its own band. Other rows stay 0
 					' from ReDim.
 					ff(mNbrKnots * (j - 1) + nux) = 1 / ParentPerWin.a(nux - 1).mag_error
-					arg = zln(mReducedJD(nux) / tho, 1) * 2 * Math.PI
+					arg = FloatMod(mReducedJD(nux) / tho, 1) * 2 * Math.PI
 
 					For x = 1 To mNbrHarmonics
 						' Harmonic x fills 1-based columns bands+2x-1 (sin) and bands+2x (cos),
@@ -494,7 +494,7 @@ ER:
 				previoustheta = theta
 				theta = Component1(freq)
 				If ThetaError Then ' Theta Error ?
-					ProgressBarForm.adjb()
+					ProgressBarForm.CloseProgressBarForm()
 					Exit Sub
 				End If
 				AddMinThetas(freq, theta, ofo)
@@ -507,7 +507,7 @@ ER:
 
 				If Not SignificanceCalcOngoing Then
 					If Not FalcWorkbenchHarmonic Then
-						ProgressBarForm.adiz(FreqCounter, True)
+						ProgressBarForm.UpdateProgressBar(FreqCounter, True)
 					End If
 				End If
 				tho = FrequencyPerHour(freq)
@@ -534,7 +534,7 @@ ER:
 	''' Period reached after Steps-1 geometric steps as in automatic mode, e.g. 12, 0.1, 3 gives
 	''' 12.1017, then 12.2050. Returns 0 on an exception.
 	''' </summary>
-	Public Function ahjk(ByVal StartFreq As Double, ByVal Increment As Double, ByVal Steps As Integer) As Double
+	Public Function FindMaxPeriod(ByVal StartFreq As Double, ByVal Increment As Double, ByVal Steps As Integer) As Double
 		Dim dpx As Double
 		Dim i As Integer
 		Dim dp As Double

@@ -17,12 +17,12 @@ Public Class Period_LaflerKinman
             Dim i As Long
 
             For i = 0 To BigN
-                ParentPerWin.a(i).phi = Phase(ParentPerWin.a(i).jd, f)
+                ParentPerWin.a(i).phi = CalculatePhase(ParentPerWin.a(i).jd, f)
             Next i
 
             ' The differences below pair a(i) with a(i+1), so the array must be in phase order
             ' from this point on.
-            FindArrayMinMaxPhase(0, BigN)
+            HeapSort(0, BigN)
 
             dl = 0
             dco = 0
@@ -52,4 +52,10 @@ Public Class Period_LaflerKinman
 
     End Function
 
+    ''' <summary>
+    ''' x squared, keeping the sign of x (-0.3 gives -0.09).
+    ''' </summary>
+    Private Function SquareMyVariableWithoutLosingSign(ByVal x As Double) As Double
+        Return x * Math.Abs(x)
+    End Function
 End Class

@@ -95,4 +95,32 @@ Public Class Period_ModifiedRayleigh
         End Try
     End Function
 
+    ''' <summary>
+    ''' Marks as visible the peaks whose power has a false-alarm probability below FalseAlarmLevel.
+    ''' The power summed over Harmonic harmonics is taken as chi-square distributed with
+    ''' DegreesPerHarmonic * Harmonic degrees of freedom (even).
+    ''' </summary>
+    Public Sub DetectSignals(ByVal FalseAlarmLevel As Double, ByVal DegreesPerHarmonic As Integer)
+        Try
+            Dim HalfDof As Integer = Math.Max(1, DegreesPerHarmonic * Math.Max(1, Harmonic) \ 2)
+            Dim Found As Boolean = False
+            For i As Integer = 1 To ParentPerWin.NumberOfSignificantPeriods
+                If ParentPerWin.PeakMatrix(i).Freq = 0 Then Continue For
+                Dim x As Double = ParentPerWin.PeakMatrix(i).power / 2
+                Dim Term As Double = 1, Sum As Double = 1
+                For k As Integer = 1 To HalfDof - 1
+                    Term *= x / k
+                    Sum += Term
+                Next
+                If Math.Exp(-x) * Sum < FalseAlarmLevel Then
+                    ParentPerWin.PeakMatrix(i).Visible = True
+                    Found = True
+                End If
+            Next
+            If Found And Not BatchMode Then ParentPerWin.PerWinForm.DisplayCurves()
+        Catch ex As Exception
+            LogException(ex, False)
+        End Try
+    End Sub
+
 End Class

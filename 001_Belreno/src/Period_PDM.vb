@@ -24,7 +24,7 @@ Public Class Period_PDM
             ' Each point is counted once per cover, so the starting total is scaled by Nc to match
             ' the Nc bin sums subtracted below.
             Dim varianceOfData As Double = sumsquare * Nc
-            ccPeDM(f)
+            DoCalculationsPDM(f)
 
             For j = 1 To Nb
                 For L = 1 To Nc
@@ -46,7 +46,7 @@ Public Class Period_PDM
         End Try
     End Function
 
-    Public Sub ccPeDM(f As Double)
+    Public Sub DoCalculationsPDM(f As Double)
 
         Try
 
@@ -70,7 +70,7 @@ Public Class Period_PDM
 
             For i0 = 0 To BigN
                 ' Overwrites the stored phase of every observation.
-                ParentPerWin.a(i0).phi = Phase(ParentPerWin.a(i0).jd, f)
+                ParentPerWin.a(i0).phi = CalculatePhase(ParentPerWin.a(i0).jd, f)
                 For I = 1 To Nc
                     j = FloorToInt((I - 1) / Nc + ParentPerWin.a(i0).phi * Nb) Mod Nb + 1
                     SumX(j, I) = SumX(j, I) + ParentPerWin.a(i0).mag
@@ -82,6 +82,43 @@ Public Class Period_PDM
             LogException(ex, False)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' The frequency CalculateStatMin bins the observations at.
+    ''' </summary>
+    Public Frequency As Double
+
+    Public Sub SetFrequency(ByVal f As Double)
+        Frequency = f
+    End Sub
+
+    ''' <summary>
+    ''' For a window without its own observation copy (the WWZ map): reads them from
+    ''' ParentObsWinForm. Empty settings get 5 bins and 2 covers, and there are never more bins than
+    ''' observations.
+    ''' </summary>
+    Public Sub New_InitNbrBinsUsed()
+        If IsNothing(ParentPerWin.a) OrElse ParentPerWin.a.Length = 0 Then GetDataAndSort()
+        BigN = ParentPerWin.BigN
+        If Nb <= 0 Then Nb = 5
+        If Nc <= 0 Then Nc = 2
+        If Nb > BigN + 1 Then Nb = CInt(Math.Max(1, BigN + 1))
+    End Sub
+
+    ''' <summary>
+    ''' Statistics of the observations (mean, extremes) and their phase bins at Frequency, for the
+    ''' mean curve of a phase plot. The epoch the caller set is kept.
+    ''' </summary>
+    Public Sub CalculateStatMin()
+        Try
+            Dim KeepEpoch As Double = Epoch
+            PreCalcStatistics()
+            Epoch = KeepEpoch
+            DoCalculationsPDM(Frequency)
+        Catch ex As Exception
+            LogException(ex, False)
+        End Try
     End Sub
 
 End Class

@@ -54,7 +54,7 @@ Public Class Period_CLEANest
 			Next
 
 			FreqToTest = ParentPerWin.FreqToTest
-			ahkc(NbrFrequencies, p, amp2)
+			CalcThetaDCDFT(NbrFrequencies, p, amp2)
 
 			j = p
 			If j = 0 Then j = 1
@@ -81,7 +81,7 @@ Public Class Period_CLEANest
 					' when the power rises.
 					a1(0) = a1(ip) + u(ip)
 					ParentPerWin.FreqToTest(ip) = 1 / a1(0)
-					ahkc(NbrFrequencies, p, amp2)
+					CalcThetaDCDFT(NbrFrequencies, p, amp2)
 					If p > j Then
 						j = p
 						a1(ip) = a1(0)
@@ -99,7 +99,7 @@ Public Class Period_CLEANest
 						lp = lp + 1
 						a1(0) = a1(ip) - u(ip)
 						ParentPerWin.FreqToTest(ip) = 1 / a1(0)
-						ahkc(NbrFrequencies, p, amp2)
+						CalcThetaDCDFT(NbrFrequencies, p, amp2)
 						If p > j Then
 							j = p
 							a1(ip) = a1(0)
@@ -179,13 +179,13 @@ Public Class Period_CLEANest
 		Dim dummy2 As Double
 
 		Try
-			ahkc(NbrFrequencies, dummy, dummy2)
+			CalcThetaDCDFT(NbrFrequencies, dummy, dummy2)
 
 			ReDim X(BigN + 1)
 			ReDim Y(BigN + 1)
 
 			For k As Long = 0 To BigN
-				f = ahke(ParentPerWin.a(k).jd)
+				f = CalcDTTau(ParentPerWin.a(k).jd)
 				EvaluateFit(f, fitval)
 				X(k) = ParentPerWin.a(k).jd
 				Y(k) = fitval
@@ -206,13 +206,13 @@ Public Class Period_CLEANest
 		Dim dummy2 As Double
 
 		Try
-			ahkc(NbrFrequencies, dummy, dummy2)
+			CalcThetaDCDFT(NbrFrequencies, dummy, dummy2)
 
 			ReDim X(BigN + 1)
 			ReDim Y(BigN + 1)
 
 			For k As Long = 0 To BigN
-				f = ahke(ParentPerWin.a(k).jd)
+				f = CalcDTTau(ParentPerWin.a(k).jd)
 				EvaluateFit(f, fitval)
 				X(k) = ParentPerWin.a(k).jd
 				Y(k) = (ParentPerWin.a(k).mag - fitval) + mean_mag
@@ -249,14 +249,14 @@ Public Class Period_CLEANest
 			t2 = Belreno.PM.MainLevel.BrightnessSignificantDigits
 
 			'set separator
-			sep = zky(Belreno.PM.ExportForm.ExportSeparator)
+			sep = PerWinExportForm.Separator_Selector(Belreno.PM.ExportForm.ExportSeparator)
 
 			' DCDFT( Amax,A1,Ncof,Np,imax )
-			ahkc(NbrFrequencies, i, j)
+			CalcThetaDCDFT(NbrFrequencies, i, j)
 
 			For k As Long = 0 To BigN
 
-				f = ahke(ParentPerWin.a(k).jd)
+				f = CalcDTTau(ParentPerWin.a(k).jd)
 				EvaluateFit(f, fitval)
 
 				' Show Obs: JD, mag (shifted) , Orig Mag
@@ -363,7 +363,7 @@ Public Class Period_CLEANest
 		Dim perj As Double
 
 		Try
-			ahkc(NbrFrequencies, Power, amp2)
+			CalcThetaDCDFT(NbrFrequencies, Power, amp2)
 
 			isin = Poly
 			For i = 1 To NbrFrequencies
@@ -427,5 +427,20 @@ Public Class Period_CLEANest
 			LogException(ex, False)
 		End Try
 	End Sub
+
+	''' <summary>
+	''' Standard deviation of n values with the population variance v, with the n - 1 divisor.
+	''' </summary>
+	Private Function zlx(ByVal v As Double, ByVal n As Long) As Double
+		If n < 2 Then Return SquareRoot(v)
+		Return SquareRoot(v * n / (n - 1))
+	End Function
+
+	''' <summary>
+	''' Principal arc tangent of y / x, in (-pi/2, pi/2); the caller folds the quadrant.
+	''' </summary>
+	Private Function zlv(ByVal y As Double, ByVal x As Double) As Double
+		Return Math.Atan(y / x)
+	End Function
 
 End Class

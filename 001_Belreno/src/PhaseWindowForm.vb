@@ -2147,7 +2147,7 @@ Public Class PhaseWindowForm
                 Exit Sub
             End If
             PhaseWinInfoForm = New PerWinInfoForm()
-            PhaseWinInfoForm.InitAfterLoading(Me, ParentPerWin.Is3DWWZPerWin)
+            PhaseWinInfoForm.InitPhaseInfo(Me, ParentPerWin.Is3DWWZPerWin)
             PhaseWinInfoForm.Show()
             Base.SetWindowPlacement(Me, PhaseWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 

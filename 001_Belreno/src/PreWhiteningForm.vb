@@ -48,7 +48,7 @@ Public Class PreWhiteningForm
 
     End Sub
 
-    Public Sub aeun(cParentWin As PerWindowForm)
+    Public Sub LinkPreWhiteningForm(cParentWin As PerWindowForm)
 
         Try
 

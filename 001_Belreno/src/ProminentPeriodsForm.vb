@@ -80,7 +80,7 @@ Public Class ProminentPeriodsForm
                 .EditMode = DataGridViewEditMode.EditOnEnter
                 .RowHeadersVisible = False
                 .RowsDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .RowTemplate.Height = Y(18)
+                .RowTemplate.Height = ScaleY(18)
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -106,7 +106,7 @@ Public Class ProminentPeriodsForm
             FreqDayColumn.CellTemplate = FreqDayCell
             FreqDayColumn.HeaderText = FreqHeader
             FreqDayColumn.ReadOnly = True
-            FreqDayColumn.MinimumWidth = X(90)
+            FreqDayColumn.MinimumWidth = ScaleX(90)
             FreqDayColumn.SortMode = DataGridViewColumnSortMode.Automatic
             Me.DGV.Columns.Add(FreqDayColumn)
 
@@ -114,7 +114,7 @@ Public Class ProminentPeriodsForm
             DayPeriodColumn.CellTemplate = DayPeriodCell
             DayPeriodColumn.HeaderText = PeriodHeader
             DayPeriodColumn.ReadOnly = True
-            DayPeriodColumn.MinimumWidth = X(90)
+            DayPeriodColumn.MinimumWidth = ScaleX(90)
             DayPeriodColumn.SortMode = DataGridViewColumnSortMode.Automatic
             Me.DGV.Columns.Add(DayPeriodColumn)
 
@@ -122,7 +122,7 @@ Public Class ProminentPeriodsForm
             PowerColumn.CellTemplate = PowerCell
             PowerColumn.HeaderText = cDataGridView_Power_Col2_Header
             PowerColumn.ReadOnly = True
-            PowerColumn.MinimumWidth = X(70)
+            PowerColumn.MinimumWidth = ScaleX(70)
             PowerColumn.SortMode = DataGridViewColumnSortMode.Automatic
             Me.DGV.Columns.Add(PowerColumn)
 
@@ -137,7 +137,7 @@ Public Class ProminentPeriodsForm
             ' Sized after Show so that Me.Height is the final form height.
             Me.DGV.Height = Me.Height - SystemInformation.BorderSize.Height -
                 SystemInformation.FrameBorderSize.Height -
-                SystemInformation.CaptionHeight + Y(6)
+                SystemInformation.CaptionHeight + ScaleY(6)
             SetWindowPlacement(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)  'locate pk form to top right of perwin form
             ' Lets the form paint before the rows are filled.
             Application.DoEvents()

@@ -335,7 +335,7 @@ Public Class TransitEphemerisCalculator
             End If
 
             ExportForm = New PerWinExportForm
-            ExportForm.DoInit(Me)
+            ExportForm.LoadData(Me)
             ExportForm.Show()
             Base.SetWindowPlacement(Me, ExportForm, Base.eWindowPlacementMethod.cBottomLeftPlacement)
 
