@@ -50,7 +50,7 @@ Partial Public Class Belreno
                     ObsWinForm.RippleMonoChromeChartAxes()
                 Case My.Resources.Constants.PerWinFormName.ToUpper
                     Dim PerWinForm As PerWindowForm = CType(ContMenuStrip.SourceControl, PerWindowForm)
-                    PerWinForm.RippleMonoChromeChartAxes()
+                    PerWinForm.FullRefresh()
                 Case My.Resources.Constants.PhaseWinFormName.ToUpper
                     Dim PhaseWinForm As PhaseWindowForm = CType(ContMenuStrip.SourceControl, PhaseWindowForm)
                     PhaseWinForm.RippleMonoChromeChartAxes()

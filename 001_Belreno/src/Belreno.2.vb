@@ -431,7 +431,7 @@ Partial Public Class Belreno
             For Each obsWin As ObsWindow In ObsWins
                 For Each perWin As PerWindow In obsWin.PerWins
                     If perWin.Is2DWWZPerWin Then
-                        perWin.PerWinForm.DisplayCurves()
+                        perWin.PerWinForm.RefreshFormForParameters()
                         perWin.PerWinForm.ReDrawRightGraph(True)
 
                     ElseIf perWin.Is3DWWZPerWin Then
@@ -446,7 +446,7 @@ Partial Public Class Belreno
                             perWin.PerWinForm.PhaseWinForm.ResizeWindow()
                             perWin.PerWinForm.PhaseWinForm.DisplayPhaseCurves(True)
                         End If
-                        perWin.PerWinForm.DisplayCurves()
+                        perWin.PerWinForm.RefreshFormForParameters()
                         perWin.PerWinForm.ReDrawRightGraph(True)
 
 

@@ -1529,7 +1529,7 @@ Module File_Belreno2
 
         mPerWinForm.IsPreWhitened = myPerWinFormS.PreWhitened
 
-        mPerWinForm.Text = mPerWinForm.GetTitleBarCaption(Base.GetPeriodMethodName(mPerWin.PeriodAnalysisMethod))
+        mPerWinForm.Text = mPerWinForm.ProposePerWinCloneName(Base.GetPeriodMethodName(mPerWin.PeriodAnalysisMethod))
 
 
         mPerWinForm.MouseLabel.Visible = myPerWinFormS.MouseLabelVisible

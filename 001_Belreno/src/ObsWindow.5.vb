@@ -263,7 +263,7 @@ Partial Public Class ObsWindow
             set_wait_cursor(True)
             ' The title is built after Show, from the analysis method that LoadLayoutPerWin
             ' restored.
-            PerWin.PerWinForm.Text = PerWin.PerWinForm.BuildFormTitle(GetPeriodAnalysisMethodName(PerWin.PeriodAnalysisMethod))
+            PerWin.PerWinForm.Text = PerWin.PerWinForm.ProposePerWinCloneName(GetPeriodAnalysisMethodName(PerWin.PeriodAnalysisMethod))
             ' The sticky note is created only after its owner form is shown, so it attaches to a
             ' visible window.
             If NewPerWinForm.StickyNoteFormVisible Then

@@ -489,7 +489,7 @@ Public Class PerWindowForm
         SetPerWinSizeAndPosition()
     End Sub
 
-    Private Sub RefreshFormForParameters(Optional SkipSetFormDimensions As Boolean = False)
+    Public Sub RefreshFormForParameters(Optional SkipSetFormDimensions As Boolean = False)
         Try
 
             ' Base.zqx(True) and Base.zqx(False) bracket the redraw, and the Catch calls
@@ -1070,7 +1070,7 @@ Public Class PerWindowForm
             End If
 
             If PhaseWinFormVisible Then
-                PhaseWinForm.aekl()
+                PhaseWinForm.SetNewTitle()
             End If
 
         Catch ex As Exception
@@ -2289,10 +2289,10 @@ Public Class PerWindowForm
             Base.set_wait_cursor(True)
 
             Dim NewPhaseWin As PhaseWindow
-            NewPhaseWin = ParentObsWin.afws(True)
+            NewPhaseWin = ParentObsWin.PhaseWinCreateNew(True)
             NewPhaseWin.CreationDateJD = Base.GetJulianDateNow()
-            PhaseWinForm = ParentObsWin.CreateNewPhaseFunctionWinForm(NewPhaseWin, True)
-            PhaseWinForm.LinkPhaseWinToRelatedObjects(Me, NewPhaseWin)
+            PhaseWinForm = ParentObsWin.PhaseWindowFormCreateNew(NewPhaseWin, True)
+            PhaseWinForm.InitAfterLoading(Me, NewPhaseWin)
             Base.set_wait_cursor(True)
             PhaseWinForm.Show()
             RefreshFormsData()
@@ -3809,6 +3809,93 @@ Public Class PerWindowForm
             Catch ex As Exception
             End Try
 
+        Catch ex As Exception
+            Base.LogException(ex, True)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Images and redraw requests"
+
+    ''' <summary>The plot area alone (Chart1 with its curve and cursors), e.g. for printing.</summary>
+    Public Function GetDataBitmap() As Bitmap
+        Try
+            Dim Bmp As New Bitmap(Chart1.Width, Chart1.Height)
+            Chart1.DrawToBitmap(Bmp, New Rectangle(0, 0, Chart1.Width, Chart1.Height))
+            ' Chart1_Paint took the bitmap's Graphics, so the screen is painted again.
+            RefreshChart()
+            Return Bmp
+        Catch ex As Exception
+            Base.LogException(ex, True)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The window's client area without the tool strip and mouse label, framed by a black line.
+    ''' It is composed from the child controls, since Form.DrawToBitmap draws none under Mono.
+    ''' </summary>
+    Public ReadOnly Property CopyPerWindowImagetoBMP As Bitmap
+        Get
+            Try
+                Dim MLVisibility As Boolean = MouseLabel.Visible
+                MouseLabel.Visible = False
+                Dim Top As Integer = If(ToolStrip1.Visible, ToolStrip1.Height, 0)
+                Dim Bmp As New Bitmap(ClientSize.Width, ClientSize.Height - Top)
+                Using G As Graphics = System.Drawing.Graphics.FromImage(Bmp)
+                    G.Clear(BackColor)
+                End Using
+                For i As Integer = Controls.Count - 1 To 0 Step -1
+                    Dim Ctl As Control = Controls(i)
+                    If Ctl.Visible AndAlso Ctl IsNot ToolStrip1 Then
+                        Ctl.DrawToBitmap(Bmp, New Rectangle(Ctl.Left, Ctl.Top - Top, Ctl.Width, Ctl.Height))
+                    End If
+                Next
+                MouseLabel.Visible = MLVisibility
+                RefreshChart()
+                Using G As Graphics = System.Drawing.Graphics.FromImage(Bmp)
+                    G.DrawRectangle(Pens.Black, 0, 0, Bmp.Width - 1, Bmp.Height - 1)
+                End Using
+                Return Bmp
+            Catch ex As Exception
+                Base.LogException(ex, True)
+                Return Nothing
+            End Try
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Called after the open tool windows changed what the periodogram shows (e.g. the peaks
+    ''' ticked in the table). With RepaintNow the chart is painted at once, so lines drawn
+    ''' straight afterwards land on the new picture.
+    ''' </summary>
+    Public Sub FindAndDisplayErrorBar(ByVal RepaintNow As Boolean)
+        RefreshChart()
+        If RepaintNow AndAlso Not PreventRedraw Then Chart1.Update()
+    End Sub
+
+    ''' <summary>
+    ''' The frequency cursor was moved from outside (cursor value window); the chart, and through
+    ''' its paint the table, value and phase windows, follow when Redraw is set.
+    ''' </summary>
+    Public Sub XLRange_Changed(ByVal Redraw As Boolean)
+        If FrequencyIndicatorVisible AndAlso Redraw Then RefreshChart()
+    End Sub
+
+    ''' <summary>
+    ''' After a program-wide display change: the open info window and prominent periods table are
+    ''' filled again when UpdateTools is set.
+    ''' </summary>
+    Public Sub ReDrawRightGraph(ByVal UpdateTools As Boolean)
+        Try
+            RefreshChart()
+            If Not UpdateTools Then Exit Sub
+            If PerWinInfoFormVisible Then PerWinInfoForm.UpdateWindow()
+            If ProminentPeriodsFormVisible Then
+                ProminentPeriodsForm.Prominent_Periods_AddRow()
+                ProminentPeriodsForm.ProminentPeriods_FillTable(True)
+            End If
         Catch ex As Exception
             Base.LogException(ex, True)
         End Try

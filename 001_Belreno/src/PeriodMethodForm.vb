@@ -1909,4 +1909,45 @@ Public Class PeriodMethodForm
     Private Sub GroupBox7_Click(sender As Object, e As EventArgs) Handles GroupBox7.Click
         BringToFront()
     End Sub
+    ''' <summary>
+    ''' The stored method selector holds Base.GetMethodStr of the method, its PMethod name.
+    ''' </summary>
+    Private Const LombScargleStr As String = NameOf(PMethod.cLombAnalysis)
+    Private Const LombScargleGLSStr As String = NameOf(PMethod.CLombGLSAnalysis)
+    Private Const BGLSStr As String = NameOf(PMethod.cBGLSAnalysis)
+    Private Const EASolverStr As String = NameOf(PMethod.cEASolverAnalysis)
+    Private Const BloomfiedStr As String = NameOf(PMethod.cBloomfieldAnalysis)
+    Private Const FourierDeemingStr As String = NameOf(PMethod.cFourierDeemingAnalysis)
+    Private Const DCDFTStr As String = NameOf(PMethod.cDCDFTAnalysis)
+    Private Const CleanestStr As String = NameOf(PMethod.cCleanestAnalysis)
+    Private Const FalseAlarmStr As String = NameOf(PMethod.cFALCAnalysis)
+    Private Const ANOVAstr As String = NameOf(PMethod.cANOVAAnalysis)
+    Private Const JurkewichStr As String = NameOf(PMethod.cJurkewichAnalysis)
+    Private Const DworetskyStr As String = NameOf(PMethod.cDworetskyAnalysis)
+    Private Const RensonStr As String = NameOf(PMethod.cRensonAnalysis)
+    Private Const PDMStr As String = NameOf(PMethod.cPDMAnalysis)
+    Private Const CEStr As String = NameOf(PMethod.cCEAnalysis)
+    Private Const ModifiedRayleighStr As String = NameOf(PMethod.cModifiedRayleighAnalysis)
+    Private Const WWZAnalysisStr As String = NameOf(PMethod.cWWZAnalysis)
+    Private Const LaflerKinmanStr As String = NameOf(PMethod.cLaflerKinmanAnalysis)
+    Private Const AVoMethodStr As String = NameOf(PMethod.cAoVAnalysis)
+    Private Const EEBLSStr As String = NameOf(PMethod.cEEBLSAnalysis)
+    Private Const AoVTrStr As String = NameOf(PMethod.cAoVTrAnalysis)
+    Private Const SpectralWindowStr As String = NameOf(PMethod.cSpectralWindowAnalysis)
+    ''' <summary>Title prefix while the dialog shows an analysis already applied.</summary>
+    Private Const PerPMethodStr As String = "Period analysis of "
+    ''' <summary>Range and step count put in place of an invalid entry.</summary>
+    Private Const Pmin As String = "0.1"
+    Private Const Pmax As String = "100"
+    Private Const Resmin As String = "1000"
+
+    ''' <summary>
+    ''' The dialog is already open and is asked for again from the light curve window: the method
+    ''' selector comes back and the stored settings for a new analysis are shown.
+    ''' </summary>
+    Public Sub RefreshForm()
+        ShowMethodSelector()
+        ActualizePeriodMethods_(LObsWinForm)
+    End Sub
+
 End Class

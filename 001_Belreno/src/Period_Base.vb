@@ -145,7 +145,7 @@ Public Class Period_Base
             Conditional(1.0 / EndVal, 1.0 / StartVal, mResolution)
             ParentPerWin.PerWinForm.FrequencyIndicatorFreq = ParentPerWin.GetActiveFreq()
             ParentPerWin.PerWinForm.FrequencyIndicatorVisible = True
-            ParentPerWin.PerWinForm.UpdateFrequencyIndicator()
+            ParentPerWin.PerWinForm.DrawFrequencyIndicator()
             Overriden()
             Global.Belreno.Base.set_wait_cursor(False)
         Catch ex As Exception
@@ -328,7 +328,7 @@ Public Class Period_Base
     Public Sub CreateNewPerWindow(BaseIsDays As Boolean, UnitIsTime As Boolean, AnalysisMethod As Base.PMethod)
         Try
             If SignificanceCalcOngoing Then Exit Sub
-            ParentPerWin = ParentObsWinForm.ParentObsWin.CreateNewPerWindow(False)
+            ParentPerWin = ParentObsWinForm.ParentObsWin.PerWinCreateNew(False)
             ParentPerWin.CreationDateJD = Base.GetJulianDateNow()
             ParentPerWin.SetPeriodParameters(StartVal, EndVal, BaseIsDays, UnitIsTime, AnalysisMethod)
         Catch ex As Exception
@@ -337,9 +337,9 @@ Public Class Period_Base
     Public Sub CreateNewPerwinForm(PeriodMethod As String)
         Try
             If SignificanceCalcOngoing Then Exit Sub
-            ParentPerWinForm = ParentObsWinForm.ParentObsWin.CreateNewPerWinForm(ParentPerWin, False)
+            ParentPerWinForm = ParentObsWinForm.ParentObsWin.PerWindowFormCreateNew(ParentPerWin, False)
             ParentPerWinForm.ParentObsWin = ParentObsWinForm.ParentObsWin
-            ParentPerWinForm.Text = ParentPerWinForm.GetTitle(PeriodMethod)
+            ParentPerWinForm.Text = ParentPerWinForm.ProposePerWinCloneName(PeriodMethod)
             If SourceIsPerWin Then
                 ParentPerWinForm.Text &= StringTable.PreWhitenedSuffix
                 ParentPerWinForm.IsPreWhitened = True
@@ -418,7 +418,7 @@ Public Class Period_Base
     Private Function GetObsColor(a As Double, b As Double) As Color
         Dim ret As Color
         Try
-            ret = ParentObsWinForm.ParentObsWin.GetPointColor(a, b)
+            ret = ParentObsWinForm.ParentObsWin.GetVisiblePointsColor(a, b)
         Catch ex As Exception
             ret = Color.Black
         End Try

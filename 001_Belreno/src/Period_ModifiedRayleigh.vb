@@ -117,7 +117,7 @@ Public Class Period_ModifiedRayleigh
                     Found = True
                 End If
             Next
-            If Found And Not BatchMode Then ParentPerWin.PerWinForm.DisplayCurves()
+            If Found And Not BatchMode Then ParentPerWin.PerWinForm.RefreshFormForParameters()
         Catch ex As Exception
             LogException(ex, False)
         End Try
