@@ -119,7 +119,7 @@ Partial Public Class Belreno
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
                 ImageToPrint = CType(ActiveMDIChild, WWZPerWindowForm).GetDataBitmap()
             ElseIf PhaseWindowIsCurrentlyActive() Then
-                ImageToPrint = CType(ActiveMDIChild, PhaseWindowForm).GetDataBitmap()
+                ImageToPrint = CType(ActiveMDIChild, PhaseWindowForm).CopyChartAndLabelsToBmp()
             End If
 
             pE.Graphics.SmoothingMode = SmoothingMode.AntiAlias

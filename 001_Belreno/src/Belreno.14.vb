@@ -53,7 +53,7 @@ Partial Public Class Belreno
                     PerWinForm.FullRefresh()
                 Case My.Resources.Constants.PhaseWinFormName.ToUpper
                     Dim PhaseWinForm As PhaseWindowForm = CType(ContMenuStrip.SourceControl, PhaseWindowForm)
-                    PhaseWinForm.RippleMonoChromeChartAxes()
+                    PhaseWinForm.SetFullView()
                 ' Any other source form leaves the view unchanged.
                 Case Else
                     Exit Sub

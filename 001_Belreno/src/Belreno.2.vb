@@ -437,13 +437,13 @@ Partial Public Class Belreno
                     ElseIf perWin.Is3DWWZPerWin Then
                         perWin.WWZPerWinForm.Refresh()
                         If perWin.WWZPerWinForm.PhaseWinFormVisible Then
-                            perWin.WWZPerWinForm.PhaseWinForm.ResizeWindow()
+                            perWin.WWZPerWinForm.PhaseWinForm.ResizeAndRecreateEverything()
                             perWin.WWZPerWinForm.PhaseWinForm.DisplayPhaseCurves(True)
                         End If
 
                     Else
                         If perWin.PerWinForm.PhaseWinFormVisible Then
-                            perWin.PerWinForm.PhaseWinForm.ResizeWindow()
+                            perWin.PerWinForm.PhaseWinForm.ResizeAndRecreateEverything()
                             perWin.PerWinForm.PhaseWinForm.DisplayPhaseCurves(True)
                         End If
                         perWin.PerWinForm.RefreshFormForParameters()

@@ -90,7 +90,7 @@ Partial Public Class Belreno
                     Exit Sub
                 End If
                 TargetForm.PhaseWinPropertiesForm = New PhaseWinPropertiesForm()
-                TargetForm.PhaseWinPropertiesForm.Initialize_Form(TargetForm)
+                TargetForm.PhaseWinPropertiesForm.InitAfterLoading(TargetForm)
                 TargetForm.PhaseWinPropertiesForm.Show()
                 SetWindowPlacement(TargetForm, TargetForm.PhaseWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             Else
@@ -203,7 +203,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Show_Hide_EEBLS_Fit()
+            TargetForm.ShowHideEEBLSfit()
 
         Catch ex As Exception
         End Try
@@ -217,7 +217,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Set_Epoch()
+            TargetForm.CopyEpochToClipboard()
 
         Catch ex As Exception
         End Try
@@ -231,7 +231,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Export_Mean_Curve_To_File()
+            TargetForm.ExportMeanCurvePoints()
 
         Catch ex As Exception
         End Try
@@ -289,7 +289,7 @@ Partial Public Class Belreno
 
         Try
             Dim BMP As Bitmap
-            BMP = phaseWinForm.CopyPhaseWindowImagetoBMP
+            BMP = phaseWinForm.CopyChartAndLabelsToBmp
             System.Windows.Forms.Clipboard.SetDataObject(BMP, True)
             BMP.Dispose()
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageCopiedToClipboard))
@@ -675,7 +675,7 @@ Partial Public Class Belreno
                 'Retrieve and save the user file selection for future runs
                 PM.ExportForm.ExportObsFilePath = dialog.FileName
 
-                BMP = phaseWinForm.CopyPhaseWindowImagetoBMP
+                BMP = phaseWinForm.CopyChartAndLabelsToBmp
 
                 BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
                 BMP.Dispose()

@@ -1699,7 +1699,7 @@ Module File_Belreno2
 
             mPhaseWinForm = ParentObsWindow.CreateBelrenoPhaseWindow(mPhaseWin, False)
 
-            mPhaseWinForm.InitFromPerWin(mPerWinForm, mPhaseWin)
+            mPhaseWinForm.InitAfterLoading(mPerWinForm, mPhaseWin)
 
             mPerWinForm.PhaseWinForm = mPhaseWinForm
 
@@ -1722,10 +1722,10 @@ Module File_Belreno2
             mPhaseWinForm.DoublePhaseView = myPhaseWinFormS.DoubleSidedView
             mPhaseWinForm.ToolStrip1.Visible = myPhaseWinFormS.ToolbarVisible
 
-            mPhaseWinForm.RefreshPhasePlot()
+            mPhaseWinForm.RefreshPhaseWindowForm()
 
 
-            mPhaseWinForm.PlotPhaseDiagram(False)
+            mPhaseWinForm.ResizeAndRecreateEverything(False)
             mPerWin.LoadLayoutOngoing = True
 
             If mPhaseWinForm.StickyNoteFormVisible Then

@@ -261,7 +261,7 @@ Public Class PerWinInfoForm
                 ' In phase mode the mean-amplitude row sits 27 scaled pixels above the Close
                 ' button. For Renson in phase mode Close goes to 335 + 25 + 12 = 372, and this
                 ' text box goes to 345 (unscaled).
-                Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetTotalAmplitude()
+                Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetMeanAmplitudeText()
                 Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - ScaleY(25) - ScaleY(2)
                 Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + ScaleY(2)
             Else
@@ -321,7 +321,7 @@ Public Class PerWinInfoForm
             Me.ShowExtraANOVAdata()
 
             If Me.InPhaseWinMode Then
-                Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetTotalAmplitude()
+                Me.MeanAmpl_TB.Text = ParentPhaseWinForm.GetMeanAmplitudeText()
                 Me.MeanAmpl_TB.Top = Me.Close_Btn.Top - ScaleY(25) - ScaleY(2)
                 Me.MeanAmpl_Lbl.Top = Me.MeanAmpl_TB.Top + ScaleY(2)
             Else

@@ -572,17 +572,23 @@ Public Class PhaseWindowForm
 
             Dim MouseLabelWasVisible As Boolean = MouseLabel.Visible
             MouseLabel.Visible = False
-            Dim FullBmp As New Bitmap(Me.Width, Me.Height)
-            Me.DrawToBitmap(FullBmp, New Rectangle(0, 0, Me.Width, Me.Height))
+            ' The client area is composed from the visible child controls, lowest in the z-order
+            ' first, since Form.DrawToBitmap draws no child controls under Mono.
+            Dim FullBmp As New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
+            Using g As Graphics = Graphics.FromImage(FullBmp)
+                g.Clear(Me.BackColor)
+            End Using
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Dim Ctl As Control = Me.Controls(i)
+                If Ctl.Visible AndAlso Ctl IsNot ToolStrip1 Then Ctl.DrawToBitmap(FullBmp, Ctl.Bounds)
+            Next
             MouseLabel.Visible = MouseLabelWasVisible
 
-            ' The window frame, caption and tool strip are cropped away. With a frame border of 4,
-            ' a border of 1, a caption of 23 and a strip of 30, X is cut by 5 on each side, and Y
-            ' by 58 at the top and 5 at the bottom.
-            Dim OffsetX As Integer = SystemInformation.FrameBorderSize.Width + SystemInformation.BorderSize.Width
-            Dim OffsetY As Integer = SystemInformation.BorderSize.Height + SystemInformation.FrameBorderSize.Height + SystemInformation.CaptionHeight + ToolStrip1.Height
-            Dim BmpWidth As Integer = Me.Width - 2 * OffsetX
-            Dim BmpHeight As Integer = Me.Height - OffsetY - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height
+            ' A visible tool strip is cropped away.
+            Dim OffsetX As Integer = 0
+            Dim OffsetY As Integer = If(ToolStrip1.Visible, ToolStrip1.Height, 0)
+            Dim BmpWidth As Integer = Me.ClientSize.Width
+            Dim BmpHeight As Integer = Me.ClientSize.Height - OffsetY
             Dim CropRect As New Rectangle(OffsetX, OffsetY, BmpWidth, BmpHeight)
             Dim ChartBmp As New Bitmap(BmpWidth, BmpHeight)
             ChartBmp = FullBmp.Clone(CropRect, FullBmp.PixelFormat)
@@ -1896,6 +1902,22 @@ Public Class PhaseWindowForm
         ResizeAndRecreateEverything(True)
     End Sub
 
+    ''' <summary>
+    ''' Redraws the phase points with the current settings (marker size, border colour). With
+    ''' RefitMeanCurve a shown mean curve is fitted again, e.g. after the bin settings changed.
+    ''' </summary>
+    Public Sub DisplayPhaseCurves(ByVal RefitMeanCurve As Boolean)
+        Try
+            SetPhasePoints()
+            If RefitMeanCurve AndAlso MeanCurveVisible Then
+                FitMeanCurveToPoints()
+            End If
+            RefreshPhaseWindowForm()
+        Catch ex As Exception
+            Base.LogException(ex, False)
+        End Try
+    End Sub
+
     Private Sub FitCurveToolStripButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FitCurveToolStripButton.Click
         Try
             If MeanCurveVisible = True Then
@@ -2566,6 +2588,22 @@ Public Class PhaseWindowForm
         result &= d.xpf
         result &= Base.FormatDecimals(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
         System.Windows.Forms.Clipboard.SetText(result)
+    End Sub
+
+    Private Sub CopyToPngFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyToPngFileToolStripMenuItem.Click
+        Try
+            Dim SaveFileDlg As New SaveFileDialog
+            SaveFileDlg.Filter = "PNG image (*.png)|*.png"
+            SaveFileDlg.RestoreDirectory = True
+            SaveFileDlg.InitialDirectory = Belreno.DocumentsFolder
+            If SaveFileDlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+            Dim BMP As Bitmap = CopyChartAndLabelsToBmp()
+            BMP.Save(SaveFileDlg.FileName, System.Drawing.Imaging.ImageFormat.Png)
+            BMP.Dispose()
+            MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageSavedToFile))
+        Catch ex As Exception
+            Base.LogException(ex, False)
+        End Try
     End Sub
 
     Private Sub DrawmouseDragRectangle(highX As Integer, highY As Integer)

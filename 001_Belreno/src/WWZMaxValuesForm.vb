@@ -498,7 +498,7 @@ Public Class WWZMaxValuesForm
             ' add Phase-Windows
             WWZPerWinForm.PhaseWinForm = WWZPerWinForm.ParentObsWin.PhaseWindowForm_Add(tmpPerWinWindow, True)
             ' The first variable is set from the WWZ window before the form is shown.
-            WWZPerWinForm.PhaseWinForm.WWZSetFirstVariableFromParent(WWZPerWinForm, tmpPerWinWindow)
+            WWZPerWinForm.PhaseWinForm.InitAfterLoadingForWWZCase(WWZPerWinForm, tmpPerWinWindow)
             WWZPerWinForm.PhaseWinForm.Show()
             Base.SetWindowPlacement(Me, WWZPerWinForm.PhaseWinForm, Base.eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
