@@ -220,10 +220,10 @@ Public Class AAVSOContributorsForm
             ' Lets the wait cursor appear before the counting loop.
             Application.DoEvents()
             Dim myParentObsWin As ObsWindow = Me.myParentObsWinForm.ParentObsWin
-            Dim LowLimitDate As Double = myParentObsWin.LowLimit
-            Dim HighLimitDate As Double = myParentObsWin.HighLimit
-            Dim LowPhase As Double = myParentObsWin.LowPhase
-            Dim HighPhase As Double = myParentObsWin.HighPhase
+            Dim LowLimitDate As Double = myParentObsWin.GetXAxisMinVisible
+            Dim HighLimitDate As Double = myParentObsWin.GetXAxisMaxVisible
+            Dim LowPhase As Double = myParentObsWin.GetYAxisMinVisible
+            Dim HighPhase As Double = myParentObsWin.GetYAxisMaxVisible
             Dim i As Long, NbrObs As Long
 
             'Get just the AAVSO Contributors
@@ -240,7 +240,7 @@ Public Class AAVSOContributorsForm
                     Dim CurrentObsCode As String = rw(cObsCodeH)
                     'Set the new Count column
                     If rw(cDisplayCol) Then
-                        NbrObs = myParentObsWin.CountObsWithinLimits(LowLimitDate, HighLimitDate, 
+                        NbrObs = myParentObsWin.GetNotHiddenVisiblePointsCount(LowLimitDate, HighLimitDate, 
                                     LowPhase, HighPhase, CurrentObsCode)
                     Else
                         NbrObs = 0
@@ -451,14 +451,14 @@ Public Class AAVSOContributorsForm
             TotalNbrVisibleObs = 0
             Dim myNbr As Long
             Dim myParentObsWin As ObsWindow = Me.myParentObsWinForm.ParentObsWin
-            Dim LowLimitDate As Double = myParentObsWin.LowLimit
-            Dim HighLimitDate As Double = myParentObsWin.HighLimit
-            Dim LowPhase As Double = myParentObsWin.LowPhase
-            Dim HighPhase As Double = myParentObsWin.HighPhase
+            Dim LowLimitDate As Double = myParentObsWin.GetXAxisMinVisible
+            Dim HighLimitDate As Double = myParentObsWin.GetXAxisMaxVisible
+            Dim LowPhase As Double = myParentObsWin.GetYAxisMinVisible
+            Dim HighPhase As Double = myParentObsWin.GetYAxisMaxVisible
 
             For i As Short = 0 To DGV.Rows.Count - 1
                 If CBValIsTrue(GetCurrentDGVCell(DGV, i, ColP)) Then
-                    myNbr = myParentObsWin.CountObsWithinLimits(LowLimitDate, HighLimitDate, 
+                    myNbr = myParentObsWin.GetNotHiddenVisiblePointsCount(LowLimitDate, HighLimitDate, 
                                 LowPhase, HighPhase, GetCurrentDGVCell(DGV, i, 0))
                 Else
                     myNbr = 0
@@ -532,12 +532,12 @@ Public Class AAVSOContributorsForm
                         ' from them does not rebuild the counts mid-edit. It is reset only after
                         ' both redraws.
                         Me.AvoidFormUpdate = True
-                        Dim LLD As Double = myParentObsWin.LowLimit
-                        Dim HLD As Double = myParentObsWin.HighLimit
-                        Dim LPH As Double = myParentObsWin.LowPhase
-                        Dim HPH As Double = myParentObsWin.HighPhase
+                        Dim LLD As Double = myParentObsWin.GetXAxisMinVisible
+                        Dim HLD As Double = myParentObsWin.GetXAxisMaxVisible
+                        Dim LPH As Double = myParentObsWin.GetYAxisMinVisible
+                        Dim HPH As Double = myParentObsWin.GetYAxisMaxVisible
                         Dim ObsCountI As Long =
-                            myParentObsWin.CountObsWithinLimits(LLD, HLD, LPH, HPH,
+                            myParentObsWin.GetNotHiddenVisiblePointsCount(LLD, HLD, LPH, HPH,
                                                           Me.DGV.Rows(e.RowIndex).Cells(0).Value)
                         DGV.Rows(e.RowIndex).Cells(2).Value = CStr(ObsCountI)
                         TotalNbrVisibleObs += ObsCountI

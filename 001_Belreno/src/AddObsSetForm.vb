@@ -413,7 +413,7 @@ Public Class AddObsSetForm
             End If
 
             'load multi observation to memory
-            ParentObsWin.ObservationMultiSet_SetManual(ListView1, StarName_TB.Text,
+            ParentObsWin.AddNewObsSetWithDescription(ListView1, StarName_TB.Text,
                                                                Description_TB.Text, Observer_TB.Text,
                                                                CType(MarkerColorCB.SelectedItem, Color), MagDotSize_UD.Value,
                                                                CType(MagErrorColorCB.SelectedItem, Color), MagErrorBars_Requested, HelioCorrected_CB.Checked, IADS_ASASSN_VorG)

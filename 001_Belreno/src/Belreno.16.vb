@@ -38,7 +38,7 @@ Partial Public Class Belreno
             ' This check also guarantees that ObsSets(0), used for the clone below, exists.
             If CurrObsWin.ObsSets.Count = 0 Then Exit Sub
 
-            Dim ObsSetObservationsToActivate As List(Of ObsSet.Observation) = CurrObsWin.GetCurrentObsSetActiveObservations
+            Dim ObsSetObservationsToActivate As List(Of ObsSet.Observation) = CurrObsWin.GetObservationList(True)
             'Take the data from this set and add it to the active ObsSet in the active Obswindow
             Dim CurrentObsSet As ObsSet
 
@@ -105,10 +105,10 @@ Partial Public Class Belreno
             ' The clone still points at the source window, so it is re-parented before being
             ' added.
             CurrentObsSet.ParentObsWin = ActiveObsWin
-            ActiveObsWin.AddObsSet(CurrentObsSet)
+            ActiveObsWin.ObsSetAdd(CurrentObsSet)
             ActiveObsWinForm.insertCurrentObsSet(CurrentObsSet)   'Insert the new observation set into the ObswindowForm
             ActiveObsWin.ZoomMode = False     'switches of ZoomMode
-            ActiveObsWin.ResetTimeBrightnessOffsetFixedFlag()
+            ActiveObsWin.SetMagnification()
             ActiveObsWin.RadjustLengthObsName()
             ActiveObsWinForm.SetObsSetHistoryAreaText()
             ActiveObsWinForm.SetObsWinTitle(True)
@@ -451,7 +451,7 @@ Partial Public Class Belreno
                 Dim NewObsWindow As ObsWindowForm = AddNewObsWindow(CurrentObsWinForm)
                 ' Inactive observations are removed from the copy before it is shown, so they are
                 ' never displayed in it.
-                NewObsWindow.ParentObsWin.DeleteAllInactiveObservations()
+                NewObsWindow.ParentObsWin.DeleteInactiveObservationsAllObsSets()
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
                 SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
@@ -478,7 +478,7 @@ Partial Public Class Belreno
                 Dim NewObsWindow As ObsWindowForm = AddNewObsWindow(CurrentObsWinForm)
                 ' The copy is limited to the source window's current zoom range before it is
                 ' shown.
-                NewObsWindow.ParentObsWin.CalculateAndSetCurrentlyVisibleAxisValues(CurrentObsWinForm.ParentObsWin.XAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.XAxisMaxZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMaxZoomValue)
+                NewObsWindow.ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentObsWinForm.ParentObsWin.XAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.XAxisMaxZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMaxZoomValue)
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
                 SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
@@ -503,10 +503,10 @@ Partial Public Class Belreno
             If ControlName = cmnuObsWin.ToUpper Then
                 CurrentObsWinForm = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
                 Dim NewObsWindow As ObsWindowForm = AddNewObsWindow(CurrentObsWinForm)
-                NewObsWindow.ParentObsWin.CalculateAndSetCurrentlyVisibleAxisValues(CurrentObsWinForm.ParentObsWin.XAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.XAxisMaxZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMaxZoomValue)
+                NewObsWindow.ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentObsWinForm.ParentObsWin.XAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.XAxisMaxZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMinZoomValue, CurrentObsWinForm.ParentObsWin.YAxisMaxZoomValue)
                 ' The zoom range is applied first, then inactive observations are removed, giving
                 ' only active points inside the visible range.
-                NewObsWindow.ParentObsWin.DeleteAllInactiveObservations()
+                NewObsWindow.ParentObsWin.DeleteInactiveObservationsAllObsSets()
                 NewObsWindow.Show()
                 NewObsWindow.InactivateSelectedObservations()
                 SetWindowPlacement(CurrentObsWinForm, NewObsWindow, eWindowPlacementMethod.cBottomLeftPlacement)
@@ -684,7 +684,7 @@ Partial Public Class Belreno
             Dim ObsWinNumber As Int16 = 1
             For Each CurrObsWin As ObsWindow In ObsWins
                 SetIsBusyFlag(True)
-                CurrObsWin.SaveObsWin(ObsWinNumber)
+                CurrObsWin.SaveState(ObsWinNumber)
                 ObsWinNumber += 1
             Next 'CurrObsWin
             LayoutFileWriter.WriteEndNode()

@@ -162,11 +162,11 @@ Partial Public Class Belreno
                 LayoutFileReader.MoveToSection(d.niu & CStr(ObsNbr))
                 ObsWin = zai(True, False)
                 set_wait_cursor(True)
-                ObsWin.agbq()
+                ObsWin.ReadAndSetWin_Layout()
                 set_wait_cursor(True)
                 Dim ObsForm As ObsWindowForm = ObsWin.ObsWinForm
-                If ObsWin.afxk() Then
-                    ObsForm.Text &= ObsWin.afxl()
+                If ObsWin.HasParentObsWin() Then
+                    ObsForm.Text &= ObsWin.GetParentProperties()
                 End If
                 ObsForm.acrr()
                 ObsForm.acru(False)

@@ -75,7 +75,7 @@ Partial Public Class Belreno
       Try
          ' AndAlso skips the ObsWindowForm cast unless the first test has passed. The catch still
          ' covers a failing cast or a ParentObsWin of Nothing.
-         If Me.TopLevelNotMinnedChildFormExists_ObsWinForm = True AndAlso CType(ActiveMdiChild, ObsWindowForm).ParentObsWin.TotalSeries() > 0 Then Return True
+         If Me.TopLevelNotMinnedChildFormExists_ObsWinForm = True AndAlso CType(ActiveMdiChild, ObsWindowForm).ParentObsWin.GetObsSetsCount() > 0 Then Return True
       Catch ex As Exception
          Return False
       End Try

@@ -156,7 +156,7 @@ Module File_AAVSOaid
             ''AID files will have infinite time span, so define the CreationDate explicitly here
             ObsWin.CreationDateJD = GetJulianDateNow()
 
-            ObsWin.afwp(obsset1)
+            ObsWin.ObsSetAdd(obsset1)
 
             If (ahed(DataFilePath, obsset1.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag)) Then
 
@@ -173,9 +173,9 @@ Module File_AAVSOaid
                 ObsWin.ObsWinForm.acqk()
             Else
                 set_wait_cursor(False)
-                ObsWin.afwq(obsset1.Key)
+                ObsWin.ObsSetDelete(obsset1.Key)
                 MsgBox(d.iqs, vbCritical, "File type error")
-                ObsWin.afwk()
+                ObsWin.StartWithDotsAndCrosses()
                 ObsWin.ObsWinForm.Close()
             End If
             set_wait_cursor(False)

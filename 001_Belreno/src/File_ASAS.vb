@@ -245,7 +245,7 @@ Module File_ASAS
             aParentObsWin.ASASFilterNames = FilterNamesFromAsasFile(DataFilePath)
             ' AddJDdata reads this module field, so it must be set before the read loop.
             asasFilternames = aParentObsWin.ASASFilterNames
-            aParentObsWin.RemoveObsSetsFromDisplayAndObsWinInARow()
+            aParentObsWin.DeleteAllObsSets()
             aParentObsWin.ASASGradesVisible(0) = True
             aParentObsWin.ASASGradesVisible(1) = True
             aParentObsWin.ASASGradesVisible(2) = False
@@ -272,7 +272,7 @@ Module File_ASAS
                     Dim ts As New ObsSet
                     ' The set joins the window before it is filled, so the failure branch must
                     ' remove it by key.
-                    aParentObsWin.AddObsSetToObsWin(ts)
+                    aParentObsWin.ObsSetAdd(ts)
                     If AddJDdata(objReader, ts.Key, tObs, tMixMin, tMinMin, tMixMax, tMinMax) Then
                         ' By argument order, tMixMin holds the minimum JD and tMinMin the maximum
                         ' JD.
@@ -284,7 +284,7 @@ Module File_ASAS
                         ts.obs = tObs
                         ts.HeliocentricCorrected = True
                     Else
-                        aParentObsWin.RemoveObsSetFromObsWin(ts.Key)
+                        aParentObsWin.ObsSetDelete(ts.Key)
                         MsgBox(constStringCaptured1005, MsgBoxStyle.Critical, ConstStringX4096)
                         aParentObsWin.StartWithDotsAndCrosses()
                         aParentObsWin.ObsWinForm.Close()

@@ -583,7 +583,7 @@ Module File_Belreno2
 
         Base.set_wait_cursor(True)
 
-        mObsWin.SetAxisLimits(myObsWinForm.XAxisMin, myObsWinForm.XAxisMax, myObsWinForm.YAxisMin, myObsWinForm.YAxisMax)
+        mObsWin.SetMinMaxJDBrightnessVisible(myObsWinForm.XAxisMin, myObsWinForm.XAxisMax, myObsWinForm.YAxisMin, myObsWinForm.YAxisMax)
 
         mObsWin.ZoomMode = True
         mObsWin.ObsWinForm.ResetCrossBarsAndSetVisibility(False)
@@ -607,7 +607,7 @@ Module File_Belreno2
 
         ' The data set is created through the window with its display settings. Its points are
         ' copied in afterwards.
-        mObsWin.ObsSet_New(ObsSet_Overlay, myObsSet.Description, myObsSet.Observer, myObsSet.LineColor, CShort(myObsSet.LineWidth), myObsSet.MagErrorColor, myObsSet.MagErrorVisible, myObsSet.Heliocentric)
+        mObsWin.ObsSetAdd(ObsSet_Overlay, myObsSet.Description, myObsSet.Observer, myObsSet.LineColor, CShort(myObsSet.LineWidth), myObsSet.MagErrorColor, myObsSet.MagErrorVisible, myObsSet.Heliocentric)
 
         ' Exactly NbrObs elements; an NbrObs of 0 gives an empty array.
         ReDim ObsSet_Overlay.obs(CInt(myObsSet.NbrObs - 1))
@@ -1429,12 +1429,12 @@ Module File_Belreno2
         Dim mPerWinForm As PerWindowForm
 
 
-        mPerWin = mObsWin.ObsWin_Period_New(False)
+        mPerWin = mObsWin.PerWinCreateNew(False)
         mPerWin.PeriodAnalysisMethod = GetMethodfromInteger(myPerWinFormS.AnalMethod)
         ' Set for the duration of the build and cleared at the end of this method.
         ' OpenPhaseWinLayout_OpenPhaseWin clears it again.
         mObsWin.LoadLayoutOngoing = True
-        mPerWinForm = mObsWin.CreateBelrenoPerWindow(mPerWin, False)
+        mPerWinForm = mObsWin.PerWindowFormCreateNew(mPerWin, False)
         mPerWinForm.ParentObsWin = mObsWin
         mPerWin.PerWinForm = mPerWinForm
         mPerWin.Is2DWWZPerWin = False
@@ -1694,10 +1694,10 @@ Module File_Belreno2
             ' created and initialized from that periodogram.
             mPerWinForm.FrequencyIndicatorFreq = myPhaseWinFormS.FreqVal
 
-            mPhaseWin = ParentObsWindow.ObsWin_Phase_New(False)
+            mPhaseWin = ParentObsWindow.PhaseWinCreateNew(False)
             mPhaseWin.CreationDateJD = Base.GetJulianDateNow
 
-            mPhaseWinForm = ParentObsWindow.CreateBelrenoPhaseWindow(mPhaseWin, False)
+            mPhaseWinForm = ParentObsWindow.PhaseWindowFormCreateNew(mPhaseWin, False)
 
             mPhaseWinForm.InitAfterLoading(mPerWinForm, mPhaseWin)
 

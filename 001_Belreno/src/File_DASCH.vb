@@ -212,9 +212,9 @@ Module File_DASCH
 
 
             ObsWin.IsDASCHLightCurve = True
-            ObsWin.afwp(BlackObset)
+            ObsWin.ObsSetAdd(BlackObset)
 
-            ObsWin.afwp(RedObsset)
+            ObsWin.ObsSetAdd(RedObsset)
 
 
             ''Fetch the red observations first
@@ -238,7 +238,7 @@ Module File_DASCH
             Else
                 weHaveRedData = False
                 set_wait_cursor(False)
-                ObsWin.afwq(RedObsset.Key)
+                ObsWin.ObsSetDelete(RedObsset.Key)
                 MsgBox(d.fst, vbCritical, d.fsv)
             End If
 
@@ -259,7 +259,7 @@ Module File_DASCH
                     BlackObset.StarName = ObservedStar
                 Else
                     set_wait_cursor(False)
-                    ObsWin.afwq(BlackObset.Key)
+                    ObsWin.ObsSetDelete(BlackObset.Key)
                     MsgBox(d.fsz, vbCritical, "File type error")
                 End If
 
@@ -274,7 +274,7 @@ Module File_DASCH
                 ObsWin.ObsWinForm.acru(False)
                 ObsWin.ObsWinForm.acqk()
             Else
-                ObsWin.afwk()
+                ObsWin.StartWithDotsAndCrosses()
                 ObsWin.ObsWinForm.Close()
             End If
             set_wait_cursor(False)

@@ -59,12 +59,12 @@ Module File_Kepler1
             ' retVal keeps its default False, so nothing refreshes unless the action was
             ' cancelled.
             If retVal Or actionWasCancelled Then
-                gObsWin.ParentObsWin.ImportLightCurves()
+                gObsWin.ParentObsWin.SetObsSetAreas()
                 gObsWin.TitleLabel.Text = Belreno.PM.Kepler1lcg.StarName
                 SetYAxisTitlePrefix()
                 ' With no open series the view is zoomed to fit. Otherwise the star name is
                 ' recorded in the used-names list and the configuration is saved.
-                If mObsWin.GetNumberOfOpenSeries = 0 Then
+                If mObsWin.GetObsSetsCount = 0 Then
                     gObsWin.ZoomToFit()
                     gObsWin.ResetObservationSetStyle(True)
                 Else
@@ -115,9 +115,9 @@ Module File_Kepler1
             Call NoEvents(True)
             Dim ObsSetA As New ObsSet
             If IsK2LightCurve Then
-                mObsWin.Import_StarData_to_Observation(ObsSetA, K2_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
+                mObsWin.ObsSetAdd(ObsSetA, K2_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
             Else
-                mObsWin.Import_StarData_to_Observation(ObsSetA, KEPLER1_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
+                mObsWin.ObsSetAdd(ObsSetA, KEPLER1_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
             End If
             ObsSetA.ParentObsWin = mObsWin
             ObsSetA.ParentObsWin.ObsWinForm = gObsWin
@@ -125,7 +125,7 @@ Module File_Kepler1
             ObsSetA.Description = DataSetKey
             If Kepler1_GetLC(LightCurve, ObsSetA, starName, IsK2LightCurve) = True Then
             Else
-                gObsWin.ParentObsWin.RemoveObservationSet(ObsSetA.Key)
+                gObsWin.ParentObsWin.ObsSetDelete(ObsSetA.Key)
             End If
             ' An empty array, or a first element without a set key, means no row was parsed.
             If ObsSetA.obs.Count = 0 OrElse IsNothing(ObsSetA.obs(0).ObsSetKey) Then

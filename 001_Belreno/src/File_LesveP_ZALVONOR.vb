@@ -378,7 +378,7 @@ Module File_LesveP_ZALVONOR
             ' passes.
             For Each Filter As String In FiltersList
                 Dim OSet As New ObsSet
-                ObsWindow.AddObs(OSet)
+                ObsWindow.ObsSetAdd(OSet)
                 ' Each call fills a new Obs array, so each OSet.obs keeps its own data.
                 If ImportLesveP_ZALVONOR(DataFilePath, Filter, OSet.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag) Then
                     OSet.obs = Obs
@@ -392,9 +392,9 @@ Module File_LesveP_ZALVONOR
                     ' One failing filter discards every set and closes the window, so nothing is
                     ' partly loaded.
                     Base.set_wait_cursor(False)
-                    ObsWindow.DeleteObsByKey(OSet.Key)
+                    ObsWindow.ObsSetDelete(OSet.Key)
                     MsgBox(d.jss, MsgBoxStyle.Critical, d.jsu)
-                    ObsWindow.DeleteAllObs()
+                    ObsWindow.DeleteAllObsSets()
                     ObsWindow.ObsWinForm.Close()
                     Exit Sub
                 End If

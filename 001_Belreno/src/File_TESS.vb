@@ -110,7 +110,7 @@ Module File_TESS
 
                 ' With no observer sets the form stays busy and the star name is not recorded.
                 ' Only a non-empty window adds it to UsedStarNamesList.
-                If (ParentObsWin.NObserverSets = 0) Then
+                If (ParentObsWin.GetObsSetsCount = 0) Then
 
                     ParentObsWinForm.SetAllTitles()
                     ParentObsWinForm.LC_Busy_Working(True)
@@ -298,7 +298,7 @@ Module File_TESS
 
             Dim TESSObsSet As New ObsSet()
 
-            Call ParentObsWin.Add_ObserverSet(TESSObsSet,
+            Call ParentObsWin.ObsSetAdd(TESSObsSet,
                                           Loc.JSONObserverName, "", Belreno.CM.ChooseNextColor(),
                                           Belreno.PM.TESSlcg.MarkerSize, Color.Silver, Belreno.PM.TESSlcg.ShowMagErrorBars, False)
 
@@ -323,7 +323,7 @@ Module File_TESS
 
             Else
 
-                ParentObsWinForm.ParentObsWin.Remove_ObserverSet(TESSObsSet.Key)
+                ParentObsWinForm.ParentObsWin.ObsSetDelete(TESSObsSet.Key)
 
             End If
 

@@ -339,7 +339,7 @@ Partial Public Class ObsWindow
                 ObsSets(i).PerformZoom(XAxisMinZoom, XAxisMaxZoom, YAxisMinZoom, YAxisMaxZoom)
 
                 If ObsSets(i).GetVisiblePointsCount = 0 Then
-                    RemoveObsSet(ObsSets(i).Key)
+                    ObsSetDelete(ObsSets(i).Key)
                 Else
                     ObsSets(i).UpdateHeliocentricCorrection()
                 End If
@@ -394,11 +394,11 @@ Partial Public Class ObsWindow
 
             For i As Long = ObsSets.Count - 1 To 0 Step -1
                 If ObsSets(i).IsASASObsSet = True Then
-                    RemoveObsSet(ObsSets(i).Key)
+                    ObsSetDelete(ObsSets(i).Key)
                 End If
             Next
 
-            AddNewObsSet(NewObsSet)
+            ObsSetAdd(NewObsSet)
 
             Dim counter As Long = 0
             ' The sentinels start far outside any real value, so the first point replaces both min
@@ -740,7 +740,7 @@ Partial Public Class ObsWindow
             Else
                 ' A set whose lines could not be added is removed by key, so no partial set
                 ' remains.
-                RemoveObsSet(NewObsSet.Key)
+                ObsSetDelete(NewObsSet.Key)
             End If
 
         Catch ex As Exception

@@ -20,12 +20,12 @@ Partial Public Class ObsWindow
 
 #Region "Zoom Out"
 
-    Public Sub agam()
+    Public Sub RadjustLengthObsName()
 
         Try
             ' An empty ObsSets throws here, so the bounds are not recomputed.
             ObsSets(0).CalculateExtremumValuesDataOnly()
-            agbd()
+            RescaleXAndYAxes()
         Catch ex As Exception
 
         End Try
@@ -69,7 +69,7 @@ Partial Public Class ObsWindow
         End If
     End Function
 
-    Public Function agap(ObsCode As String, Optional Highlight As Boolean = False) As Boolean
+    Public Function ObsCodeIsChecked(ObsCode As String, Optional Highlight As Boolean = False) As Boolean
 
         Try
             If IsNothing(AAVSOContributorsDict) Then
@@ -100,7 +100,7 @@ Partial Public Class ObsWindow
     ''' Writing the entry back keeps the change whether AAVSOcontributor is a class or a structure.
     ''' An unknown ObsCode changes nothing.
     ''' </summary>
-    Public Sub agaq(ObsCode As String, TheVal As Boolean, Highlight As Boolean)
+    Public Sub UpdateAAVSOContributorRowInDT(ObsCode As String, TheVal As Boolean, Highlight As Boolean)
         Try
             If Highlight Then
                 Dim mContr As AAVSOcontributor = AAVSOContributorsDict(ObsCode)
@@ -120,7 +120,7 @@ Partial Public Class ObsWindow
     ''' Donor contributors already present here keep this window's name and flags. Only new codes
     ''' are copied.
     ''' </summary>
-    Public Sub agar(DonorObsWin As ObsWindow)
+    Public Sub UpdateAAVSOLightCurveProperties(DonorObsWin As ObsWindow)
         Try
             For Each it In DonorObsWin.AAVSOContributorsDict.Keys
                 Dim mContr As AAVSOcontributor = DonorObsWin.AAVSOContributorsDict(it)
@@ -131,7 +131,7 @@ Partial Public Class ObsWindow
         End Try
     End Sub
 
-    Public Function agas() As DataTable
+    Public Function GetAAVSOContributorsRows() As DataTable
 
         Try
             Dim dt As New DataTable()
@@ -160,7 +160,7 @@ Partial Public Class ObsWindow
 
             Dim dv As DataView = dt.DefaultView
             dv.Sort = d.ooz
-            agas = dv.ToTable()
+            GetAAVSOContributorsRows = dv.ToTable()
         Catch ex As Exception
             ' On error the function returns Nothing after reporting.
             LogException(ex, False)
@@ -169,7 +169,7 @@ Partial Public Class ObsWindow
     End Function
 
 #Region "Clear Excluded Datasets"
-    Public Function agat(DataSetKeys() As String) As Boolean
+    Public Function CancelTheAction(DataSetKeys() As String) As Boolean
         Dim mRemoved As Boolean = False
 
         Try
@@ -178,7 +178,7 @@ Partial Public Class ObsWindow
             For i = ObsSets.Count - 1 To 0 Step -1
 
                 If Not DataSetKeys.Contains(ObsSets(i).Description) Then
-                    afwq(ObsSets(i).Key)
+                    ObsSetDelete(ObsSets(i).Key)
                     mRemoved = True
                 End If
 
@@ -197,7 +197,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Returns only the keys that no loaded data set already holds.
     ''' </summary>
-    Public Function agau(DataSetKeys() As String) As String()
+    Public Function OnlyNewDatasets(DataSetKeys() As String) As String()
         Try
             Dim ky As List(Of String) = DataSetKeys.ToList
             ' Runs backwards so RemoveAt(i) on ky hits the same item as DataSetKeys(i). Count - 1
@@ -226,14 +226,14 @@ Partial Public Class ObsWindow
         End Try
     End Function
 
-    Public Function agaw(DataSetKeys() As TESSLightCurveID) As Boolean
+    Public Function Aware_Datasets(DataSetKeys() As TESSLightCurveID) As Boolean
         Dim mRemoved As Boolean = False
 
         Try
             For i = ObsSets.Count - 1 To 0 Step -1
 
                 If Not ObsSetMatchesAnyKey(ObsSets(i), DataSetKeys) Then
-                    afwq(ObsSets(i).Key)
+                    ObsSetDelete(ObsSets(i).Key)
                     mRemoved = True
                 End If
 
@@ -268,7 +268,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Returns only the light-curve IDs that no loaded data set already holds.
     ''' </summary>
-    Public Function agay(DataSetKeys() As TESSLightCurveID) As TESSLightCurveID()
+    Public Function Select_Datasets(DataSetKeys() As TESSLightCurveID) As TESSLightCurveID()
         Try
             Dim ky As List(Of TESSLightCurveID) = DataSetKeys.ToList
             For i As Int16 = DataSetKeys.Count - 1 To 0 Step -1
@@ -295,7 +295,7 @@ Partial Public Class ObsWindow
 #End Region
 
 #Region "Zooming2D"
-    Public Sub agba(JDstart As Double,
+    Public Sub MagnifyChart(JDstart As Double,
                     JDend As Double,
                     MagStart As Double,
                     MagEnd As Double)
@@ -335,7 +335,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' ZoomMode is set before the zoom values, so the axis getters read the values computed below.
     ''' </summary>
-    Public Sub agbb(mObsSet As ObsSet)
+    Public Sub ZoomOnOneObsSet(mObsSet As ObsSet)
         Try
 
             Call set_wait_cursor(True)
@@ -386,7 +386,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Resets the zoom to the full range and leaves zoom mode.
     ''' </summary>
-    Public Sub agbc()
+    Public Sub SetMagnification()
 
         Try
             XAxisMinZoomValue = XAxisMinOvershootValue
@@ -401,7 +401,7 @@ Partial Public Class ObsWindow
 
     End Sub
 
-    Public Sub agbd()
+    Public Sub RescaleXAndYAxes()
 
         Try
             XAxisMinOvershootValue = GetXAxisMinOvershoot()
@@ -431,7 +431,7 @@ Partial Public Class ObsWindow
     ''' With no data sets, the X maximum comes out near -1.2E+102: start -9.99E+101, plus a tenth of
     ''' the -1.998E+102 span. The check falls back to the other bound for that case.
     ''' </summary>
-    Public Function agbe() As Double
+    Public Function GetXAxisMaxVisible() As Double
         Try
             If ZoomMode Then
                 If XAxisMaxZoomValue < -9.99E+101 Then
@@ -455,7 +455,7 @@ Partial Public Class ObsWindow
     ''' With no data sets, the X minimum comes out near +1.2E+102. The check falls back to the other
     ''' bound for that case.
     ''' </summary>
-    Public Function agbf() As Double
+    Public Function GetXAxisMinVisible() As Double
         Try
             If ZoomMode Then
                 If XAxisMinZoomValue > 9.99E+101 Then
@@ -474,7 +474,7 @@ Partial Public Class ObsWindow
         End Try
     End Function
 
-    Public Function agbg() As Double
+    Public Function GetYAxisMaxVisible() As Double
 
         Try
             If ZoomMode Then
@@ -495,7 +495,7 @@ Partial Public Class ObsWindow
 
     End Function
 
-    Public Function agbh() As Double
+    Public Function GetYAxisMinVisible() As Double
 
         Try
 

@@ -18,34 +18,34 @@ Partial Public Class ObsWindow
         On Error Resume Next
         set_wait_cursor(True)
 
-        Belreno.LayoutFileReader2.OpenXmlFile(Belreno.DocumentsFolder & LayoutFolderName)
+        Belreno.LayoutFileReader2.OpenXmlFile(Belreno.DocumentsFolder & ObsWinLayoutAsciiFile)
         Belreno.LayoutFileReader2.MoveToSection(LayoutItemNames.Empty)
         ObsWinForm.BackColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinColor))
         ' Must follow the line above, because the chart copies the form colour that was just set.
         ObsWinForm.Chart1.BackColor = ObsWinForm.BackColor
 
         ObsWinForm.TitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelVisible))
-        ObsWinForm.TitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelFont))
+        ObsWinForm.TitleLabel.Font = SetFont(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelFont))
         ObsWinForm.TitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TitleLabelColor))
 
         ObsWinForm.XAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelVisible))
-        ObsWinForm.XAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelFont))
+        ObsWinForm.XAxisTitleLabel.Font = SetFont(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelFont))
         ObsWinForm.XAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.XAxisTitleLabelColor))
 
         ObsWinForm.YAxisTitleLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelVisible))
-        ObsWinForm.YAxisTitleLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelFont))
+        ObsWinForm.YAxisTitleLabel.Font = SetFont(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelFont))
         ObsWinForm.YAxisTitleLabel.ForeColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.YAxisTitleLabelColor))
 
         ObsWinForm.MouseLabel.Visible = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelVisible))
-        ObsWinForm.MouseLabel.Font = GetFontFromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelFont))
+        ObsWinForm.MouseLabel.Font = SetFont(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelFont))
         ObsWinForm.MouseLabelDefaultColor = Belreno.CM.StrToColor(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MouseLabelColor))
 
         ObsWinForm.ParentObsWin.ZoomMode = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ZoomMode))
 
-        ObsWinForm.HideInactiveData = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinHideInactiveData))
-        ObsWinForm.HideObsInfoCallOut = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.HideObsInfoCallOut))
+        ObsWinForm.HideInactiveData = StrToBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsWinHideInactiveData))
+        ObsWinForm.HideObsInfoCallOut = StrToBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.HideObsInfoCallOut))
 
-        ObsWinForm.ToolStrip1.Visible = StringToBoolean(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsChartToolBarVisible))
+        ObsWinForm.ToolStrip1.Visible = StrToBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ObsChartToolBarVisible))
         ObsWinForm.ReverseYAxis = CBool(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ReverseYAxis))
 
         ObsWinForm.GridColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridColor))
@@ -53,19 +53,19 @@ Partial Public Class ObsWindow
         ObsWinForm.GridLengthYAxis = CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLengthYAxis))
         ' CShort fails for widths outside -32768 to 32767. The width then keeps its old value.
         ObsWinForm.GridLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLineWidth))
-        ObsWinForm.GridLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLineStyle)))
+        ObsWinForm.GridLineStyle = IntToDashStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.GridLineStyle)))
 
         ObsWinForm.MarginCursorColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorColor))
         ObsWinForm.MarginCursorLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorLineWidth))
-        ObsWinForm.MarginCursorLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorLineStyle)))
+        ObsWinForm.MarginCursorLineStyle = IntToDashStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.MarginCursorLineStyle)))
 
         ObsWinForm.ExtremumColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumColor))
         ObsWinForm.ExtremumLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumLineWidth))
-        ObsWinForm.ExtremumLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumLineStyle)))
+        ObsWinForm.ExtremumLineStyle = IntToDashStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.ExtremumLineStyle)))
 
         ObsWinForm.TrendlineColor = Color.FromName(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineColor))
         ObsWinForm.TrendlineLineWidth = CShort(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineLineWidth))
-        ObsWinForm.TrendlineLineStyle = IntegerToLineStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineLineStyle)))
+        ObsWinForm.TrendlineLineStyle = IntToDashStyle(CInt(Belreno.LayoutFileReader2.ReadProperty(LayoutItemNames.TrendlineLineStyle)))
 
         Belreno.LayoutFileReader2.CloseXmlFile()
         set_wait_cursor(False)
@@ -79,7 +79,7 @@ Partial Public Class ObsWindow
         On Error Resume Next
 
         AAVSOBandsLayoutHeader = Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsHeader)
-        ObsWinForm.AAVSOBandsFormVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsForm_Visible))
+        ObsWinForm.AAVSOBandsFormVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOBandsForm_Visible))
 
         ' The deferred position is read only when the bands form was visible. Otherwise the
         ' earlier Left and Top values remain.
@@ -101,8 +101,8 @@ Partial Public Class ObsWindow
             AAVSOContributorsDict = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Dictionary(Of String, AAVSOcontributor))(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDict))
         End If
 
-        ObsWinForm.AAVSOContributorsForm_DeferredVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsForm_Visible))
-        ObsWinForm.AAVSOSkipContributorsFormCreationUponOpenLayout = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOSkipContributorsFormCreationUponOpenLayout))
+        ObsWinForm.AAVSOContributorsForm_DeferredVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsForm_Visible))
+        ObsWinForm.AAVSOSkipContributorsFormCreationUponOpenLayout = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOSkipContributorsFormCreationUponOpenLayout))
         ObsWinForm.AAVSOContributorsForm_DeferredLeft = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDLeft))
         ObsWinForm.AAVSOContributorsForm_DeferredTop = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDTop))
         ObsWinForm.AAVSOContributorsForm_DeferredTotalVisibleObs = CLng(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.AAVSOContributorsDTotalVisibleObs))
@@ -137,10 +137,10 @@ Partial Public Class ObsWindow
 
         ' These writes need ASASGradesVisible and ASASGradesColors to exist with at least four
         ' slots. Otherwise each line fails and is skipped. The slot order is AA, A, B, C.
-        ASASGradesVisible(0) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityAA))
-        ASASGradesVisible(1) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilitya))
-        ASASGradesVisible(2) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityb))
-        ASASGradesVisible(3) = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityc))
+        ASASGradesVisible(0) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityAA))
+        ASASGradesVisible(1) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilitya))
+        ASASGradesVisible(2) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityb))
+        ASASGradesVisible(3) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityc))
 
         ASASGradesColors(0) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorAA))
         ASASGradesColors(1) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColora))
@@ -152,7 +152,7 @@ Partial Public Class ObsWindow
     Private Sub LoadLayoutLowessFitSpecific()
         On Error Resume Next
 
-        Lowess_FitIsVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_FitIsVisible))
+        Lowess_FitIsVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_FitIsVisible))
         ' When the fit is not visible, the Lowess arrays and parameters keep whatever they held
         ' before.
         If Lowess_FitIsVisible Then
@@ -184,8 +184,8 @@ Partial Public Class ObsWindow
             Lowess_Parameters.CurveColor = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_CurveColor))
             Lowess_Parameters.EnvelopeWidth = CInt(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_EnvelopeWidth))
             Lowess_Parameters.EnvelopeStdDev = CDbl(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_EnvelopeStdDev))
-            Lowess_Parameters.OutliersVisible = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersVisible))
-            Lowess_Parameters.OutliersDeactivated = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersDeactivated))
+            Lowess_Parameters.OutliersVisible = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersVisible))
+            Lowess_Parameters.OutliersDeactivated = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.Lowess_OutliersDeactivated))
 
             data = Nothing
         End If
@@ -220,7 +220,7 @@ Partial Public Class ObsWindow
                 ' AndAlso keeps CDbl from running on an empty version string. Files with no
                 ' version, or with a version of 3.0003 or lower, never read the WWZ flag and
                 ' always reopen a classic period window.
-                If Belreno.BelrenoFile_CreatedWithVersion.Length <> 0 AndAlso CDbl(Belreno.BelrenoFile_CreatedWithVersion) > 3.0003 Then IsWWZPerWin = StringToBoolean(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.PerWinIs3DWWZ))
+                If Belreno.BelrenoFile_CreatedWithVersion.Length <> 0 AndAlso CDbl(Belreno.BelrenoFile_CreatedWithVersion) > 3.0003 Then IsWWZPerWin = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.PerWinIs3DWWZ))
                 set_wait_cursor(True)
                 If IsWWZPerWin Then
                     LoadLayoutWWZPerWindow(Index)
@@ -244,9 +244,9 @@ Partial Public Class ObsWindow
     Private Sub LoadLayoutPerWindow(ByVal Index As Integer)
         Try
             set_wait_cursor(True)
-            Dim PerWin As PerWindow = CreatePerWindow(False)
+            Dim PerWin As PerWindow = PerWinCreateNew(False)
             set_wait_cursor(True)
-            Dim NewPerWinForm As PerWindowForm = CreatePerWindowForm(PerWin, False)
+            Dim NewPerWinForm As PerWindowForm = PerWindowFormCreateNew(PerWin, False)
             set_wait_cursor(True)
             ' The form is linked to its PerWindow and parent before LoadLayoutPerWin runs. The
             ' Left and Top applied below come from that form.
@@ -263,7 +263,7 @@ Partial Public Class ObsWindow
             set_wait_cursor(True)
             ' The title is built after Show, from the analysis method that LoadLayoutPerWin
             ' restored.
-            PerWin.PerWinForm.Text = PerWin.PerWinForm.ProposePerWinCloneName(GetPeriodAnalysisMethodName(PerWin.PeriodAnalysisMethod))
+            PerWin.PerWinForm.Text = PerWin.PerWinForm.ProposePerWinCloneName(GetPeriodMethodName(PerWin.PeriodAnalysisMethod))
             ' The sticky note is created only after its owner form is shown, so it attaches to a
             ' visible window.
             If NewPerWinForm.StickyNoteFormVisible Then
@@ -282,11 +282,11 @@ Partial Public Class ObsWindow
     Private Sub LoadLayoutWWZPerWindow(ByVal Index As Integer)
         Try
             set_wait_cursor(True)
-            Dim PerWin As PerWindow = CreatePerWindow(False)
+            Dim PerWin As PerWindow = PerWinCreateNew(False)
             set_wait_cursor(True)
             ' Marked as WWZ before its form is created and its layout read.
             PerWin.Is3DWWZPerWin = True
-            Dim NewWWZPerWinForm As WWZPerWindowForm = CreateWWZPerWindowForm(PerWin, False)
+            Dim NewWWZPerWinForm As WWZPerWindowForm = WWZPerWindowFormCreateNew(PerWin, False)
             set_wait_cursor(True)
             PerWin.WWZPerWinForm = NewWWZPerWinForm
             PerWin.WWZPerWinForm.ParentObsWin = Me

@@ -107,8 +107,8 @@ Partial Public Class ObsWindow
         Belreno.LayoutFileWriter.WriteXmValue(WinModelFunctionStyleString, DashStyleToString(ObsWinForm.ModelFunctionLineStyle))
         Belreno.LayoutFileWriter.WriteXmValue(WinResidualsColorString, ObsWinForm.ResidualsColor.Name)
         Belreno.LayoutFileWriter.WriteXmValue(WinResidualsWidthString, ObsWinForm.ResidualsLineWidth)
-        SaveAAVSOContributorInfo()
-        SaveAAVSOContributorForm()
+        SaveLayoutASASSNSpecific()
+        SaveLayoutLowessFitSpecific()
         ' The key is written even when the note is empty; SaveStickyNote then writes no section
         ' and no zip entry for it.
         Belreno.LayoutFileWriter.WriteXmValue(WinStickyNoteKeyString, ObsWinForm.StickyNoteKey)
@@ -126,7 +126,7 @@ Partial Public Class ObsWindow
         SaveStickyNote()
         set_wait_cursor(True)
 
-        SaveExcludedObsInfo(NewWinID)
+        SaveLayoutPerWindows(NewWinID)
         set_wait_cursor(True)
 
         LP = False
@@ -148,7 +148,7 @@ Partial Public Class ObsWindow
             Belreno.LayoutFileWriter.WriteStartNode(ObsSetsString & CStr(a))
             ' The count is written before the entries so the set entries numbered 1..n can be
             ' enumerated.
-            Belreno.LayoutFileWriter.WriteXmValue("NbrObsSets", GetNbrObsSets())
+            Belreno.LayoutFileWriter.WriteXmValue("NbrObsSets", GetObsSetsCount())
             ObsCounter = 1
             For Each Obs As ObsSet In ObsSets
                 set_wait_cursor(True)

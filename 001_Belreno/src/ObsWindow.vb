@@ -243,7 +243,7 @@ Partial Public Class ObsWindow
             Do Until Success
                 NumExt += 1
                 Key = csObsSet & Trim(NumExt)
-                Success = IsValidKey(Key)
+                Success = CheckObsSetKeyIsValid(Key)
             Loop
 
             NewObsSet.ParentObsWin = Me
@@ -300,9 +300,9 @@ Partial Public Class ObsWindow
 
     Public Function PerWinCreateNew(LoadDefaults As Boolean) As PerWindow
         Try
-            ' Every exit path, the Catch included, calls LoadStop(False) to close this
-            ' LoadStop(True).
-            LoadStop(True)
+            ' Every exit path, the Catch included, calls set_wait_cursor(False) to close this
+            ' set_wait_cursor(True).
+            set_wait_cursor(True)
 
             ' The flag must be set before the constructor runs, and it is cleared on both the
             ' success and failure paths.
@@ -314,11 +314,11 @@ Partial Public Class ObsWindow
             PerWins.Add(NewPerWin)
             CreationNewPerWinOngoing = False
 
-            LoadStop(False)
+            set_wait_cursor(False)
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
             Return NewPerWin
         Catch ex As Exception
-            LoadStop(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
@@ -327,7 +327,7 @@ Partial Public Class ObsWindow
 
     Public Function PhaseWinCreateNew(LoadDefaults As Boolean) As PhaseWindow
         Try
-            LoadStop(True)
+            set_wait_cursor(True)
 
             CreationNewPhaseWinOngoing = True       'Needed to avoid LoadLayoutLater() in PhaseWindow.Initiate()
 
@@ -338,11 +338,11 @@ Partial Public Class ObsWindow
             PhaseWins.Add(NewPhaseWin)
             CreationNewPhaseWinOngoing = False
 
-            LoadStop(False)
+            set_wait_cursor(False)
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
             Return NewPhaseWin
         Catch ex As Exception
-            LoadStop(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             CreationNewPhaseWinOngoing = False
             Return Nothing
@@ -351,7 +351,7 @@ Partial Public Class ObsWindow
 
     Public Function PerWindowFormCreateNew(NewPerWin As PerWindow, Optional LoadDefaults As Boolean = False) As PerWindowForm
         Try
-            LoadStop(True)
+            set_wait_cursor(True)
             CreationNewPerWinOngoing = True         'Needed to avoid LoadLayoutLater() in PerWindow.Initiate()
             Dim NewPerWinForm As New PerWindowForm
             ' The counter is never decremented here, so window numbers are not reused, unlike
@@ -372,10 +372,10 @@ Partial Public Class ObsWindow
 
             CreationNewPerWinOngoing = False
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
-            LoadStop(False)
+            set_wait_cursor(False)
             Return NewPerWinForm
         Catch ex As Exception
-            LoadStop(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
@@ -384,7 +384,7 @@ Partial Public Class ObsWindow
 
     Public Function PhaseWindowFormCreateNew(NewPhaseWin As PhaseWindow, Optional LoadDefaults As Boolean = False) As PhaseWindowForm
         Try
-            LoadStop(True)
+            set_wait_cursor(True)
             CreationNewPhaseWinOngoing = True   'Needed to avoid LoadLayoutLater() in PhaseWindow.Initiate()
 
             Dim NewPhaseWinForm As New PhaseWindowForm
@@ -401,10 +401,10 @@ Partial Public Class ObsWindow
             End If
             CreationNewPhaseWinOngoing = False
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
-            LoadStop(False)
+            set_wait_cursor(False)
             Return NewPhaseWinForm
         Catch ex As Exception
-            LoadStop(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             CreationNewPhaseWinOngoing = False
             Return Nothing
@@ -413,7 +413,7 @@ Partial Public Class ObsWindow
 
     Public Function WWZPerWindowFormCreateNew(NewPerWin As PerWindow, Optional LoadDefaults As Boolean = False) As WWZPerWindowForm
         Try
-            LoadStop(True)
+            set_wait_cursor(True)
             CreationNewPerWinOngoing = True
             Dim NewWwzPerWinForm As New WWZPerWindowForm
             ' Period and WWZ windows share PerWinCounter. A period window numbered 1 is followed
@@ -431,10 +431,10 @@ Partial Public Class ObsWindow
 
             CreationNewPerWinOngoing = False
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
-            LoadStop(False)
+            set_wait_cursor(False)
             Return NewWwzPerWinForm
         Catch ex As Exception
-            LoadStop(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             CreationNewPerWinOngoing = False
             Return Nothing
@@ -614,7 +614,7 @@ Partial Public Class ObsWindow
 
             ' With exactly one set it is returned without checking whether it holds any selected
             ' observation.
-            If GetObsSetCount() = 1 Then
+            If GetObsSetsCount() = 1 Then
                 Return ObsSets(0)
             Else
                 Dim FirstJD As Double = GetSelectionFirstJD()

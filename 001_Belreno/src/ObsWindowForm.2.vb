@@ -349,7 +349,7 @@ Partial Public Class ObsWindowForm
 			' is swallowed, which can leave the copy half done.
 			ParentObsWin = New ObsWindow
 			ParentObsWin.SetObsWinForm(Me)
-			ParentObsWin.CopyPropertiesFrom(DonorObsWinForm.ParentObsWin)
+			ParentObsWin.CloneParametersToObsWindow(DonorObsWinForm.ParentObsWin)
 
 			' A new creation date keeps this copy distinct from the donor when zoomed charts are
 			' matched to their parent on close.
@@ -525,7 +525,7 @@ Partial Public Class ObsWindowForm
 		Try
 			' The stored mouse position is turned into axis values. With no set under the mouse,
 			' nothing changes.
-			bmp = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			bmp = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(bmp) Then
 				Exit Sub
@@ -550,10 +550,10 @@ Partial Public Class ObsWindowForm
 	Public Sub RemoveMultiObsSet()
 		Dim bmp As ObsSet
 		Try
-			bmp = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			bmp = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If bmp Is Nothing = False Then
-				ParentObsWin.RemoveObsSet(bmp.Key)
+				ParentObsWin.ObsSetDelete(bmp.Key)
 				PrepareChartUpdate()
 				PerformVisualUpdateOfChart(True)
 				PropagateObsSetChangesInOChart(ParentObsWin.ObsSets.Item(0))
@@ -568,7 +568,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub SplitMultiObsSetIntoSingles()
 		Try
-			Dim MultiObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim MultiObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(MultiObsSet) Then
 				Exit Sub
@@ -633,7 +633,7 @@ Partial Public Class ObsWindowForm
 				mSingleObsSet.MarkerColor = My.Forms.Belreno.CM.ChooseNextColor()
 			End If
 
-			ParentObsWin.AddNewObsSet(mSingleObsSet)
+			ParentObsWin.ObsSetAdd(mSingleObsSet)
 
 			PrepareChartUpdate()
 			PerformVisualUpdateOfChart(True)
@@ -648,7 +648,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub JoinMultiObsSetToSingleObsSet()
 		Try
-			Dim mSingleObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mSingleObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mSingleObsSet) = False Then
 				ParentObsWin.JoinObsSetRightClick(mSingleObsSet)
@@ -662,7 +662,7 @@ Partial Public Class ObsWindowForm
 		Dim mReductionInMagnitudes As Double
 		Dim mReductionInDays As Double
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			'mObsSet is nothing if the right mouse button is clicked at a chart location where no Observation point is plotted:
 			If IsNothing(mObsSet) Then
@@ -692,7 +692,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub Show3DTrendlineRegression()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -712,7 +712,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub ZeroAndStandardizeObsSet()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -736,7 +736,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub StandardizeObsSet()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -760,7 +760,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub CopyObsSetToClipboard()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -782,7 +782,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub ExportObsSetToFile()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -803,7 +803,7 @@ Partial Public Class ObsWindowForm
 	Public Sub RerunObsSetPropertiesForm()
 		Try
 
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub

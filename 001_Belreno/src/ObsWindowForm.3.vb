@@ -10,7 +10,7 @@ Partial Public Class ObsWindowForm
 
         Try
             ' If no observation set is found for the current selection, no form is opened.
-            Dim curObsSet As ObsSet = ParentObsWin.afyp(acqq(acoq), acqr(acor))
+            Dim curObsSet As ObsSet = ParentObsWin.GetNearestObsSet(acqq(acoq), acqr(acor))
 
             If IsNothing(curObsSet) Then Exit Sub
 
@@ -329,7 +329,7 @@ Partial Public Class ObsWindowForm
         Try
             ' This call acts as a probe. If the parent window is not ready it throws, and the
             ' redraw is skipped before zqx(True).
-            Dim cDummy As Integer = ParentObsWin.afxm()
+            Dim cDummy As Integer = ParentObsWin.GetObsSetsCount()
         Catch ex As Exception
             Exit Sub
         End Try
@@ -388,10 +388,10 @@ Partial Public Class ObsWindowForm
         Dim YMin, YMax As Double
         Dim XMin, XMax As Double
         Try
-            XMin = ParentObsWin.agbf() 'Limits for Min,Max JD
-            XMax = ParentObsWin.agbe()
-            YMin = ParentObsWin.agbh() 'Limits for Min,Max Magnitude
-            YMax = ParentObsWin.agbg()
+            XMin = ParentObsWin.GetXAxisMinVisible() 'Limits for Min,Max JD
+            XMax = ParentObsWin.GetXAxisMaxVisible()
+            YMin = ParentObsWin.GetYAxisMinVisible() 'Limits for Min,Max Magnitude
+            YMax = ParentObsWin.GetYAxisMaxVisible()
 
             ' Limits beyond these magnitudes are taken as unset, so nothing is drawn.
             If XMin > 9.99e101 OrElse XMax < -9.99e101 Then Return False
@@ -477,10 +477,10 @@ Partial Public Class ObsWindowForm
             Dim XMin, XMax As Double
             Dim YMin, YMax As Double
 
-            XMin = ParentObsWin.agbf() 'Limits for Min,Max JD
-            XMax = ParentObsWin.agbe()
-            YMin = ParentObsWin.agbh() 'Limits for Min,Max Magnitude
-            YMax = ParentObsWin.agbg()
+            XMin = ParentObsWin.GetXAxisMinVisible() 'Limits for Min,Max JD
+            XMax = ParentObsWin.GetXAxisMaxVisible()
+            YMin = ParentObsWin.GetYAxisMinVisible() 'Limits for Min,Max Magnitude
+            YMax = ParentObsWin.GetYAxisMaxVisible()
 
             With acnp.AxisX
                 .Minimum = XMin
@@ -711,10 +711,10 @@ Partial Public Class ObsWindowForm
                 If IsNothing(ChartAreaGraphics) = True Then Exit Sub
             End If
 
-            Dim XMin As Double = ParentObsWin.agbf()
-            Dim XMax As Double = ParentObsWin.agbe()
-            Dim YMin As Double = ParentObsWin.agbh()
-            Dim YMax As Double = ParentObsWin.agbg()
+            Dim XMin As Double = ParentObsWin.GetXAxisMinVisible()
+            Dim XMax As Double = ParentObsWin.GetXAxisMaxVisible()
+            Dim YMin As Double = ParentObsWin.GetYAxisMinVisible()
+            Dim YMax As Double = ParentObsWin.GetYAxisMaxVisible()
 
             Dim aResidualsDotSize As Integer
             ' The user's dot size takes priority over the residual line width.

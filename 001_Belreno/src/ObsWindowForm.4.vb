@@ -52,8 +52,8 @@ Partial Public Class ObsWindowForm
             Catch ex As Exception
             End Try
 
-            LeftJD = ParentObsWin.GetLeftDisplayMargin
-            RightJD = ParentObsWin.GetRightDisplayMargin
+            LeftJD = ParentObsWin.GetXAxisMinVisible
+            RightJD = ParentObsWin.GetXAxisMaxVisible
             If PFitExt.ExtX < LeftJD OrElse PFitExt.ExtX > RightJD Then Exit Sub
 
             p = New Pen(Color.FromName(PFitExt.CurveColorName), ZoomCoeffX(2)) 'define a pen object that will be drawing the extremum line
@@ -93,8 +93,8 @@ Partial Public Class ObsWindowForm
             If Not LeftMarginCursorVisible Then Exit Sub
             If Not RightMarginCursorVisible Then Exit Sub
 
-            LeftJD = ParentObsWin.GetLeftDisplayMargin
-            RightJD = ParentObsWin.GetRightDisplayMargin
+            LeftJD = ParentObsWin.GetXAxisMinVisible
+            RightJD = ParentObsWin.GetXAxisMaxVisible
             ' With the cursor off, at least one fitted extremum must lie within the display
             ' margins. Otherwise nothing is drawn and the button's checked state is left as it
             ' was.
@@ -172,8 +172,8 @@ Partial Public Class ObsWindowForm
             If CursorX = LeftOrRightCursor.Left AndAlso Not LeftMarginCursorVisible Then Exit Sub
             If CursorX = LeftOrRightCursor.Right AndAlso Not RightMarginCursorVisible Then Exit Sub
 
-            LeftJD = ParentObsWin.GetLeftDisplayMargin
-            RightJD = ParentObsWin.GetRightDisplayMargin
+            LeftJD = ParentObsWin.GetXAxisMinVisible
+            RightJD = ParentObsWin.GetXAxisMaxVisible
 
             ' A cursor outside the displayed range is not drawn, but its visible flag is kept, so
             ' it reappears when the range covers it again.
@@ -315,17 +315,17 @@ Partial Public Class ObsWindowForm
 
             'Do necessary conversions.
 
-            If ParentObsWin.NumOfObsSets = 0 Then Exit Sub
+            If ParentObsWin.GetObsSetsCount = 0 Then Exit Sub
 
             'Decompose any observation where BOTH ASAS and ASAS-SN are visible:
             ASAS_AND_ASASSN_Decompose()
 
             'Draw each ObsSet
             If My.Forms.Belreno.PM.MainLevel.OptimizedRendering Then
-                Dim LeftJD As Double = ParentObsWin.GetLeftDisplayMargin
-                Dim RightJD As Double = ParentObsWin.GetRightDisplayMargin
-                Dim LowerMag As Double = ParentObsWin.GetLowerDisplayMargin
-                Dim UpperMag As Double = ParentObsWin.GetUpperDisplayMargin
+                Dim LeftJD As Double = ParentObsWin.GetXAxisMinVisible
+                Dim RightJD As Double = ParentObsWin.GetXAxisMaxVisible
+                Dim LowerMag As Double = ParentObsWin.GetYAxisMaxVisible
+                Dim UpperMag As Double = ParentObsWin.GetYAxisMinVisible
                 ' A 0/0 pair of margins counts as an unset range, and nothing is drawn.
                 If LeftJD = 0 AndAlso RightJD = 0 Then Exit Sub
                 If LowerMag = 0 AndAlso UpperMag = 0 Then Exit Sub
@@ -410,7 +410,7 @@ Partial Public Class ObsWindowForm
             If ParentObsWin.GetObservationGroupMagnitudes Then
                 ObsWinObsList = ParentObsWin.GetObservationGroupsForTimeFunction(LeftJD, RightJD, LowerMag, UpperMag)
             Else
-                ObsWinObsList = ParentObsWin.GetVisibleObservations(LeftJD, RightJD, LowerMag, UpperMag)
+                ObsWinObsList = ParentObsWin.GetVisiblePoints(LeftJD, RightJD, LowerMag, UpperMag)
             End If
 
             Dim SimplifyObsList(CInt(ObsWinObsList.LongCount)) As sPoint 'extended list of Observations
@@ -469,7 +469,7 @@ Partial Public Class ObsWindowForm
                 Dim DrawInGrayScale As Boolean
                 ' Marker size, colours, error bar and grayscale come from the point's ObsSetKey,
                 ' because thinned points from different ObsSets are mixed in one list.
-                ParentObsWin.WhichObspropertiesToUseForDrawingObs(ObsWinObsTMP.ObsSetKey, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor, DrawInGrayScale)
+                ParentObsWin.GetAttributes(ObsWinObsTMP.ObsSetKey, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor, DrawInGrayScale)
                 DrawTheObservation(ObsWinObsTMP, MarkerColor, MarkerSize, MagErrorColor, MagErrorVisible, DrawInGrayScale)
             Next
 
@@ -617,10 +617,10 @@ Partial Public Class ObsWindowForm
         Dim i As Integer
 
         Try
-            LeftJD = ParentObsWin.GetLeftDisplayMargin
-            RightJD = ParentObsWin.GetRightDisplayMargin
-            LowerMag = ParentObsWin.GetLowerDisplayMargin
-            UpperMag = ParentObsWin.GetUpperDisplayMargin
+            LeftJD = ParentObsWin.GetXAxisMinVisible
+            RightJD = ParentObsWin.GetXAxisMaxVisible
+            LowerMag = ParentObsWin.GetYAxisMaxVisible
+            UpperMag = ParentObsWin.GetYAxisMinVisible
             Hstep = 20 'empirical setting of the horizontal step, it should vary according to the errorbar size
             If Height < ZoomCoeffY(600) Then Hstep = 10 'diminishing the Hstep
             If Height < ZoomCoeffY(400) Then Hstep = 5 'diminishing the Hstep
@@ -715,10 +715,10 @@ Partial Public Class ObsWindowForm
         Dim i As Integer
 
         Try
-            LeftJD = ParentObsWin.GetLeftDisplayMargin
-            RightJD = ParentObsWin.GetRightDisplayMargin
-            LowerMag = ParentObsWin.GetLowerDisplayMargin
-            UpperMag = ParentObsWin.GetUpperDisplayMargin
+            LeftJD = ParentObsWin.GetXAxisMinVisible
+            RightJD = ParentObsWin.GetXAxisMaxVisible
+            LowerMag = ParentObsWin.GetYAxisMaxVisible
+            UpperMag = ParentObsWin.GetYAxisMinVisible
             Hstep = 20 'empirical setting of the horizontal step, it should vary according to the errorbar size
             If Width < ZoomCoeffX(1000) Then Hstep = 10 'diminishing the Hstep
             If Width < ZoomCoeffX(700) Then Hstep = 5 'diminishing the Hstep

@@ -180,7 +180,7 @@ Partial Public Class ObsWindowForm
             ' Per-set zooming needs more than one set. An AAVSO curve is allowed through even
             ' though ControlLock is set. This line must run before the four lines below, which
             ' copy its result.
-            Me.ZoomOnFirstObsSetToolStripButton.Enabled = (Not ControlLock OrElse ParentObsWin.IsAAVSOLightCurve) AndAlso ParentObsWin.GetObsSetCount > 1
+            Me.ZoomOnFirstObsSetToolStripButton.Enabled = (Not ControlLock OrElse ParentObsWin.IsAAVSOLightCurve) AndAlso ParentObsWin.GetObsSetsCount > 1
             Me.ZoomOnPreviousObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
             Me.ZoomOnActiveObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
             Me.ZoomOnNextObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
@@ -188,14 +188,14 @@ Partial Public Class ObsWindowForm
             ' Extremum work needs both margin cursors.
             Me.ExtremumToolStripButton.Enabled = LeftMarginCursorVisible AndAlso RightMarginCursorVisible
             ' The buttons from here down need at least one observation set.
-            Me.LightCurveWorkBenchToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.FullViewToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.LeftMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.RightMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.ObsSetPropertiesToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.PeriodToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.InfoToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.TextualViewToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
+            Me.LightCurveWorkBenchToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.FullViewToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.LeftMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.RightMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.ObsSetPropertiesToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.PeriodToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.InfoToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.TextualViewToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
             My.Forms.Belreno.EnableDisableMenuExportPowerPointOverlay()
         Catch ex As Exception
         End Try
@@ -212,7 +212,7 @@ Partial Public Class ObsWindowForm
             ' This runs before the empty-window check, so it also happens when no menu is shown.
             My.Forms.Belreno.SetStopExecution(True)
             ' With no observation sets, the shared menu is never shown.
-            If ParentObsWin.GetObsSetCount = 0 Then Exit Sub
+            If ParentObsWin.GetObsSetsCount = 0 Then Exit Sub
             If ScrollButtonsVisible Then
                 My.Forms.Belreno.RightClick_ScrollButtons.Text = msg0178
             Else

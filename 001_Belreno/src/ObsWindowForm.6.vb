@@ -148,7 +148,7 @@ Partial Public Class ObsWindowForm
                 RightMarginJD = Base.Maximum(LeftMarginCursorJD, RightMarginCursorJD)
 
                 'Find all observations falling between the left and right margins:
-                LCObsSet = ParentObsWin.GetAllObservationsBetweenLimits(LeftMarginJD, RightMarginJD, ParentObsWin.MaxBrightness, ParentObsWin.MinBrightness)
+                LCObsSet = ParentObsWin.GetVisiblePoints(LeftMarginJD, RightMarginJD, ParentObsWin.GetYAxisMinVisible, ParentObsWin.GetYAxisMaxVisible)
 
                 ' Needs at least one observation between the margins, because JD0 is read from
                 ' element 0 below.
@@ -347,7 +347,7 @@ Partial Public Class ObsWindowForm
     Private Sub ZoomOnLastObsSetToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles ZoomOnLastObsSetToolStripButton.Click
 
         ' NObsSets - 1 is the last index. This requires NObsSets to be at least 1.
-        MostRecentActiveObsSet = ParentObsWin.ObsSets(ParentObsWin.NObsSets - 1)
+        MostRecentActiveObsSet = ParentObsWin.ObsSets(ParentObsWin.GetObsSetsCount - 1)
 
         ParentObsWin.ZoomOnOneObsSet(MostRecentActiveObsSet)
 
@@ -430,10 +430,10 @@ Partial Public Class ObsWindowForm
         Try
 
             'Get current min and max X & Y limits:
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
-            CurrentY1 = ParentObsWin.MaxBrightness
-            CurrentY2 = ParentObsWin.MinBrightness
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
+            CurrentY1 = ParentObsWin.GetYAxisMinVisible
+            CurrentY2 = ParentObsWin.GetYAxisMaxVisible
 
             ' Writes the current limits back and turns on zoom mode before any scroll step. Each
             ' step then starts from what is on screen.
@@ -517,14 +517,14 @@ Partial Public Class ObsWindowForm
             ' One step is the visible JD range divided by XShift. Example: a 2.0 day range with
             ' XShift 20 moves 0.1 day per step. If XShift is 0, the Double division gives
             ' Infinity.
-            ScrollAmount = Math.Abs(ParentObsWin.MaxJDVisible - ParentObsWin.MinJDVisible) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetXAxisMaxVisible - ParentObsWin.GetXAxisMinVisible) / XShift
 
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
 
             ' Subtracting moves both JD limits earlier by the same amount, so the width of the
             ' view is kept.
-            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 - ScrollAmount, CurrentX2 - ScrollAmount, ParentObsWin.MinBrightness, ParentObsWin.MaxBrightness)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 - ScrollAmount, CurrentX2 - ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
             Call PlotGraph(True)
 
@@ -597,14 +597,14 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            ScrollAmount = Math.Abs(ParentObsWin.MaxJDVisible - ParentObsWin.MinJDVisible) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetXAxisMaxVisible - ParentObsWin.GetXAxisMinVisible) / XShift
 
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
 
             ' Adding moves both JD limits later by the same amount, so the width of the view is
             ' kept.
-            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 + ScrollAmount, CurrentX2 + ScrollAmount, ParentObsWin.MinBrightness, ParentObsWin.MaxBrightness)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 + ScrollAmount, CurrentX2 + ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
             Call PlotGraph(True)
 
@@ -678,12 +678,12 @@ Partial Public Class ObsWindowForm
         Try
             ' Same stepping rule as the horizontal scroll, applied to the brightness range. Both
             ' limits move together, so the visible span does not change.
-            ScrollAmount = Math.Abs(ParentObsWin.MaxBrightness - ParentObsWin.MinBrightness) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetYAxisMinVisible - ParentObsWin.GetYAxisMaxVisible) / XShift
 
-            CurrentY1 = ParentObsWin.MinBrightness
-            CurrentY2 = ParentObsWin.MaxBrightness
+            CurrentY1 = ParentObsWin.GetYAxisMaxVisible
+            CurrentY2 = ParentObsWin.GetYAxisMinVisible
 
-            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible, CurrentY1 - ScrollAmount, CurrentY2 - ScrollAmount)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 - ScrollAmount, CurrentY2 - ScrollAmount)
 
             Call PlotGraph(True)
 
@@ -757,12 +757,12 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            ScrollAmount = Math.Abs(ParentObsWin.MaxBrightness - ParentObsWin.MinBrightness) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetYAxisMinVisible - ParentObsWin.GetYAxisMaxVisible) / XShift
 
-            CurrentY1 = ParentObsWin.MinBrightness
-            CurrentY2 = ParentObsWin.MaxBrightness
+            CurrentY1 = ParentObsWin.GetYAxisMaxVisible
+            CurrentY2 = ParentObsWin.GetYAxisMinVisible
 
-            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible, CurrentY1 + ScrollAmount, CurrentY2 + ScrollAmount)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 + ScrollAmount, CurrentY2 + ScrollAmount)
 
             Call PlotGraph(True)
 
@@ -1013,7 +1013,7 @@ Partial Public Class ObsWindowForm
                         Else
                             ' With an unchanged size, only the X title is repositioned against the
                             ' current visible JD range.
-                            Call AdjustXAxisTitleLabelPositioning(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible)
+                            Call AdjustXAxisTitleLabelPositioning(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
                         End If
 
                         XAxisFontDialog.Dispose()
@@ -1096,7 +1096,7 @@ Partial Public Class ObsWindowForm
                     If NewXAxisPrefix.Length <> 0 Then
                         XAxisTitleLabelPrefix = NewXAxisPrefix
 
-                        Call AdjustXAxisTitleLabelPositioning(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible)
+                        Call AdjustXAxisTitleLabelPositioning(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
 
                     End If
 

@@ -255,8 +255,8 @@ Partial Public Class ObsWindowForm
             ' Runs SetMagnification first when both RightMarginJD and LowerMarginMagnitude are
             ' zero, or either exceeds 1e102 in size. Otherwise the wheel would scale a window that
             ' has no usable bounds.
-            If Not ((ParentObsWin.RightMarginJD() <> 0 OrElse ParentObsWin.LowerMarginMagnitude() <> 0) AndAlso Not (Math.Abs(ParentObsWin.RightMarginJD()) > 1.0E+102)) OrElse
-                Math.Abs(ParentObsWin.LowerMarginMagnitude()) > 1.0E+102 Then
+            If Not ((ParentObsWin.GetXAxisMaxVisible() <> 0 OrElse ParentObsWin.GetYAxisMaxVisible() <> 0) AndAlso Not (Math.Abs(ParentObsWin.GetXAxisMaxVisible()) > 1.0E+102)) OrElse
+                Math.Abs(ParentObsWin.GetYAxisMaxVisible()) > 1.0E+102 Then
                 ParentObsWin.SetMagnification()
                 ParentObsWin.ZoomMode = True
             End If
@@ -264,17 +264,17 @@ Partial Public Class ObsWindowForm
             ' Wheel up widens each side by half the span, so the span doubles. Wheel down narrows
             ' each side by a quarter, so the span halves. Example: JD 100 to 110 becomes 95 to 115
             ' on wheel up, and 102.5 to 107.5 on wheel down.
-            excludedBorderZoomOut = Math.Abs(ParentObsWin.RightMarginJD() - ParentObsWin.LeftMarginJD()) / pRatio
-            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.LowerMarginMagnitude() - ParentObsWin.UpperMarginMagnitude()) / pRatio
+            excludedBorderZoomOut = Math.Abs(ParentObsWin.GetXAxisMaxVisible() - ParentObsWin.GetXAxisMinVisible()) / pRatio
+            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.GetYAxisMaxVisible() - ParentObsWin.GetYAxisMinVisible()) / pRatio
 
             If 0 < e.Delta Then
-                ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() - excludedBorderZoomOut, ParentObsWin.RightMarginJD() + excludedBorderZoomOut, ParentObsWin.LowerMarginMagnitude() + excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() - excludedBorderZoomOut2)
+                ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() - excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() + excludedBorderZoomOut, ParentObsWin.GetYAxisMaxVisible() + excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() - excludedBorderZoomOut2)
 
             Else
                 excludedBorderZoomOut = excludedBorderZoomOut / pRatio
                 excludedBorderZoomOut2 = excludedBorderZoomOut2 / pRatio
 
-                ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() + excludedBorderZoomOut, ParentObsWin.RightMarginJD() - excludedBorderZoomOut, ParentObsWin.LowerMarginMagnitude() - excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() + excludedBorderZoomOut2)
+                ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() + excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() - excludedBorderZoomOut, ParentObsWin.GetYAxisMaxVisible() - excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() + excludedBorderZoomOut2)
 
             End If
 
@@ -307,7 +307,7 @@ Partial Public Class ObsWindowForm
             End If
 
             If e.Button = MouseButtons.Left Then
-                If ParentObsWin.ObservationCount() = 0 Then Exit Sub
+                If ParentObsWin.GetPointsCount() = 0 Then Exit Sub
 
                 ' Order of checks matters. Grabbing a margin cursor wins over modifiers. Shift
                 ' wins over any other modifier, so Shift+Ctrl zooms rather than cutting. Any other
@@ -512,8 +512,8 @@ Partial Public Class ObsWindowForm
 
             ' Same bounds check as the wheel handler: both margins zero, or either above 1e102 in
             ' size, resets the magnification before scaling.
-            If Not ((ParentObsWin.RightMarginJD() <> 0 OrElse ParentObsWin.LowerMarginMagnitude() <> 0) AndAlso Not (Math.Abs(ParentObsWin.RightMarginJD()) > 1.0E+102)) OrElse
-                Math.Abs(ParentObsWin.LowerMarginMagnitude()) > 1.0E+102 Then
+            If Not ((ParentObsWin.GetXAxisMaxVisible() <> 0 OrElse ParentObsWin.GetYAxisMaxVisible() <> 0) AndAlso Not (Math.Abs(ParentObsWin.GetXAxisMaxVisible()) > 1.0E+102)) OrElse
+                Math.Abs(ParentObsWin.GetYAxisMaxVisible()) > 1.0E+102 Then
                 ParentObsWin.SetMagnification()
                 ParentObsWin.ZoomMode = True
             End If
@@ -522,11 +522,11 @@ Partial Public Class ObsWindowForm
             Dim excludedBorderZoomOut As Double
             ' Doubles both spans about their centres, like one wheel-up step. Example: JD 100 to
             ' 110 becomes 95 to 115.
-            excludedBorderZoomOut = Math.Abs(ParentObsWin.RightMarginJD() - ParentObsWin.LeftMarginJD()) / 2
-            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.LowerMarginMagnitude() - ParentObsWin.UpperMarginMagnitude()) / 2
+            excludedBorderZoomOut = Math.Abs(ParentObsWin.GetXAxisMaxVisible() - ParentObsWin.GetXAxisMinVisible()) / 2
+            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.GetYAxisMaxVisible() - ParentObsWin.GetYAxisMinVisible()) / 2
 
-            ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() - excludedBorderZoomOut, ParentObsWin.RightMarginJD() + excludedBorderZoomOut,
-            ParentObsWin.LowerMarginMagnitude() + excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() - excludedBorderZoomOut2)
+            ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() - excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() + excludedBorderZoomOut,
+            ParentObsWin.GetYAxisMaxVisible() + excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() - excludedBorderZoomOut2)
 
             Call RedrawObsWin(True)
 
@@ -570,10 +570,10 @@ Partial Public Class ObsWindowForm
         Try
             If MouseLabel.Visible = False Then Exit Sub
             If PhotometricSystemSeriesExist() = True Then Exit Sub
-            If ParentObsWin.ObservationCount() < 1 Then Exit Sub 'No observations in this JD range. 
+            If ParentObsWin.GetPointsCount() < 1 Then Exit Sub 'No observations in this JD range. 
             ' A left margin above 9.99e101 in size is treated as no usable window, and no label is
             ' shown.
-            If Math.Abs(ParentObsWin.LeftMarginJD()) > 9.99E+101 Then Exit Sub
+            If Math.Abs(ParentObsWin.GetXAxisMinVisible()) > 9.99E+101 Then Exit Sub
 
             ' Right of the plot area the default cursor returns, unless an offset mode is using
             ' the cursor.
@@ -651,11 +651,11 @@ Partial Public Class ObsWindowForm
             Else
 
                 HideChartToolTip()
-                Dim mLeftMarginReal As Double = ParentObsWin.LeftMarginJD()
-                Dim mRightMarginReal As Double = ParentObsWin.RightMarginJD()
+                Dim mLeftMarginReal As Double = ParentObsWin.GetXAxisMinVisible()
+                Dim mRightMarginReal As Double = ParentObsWin.GetXAxisMaxVisible()
                 Dim UpperMarginMagnitude As Double
-                UpperMarginMagnitude = ParentObsWin.UpperMarginMagnitude()
-                Dim LowerMarginMagnitude As Double = ParentObsWin.LowerMarginMagnitude()
+                UpperMarginMagnitude = ParentObsWin.GetYAxisMinVisible()
+                Dim LowerMarginMagnitude As Double = ParentObsWin.GetYAxisMaxVisible()
 
                 Dim JDRange As Double = mRightMarginReal - mLeftMarginReal
                 Dim MagTRange As Double = LowerMarginMagnitude - UpperMarginMagnitude
@@ -711,7 +711,7 @@ Partial Public Class ObsWindowForm
         Try
             Dim ObsSeriesProperties As ObsSet
 
-            ObsSeriesProperties = ParentObsWin.GetObsSet()
+            ObsSeriesProperties = ParentObsWin.GetFirstTypingSelectedObsSet()
             If (IsNothing(ObsSeriesProperties)) Then
                 Exit Sub
             End If

@@ -341,7 +341,7 @@ Public Class Period_LombScargleGLS
         Try
             Dim num_data As Integer
             num_data = CInt(BigN)
-            Dim timespan = (ParentObsWinForm.ParentObsWin.max_juliandate - ParentObsWinForm.ParentObsWin.min_juliandate)
+            Dim timespan = (ParentObsWinForm.ParentObsWin.GetObsWinMaxJD - ParentObsWinForm.ParentObsWin.GetObsWinMinJD)
             Dim one_per_start = 1 / StartVal
             Dim one_per_end = 1 / EndVal
             Dim num_delta_f As Double = (one_per_start - one_per_end) * timespan

@@ -205,9 +205,9 @@ Public Class PerWinInfoForm
             Me.ShowEEBLSdata(PW)
 
             'number of observations and timespan
-            Me.NbrObs_TB.Text = OW.GetNumberOfObservations()
-            Dim Ti As Double = OW.GetFirstObservationTime()
-            Dim Tj As Double = OW.GetLastObservationTime()
+            Me.NbrObs_TB.Text = OW.GetPointsCount()
+            Dim Ti As Double = OW.GetObsWinMinJD()
+            Dim Tj As Double = OW.GetObsWinMaxJD()
             Dim OWtimespan As Double = (Tj - Ti)
 
             If Not PW.BaseIsDays Then
@@ -303,9 +303,9 @@ Public Class PerWinInfoForm
             Me.WWZValue_TB.Text = CreateTrackbarString((Math.Round(WWZTheta, ThetaSignificantDigits)), ThetaSignificantDigits)
 
             'number of observations and timespan
-            Me.NbrObs_TB.Text = OW.GetNumberOfActiveObservations()
-            Dim Ti As Double = OW.GetFirstObservationTime()
-            Dim Tj As Double = OW.GetLastObservationTime()
+            Me.NbrObs_TB.Text = OW.GetObsNotHiddenCount()
+            Dim Ti As Double = OW.GetObsWinMinJD()
+            Dim Tj As Double = OW.GetObsWinMaxJD()
             Dim OWtimespan As Double = (Tj - Ti)
 
             Me.TimeSpan_TB.Text = Math.Round(OWtimespan, Belreno.PM.MainLevel.TimeSignificantDigits)

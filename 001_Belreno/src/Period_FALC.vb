@@ -56,11 +56,11 @@ Public Class Period_FALC
 			mNbrKnots = BigN + 1
 
 			' Number of bands
-			mNbrBands = PW.afxn()
+			mNbrBands = PW.GetVisibleObsSetsCount()
 
 			ReDim mKnots(mNbrBands)
 			For i = 1 To mNbrBands
-				mKnots(i) = PW.afxo(i)
+				mKnots(i) = PW.GetNthVisibleObsSetsCount(i)
 			Next
 
 			' Fill work vectors

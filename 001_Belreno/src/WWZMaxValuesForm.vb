@@ -492,11 +492,11 @@ Public Class WWZMaxValuesForm
         Try
             Dim tmpPerWinWindow As PhaseWindow
             ' add IPhaseWindow
-            tmpPerWinWindow = WWZPerWinForm.ParentObsWin.PhaseWindow_Add(True)
+            tmpPerWinWindow = WWZPerWinForm.ParentObsWin.PhaseWinCreateNew(True)
             tmpPerWinWindow.CreationDateJD = GetJulianDateNow()
             WWZPerWinForm.WWZ_Close_AllPhaseWindows()
             ' add Phase-Windows
-            WWZPerWinForm.PhaseWinForm = WWZPerWinForm.ParentObsWin.PhaseWindowForm_Add(tmpPerWinWindow, True)
+            WWZPerWinForm.PhaseWinForm = WWZPerWinForm.ParentObsWin.PhaseWindowFormCreateNew(tmpPerWinWindow, True)
             ' The first variable is set from the WWZ window before the form is shown.
             WWZPerWinForm.PhaseWinForm.InitAfterLoadingForWWZCase(WWZPerWinForm, tmpPerWinWindow)
             WWZPerWinForm.PhaseWinForm.Show()
