@@ -174,7 +174,7 @@ Partial Public Class ObsWindowForm
             ' True while the window holds an AAVSO, ASAS-SN, DASCH or ZTF curve, or while the
             ' AAVSO, ASAS or ZTF fetch form is open. While it is true, adding observation sets is
             ' disabled.
-            ControlLock = ParentObsWin.IsAAVSOLightCurve OrElse ParentObsWin.IsASASSNLightCurve() OrElse ParentObsWin.IsDASCHLightCurve OrElse AAVSOlcgFormVisible OrElse ASASlcgFormVisible OrElse ZTFlcgFormVisible OrElse ParentObsWin.IsZTFLightCurve
+            ControlLock = ParentObsWin.IsAAVSOLightCurve OrElse ParentObsWin.IsASASSNLightCurve OrElse ParentObsWin.IsDASCHLightCurve OrElse AAVSOlcgFormVisible OrElse ASASlcgFormVisible OrElse ZTFlcgFormVisible OrElse ParentObsWin.IsZTFLightCurve
             Me.AddObservationSetToolStripButton.Enabled = Not ControlLock
             Me.AddMultipleObservationSetsToolStripButton.Enabled = Not ControlLock
             ' Per-set zooming needs more than one set. An AAVSO curve is allowed through even

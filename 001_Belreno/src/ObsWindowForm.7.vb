@@ -612,7 +612,7 @@ Partial Public Class ObsWindowForm
                     f = Split(MouseLabel.Text, ",")
                     DaschTag = f(0) & "," & f(1) & "]"
                     MouseLabel.Text = DaschTag
-                ElseIf ParentObsWin.IsASASSNLightCurve() = True Then
+                ElseIf ParentObsWin.IsASASSNLightCurve = True Then
                     Dim pPos As Integer
                     Dim ASASSNTag As String
                     ' The label is cut a fixed number of characters past the search text. If the
@@ -746,7 +746,7 @@ Partial Public Class ObsWindowForm
 
             ' ASAS-SN curves use pToolTip placed in screen coordinates. The form, chart and label
             ' offsets plus the caption height convert chart pixels to screen position.
-            If ParentObsWin.IsASASSNLightCurve() = True Then
+            If ParentObsWin.IsASASSNLightCurve = True Then
                 pToolTip.SetToolTipOwner(My.Forms.Belreno.ActiveMdiChild, Me)
 
                 pToolTip.ShowPointInfo(MesureLargesttooltip)
@@ -817,7 +817,7 @@ Partial Public Class ObsWindowForm
         Try
             ' Picks the same tooltip path as ShowChartToolTip, so the light-curve type and
             ' MyToolTipIsActive must not change between show and hide.
-            If ParentObsWin.IsASASSNLightCurve() = True Then
+            If ParentObsWin.IsASASSNLightCurve = True Then
                 Call pToolTip.ClearToolTipReallocateMemory()
             ElseIf MyToolTipIsActive = True Then
                 MyToolTip.Active = False
