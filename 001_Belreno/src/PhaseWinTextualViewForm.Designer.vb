@@ -41,7 +41,7 @@ Partial Class PhaseWinTextualViewForm
         Me.Points_TB.ReadOnly = True
         Me.Points_TB.ScrollBars = System.Windows.Forms.ScrollBars.Both
         Me.Points_TB.Size = New System.Drawing.Size(360, 420)
-        Me.Points_TB.TabIndex = 0
+        Me.Points_TB.TabIndex = 3
         Me.Points_TB.WordWrap = False
         '
         'Copy_Btn
@@ -50,7 +50,7 @@ Partial Class PhaseWinTextualViewForm
         Me.Copy_Btn.Location = New System.Drawing.Point(8, 428)
         Me.Copy_Btn.Name = "Copy_Btn"
         Me.Copy_Btn.Size = New System.Drawing.Size(75, 23)
-        Me.Copy_Btn.TabIndex = 1
+        Me.Copy_Btn.TabIndex = 0
         Me.Copy_Btn.Text = "Copy"
         Me.Copy_Btn.UseVisualStyleBackColor = True
         '
@@ -60,7 +60,7 @@ Partial Class PhaseWinTextualViewForm
         Me.Save_Btn.Location = New System.Drawing.Point(89, 428)
         Me.Save_Btn.Name = "Save_Btn"
         Me.Save_Btn.Size = New System.Drawing.Size(75, 23)
-        Me.Save_Btn.TabIndex = 2
+        Me.Save_Btn.TabIndex = 1
         Me.Save_Btn.Text = "Save..."
         Me.Save_Btn.UseVisualStyleBackColor = True
         '
@@ -70,7 +70,7 @@ Partial Class PhaseWinTextualViewForm
         Me.Close_Btn.Location = New System.Drawing.Point(277, 428)
         Me.Close_Btn.Name = "Close_Btn"
         Me.Close_Btn.Size = New System.Drawing.Size(75, 23)
-        Me.Close_Btn.TabIndex = 3
+        Me.Close_Btn.TabIndex = 2
         Me.Close_Btn.Text = "Close"
         Me.Close_Btn.UseVisualStyleBackColor = True
         '
