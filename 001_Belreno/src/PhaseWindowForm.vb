@@ -1594,7 +1594,7 @@ Public Class PhaseWindowForm
             ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             qpen = New Pen(MeanCurveColor, MeanCurveLineWidth)
-            qpen.DashStyle = CType(MeanCurveLineStyle, Drawing2D.DashStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(MeanCurveLineStyle)
 
             ' DrawLines needs at least two points. A shorter curve throws here, and the Catch
             ' below reports it.
@@ -1644,7 +1644,7 @@ Public Class PhaseWindowForm
             ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             Dim qpen As Pen = New Pen(MeanCurveColor, MeanCurveLineWidth)
-            qpen.DashStyle = CType(MeanCurveLineStyle, Drawing2D.DashStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(MeanCurveLineStyle)
 
             ' Draws a box profile: out-of-eclipse level from phase 0 to the start, two vertical
             ' edges, the in-eclipse level between start and end, then back out to phase 1.
@@ -1860,7 +1860,7 @@ Public Class PhaseWindowForm
             End If
             RefreshPhaseWindowForm()
             If PhaseWinInfoFormVisible Then
-                PhaseWinInfoForm.ResetLabelText()
+                PhaseWinInfoForm.UpdateWindow()
             End If
             Base.set_wait_cursor(False)
 
@@ -1925,7 +1925,7 @@ Public Class PhaseWindowForm
                 FitCurveToolStripButton.Checked = False
                 RefreshPhaseWindowForm()
                 If PhaseWinInfoFormVisible Then
-                    PhaseWinInfoForm.ResetLabelText()
+                    PhaseWinInfoForm.UpdateWindow()
                 End If
                 Exit Sub
             End If
@@ -2028,7 +2028,7 @@ Public Class PhaseWindowForm
             RefreshPhaseWindowForm()
             SetFocusBackOnParentObsWinForm()
             If PhaseWinInfoFormVisible Then
-                PhaseWinInfoForm.ResetLabelText()
+                PhaseWinInfoForm.UpdateWindow()
             End If
 
         Catch ex As Exception
