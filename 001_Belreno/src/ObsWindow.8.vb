@@ -18,15 +18,15 @@ Partial Public Class ObsWindow
     End Property
 
     Public Function IsPanSTARRSLightCurve() As Boolean
-        Return ObsSets.Any(Function(s) s.Description.Contains("PanSTARRS") OrElse s.Description.Contains("Pan-STARRS"))
+        Return ObsSets.Any(Function(s) s.Description.Contains("PanSTARRS"))
     End Function
 
     ''' <summary>
-    ''' DASCH observation tags carry the plate image link, so the call-out can offer it.
+    ''' Gaia alert observation tags carry an image link and the filter, which the call-out shows.
     ''' </summary>
     Public ReadOnly Property CanSearchInCL05 As Boolean
         Get
-            Return IsDASCHLightCurve
+            Return IsGaiaAlertsLightCurve
         End Get
     End Property
 
@@ -38,18 +38,24 @@ Partial Public Class ObsWindow
     End Function
 
     ''' <summary>
-    ''' A child (zoomed / CoC) window has a parent; only a top window holds the layout.
+    ''' The last open window without a parent window holds the layout: closing it closes the layout.
     ''' </summary>
     Public Function IsThisTheMasterBelrenoLayoutHolder() As Boolean
-        Return Not HasParentObsWin() AndAlso Belreno.ObsWins.Count > 0 AndAlso Belreno.ObsWins(0) Is Me
+        Return Not HasParentObsWin() AndAlso Not Belreno.ObsWins.Any(Function(w) w IsNot Me AndAlso Not w.HasParentObsWin())
     End Function
 
+    ''' <summary>
+    ''' A zoomed chart: a child window whose title carries the zoom mark (as ObsWindowForm tests it).
+    ''' </summary>
     Public Function IsZoomedObsWin() As Boolean
-        Return HasParentObsWin() AndAlso ResidualsPolynomialDegree = 0
+        Return HasParentObsWin() AndAlso InStr(ObsWinForm.Text, d.qeb, Microsoft.VisualBasic.CompareMethod.Text) > 0
     End Function
 
+    ''' <summary>
+    ''' A child window derived from another one (not a zoomed chart of it).
+    ''' </summary>
     Public Function IsParentCoCWindow() As Boolean
-        Return Belreno.ObsWins.Any(Function(w) w IsNot Me AndAlso w.ParentObsWinCreationDateJD = CreationDateJD AndAlso w.ResidualsPolynomialDegree > 0)
+        Return HasParentObsWin() AndAlso Not IsZoomedObsWin()
     End Function
 
     Public Sub LoadLCParametersDefaultValues()
