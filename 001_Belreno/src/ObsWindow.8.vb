@@ -432,22 +432,27 @@ Partial Public Class ObsWindow
 #Region "LOWESS"
 
     ''' <summary>
-    ''' LOWESS of the active observations (sorted by JD) with the window's parameters.
+    ''' Keeps a shown LOWESS fit in step with the active observations (sorted by JD; all of them
+    ''' when the fit itself deactivates its outliers): it is fitted again, with the window's
+    ''' parameters, only when those observations changed.
     ''' </summary>
     Public Sub afyx()
-        Dim Act = GetObservationList(True).OrderBy(Function(o) o.jd).ToList
+        If Not Lowess_FitIsVisible Then Exit Sub
+        Dim Act = GetObservationList(Not Lowess_Parameters.OutliersDeactivated).OrderBy(Function(o) o.jd).ToList
         Dim n As Integer = Act.Count
         If n < 3 Then
             Lowess_FitIsVisible = False
             Exit Sub
         End If
-        Lowess_X = Act.Select(Function(o) o.jd).ToArray
-        Lowess_Y = Act.Select(Function(o) o.mag).ToArray
+        Dim X = Act.Select(Function(o) o.jd).ToArray
+        Dim Y = Act.Select(Function(o) o.mag).ToArray
+        If Not IsNothing(Lowess_X) AndAlso X.SequenceEqual(Lowess_X) AndAlso Y.SequenceEqual(Lowess_Y) Then Exit Sub
+        Lowess_X = X
+        Lowess_Y = Y
         ReDim Lowess_Ysmoothed(n - 1), Lowess_Weights(n - 1), Lowess_Residuals(n - 1)
         Dim Span As Double = Lowess_Parameters.Smoothing / 100.0
         If Span <= 0 OrElse Span > 1 Then Span = 0.3
         Lowess_fit.ahem(Lowess_X, Lowess_Y, Span, Lowess_Parameters.Iterations, 0, Lowess_Ysmoothed, Lowess_Weights, Lowess_Residuals)
-        Lowess_FitIsVisible = True
     End Sub
 
     ''' <summary>
