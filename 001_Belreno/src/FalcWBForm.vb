@@ -967,4 +967,10 @@ Public Class FalcWBForm
 
 #End Region
 
+    ''' <summary>Bounds put in place of an order or increment entered outside the allowed range.</summary>
+    Private Const FALCWBOrderMin As String = "-2"
+    Private Const FALCWBOrderMax As String = "20"
+    Private Const FALCWBIncrementMin As String = "0.0000001"
+    Private Const FALCWBIncrementMax As String = "100000"
+
 End Class

@@ -186,20 +186,20 @@ Public Class PerWinInfoForm
                 ' PeakMatrix(1).Freq is held in cycles per day, because the hours base shows 24/f
                 ' and f/24 instead. For f = 2 cy/d the days view shows 0.5 d and 2 cy/d, and the
                 ' hours view shows 12 h and 0.0833 cy/h.
-                Me.FreqCursorT_TB.Text = CreateTrackbarString((Math.Round(1 / PW.PeakMatrix(1).Freq, TimeSignificantDigits)), TimeSignificantDigits)
-                Me.FreqCursorF_TB.Text = CreateTrackbarString((Math.Round((PW.PeakMatrix(1).Freq), FrequencySignificantDigits)), FrequencySignificantDigits)
+                Me.FreqCursorT_TB.Text = FormatDecimals((Math.Round(1 / PW.PeakMatrix(1).Freq, TimeSignificantDigits)), TimeSignificantDigits)
+                Me.FreqCursorF_TB.Text = FormatDecimals((Math.Round((PW.PeakMatrix(1).Freq), FrequencySignificantDigits)), FrequencySignificantDigits)
             Else 'assume cy/h
-                Me.FreqCursorT_TB.Text = CreateTrackbarString((Math.Round(1 / PW.PeakMatrix(1).Freq * 24, TimeSignificantDigits)), TimeSignificantDigits)
-                Me.FreqCursorF_TB.Text = CreateTrackbarString((Math.Round((PW.PeakMatrix(1).Freq / 24), FrequencySignificantDigits)), FrequencySignificantDigits)
+                Me.FreqCursorT_TB.Text = FormatDecimals((Math.Round(1 / PW.PeakMatrix(1).Freq * 24, TimeSignificantDigits)), TimeSignificantDigits)
+                Me.FreqCursorF_TB.Text = FormatDecimals((Math.Round((PW.PeakMatrix(1).Freq / 24), FrequencySignificantDigits)), FrequencySignificantDigits)
             End If
 
             ' Without a FAP calculation the FAP boxes are not written.
             If PW.FAPcalculated = True Then
-                Me.FAP1_TB.Text = CreateTrackbarString((Math.Round(PW.FAP1, 3)), 3)
-                Me.FAP2_TB.Text = CreateTrackbarString((Math.Round(PW.FAP2, 3)), 3)
+                Me.FAP1_TB.Text = FormatDecimals((Math.Round(PW.FAP1, 3)), 3)
+                Me.FAP2_TB.Text = FormatDecimals((Math.Round(PW.FAP2, 3)), 3)
 
-                Me.FAP1err_TB.Text = CreateTrackbarString((Math.Round(PW.FAP1error, 3)), 3)
-                Me.FAP2err_TB.Text = CreateTrackbarString((Math.Round(PW.FAP2error, 3)), 3)
+                Me.FAP1err_TB.Text = FormatDecimals((Math.Round(PW.FAP1error, 3)), 3)
+                Me.FAP2err_TB.Text = FormatDecimals((Math.Round(PW.FAP2error, 3)), 3)
             End If
 
             Me.ShowEEBLSdata(PW)
@@ -231,11 +231,11 @@ Public Class PerWinInfoForm
                     ' The period error comes from the frequency error as σP = σf / f², because P =
                     ' 1/f. For f = 2 cy/d and σf = 0.001 cy/d this gives 0.00025 d. The hours
                     ' branch multiplies by 24, giving 0.006 h.
-                    Me.FreqCursorDerr_TB.Text = CreateTrackbarString((Math.Round(Ferr_d / CursorFrequency / CursorFrequency, TimeSignificantDigits)), TimeSignificantDigits)
-                    Me.FreqCursorFerr_TB.Text = CreateTrackbarString((Math.Round(Ferr_d, FrequencySignificantDigits)), FrequencySignificantDigits)
+                    Me.FreqCursorDerr_TB.Text = FormatDecimals((Math.Round(Ferr_d / CursorFrequency / CursorFrequency, TimeSignificantDigits)), TimeSignificantDigits)
+                    Me.FreqCursorFerr_TB.Text = FormatDecimals((Math.Round(Ferr_d, FrequencySignificantDigits)), FrequencySignificantDigits)
                 Else 'assume cy/h
-                    Me.FreqCursorDerr_TB.Text = CreateTrackbarString((Math.Round(Ferr_d / CursorFrequency / CursorFrequency * 24, TimeSignificantDigits)), TimeSignificantDigits)
-                    Me.FreqCursorFerr_TB.Text = CreateTrackbarString((Math.Round(Ferr_d / 24, FrequencySignificantDigits)), FrequencySignificantDigits)
+                    Me.FreqCursorDerr_TB.Text = FormatDecimals((Math.Round(Ferr_d / CursorFrequency / CursorFrequency * 24, TimeSignificantDigits)), TimeSignificantDigits)
+                    Me.FreqCursorFerr_TB.Text = FormatDecimals((Math.Round(Ferr_d / 24, FrequencySignificantDigits)), FrequencySignificantDigits)
                 End If
             End If
 
@@ -296,11 +296,11 @@ Public Class PerWinInfoForm
             Dim WWZFrequency As Double = mPW.GetFrequency()
             Dim WWZTheta As Double = mPW.GetTheta()
 
-            Me.WWZTime_TB.Text = CreateTrackbarString((Math.Round(WWZTime, TimeSignificantDigits)), TimeSignificantDigits)
+            Me.WWZTime_TB.Text = FormatDecimals((Math.Round(WWZTime, TimeSignificantDigits)), TimeSignificantDigits)
             ' The period here is 1/f with no hours conversion.
-            Me.WWZPeriod_TB.Text = CreateTrackbarString((Math.Round(1 / WWZFrequency, TimeSignificantDigits)), TimeSignificantDigits)
-            Me.WWZFrequency_TB.Text = CreateTrackbarString((Math.Round(WWZFrequency, FrequencySignificantDigits)), FrequencySignificantDigits)
-            Me.WWZValue_TB.Text = CreateTrackbarString((Math.Round(WWZTheta, ThetaSignificantDigits)), ThetaSignificantDigits)
+            Me.WWZPeriod_TB.Text = FormatDecimals((Math.Round(1 / WWZFrequency, TimeSignificantDigits)), TimeSignificantDigits)
+            Me.WWZFrequency_TB.Text = FormatDecimals((Math.Round(WWZFrequency, FrequencySignificantDigits)), FrequencySignificantDigits)
+            Me.WWZValue_TB.Text = FormatDecimals((Math.Round(WWZTheta, ThetaSignificantDigits)), ThetaSignificantDigits)
 
             'number of observations and timespan
             Me.NbrObs_TB.Text = OW.GetObsNotHiddenCount()
@@ -666,7 +666,7 @@ Public Class PerWinInfoForm
                     TTip.UseAnimation = True
                     TTip.ShowAlways = True
                     TTip.IsBalloon = True
-                    TTip.SetToolTip(Me.TimeSpan_TB, CreateTrackbarString(Math.Round(Me.TimeSpan_TB.Text * 24, 2), 2) & "h")
+                    TTip.SetToolTip(Me.TimeSpan_TB, FormatDecimals(Math.Round(Me.TimeSpan_TB.Text * 24, 2), 2) & "h")
                 End If
             End If
         Catch AnyException As Exception

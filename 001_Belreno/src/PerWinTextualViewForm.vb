@@ -22,7 +22,7 @@ Public Class PerWinTextualViewForm
             Location = TempPoint
             Me.MdiParent = Belreno
             ' Widens the form for the two extra FALC statistic columns.
-            If ParentPerWin.PeriodAnalysisMethod = PMethod.cFALCAnalysis Then Width = NuDn(290)
+            If ParentPerWin.PeriodAnalysisMethod = PMethod.cFALCAnalysis Then Width = ScaleX(290)
         Catch ex As Exception
         End Try
     End Sub
@@ -30,7 +30,7 @@ Public Class PerWinTextualViewForm
         Try
             ' Must be set before disposing so a running fill loop exits at its next check.
             PerWinTextualViewFormClosing = True
-            TurnCursorBackToNormalState(False)
+            set_wait_cursor(False)
             ParentPerWinForm.PerWinTextualViewFormVisible = False
             Me.Dispose()
             UpdateBelrenoTitleBar()
@@ -47,9 +47,9 @@ Public Class PerWinTextualViewForm
             ' Enforces a minimum width after a user resize; FALC needs less minimum than the other
             ' methods here.
             If ParentPerWin.PeriodAnalysisMethod = PMethod.cFALCAnalysis Then
-                Width = CInt(Maximum(NuDn(290), Width))
+                Width = CInt(Maximum(ScaleX(290), Width))
             Else
-                Width = CInt(Maximum(NuDn(300), Width))
+                Width = CInt(Maximum(ScaleX(300), Width))
             End If
             ' Leaves room for the vertical scrollbar so the last column is not covered.
             If DGVThereIsAVBar(DGV) Then
@@ -57,7 +57,7 @@ Public Class PerWinTextualViewForm
             Else
                 DGV.Width = Width
             End If
-            DGV.Height = Height - DGV_PB.Height - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight - NuDnV(6)
+            DGV.Height = Height - DGV_PB.Height - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight - ScaleY(6)
         Catch ex As Exception
         End Try
     End Sub
@@ -83,7 +83,7 @@ Public Class PerWinTextualViewForm
             AddHandler DGV.CellValueChanged, AddressOf DGV_CellValueChanged
             AddHandler DGV.CurrentCellDirtyStateChanged, AddressOf DGV_CurrentCellDirtyStateChanged
 
-            DGV_PB.Width = DGV.Width - NuDn(10)
+            DGV_PB.Width = DGV.Width - ScaleX(10)
     
             With DGV
                 .AllowUserToAddRows = False
@@ -95,7 +95,7 @@ Public Class PerWinTextualViewForm
                 .EditMode = DataGridViewEditMode.EditOnEnter
                 .RowHeadersVisible = False
                 .RowsDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .RowTemplate.Height = NuDnV(18)
+                .RowTemplate.Height = ScaleY(18)
                 .SelectionMode = DataGridViewSelectionMode.CellSelect
                 .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -123,7 +123,7 @@ Public Class PerWinTextualViewForm
             NewColumn.CellTemplate = NewTextBoxCell
             NewColumn.HeaderText = TempStr
             NewColumn.ReadOnly = True
-            NewColumn.MinimumWidth = NuDn(60)
+            NewColumn.MinimumWidth = ScaleX(60)
             DGV.Columns.Add(NewColumn)
 
             Dim NewTextBoxCell1 As DataGridViewTextBoxCell = New DataGridViewTextBoxCell()
@@ -155,7 +155,7 @@ Public Class PerWinTextualViewForm
             End If
 
             Show()
-            DGV.Height = Height - DGV_PB.Height - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight - NuDnV(6)
+            DGV.Height = Height - DGV_PB.Height - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight - ScaleY(6)
             SetWindowPlacement(ParentPerWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
             ' Lets the form paint at its final position before the long row fill starts.
             System.Windows.Forms.Application.DoEvents()
@@ -171,7 +171,7 @@ Public Class PerWinTextualViewForm
             ' replaces it. Its sign matches whether the method's peak is a minimum or a maximum.
             Dim LastThetaPeakValue As Double = FindPerWinLastPeakValue()
             Show()
-            TurnCursorBackToNormalState(True)
+            set_wait_cursor(True)
             DGV_PB.Step = 1
             DGV_PB.Minimum = 1
             DGV_PB.Maximum = ParentPerWin.Frequencies.Count
@@ -216,7 +216,7 @@ Public Class PerWinTextualViewForm
                 ' FormClosing sets this flag during DoEvents; stop adding rows to a form that is
                 ' being disposed.
                 If PerWinTextualViewFormClosing Then
-                    TurnCursorBackToNormalState(False)
+                    set_wait_cursor(False)
                     Exit Sub
                 End If
             Next
@@ -224,7 +224,7 @@ Public Class PerWinTextualViewForm
             ' visible.
             Dim TempCell As DataGridViewCell = DGV.Rows(CInt(LastPeak - 1)).Cells(0)
             DGV.CurrentCell = TempCell
-            TurnCursorBackToNormalState(False)
+            set_wait_cursor(False)
             DGV_PB.Visible = False
         Catch ex As Exception
         End Try
@@ -281,7 +281,7 @@ Public Class PerWinTextualViewForm
             DGV.CurrentCell = DGV.Rows(ColIndex).Cells(0)
             ColIndex += 1
         Catch ex As Exception
-            AlertMsg(ex, False)
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub DGV_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
@@ -295,6 +295,32 @@ Public Class PerWinTextualViewForm
         If DGV.IsCurrentCellDirty Then
             DGV.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End If
+    End Sub
+
+    Private Const cUnitForFrequenciesInDaysInvLabel As String = "Period [d]"
+    Private Const cUnitForFrequenciesInHoursInvLabel As String = "Period [h]"
+    Private Const cUnitForFrequenciesInInvDaysLabel As String = "Frequency [1/d]"
+    Private Const cUnitForFrequenciesInInvHoursLabel As String = "Frequency [1/h]"
+    Private Const cVetricalAxisLSPLogNName As String = "Time [JD]"
+    Private Const cThetaLongLabel As String = "Theta"
+    Private Const cWWZPowerVAxisInTimeTitle As String = "WWZ power (period)"
+    Private Const cWWZPowerVAxisInFrequencyTitle As String = "WWZ power (frequency)"
+    Private Const cU1StatisticTitle As String = "U1 statistic"
+    Private Const cU2StatisticTitle As String = "U2 statistic"
+
+    Private Function DGVThereIsAVBar(ByVal Grid As DataGridView) As Boolean
+        For Each Ctl As Control In Grid.Controls
+            If TypeOf Ctl Is VScrollBar AndAlso Ctl.Visible Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The period window becomes the active child again, so the main window's caption and menus
+    ''' follow it.
+    ''' </summary>
+    Private Sub UpdateBelrenoTitleBar()
+        If Not IsNothing(ParentPerWinForm) AndAlso Not ParentPerWinForm.IsDisposed Then ParentPerWinForm.Activate()
     End Sub
 
 End Class

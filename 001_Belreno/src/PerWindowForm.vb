@@ -2317,7 +2317,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             PerWinPropertiesForm = New PerWinPropertiesForm
-            PerWinPropertiesForm.Link_PerWin_PerWinPropertiesForm(Me)
+            PerWinPropertiesForm.Initialize_Form(Me)
 
             PerWinPropertiesForm.Show()
             Base.SetWindowPlacement(Me, PerWinPropertiesForm, Base.eWindowPlacementMethod.cTopRightPlacement)

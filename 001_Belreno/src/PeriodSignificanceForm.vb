@@ -159,4 +159,11 @@ Public Class PeriodSignificanceForm
     Private Sub Significance_PB_Click(sender As Object, e As EventArgs) Handles Significance_PB.Click
         ShowTips()
     End Sub
+    ''' <summary>
+    ''' The periodogram is painted again without what the calculation drew over it.
+    ''' </summary>
+    Private Sub ClearBitmap()
+        If Not IsNothing(mParentWinForm) AndAlso Not mParentWinForm.IsDisposed Then mParentWinForm.RefreshChart()
+    End Sub
+
 End Class

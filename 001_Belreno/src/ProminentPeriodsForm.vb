@@ -273,4 +273,6 @@ Public Class ProminentPeriodsForm
         End If
     End Sub
     '*******************************************************************************
+    Private Const cHdrText As String = "Prominent periods of "
+
 End Class
