@@ -6,15 +6,15 @@ Partial Public Class Belreno
     ''' </summary>
     Private Sub PropertiesStandardToolStripButton_Click(sender As Object, e As EventArgs) Handles PropertiesToolStripButton.Click
         Try
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 CType(ActiveMDIChild, ObsWindowForm).ObsWinPropertiesToolStripButton.PerformClick()
-            ElseIf PeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPerWinActive() Then
                 CType(ActiveMDIChild, PerWindowForm).PerWinPropertiesToolStripButton.PerformClick()
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPer3DCurrentWinActive() Then
                 CType(ActiveMDIChild, PerWindowForm).PerWinPropertiesToolStripButton.PerformClick()
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
                 CType(ActiveMDIChild, WWZPerWindowForm).PerWinPropertiesToolStripButton.PerformClick()
-            ElseIf PhaseWindowIsCurrentlyActive Then
+            ElseIf IsPhaseWindowActive Then
                 CType(ActiveMDIChild, PhaseWindowForm).PhaseWinPropertiesToolStripButton.PerformClick()
             End If
         Catch ex As Exception

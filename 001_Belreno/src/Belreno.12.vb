@@ -4,14 +4,13 @@ Imports System.Drawing.Printing
 
 Partial Public Class Belreno
 
-    Private WithEvents mPrintDocument As PrintDocument
+    Private WithEvents mPrintDocument As New PrintDocument
 
     ''' <summary>
     ''' Called at the start of page setup, preview and print, so PrintImage is attached before the
     ''' document is used.
     ''' </summary>
     Private Sub CreatePrintDocument()
-        AddHandler mPrintDocument.PrintPage, AddressOf PrintImage
     End Sub
 
     Private Sub DoPageSetup()
@@ -110,15 +109,15 @@ Partial Public Class Belreno
     Private Sub PrintImage(pSender As Object, pE As PrintPageEventArgs) Handles mPrintDocument.PrintPage
         Try
             Dim ImageToPrint As Bitmap
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 ImageToPrint = CType(ActiveMDIChild, ObsWindowForm).GetObsWinDataBitmap()
-            ElseIf PeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPerWinActive() Then
                 ImageToPrint = CType(ActiveMDIChild, PerWindowForm).GetDataBitmap()
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPer3DCurrentWinActive() Then
                 ImageToPrint = CType(ActiveMDIChild, PerWindowForm).GetDataBitmap()
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
                 ImageToPrint = CType(ActiveMDIChild, WWZPerWindowForm).GetDataBitmap()
-            ElseIf PhaseWindowIsCurrentlyActive() Then
+            ElseIf IsPhaseWindowActive() Then
                 ImageToPrint = CType(ActiveMDIChild, PhaseWindowForm).CopyChartAndLabelsToBmp()
             End If
 

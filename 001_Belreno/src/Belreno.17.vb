@@ -34,11 +34,11 @@ Partial Public Class Belreno
         Try
             Dim IsCorrect As Boolean = False
             Select Case FileTypeHint
-                Case BelrenoFileType.cBelreno3File : IsCorrect = zpq(File)
-                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : IsCorrect = agyt(File)
-                Case BelrenoFileType.cLPCBAFile : IsCorrect = agzd(File)
-                Case BelrenoFileType.cBelreno2File : IsCorrect = ahom(File)
-                Case BelrenoFileType.cASAS : IsCorrect = agwj(File)
+                Case BelrenoFileType.cBelreno3File : IsCorrect = IsBelreno3LayoutFile(File)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : IsCorrect = IsItLesveP_AAVSO_FileFormat(File)
+                Case BelrenoFileType.cLPCBAFile : IsCorrect = IsLesveP_ZALVONORFile(File)
+                Case BelrenoFileType.cBelreno2File : IsCorrect = BelrenoBinary_IsAFormerBelrenoLayoutFile(File)
+                Case BelrenoFileType.cASAS : IsCorrect = IsASASFile(File)
                 Case BelrenoFileType.cASASSN : IsCorrect = ahdt(File)
                 Case BelrenoFileType.cAAVSOaid : IsCorrect = ahec(File)
                 Case BelrenoFileType.cAIP4Win2 : IsCorrect = ahnc(File)
@@ -54,11 +54,11 @@ Partial Public Class Belreno
             set_wait_cursor(True)
             ' The probes run in a fixed order and the first match wins, so reordering them changes
             ' how a file that fits several formats is classified.
-            If zpq(File) Then Return BelrenoFileType.cBelreno3File
-            If agyt(File) Then Return BelrenoFileType.cLPAAVSOFile
-            If agzd(File) Then Return BelrenoFileType.cLPCBAFile
-            If ahom(File) Then Return BelrenoFileType.cBelreno2File
-            If agwj(File) Then Return BelrenoFileType.cASAS
+            If IsBelreno3LayoutFile(File) Then Return BelrenoFileType.cBelreno3File
+            If IsItLesveP_AAVSO_FileFormat(File) Then Return BelrenoFileType.cLPAAVSOFile
+            If IsLesveP_ZALVONORFile(File) Then Return BelrenoFileType.cLPCBAFile
+            If BelrenoBinary_IsAFormerBelrenoLayoutFile(File) Then Return BelrenoFileType.cBelreno2File
+            If IsASASFile(File) Then Return BelrenoFileType.cASAS
             If ahdt(File) Then Return BelrenoFileType.cASASSN
             If ahec(File) Then Return BelrenoFileType.cAAVSOaid
             If ahnc(File) Then Return BelrenoFileType.cAIP4Win2
@@ -86,10 +86,10 @@ Partial Public Class Belreno
             PM.MainLevel.LatestBelrenoLayoutFile = FileName
             Select Case zia(FileName, CType(FileTypeCode, BelrenoFileType))
                 Case BelrenoFileType.cBelreno3File : OpenBelreno3File(FileName)
-                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : agza(FileName)
-                Case BelrenoFileType.cLPCBAFile : agzp(FileName)
-                Case BelrenoFileType.cBelreno2File : ahon(FileName)
-                Case BelrenoFileType.cASAS : agws(FileName, Nothing)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : Read_AAVSOExtendedFileFormat(FileName)
+                Case BelrenoFileType.cLPCBAFile : ImportLesveP_ZALVONORLightCurve(FileName)
+                Case BelrenoFileType.cBelreno2File : BelrenoBinary_OpenAsBelrenoOneDotThreePointSevenLayoutFile(FileName)
+                Case BelrenoFileType.cASAS : ConvertASASFileToDataObjects(FileName, Nothing)
                 Case BelrenoFileType.cASASSN : ahea(FileName)
                 Case BelrenoFileType.cAAVSOaid : ahee(FileName)
                 Case BelrenoFileType.cAIP4Win2 : ahne(FileName)
@@ -102,7 +102,7 @@ Partial Public Class Belreno
                     Exit Sub
             End Select
 
-            zhy(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
+            MRUFileList.AddFile(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
             set_wait_cursor(False)
         Catch ex As Exception
 
@@ -116,9 +116,9 @@ Partial Public Class Belreno
     Private Sub OpenBelreno3File(FileName As String)
         Try
             set_wait_cursor(True)
-            If zpr(FileName) Then
-                ReadBelreno3File(zpl(FileName))
-                zpm(FileName)
+            If IsZippedLayoutFile(FileName) Then
+                ReadBelreno3File(ExtractLayoutFileFromZipFile(FileName))
+                DeleteLayoutFile(FileName)
             Else
                 ReadBelreno3File(FileName)
             End If
@@ -160,7 +160,7 @@ Partial Public Class Belreno
             For ObsNbr As Integer = 1 To NbrObsWindows
                 set_wait_cursor(True)
                 LayoutFileReader.MoveToSection(d.niu & CStr(ObsNbr))
-                ObsWin = zai(True, False)
+                ObsWin = CreateNewObsWin(True, False)
                 set_wait_cursor(True)
                 ObsWin.ReadAndSetWin_Layout()
                 set_wait_cursor(True)

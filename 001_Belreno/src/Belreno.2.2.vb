@@ -2,7 +2,6 @@ Partial Public Class Belreno
 
     Private AboutScreen As SplashScreen
 
-    Private WithEvents mForm As Form
 
     ''' <summary>
     ''' Vertical placement subtracts Height/1.2 rather than Height/2, so the screen sits above

@@ -21,13 +21,13 @@ Partial Public Class Belreno
     End Sub
 
     ' Version info for a newly created file
-    Dim BelrenoProductVersion As Double = 3.044
+    Friend BelrenoProductVersion As Double = 3.044
 
     ' Debugging
     Public DebugMode As Boolean = False
 
-    Dim TM As Boolean = False
-    Dim LE As Boolean = False
+    Friend TM As Boolean = False
+    Friend LE As Boolean = False
 
     Public ObsWins As New List(Of ObsWindow)
     Public ObsWinCounter As Integer = 0
@@ -73,7 +73,6 @@ Partial Public Class Belreno
     Private mPrintText6 As String = ""
     ' Declare PrintDocument object
     ' Declare PrintPreviewDialog object
-    Private mPrintDocument As New Drawing.Printing.PrintDocument
     Private mPrintPreviewDialog As New PrintPreviewDialog
     ' Declare PageSetupDialog object
     Private mPageSetupDialog As PageSetupDialog = New PageSetupDialog()
@@ -106,7 +105,7 @@ Partial Public Class Belreno
         ' 96 DPI is the 100 % baseline, so 144 DPI (150 %) gives a scale of 1.5.
         ScaleX = g.DpiX / 96
         ScaleY = g.DpiY / 96
-        Dim nh As Integer = ConvertToScaledInteger(20)
+        Dim nh As Integer = ScaleIconSize(20)
         BlackCrosshairCursor = New Cursor(ToScaledIcon(My.Resources.BlackCrosshair).Handle)
         SplitCursor = New Cursor(ToScaledIcon(My.Resources.Split).Handle)
         ToolStrip1.ImageScalingSize = New Size(nh, nh)
@@ -169,6 +168,9 @@ Partial Public Class Belreno
 
         ' Assign default values to SaveBelreno Updater persistent variables
         mySiLP.GetDefaultSaveBelrenoUpdaterValues()
+        ' Licence / trial check: needs FirstTimeUser and the forced culture, and sets TM and LE
+        ' before the menus and the update check below use them.
+        mySiLP.ToCheckRegOnStartup()
 
         ' Shown only after the geometry is applied, because its position is computed from the
         ' restored size.
@@ -461,7 +463,7 @@ Partial Public Class Belreno
     End Sub
 
     Private Sub NewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewToolStripMenuItem.Click
-        MeNew()
+        DoCreateAndDisplayNewObservationWindow()
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
@@ -469,15 +471,15 @@ Partial Public Class Belreno
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveToolStripMenuItem.Click
-        MeSaveExisting()
+        AutoSaveLayoutFile()
     End Sub
 
     Private Sub SaveAsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveAsToolStripMenuItem.Click
-        MeSaveAs()
+        SaveLayoutFileDialog()
     End Sub
 
     Private Sub OpenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenToolStripMenuItem.Click
-        MeOpen()
+        LoadBelrenoPernFile2()
     End Sub
 
     Private Sub CloseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseToolStripMenuItem.Click
@@ -507,9 +509,9 @@ Partial Public Class Belreno
                 ObservationsWindowToolStripMenuItem.Visible = IsObsWinActive
                 PeriodWindowToolStripMenuItem.Visible = IsPerWinActive OrElse IsPer3DCurrentWinActive
                 PhaseWindowToolStripMenuItem.Visible = IsPhaseWindowActive
-                PeriodAnalysisToolStripMenuItem.Visible = IsValidPeriodSearch
+                PeriodAnalysisToolStripMenuItem.Visible = TopLevelNotMinnedChildFormExists_ObsWinFormWithTotalSeriesGreaterThanZero
                 PerPeriodAnalysisToolStripMenuItem.Visible = IsPerWinActive AndAlso Not IsModelTabPage
-                .LightcurveWorkbenchToolStripMenuItem.Enabled = IsValidPeriodSearch
+                .LightcurveWorkbenchToolStripMenuItem.Enabled = TopLevelNotMinnedChildFormExists_ObsWinFormWithTotalSeriesGreaterThanZero
                 .FullViewToolStripMenuItem.Enabled = LightcurveWorkbenchToolStripMenuItem.Enabled
                 .CopyImageToClipboardToolStripMenuItem.Enabled = LightcurveWorkbenchToolStripMenuItem.Enabled
                 .CopyObservationsToClipboardToolStripMenuItem.Enabled = LightcurveWorkbenchToolStripMenuItem.Enabled
@@ -624,7 +626,7 @@ Partial Public Class Belreno
 
     Private Function IsPrintEnable() As Boolean
         Try
-            Return IsValidPeriodSearch OrElse IsPerWinActive OrElse IsModelTabPage OrElse IsPer3DCurrentWinActive OrElse IsPhaseWindowActive
+            Return TopLevelNotMinnedChildFormExists_ObsWinFormWithTotalSeriesGreaterThanZero OrElse IsPerWinActive OrElse IsModelTabPage OrElse IsPer3DCurrentWinActive OrElse IsPhaseWindowActive
         Catch ex As Exception
             Return False
         End Try

@@ -15,7 +15,7 @@ Partial Public Class Belreno
     Private Sub DoCreateAndDisplayNewObservationWindow()
         Dim ObsWin As ObsWindow
         Try
-            ObsWin = AddNewObservationWindow(True, True)   ' Boolean: AssignObsNumberFromObsWindowClosed
+            ObsWin = CreateNewObsWin(True, True)   ' Boolean: AssignObsNumberFromObsWindowClosed
             ObsWin.CreationDateJD = GetJulianDateNow()
             ObsWin.ObsWinForm.Left = 0
             ObsWin.ObsWinForm.RippleInsertObsWinCreationComment()

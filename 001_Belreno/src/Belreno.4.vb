@@ -5,7 +5,7 @@ Partial Public Class Belreno
     ''' </summary>
     Private Sub OpenStandardToolStripButton_Click(sender As Object, e As EventArgs) Handles OpenToolStripButton.Click
         Try
-            DoOpenExisitingObsFile()
+            LoadBelrenoPernFile2()
         Catch ex As Exception
         End Try
     End Sub

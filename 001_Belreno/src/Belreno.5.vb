@@ -5,7 +5,7 @@ Partial Public Class Belreno
     ''' </summary>
     Private Sub CurrentWindowSaveToolStripButton_Click(sender As Object, e As EventArgs) Handles SaveToolStripButton.Click
         Try
-            DoSaveObservationWindowToFile()
+            AutoSaveLayoutFile()
             Exit Sub
         Catch ex As Exception
         End Try

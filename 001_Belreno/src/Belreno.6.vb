@@ -6,15 +6,15 @@ Partial Public Class Belreno
     Private Sub CopyImageToolStripButton_Click(sender As Object, e As EventArgs) Handles CopyImageToolStripButton.Click
 
         Try
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 CopyChildObsWindowImageToClipboard(ActiveMDIChild)
-            ElseIf PeriodWindowIsCurrentlyActive() Then
-                CopyChildPerWindowImageToClipboard(ActiveMDIChild)
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
-                CopyChildWWZperWindowImageToClipboard(ActiveMDIChild)
+            ElseIf IsPerWinActive() Then
+                WIN_Copy_Image_To_Clipboard(ActiveMDIChild)
+            ElseIf IsPer3DCurrentWinActive() Then
+                WWZ_Copy_Image_To_Clipboard(ActiveMDIChild)
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
-                CopyChildWWZperWindowImageToClipboard(ActiveMDIChild)
-            ElseIf PhaseWindowIsCurrentlyActive() Then
+                WWZ_Copy_Image_To_Clipboard(ActiveMDIChild)
+            ElseIf IsPhaseWindowActive() Then
                 CopyChildPhaseWindowImageToClipboard(ActiveMDIChild)
             End If
         Catch ex As Exception

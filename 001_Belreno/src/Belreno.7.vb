@@ -5,13 +5,13 @@ Partial Public Class Belreno
     ''' </summary>
     Private Sub CopyDataToolStripButton_Click(sender As Object, e As EventArgs) Handles CopyDataToolStripButton.Click
         Try
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 DoCopyObservationFileToTextBuffer(ActiveMDIChild)
-            ElseIf PeriodWindowIsCurrentlyActive() Then
-                DoCopyActivePerIssToTextBuffer(ActiveMDIChild)
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
-                DoCopyActivePerIssToTextBuffer(ActiveMDIChild)
-            ElseIf PhaseWindowIsCurrentlyActive() Then
+            ElseIf IsPerWinActive() Then
+                WIN_Copy_Data_To_Clipboard(ActiveMDIChild)
+            ElseIf IsPer3DCurrentWinActive() Then
+                WIN_Copy_Data_To_Clipboard(ActiveMDIChild)
+            ElseIf IsPhaseWindowActive() Then
                 DoCopyActivePhaseToTextBuffer(ActiveMDIChild)
             End If
         Catch ex As Exception

@@ -2,17 +2,17 @@ Partial Public Class Belreno
 
     Private Sub ExportDataToFileStripButton_Click(sender As Object, e As EventArgs) Handles ExportDataToolStripButton.Click
         Try
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 DoExportObservationFileToFile(ActiveMDIChild)
-            ElseIf PeriodWindowIsCurrentlyActive() Then
-                DoExportPerIssToFile(ActiveMDIChild)
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
-                DoExportPerIssToFile(ActiveMDIChild)
+            ElseIf IsPerWinActive() Then
+                WIN_Export_Data_To_File(ActiveMDIChild)
+            ElseIf IsPer3DCurrentWinActive() Then
+                WIN_Export_Data_To_File(ActiveMDIChild)
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
                 ' The Falc 3D window exports through its own menu item instead of a shared export
                 ' routine.
                 CType(ActiveMDIChild, WWZPerWindowForm).ExportDataToFileToolStripMenuItem.PerformClick()
-            ElseIf PhaseWindowIsCurrentlyActive() Then
+            ElseIf IsPhaseWindowActive() Then
                 DoExportPhaseToFile(ActiveMDIChild)
             End If
         Catch ex As Exception

@@ -6,15 +6,15 @@ Partial Public Class Belreno
     ''' </summary>
     Private Sub ButtonInfoStandardToolStripButton_Click(sender As Object, e As EventArgs) Handles InfoToolStripButton.Click
         Try
-            If ObsWindowIsCurrentlyActive() Then
+            If IsObsWinActive() Then
                 CType(ActiveMDIChild, ObsWindowForm).InfoToolStripButton.PerformClick()
-            ElseIf PeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPerWinActive() Then
                 CType(ActiveMDIChild, PerWindowForm).InfoToolStripButton.PerformClick()
-            ElseIf WwzPeriodWindowIsCurrentlyActive() Then
+            ElseIf IsPer3DCurrentWinActive() Then
                 CType(ActiveMDIChild, PerWindowForm).InfoToolStripButton.PerformClick()
             ElseIf Falc3DwwzperWindowIsCurrentlyActive Then
                 CType(ActiveMDIChild, WWZPerWindowForm).InfoToolStripButton.PerformClick()
-            ElseIf PhaseWindowIsCurrentlyActive() Then
+            ElseIf IsPhaseWindowActive() Then
                 CType(ActiveMDIChild, PhaseWindowForm).InfoToolStripButton.PerformClick()
             End If
         Catch ex As Exception

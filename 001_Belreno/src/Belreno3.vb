@@ -75,7 +75,7 @@ Partial Public Class Belreno
       Try
          ' AndAlso skips the ObsWindowForm cast unless the first test has passed. The catch still
          ' covers a failing cast or a ParentObsWin of Nothing.
-         If Me.TopLevelNotMinnedChildFormExists_ObsWinForm = True AndAlso CType(ActiveMdiChild, ObsWindowForm).ParentObsWin.GetObsSetsCount() > 0 Then Return True
+         If Me.TopLevelNotMinnedChildFormExists_ObsWinFormByName = True AndAlso CType(ActiveMdiChild, ObsWindowForm).ParentObsWin.GetObsSetsCount() > 0 Then Return True
       Catch ex As Exception
          Return False
       End Try
@@ -136,7 +136,7 @@ Partial Public Class Belreno
       Try
          ' The active child goes to the shared copy routine as an ObsWindowForm. Any other window
          ' type fails the cast and nothing is copied.
-         CopyObsWinImageToClipboard(CType(ActiveMdiChild, ObsWindowForm))
+         Copy_Image_To_Clipboard(CType(ActiveMdiChild, ObsWindowForm))
       Catch ex As Exception
       End Try
 
@@ -146,7 +146,7 @@ Partial Public Class Belreno
    Private Sub CopyObservationsToClipboardToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyObservationsToClipboardToolStripMenuItem.Click
 
       Try
-         CopyObsWinDataToClipboard(CType(ActiveMdiChild, ObsWindowForm))
+         Copy_Data_To_Clipboard(CType(ActiveMdiChild, ObsWindowForm))
       Catch ex As Exception
       End Try
 
@@ -156,7 +156,7 @@ Partial Public Class Belreno
    Private Sub ExportObservationsToFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportObservationsToFileToolStripMenuItem.Click
 
       Try
-         ExportObsWinDataToFile(CType(ActiveMdiChild, ObsWindowForm))
+         Export_Data_To_File(CType(ActiveMdiChild, ObsWindowForm))
       Catch ex As Exception
       End Try
 
@@ -404,9 +404,9 @@ Partial Public Class Belreno
          If Me.TopLevelNotMinnedChildFormExists_PerWinForm = True Then
             ' Period and WWZ windows use separate image-copy routines. Each gets the active child
             ' cast to its own type.
-            CopyPerWinImageToClipboard(CType(ActiveMdiChild, PerWindowForm))
+            WIN_Copy_Image_To_Clipboard(CType(ActiveMdiChild, PerWindowForm))
          ElseIf Me.TopLevelNotMinnedChildFormExists_WWZPerWinForm = True Then
-            CopyWWZPerWinImageToClipboard(CType(ActiveMdiChild, WWZPerWindowForm))
+            WWZ_Copy_Image_To_Clipboard(CType(ActiveMdiChild, WWZPerWindowForm))
          End If
       Catch ex As Exception
       End Try
@@ -419,7 +419,7 @@ Partial Public Class Belreno
       Try
          ' Only a PerWindowForm is handled here. With a WWZ window active, the cast throws and the
          ' command does nothing.
-         CopyPerWinDataToClipboard(CType(ActiveMdiChild, PerWindowForm))
+         WIN_Copy_Data_To_Clipboard(CType(ActiveMdiChild, PerWindowForm))
       Catch ex As Exception
       End Try
 
@@ -432,7 +432,7 @@ Partial Public Class Belreno
          If Me.TopLevelNotMinnedChildFormExists_PerWinForm = True Then
             ' A period window exports through the shared routine. A WWZ window exports through its
             ' own menu item's click.
-            ExportPerWinDataToFile(CType(ActiveMdiChild, PerWindowForm))
+            WIN_Export_Data_To_File(CType(ActiveMdiChild, PerWindowForm))
          ElseIf Me.TopLevelNotMinnedChildFormExists_WWZPerWinForm = True Then
             CType(ActiveMdiChild, WWZPerWindowForm).ExportDataToFileToolStripMenuItem.PerformClick()
          End If
@@ -894,7 +894,7 @@ Partial Public Class Belreno
       Try
          ' The active phase window goes to the shared image-copy routine, as with the other window
          ' types.
-         CopyPhaseWinImageToClipboard(CType(ActiveMdiChild, PhaseWindowForm))
+         Copy_Image_To_Clipboard(CType(ActiveMdiChild, PhaseWindowForm))
       Catch ex As Exception
       End Try
 

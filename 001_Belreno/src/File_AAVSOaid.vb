@@ -151,7 +151,7 @@ Module File_AAVSOaid
             Dim Obs() As ObsSet.Observation = Nothing
             Dim MinJD As Double, MaxJD As Double, MinMag As Double, MaxMag As Double
 
-            Dim ObsWin As ObsWindow = Belreno.zai(True, True)
+            Dim ObsWin As ObsWindow = Belreno.CreateNewObsWin(True, True)
 
             ''AID files will have infinite time span, so define the CreationDate explicitly here
             ObsWin.CreationDateJD = GetJulianDateNow()

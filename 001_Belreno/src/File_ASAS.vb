@@ -235,7 +235,7 @@ Module File_ASAS
             If Not IsNothing(mObsWin) Then
                 aParentObsWin = mObsWin
             Else
-                aParentObsWin = My.Forms.Belreno.CreateNewObsWindow(True, True)
+                aParentObsWin = My.Forms.Belreno.CreateNewObsWin(True, True)
                 aParentObsWin.CreationDateJD = GetJulianDateNow()
             End If
             If tDesignation <> "" Then

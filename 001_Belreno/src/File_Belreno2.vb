@@ -535,7 +535,7 @@ Module File_Belreno2
         Layout_OpenObsWinSection()
         Layout_OpenObsWinSections2to4()
 
-        mObsWin = My.Forms.Belreno.ObsWin_New(True, False)
+        mObsWin = My.Forms.Belreno.CreateNewObsWin(True, False)
         mObsWin.CreationDateJD = Base.GetJulianDateNow
 
         mObsWinForm = mObsWin.ObsWinForm

@@ -205,7 +205,7 @@ Module File_DASCH
             Dim weHaveRedData As Boolean = False
             Dim MinJD As Double, MaxJD As Double, MinMag As Double, MaxMag As Double
 
-            Dim ObsWin As ObsWindow = Belreno.zai(True, True)
+            Dim ObsWin As ObsWindow = Belreno.CreateNewObsWin(True, True)
 
             ''DASCH files will contain their own ephemeris, so define the CreationDate explicitly here
             ObsWin.CreationDateJD = GetJulianDateNow()

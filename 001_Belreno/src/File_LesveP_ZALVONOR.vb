@@ -370,7 +370,7 @@ Module File_LesveP_ZALVONOR
             Dim MinJD As Double, MaxJD As Double
             Dim ObservedStar As String = ""
             Dim Observer As String = ""
-            Dim ObsWindow As ObsWindow = My.Forms.Belreno.CreateLightCurveWindow(True, True)
+            Dim ObsWindow As ObsWindow = My.Forms.Belreno.CreateNewObsWin(True, True)
             ObsWindow.CreationDateJD = Base.GetJulianDateNow()
             Dim FiltersList As List(Of String) = GetFilters(DataFilePath)
             Dim MinMag As Double, MaxMag As Double

@@ -207,7 +207,7 @@ Public Class GlobalSettingsForm
             Dim ErrorMessage As String = ""
             Update_Lbl.Text = ""
             Update_Lbl.Visible = True
-            Belreno.AttachLogo()
+            Belreno.SetEmailSystemVariables()
             ' The label is attached so the server can show progress in it during the send.
             Belreno.EmailServer.Connect(Update_Lbl)
             ' The test message goes to the user name as the recipient address, using the stored
@@ -294,7 +294,7 @@ Public Class GlobalSettingsForm
 
         ' Listeners are signalled first so the redraw uses the new settings.
         Belreno.PM.SaveMemoryNow()
-        Belreno.RedrawForm()
+        Belreno.ReDrawWins()
 
     End Sub
 
@@ -325,7 +325,7 @@ Public Class GlobalSettingsForm
     Private Sub Redraw2_Btn_Click(sender As System.Object, e As System.EventArgs) Handles Redraw2_Btn.Click
 
         Belreno.PM.SaveMemoryNow()
-        Belreno.RedrawForm()
+        Belreno.ReDrawWins()
 
     End Sub
 

@@ -398,7 +398,7 @@ Module LesveP_AAVSO_File
             ObserverName = ""
             StarName = ""
 
-            Dim theParentObsWin = Belreno.NewObservationWindow(True, True)
+            Dim theParentObsWin = Belreno.CreateNewObsWin(True, True)
 
             theParentObsWin.CreationDateJD = GetJulianDateNow()
 

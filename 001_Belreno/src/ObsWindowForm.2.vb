@@ -68,7 +68,7 @@ Partial Public Class ObsWindowForm
 					m_Response = MsgBox(d.qdv & Text & d.qdx, MsgBoxStyle.YesNoCancel, d.qdz)
 
 					If m_Response = MsgBoxResult.Yes Then
-						mStopLatestBelrenoLayoutTracking = My.Forms.Belreno.SaveCurrentLayout()
+						mStopLatestBelrenoLayoutTracking = My.Forms.Belreno.AutoSaveLayoutFile()
 
 					ElseIf m_Response = MsgBoxResult.Cancel Then
 						b.Cancel = True

@@ -196,7 +196,7 @@ Partial Public Class ObsWindowForm
             Me.PeriodToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
             Me.InfoToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
             Me.TextualViewToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
-            My.Forms.Belreno.EnableDisableMenuExportPowerPointOverlay()
+            My.Forms.Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
         Catch ex As Exception
         End Try
     End Sub
@@ -254,7 +254,7 @@ Partial Public Class ObsWindowForm
                 ' window whose caption matches the active child's caption, ignoring case, is left
                 ' out. If the active child is not an ObsWindowForm, the exception is swallowed and
                 ' the submenu stays partly filled.
-                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.RightClick_ImportFromObsWinItem_Click)
+                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.ObsWin_ImportFromOtherObsWin_Click)
             Next
         Catch ex As Exception
         End Try

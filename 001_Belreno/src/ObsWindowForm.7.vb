@@ -631,7 +631,7 @@ Partial Public Class ObsWindowForm
 
                 MouseLabel.Refresh()
 
-                Call My.Forms.Belreno.WriteObservationInfo(MouseLabel.Text)
+                Call My.Forms.Belreno.UpdateJDcalculatorFromMouseLabel(MouseLabel.Text)
 
                 ' The tooltip gets the full Tag, while the label shows the shortened text.
                 ShowChartToolTip(CStr(ObsSeriesPlotted.Points(n.PointIndex).Tag), b.X, b.Y)
@@ -645,7 +645,7 @@ Partial Public Class ObsWindowForm
 
                 MouseLabel.Refresh()
 
-                Call My.Forms.Belreno.WriteObservationInfo(MouseLabel.Text)
+                Call My.Forms.Belreno.UpdateJDcalculatorFromMouseLabel(MouseLabel.Text)
                 ShowChartToolTip(MouseLabel.Text, b.X, b.Y)
 
             Else

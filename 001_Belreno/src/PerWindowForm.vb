@@ -2194,7 +2194,7 @@ Public Class PerWindowForm
                 ToolStripSeparator4.Visible = False
             End If
 
-            My.Forms.Belreno.zas()
+            My.Forms.Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
 
         Catch ex As Exception
         End Try

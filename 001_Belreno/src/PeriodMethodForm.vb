@@ -97,7 +97,7 @@ Public Class PeriodMethodForm
 
             LObsWinForm.PeriodMethodFormVisible = True
 
-            Me.Text = Belreno.PMethodStr + LObsWinForm.Text
+            Me.Text = PerPMethodStr + LObsWinForm.Text
             ProgrammaticChangeInControl = True
 
             If Belreno.PM.PeriodMethodForm.BaseSelectorRB = BaseHoursStr Then

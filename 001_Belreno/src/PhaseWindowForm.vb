@@ -1712,7 +1712,7 @@ Public Class PhaseWindowForm
         ' The extremum search needs a range, so its button is enabled only while both margin
         ' cursors are shown.
         ExtremumToolStripButton.Enabled = (LeftMarginCursorVisible AndAlso RightMarginCursorVisible)
-        Belreno.zas()
+        Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
     End Sub
 
     Private Sub RightMouseClickPopUp_CMS(ByVal sender As Object, ByVal clickPoint As Point)
@@ -1725,7 +1725,7 @@ Public Class PhaseWindowForm
                 Exit Sub
             End If
 
-            Belreno.SetAllToolStripMenusToInvisible(False)
+            Belreno.SetRightClickMenuItemsVisible(False)
 
             Belreno.RightClick_SinglePhase.Visible = True
             Belreno.RightClick_DoublePhase.Visible = True

@@ -1,0 +1,342 @@
+Imports System.Globalization
+Imports System.IO
+Imports Microsoft.Win32
+
+' Members of the main form that its other parts call: start-up helpers, settings stored in the
+' registry, layout-file helpers, child-window tests and the texts the main form shows.
+Partial Public Class Belreno
+
+#Region " Texts and names "
+
+    ' Numbers written by the program use a dot as decimal mark.
+    Public Const CultureUsed As String = "en-US"
+
+    ' Registry value holding the path of the settings file (HKCU\Software\Belreno).
+    Private Const SettingsFileHKEY_CURRENT_USER As String = "Belreno_Latest_SettingsFilePath"
+    Private Const cRegistrySubKey As String = "Software" & pvxExeName
+    Private Const cMruListName As String = "Belreno"
+
+    Private Const cchObsWindowWithPseudoName As String = pvxObsWindow
+    Private Const cMNIChangeSelectionActive As String = pvxObsWindow
+    Private Const cmtObsWin As String = "Light curve"
+    Private Const cchDelAllObsSets As String = "Delete all observation sets of this window?"
+    Private Const cchConfirm As String = "Confirm"
+    Private Const mmmDeleteAllObservationsObsSet As String = "Delete all observations of this observation set?"
+    Private Const nmmWarning As String = "Warning"
+    Private Const mmmPaste As String = "Pasting these observations turns the AAVSO light curve into a regular light curve. Continue?"
+    Private Const nmm As String = "Paste observations"
+
+    ' Layout files: a zip archive (.pml) holding one XML layout document of the same base name.
+    Private Const cPMLFileExtension As String = ".pml"
+    Private Const pmlFileExtension As String = cPMLFileExtension
+    Private Const cLayoutDocumentExtension As String = ".xml"
+    Private Const cCurrentFileVersion As String = "BelrenoLayout"
+    Private Const cAllowedMinBelrenoVersion As String = "AllowedMinBelrenoVersion"
+    Private Const cNumObsWins As String = "NumObsWins"
+    Private Const cmtLayoutFile As String = "The layout file "
+    Private Const cmrExtensionIsNotPML As String = " has no .pml extension. Save it under this name anyway?"
+    Private Const nmpCorrupt As String = "Layout file"
+    Private Const FileFilterPMLFile As String = "Belreno layout (*.pml)|*.pml"
+    ' After "all supported files", entry N of this filter is file type code N-1 (FileTypeFromCode).
+    Private Const FileFilterAllSupportedFilesLoadFiles As String = "All supported files|*.pml;*.txt;*.csv;*.dat;*.tsv;*.bel|" &
+        FileFilterPMLFile & "|LesveP AAVSO report (*.txt)|*.txt|LesveP CBA report (*.txt)|*.txt|Belreno 2 layout (*.*)|*.*|" &
+        "ASAS-3 data (*.*)|*.*|ASAS-SN light curve (*.csv)|*.csv|AAVSO extended format (*.txt)|*.txt|AAVSO data download (*.txt;*.csv)|*.txt;*.csv|" &
+        "AIP4Win 2 (*.txt)|*.txt|DASCH (*.tsv)|*.tsv|ALCDEF (*.txt)|*.txt|Text (*.txt)|*.txt|All files (*.*)|*.*"
+
+    ' Window title.
+    Private Const cSRTBDialog2 As String = "Belreno "
+    Private Const cmtTelescopeManager As String = " (trial)"
+    Private Const cmtDash As String = " - "
+
+    ' Image export dialogs.
+    Private Const LPCExportImageFileSelectFileText As String = "Save the light curve image"
+    Private Const LPCExportWindowImageFileSelectFileText As String = "Save the window image"
+    Private Const LPCExportPhaseImageFileSelectFileText As String = "Save the phase diagram image"
+    Private Const LPCExportImageFileFilterText As String = "PNG image (*.png)|*.png"
+    Private Const LPCExportWindowImageFileFilterText As String = LPCExportImageFileFilterText
+    Private Const LPCExportPhaseImageFileFilterText As String = LPCExportImageFileFilterText
+
+    ' Layout files handed over by another instance are named <BelrenoProcessGUID><32 characters>.pml
+    ' and dropped in the sister program's documents folder.
+    Private Const BelrenoProcessGUID As String = "b3e1f0c27a5d4e8f9c6b2a1d0e7f4c3b"
+    Private ReadOnly PhoransoDocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Phoranso"
+
+#End Region
+
+#Region " State flags "
+
+    Private IsBusyFlag As Boolean
+    Private MdiLayoutInProgress As Boolean
+    Public StopExecution As Boolean
+
+    ''' <summary>Set around long layout work; the wait cursor follows the flag.</summary>
+    Private Sub SetIsBusyFlag(Busy As Boolean)
+        IsBusyFlag = Busy
+        set_wait_cursor(Busy)
+    End Sub
+
+    ''' <summary>True while LayoutMdi rearranges the children.</summary>
+    Private Sub SetMdiLayoutInProgress(InProgress As Boolean)
+        MdiLayoutInProgress = InProgress
+    End Sub
+
+    Public Sub SetStopExecution(StopIt As Boolean)
+        StopExecution = StopIt
+    End Sub
+
+    Public ReadOnly Property BelrenoVersionNumber As String
+        Get
+            Return BelrenoProductVersion.ToString(CultureInfo.InvariantCulture)
+        End Get
+    End Property
+
+#End Region
+
+#Region " Start and quit "
+
+    ''' <summary>Reads a value stored under HKCU\Software\Belreno; "" when absent.</summary>
+    Private Function GetSetting(Key As String) As String
+        Try
+            Using RegKey As RegistryKey = Registry.CurrentUser.OpenSubKey(cRegistrySubKey)
+                If RegKey Is Nothing Then Return ""
+                Return CStr(RegKey.GetValue(Key, ""))
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    Private Sub SaveSetting(Key As String, Value As String)
+        Try
+            Using RegKey As RegistryKey = Registry.CurrentUser.CreateSubKey(cRegistrySubKey)
+                RegKey.SetValue(Key, If(Value, ""))
+            End Using
+        Catch ex As Exception
+            LogException(ex, True)
+        End Try
+    End Sub
+
+    Private Function pvxDirectoryExists(Folder As String) As Boolean
+        Return FileIO.FileSystem.DirectoryExists(Folder)
+    End Function
+
+    Private Function pvxFileExists(FileName As String) As Boolean
+        Return FileIO.FileSystem.FileExists(FileName)
+    End Function
+
+    Private Sub Sleep(Milliseconds As Integer)
+        Threading.Thread.Sleep(Milliseconds)
+    End Sub
+
+    ''' <summary>The icon redrawn at the screen's DPI, for a cursor.</summary>
+    Private Function ToScaledIcon(SourceIcon As Icon) As Icon
+        Dim Side As Integer = ScaleIconSize(SourceIcon.Width)
+        If Side = SourceIcon.Width Then Return SourceIcon
+        Using Bmp As New Bitmap(SourceIcon.ToBitmap(), Side, Side)
+            Return Icon.FromHandle(Bmp.GetHicon())
+        End Using
+    End Function
+
+    ''' <summary>Empty title boxes: the window title shows the program name and the given layout file.</summary>
+    Private Sub InitBoxes(LayoutFile As String)
+        DisplayLayoutFileLatestSavedDate(LayoutFile)
+        SetRightClickMenuItemsVisible(False)
+    End Sub
+
+    ''' <summary>Starts watching for layout files handed over by another instance.</summary>
+    Private Sub CheckForRequests()
+        InitiatePhoransoMonitorTimer()
+    End Sub
+
+    ''' <summary>A handed-over layout file is opened in this instance before it is deleted.</summary>
+    Private Sub CreateMailSlotClient(LayoutFile As String)
+        OpenLayoutFile(LayoutFile, BelrenoFileType.cBelreno3File)
+    End Sub
+
+    ''' <summary>Version for the update check: the executable's file version.</summary>
+    Private Function GetFileFirstLineWithVersionInfo() As String
+        Return FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion
+    End Function
+
+    ''' <summary>Closes the layout documents still open for reading or writing.</summary>
+    Private Sub CloseCachingFiles()
+        For Each Reader As XmReader In {LayoutFileReader, LayoutFileReader2}
+            Try
+                Reader.CloseXmlFile()
+            Catch ex As Exception
+            End Try
+        Next
+        For Each Writer As XmWriter In {LayoutFileWriter, LayoutFileWriter2}
+            Try
+                Writer.CloseXmlFile()
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+#End Region
+
+#Region " Layout files "
+
+    Private Sub OpenBelrenoLayoutFile(FileName As String, Command As CommandList)
+        If Command = CommandList.LoadFileFromCommandLine Then MRUFileList.AddFile(FileName)
+        OpenLayoutFile(FileName, BelrenoFileType.cUnknown)
+    End Sub
+
+    ''' <summary>Opens a file chosen in the Open dialog as the type of the filter it was chosen with.</summary>
+    Private Sub AddFilesToImportList(FileName As String, FileType As BelrenoFileType)
+        OpenLayoutFile(FileName, CShort(FileType))
+    End Sub
+
+    Private Function ConvertFilterIndexToBelrenoSupportedFile(FilterIndex As Integer) As BelrenoFileType
+        If FilterIndex <= 1 OrElse FilterIndex > 14 Then Return BelrenoFileType.cUnknown
+        Return FileTypeFromCode(CShort(FilterIndex - 1))
+    End Function
+
+    Private Function GetLayoutFileFromZipFile(ZipFileName As String) As String
+        Return Path.ChangeExtension(ZipFileName, cLayoutDocumentExtension)
+    End Function
+
+    Private Sub DeleteLayoutFile(ZipFileName As String)
+        Dim LayoutFile As String = GetLayoutFileFromZipFile(ZipFileName)
+        If File.Exists(LayoutFile) Then File.Delete(LayoutFile)
+    End Sub
+
+    Private Function IsZippedLayoutFile(FileName As String) As Boolean
+        Return New aZipArchive().TestForZipArchive(FileName)
+    End Function
+
+    ''' <summary>Extracts the layout document next to the archive and returns its path.</summary>
+    Private Function ExtractLayoutFileFromZipFile(ZipFileName As String) As String
+        Dim Zip As New aZipArchive
+        Zip.LoadZipArchive(ZipFileName)
+        Dim LayoutFile As String = GetLayoutFileFromZipFile(ZipFileName)
+        Zip.ExtractFileFromZipArchive(LayoutFile)
+        Return LayoutFile
+    End Function
+
+    ''' <summary>A version-3 layout: a .pml archive, or an XML document whose root is the layout root.</summary>
+    Private Function IsBelreno3LayoutFile(FileName As String) As Boolean
+        Try
+            If IsZippedLayoutFile(FileName) Then Return True
+            Using Reader As New StreamReader(FileName)
+                Dim Buffer(511) As Char
+                Dim n As Integer = Reader.Read(Buffer, 0, 512)
+                Return New String(Buffer, 0, n).Contains("<" & gNodeRoot)
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+#End Region
+
+#Region " Child windows "
+
+    Private Function ChildFormLeft(Offset As Integer) As Integer
+        Return Me.Left + CInt(Offset * ScaleX)
+    End Function
+
+    Private Function ChildFormTop(Offset As Integer) As Integer
+        Return Me.Top + CInt(Offset * ScaleY)
+    End Function
+
+    Private Function IsPhaseWindowActive() As Boolean
+        Return TypeOf Me.ActiveMdiChild Is PhaseWindowForm
+    End Function
+
+    ''' <summary>Any WWZ period window (time-frequency plot) is the active child.</summary>
+    Private Function Falc3DwwzperWindowIsCurrentlyActive() As Boolean
+        Return TypeOf Me.ActiveMdiChild Is WWZPerWindowForm
+    End Function
+
+    Private ReadOnly Property TopLevelNotMinnedChildFormExists_PerWinForm As Boolean
+        Get
+            Return TypeOf Me.ActiveMdiChild Is PerWindowForm AndAlso Me.ActiveMdiChild.WindowState <> FormWindowState.Minimized
+        End Get
+    End Property
+
+    Private ReadOnly Property TopLevelNotMinnedChildFormExists_WWZPerWinForm As Boolean
+        Get
+            Return TypeOf Me.ActiveMdiChild Is WWZPerWindowForm AndAlso Me.ActiveMdiChild.WindowState <> FormWindowState.Minimized
+        End Get
+    End Property
+
+    Private Sub CopyChildObsWindowImageToClipboard(Child As Form)
+        Copy_Image_To_Clipboard(CType(Child, ObsWindowForm))
+    End Sub
+
+    Private Sub CopyChildPhaseWindowImageToClipboard(Child As Form)
+        Copy_Image_To_Clipboard(CType(Child, PhaseWindowForm))
+    End Sub
+
+    Private Sub DoCopyObservationFileToTextBuffer(Child As Form)
+        Copy_Data_To_Clipboard(CType(Child, ObsWindowForm))
+    End Sub
+
+    Private Sub DoCopyActivePhaseToTextBuffer(Child As Form)
+        Copy_Data_To_Clipboard(CType(Child, PhaseWindowForm))
+    End Sub
+
+    Private Sub DoExportObservationFileToFile(Child As Form)
+        Export_Data_To_File(CType(Child, ObsWindowForm))
+    End Sub
+
+    Private Sub DoExportPhaseToFile(Child As Form)
+        Export_Data_To_File(CType(Child, PhaseWindowForm))
+    End Sub
+
+    ''' <summary>Shows or hides the context-menu items for filters, contributors and corrections of survey curves.</summary>
+    Public Sub ShowFilterIDAutherCorMenuItem(IsVisible As Boolean)
+        RightClick_AAVSOContributors.Visible = IsVisible
+        RightClick_AAVSOBandSelector.Visible = IsVisible
+        RightClick_DaschShowHideObs.Visible = IsVisible
+        RightClick_ConvertFromAAVSOtoRegularObsWin.Visible = IsVisible
+        RightClick_ASASApertureGradeSelector.Visible = IsVisible
+        RightClick_AAVSOToolStripSeparator.Visible = IsVisible
+    End Sub
+
+    ''' <summary>
+    ''' Copies the observation sets of the window named by the clicked item into the active
+    ''' observation window, as new sets.
+    ''' </summary>
+    Public Sub ObsWin_ImportFromOtherObsWin_Click(sender As Object, e As EventArgs)
+        Try
+            Dim SourceObsWin As ObsWindow = FindObsWindow(CType(sender, ToolStripItem).Text)
+            Dim TargetForm As ObsWindowForm = CType(Me.ActiveMdiChild, ObsWindowForm)
+            If SourceObsWin Is Nothing OrElse TargetForm Is Nothing Then Exit Sub
+            set_wait_cursor(True)
+            For Each SourceSet As ObsSet In SourceObsWin.ObsSets
+                If SourceSet.IsBinnedObsSet Then Continue For
+                Dim NewSet As New ObsSet
+                NewSet.Key = GenerateRandomAlphanumericString()
+                NewSet.StarName = SourceSet.StarName
+                NewSet.Description = SourceSet.Description
+                NewSet.Observer = SourceSet.Observer
+                NewSet.MarkerColor = SourceSet.MarkerColor
+                NewSet.MarkerSize = SourceSet.MarkerSize
+                NewSet.MagErrorColor = SourceSet.MagErrorColor
+                NewSet.MagErrorVisible = SourceSet.MagErrorVisible
+                NewSet.HeliocentricCorrected = SourceSet.HeliocentricCorrected
+                NewSet.IsASASObsSet = SourceSet.IsASASObsSet
+                NewSet.IsASASSNObsSet = SourceSet.IsASASSNObsSet
+                If SourceSet.obs IsNot Nothing Then
+                    NewSet.obs = CType(SourceSet.obs.Clone(), ObsSet.Observation())
+                    For i As Integer = 0 To NewSet.obs.Length - 1
+                        NewSet.obs(i).ObsSetKey = NewSet.Key
+                    Next
+                End If
+                NewSet.ParentObsWin = TargetForm.ParentObsWin
+                TargetForm.PropagateObsSetChangesInOChart(NewSet)
+            Next
+            TargetForm.UpdateChart()
+            set_wait_cursor(False)
+        Catch ex As Exception
+            set_wait_cursor(False)
+            LogException(ex, False)
+        End Try
+    End Sub
+
+#End Region
+
+End Class
