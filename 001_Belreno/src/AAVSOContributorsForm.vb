@@ -564,7 +564,7 @@ Public Class AAVSOContributorsForm
             End Select
             'Redraw corresponding light curve and redraw form
             Me.myParentObsWinForm.RedrawLine()
-            Me.myParentObsWinForm.RedrawForm(True)
+            Me.myParentObsWinForm.RedrawObsWin(True)
             Me.AvoidFormUpdate = False
             set_wait_cursor(False)
         Catch ex As Exception

@@ -106,7 +106,7 @@ Partial Public Class Belreno
             ' added.
             CurrentObsSet.ParentObsWin = ActiveObsWin
             ActiveObsWin.ObsSetAdd(CurrentObsSet)
-            ActiveObsWinForm.insertCurrentObsSet(CurrentObsSet)   'Insert the new observation set into the ObswindowForm
+            ActiveObsWinForm.PropagateObsSetChangesInOChart(CurrentObsSet)   'Insert the new observation set into the ObswindowForm
             ActiveObsWin.ZoomMode = False     'switches of ZoomMode
             ActiveObsWin.SetMagnification()
             ActiveObsWin.RadjustLengthObsName()
@@ -157,7 +157,7 @@ Partial Public Class Belreno
             ' source control the click does nothing.
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.ChangeActivationSelectedObservations(False)
+                ObsWindow.SelectObsSetInOChart(False)
             End If
         Catch ex As Exception
         End Try
@@ -175,7 +175,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMNIChangeSelectionActive.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.ChangeActivationSelectedObservations(True)
+                ObsWindow.SelectObsSetInOChart(True)
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -195,7 +195,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.DeleteCurrentObsSet()
+                ObsWindow.RemoveMultiObsSet()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -213,7 +213,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSetDataV11.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.ObsSetSplittingMode()
+                ObsWindow.SplitMultiObsSetIntoSingles()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -249,7 +249,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSetChangeChildContextMenuStrip.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.SubtractAverageMagnitude()
+                ObsWindow.ZeroAndStandardizeObsSet()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -266,7 +266,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.SetTimeBrightnessOffset()
+                ObsWindow.acrh()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -284,7 +284,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSetChangeChildContextMenuStrip.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.CalculateTrendline()
+                ObsWindow.Show3DTrendlineRegression()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -338,7 +338,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.CopyObservationsToClipboard()
+                ObsWindow.CopyObsSetToClipboard()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -356,7 +356,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.ExportObservationsToFile()
+                ObsWindow.ExportObsSetToFile()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -374,7 +374,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.ObsSetProperties()
+                ObsWindow.RerunObsSetPropertiesForm()
             End If
         Catch ex As Exception
             LogException(ex, False)
@@ -389,7 +389,7 @@ Partial Public Class Belreno
         Try
             Dim NewObsWindow As New ObsWindowForm
 
-            NewObsWindow.CloneObsWinForm(CurrentObsWin)
+            NewObsWindow.ObsWindowPropertiesChanged(CurrentObsWin)
             ' CreationNewObsWinOngoing stays True only while the clone is being named and
             ' registered.
             CreationNewObsWinOngoing = True

@@ -246,7 +246,7 @@ Partial Public Class Belreno
 
         Try
             Dim BMP As Bitmap
-            BMP = obsWinForm.CopyObsWindowImagetoBMP
+            BMP = obsWinForm.GetObsWinDataBitmap
             ' Passing True leaves the image on the clipboard after the application exits. The data
             ' is handed over before Dispose runs, so freeing the bitmap on the next line does not
             ' empty the clipboard.
@@ -600,7 +600,7 @@ Partial Public Class Belreno
 
                 ' The chosen path is stored before the bitmap is made, so it is remembered even if
                 ' saving fails.
-                BMP = obsWinForm.CopyObsWindowImagetoBMP
+                BMP = obsWinForm.GetObsWinDataBitmap
 
                 ' The file is always written as PNG, whatever extension the user typed.
                 BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)

@@ -170,7 +170,7 @@ Module File_AAVSOaid
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.ObsWinForm.acru(False)
-                ObsWin.ObsWinForm.acqk()
+                ObsWin.ObsWinForm.SetTimeText()
             Else
                 set_wait_cursor(False)
                 ObsWin.ObsSetDelete(obsset1.Key)

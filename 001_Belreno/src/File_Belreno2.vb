@@ -624,7 +624,7 @@ Module File_Belreno2
         ' is added to the window.
         ObsSet_Overlay.CalculateExtremumValuesDataOnly()
         ObsSet_Overlay.ParentObsWin = mObsWin
-        mObsWin.ObsWinForm.ObsSets_Add(ObsSet_Overlay)
+        mObsWin.ObsWinForm.PropagateObsSetChangesInOChart(ObsSet_Overlay)
 
     End Sub
 

@@ -272,7 +272,7 @@ Module File_DASCH
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.ObsWinForm.acru(False)
-                ObsWin.ObsWinForm.acqk()
+                ObsWin.ObsWinForm.SetTimeText()
             Else
                 ObsWin.StartWithDotsAndCrosses()
                 ObsWin.ObsWinForm.Close()

@@ -65,7 +65,7 @@ Module File_Kepler1
                 ' With no open series the view is zoomed to fit. Otherwise the star name is
                 ' recorded in the used-names list and the configuration is saved.
                 If mObsWin.GetObsSetsCount = 0 Then
-                    gObsWin.ZoomToFit()
+                    gObsWin.ChartReset()
                     gObsWin.ResetObservationSetStyle(True)
                 Else
                     gObsWin.ResetObservationSetStyle(False)

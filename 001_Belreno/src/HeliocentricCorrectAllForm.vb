@@ -160,7 +160,7 @@ Public Class HeliocentricCorrectAllForm
                 End If
             Next
             ' The grid and totals are refreshed after the loop, so they show the corrected data.
-            ObsWinForm.LoadObsSetGrid()
+            ObsWinForm.RefreshObsSetGrid()
             ObsWinForm.CalculateTotalObservations_ToolStripStatusLabel(False)
         Catch ex As Exception
         End Try

@@ -730,12 +730,12 @@ Partial Public Class ObsWindow
 
                 NewObsSet.StarName = StarName
                 NewObsSet.IsASASSNObsSet = IsASASSNLightCurve
-                ObsWinForm.AddObsSet(NewObsSet)
+                ObsWinForm.PropagateObsSetChangesInOChart(NewObsSet)
 
                 CreateBinnedObsSet()
 
                 ObsWinForm.UpdateMenuItems(False)
-                ObsWinForm.RefreshPlot()
+                ObsWinForm.UpdateChart()
 
             Else
                 ' A set whose lines could not be added is removed by key, so no partial set

@@ -367,7 +367,7 @@ Partial Public Class ObsWindow
 
             ObsWinForm.acxa()
             ObsWinForm.acru(True)
-            ObsWinForm.acqp(mObsSet)
+            ObsWinForm.PropagateObsSetChangesInOChart(mObsSet)
 
             If (ObsWinForm.ObsSetPropertiesFormVisible) Then
                 ObsWinForm.ObsSetPropertiesForm.aclh(mObsSet)

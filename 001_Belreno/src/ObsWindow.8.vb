@@ -526,7 +526,7 @@ Partial Public Class ObsWindow
         Next
         CreateBinnedObsSet()
         ObsWinForm.UpdateMenuItems(False)
-        ObsWinForm.RefreshPlot()
+        ObsWinForm.UpdateChart()
     End Sub
 
     ''' <summary>

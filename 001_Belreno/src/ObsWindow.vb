@@ -249,7 +249,7 @@ Partial Public Class ObsWindow
             NewObsSet.ParentObsWin = Me
             NewObsSet.Key = Key
             ObsSets.Add(NewObsSet)                  'Add ObsSet to ObsWin
-            ObsWinForm.ObsWinFormObsSetAdd(NewObsSet)   'Add ObsSet also to ObsWinForm
+            ObsWinForm.PropagateObsSetChangesInOChart(NewObsSet)   'Add ObsSet also to ObsWinForm
             DetermineGrayScaleObsWinFlag()
             If Not LoadLayoutOngoing Then ObsWindowSetToChanged()
         Catch ex As Exception

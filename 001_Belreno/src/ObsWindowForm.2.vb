@@ -302,7 +302,7 @@ Partial Public Class ObsWindowForm
 		HideZoomToolTip()
 	End Sub
 
-	Private Sub UpdateChart(Optional ByVal DoRescaleChart As Boolean = False)
+	Public Sub UpdateChart(Optional ByVal DoRescaleChart As Boolean = False)
 		Try
 			set_wait_cursor(True)
 
@@ -558,7 +558,7 @@ Partial Public Class ObsWindowForm
 				PerformVisualUpdateOfChart(True)
 				PropagateObsSetChangesInOChart(ParentObsWin.ObsSets.Item(0))
 
-				RefreshManagerOfOneDataSetLightCurve()
+				RefreshObsSetGrid()
 
 			End If
 
@@ -639,7 +639,7 @@ Partial Public Class ObsWindowForm
 			PerformVisualUpdateOfChart(True)
 			PropagateObsSetChangesInOChart(SplitMultiObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 			LogException(ex, False)
@@ -684,7 +684,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try
@@ -728,7 +728,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try
@@ -752,7 +752,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try

@@ -10,7 +10,7 @@ Partial Public Class ObsWindowForm
 
         Try
             ' If no observation set is found for the current selection, no form is opened.
-            Dim curObsSet As ObsSet = ParentObsWin.GetNearestObsSet(acqq(acoq), acqr(acor))
+            Dim curObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
             If IsNothing(curObsSet) Then Exit Sub
 
@@ -30,7 +30,7 @@ Partial Public Class ObsWindowForm
 
             Call SetWindowPlacement(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
 
-            acqp(curObsSet)
+            PropagateObsSetChangesInOChart(curObsSet)
 
         Catch ex As Exception
 
@@ -91,8 +91,8 @@ Partial Public Class ObsWindowForm
             ' so they must come after.
             Chart1.ChartAreas.Add(New ChartArea())
 
-            acnp = Chart1.ChartAreas(0)
-            With acnp
+            MainChartArea = Chart1.ChartAreas(0)
+            With MainChartArea
                 .BackColor = Color.White
                 .BorderWidth = 1
                 .BorderDashStyle = ChartDashStyle.Solid
@@ -129,10 +129,10 @@ Partial Public Class ObsWindowForm
 
             'instantiate label arrays
             For i As Short = 0 To 19
-                acoh(i) = New Label()
-                Me.Controls.Add(acoh(i))
-                acoi(i) = New Label()
-                Me.Controls.Add(acoi(i))
+                LeftAxisLabels(i) = New Label()
+                Me.Controls.Add(LeftAxisLabels(i))
+                BottomAxisLabels(i) = New Label()
+                Me.Controls.Add(BottomAxisLabels(i))
             Next
 
             'Define Chart types and name
@@ -285,7 +285,7 @@ Partial Public Class ObsWindowForm
     Private Sub acrs()
 
         Try
-            With acnp.AxisX
+            With MainChartArea.AxisX
                 .Enabled = AxisEnabled.Auto
                 .MajorGrid.Enabled = False
                 .MajorTickMark.Enabled = False
@@ -304,7 +304,7 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            With acnp.AxisY
+            With MainChartArea.AxisY
                 .IsReversed = True
                 .Enabled = AxisEnabled.Auto
                 .MajorGrid.Enabled = False
@@ -350,29 +350,29 @@ Partial Public Class ObsWindowForm
             ' Series and GDI drawing run only when acrv accepts the limits. The steps after the If
             ' run in every case.
             If acrv() = True Then
-                Call acsx()
-                Call acsw()
-                Call acsy()
-                Call acsp()
+                Call CleanPlottedDataPicture()
+                Call acrr()
+                Call DrawMagnitudes()
+                Call DrawExtremumCursor()
                 Call acsa()
                 Call acry()
 
                 Chart1.Refresh()
 
-                Call acsk()
-                Call acsv()
-                Call acur()
+                Call DrawBorderRectangle()
+                Call DrawMarginCursors()
+                Call DrawRHAxis()
             End If
 
-            Call actc()
-            Call acti()
+            Call LeftAxisCalibration()
+            Call BottomAxisCalibration()
 
             If AAVSOContributorsFormVisible = True Then
                 Me.AAVSOContributorsForm.Form_Update()
             End If
 
-            Call acwp()
-            Call acwq()
+            Call OrganizeAxisTitleLabels()
+            Call PositionTitleLabel()
 
             Call set_wait_cursor(False)
 
@@ -422,14 +422,14 @@ Partial Public Class ObsWindowForm
 
         Try
             ' This probe exits early if the label arrays have not been filled yet by acrk.
-            Dim cDummy As Integer = acoh(0).Height
+            Dim cDummy As Integer = LeftAxisLabels(0).Height
         Catch ex As Exception
             Exit Sub
         End Try
 
         Try
 
-            If IsNothing(acoh) = True Then Exit Sub
+            If IsNothing(LeftAxisLabels) = True Then Exit Sub
 
             DataPicture_Left = acoc
             DataPicture_Top = ScaleY(1)
@@ -482,12 +482,12 @@ Partial Public Class ObsWindowForm
             YMin = ParentObsWin.GetYAxisMinVisible() 'Limits for Min,Max Magnitude
             YMax = ParentObsWin.GetYAxisMaxVisible()
 
-            With acnp.AxisX
+            With MainChartArea.AxisX
                 .Minimum = XMin
                 .Maximum = XMax
             End With
 
-            With acnp.AxisY
+            With MainChartArea.AxisY
                 .Minimum = YMin
                 .Maximum = YMax
             End With
@@ -514,7 +514,7 @@ Partial Public Class ObsWindowForm
 
             Call acrz() 'Draw LOWESS Smooth
 
-            Call acso() ' Last to draw
+            Call AddMarginCursorJDText() ' Last to draw
 
         Catch ex As Exception
 
@@ -561,16 +561,16 @@ Partial Public Class ObsWindowForm
             ' stay packed from slot 0.
             For i = 1 To (ParentObsWin.Lowess_Ysmoothed.Count - 1)
 
-                LowessPoints(i - 1).X = acqs(ParentObsWin.Lowess_X(i))
-                LowessPoints(i - 1).Y = acqt(ParentObsWin.Lowess_Ysmoothed(i))
+                LowessPoints(i - 1).X = PixelFromValueX(ParentObsWin.Lowess_X(i))
+                LowessPoints(i - 1).Y = PixelFromValueY(ParentObsWin.Lowess_Ysmoothed(i))
 
                 EnvelopDownPoints(i - 1).X = LowessPoints(i - 1).X
                 ' The envelope is the smoothed value minus and plus EnvelopeStdDev in magnitude,
                 ' mapped by acqt.
-                EnvelopDownPoints(i - 1).Y = acqt(ParentObsWin.Lowess_Ysmoothed(i) - ParentObsWin.Lowess_Parameters.EnvelopeStdDev)
+                EnvelopDownPoints(i - 1).Y = PixelFromValueY(ParentObsWin.Lowess_Ysmoothed(i) - ParentObsWin.Lowess_Parameters.EnvelopeStdDev)
 
                 EnvelopUpPoints(i - 1).X = LowessPoints(i - 1).X
-                EnvelopUpPoints(i - 1).Y = acqt(ParentObsWin.Lowess_Ysmoothed(i) + ParentObsWin.Lowess_Parameters.EnvelopeStdDev)
+                EnvelopUpPoints(i - 1).Y = PixelFromValueY(ParentObsWin.Lowess_Ysmoothed(i) + ParentObsWin.Lowess_Parameters.EnvelopeStdDev)
 
                 aCount += 1
 
@@ -649,8 +649,8 @@ Partial Public Class ObsWindowForm
             ' acou is read at the same indices as acot, so it must hold at least as many values.
             For i = 1 To (acot.Count - 2)
 
-                aModelFunctionPoints(i - 1).X = acqs(acot(i))
-                aModelFunctionPoints(i - 1).Y = acqt(acou(i))
+                aModelFunctionPoints(i - 1).X = PixelFromValueX(acot(i))
+                aModelFunctionPoints(i - 1).Y = PixelFromValueY(acou(i))
 
                 aCount += 1
 
@@ -793,7 +793,7 @@ Partial Public Class ObsWindowForm
 
             ' y = a * (x - xTrunc) + b, so b is the value at x = xTrunc. For example, with a =
             ' 0.01, b = 12 and xTrunc = 2450000, JD 2450010 gives 12.1.
-            ChartAreaGraphics.DrawLine(aTrendLinePen, New Point(acqs(JDMin), acqt(a * (JDMin - xTrunc) + b)), New Point(acqs(JDMax), acqt(a * (JDMax - xTrunc) + b)))
+            ChartAreaGraphics.DrawLine(aTrendLinePen, New Point(PixelFromValueX(JDMin), PixelFromValueY(a * (JDMin - xTrunc) + b)), New Point(PixelFromValueX(JDMax), PixelFromValueY(a * (JDMax - xTrunc) + b)))
 
             aTrendLinePen.Dispose()
 
@@ -811,7 +811,7 @@ Partial Public Class ObsWindowForm
             If PFit.IsVisible = False Then Exit Sub
 
             ' This is half the on-screen pixel span between the active JD limits.
-            Dim aScreenScale As Double = (acqs(PFit.JDActiveMax) - acqs(PFit.JDActiveMin)) / 2
+            Dim aScreenScale As Double = (PixelFromValueX(PFit.JDActiveMax) - PixelFromValueX(PFit.JDActiveMin)) / 2
             ' This step, in JD, equals two pixels on screen. For example, a span of 10 days across
             ' 500 px gives a scale of 250 and a step of 0.04, so about 250 segments are drawn.
             Dim aScreenCount = (PFit.JDActiveMax - PFit.JDActiveMin) / aScreenScale
@@ -842,16 +842,16 @@ Partial Public Class ObsWindowForm
 
                 If aFirst = True Then
 
-                    PointA.X = acqs(i)
-                    PointA.Y = acqt(YValue)
+                    PointA.X = PixelFromValueX(i)
+                    PointA.Y = PixelFromValueY(YValue)
                     aFirst = False
                     aTwo = True
 
                 Else
                     If aTwo = True Then
 
-                        PointB.X = acqs(i)
-                        PointB.Y = acqt(YValue)
+                        PointB.X = PixelFromValueX(i)
+                        PointB.Y = PixelFromValueY(YValue)
                         aTwo = False
 
                         ChartAreaGraphics.DrawLine(PfitPen, PointA, PointB)
@@ -859,8 +859,8 @@ Partial Public Class ObsWindowForm
                     Else
                         PointA.X = PointB.X
                         PointA.Y = PointB.Y
-                        PointB.X = acqs(i)
-                        PointB.Y = acqt(YValue)
+                        PointB.X = PixelFromValueX(i)
+                        PointB.Y = PixelFromValueY(YValue)
                         ChartAreaGraphics.DrawLine(PfitPen, PointA, PointB)
                     End If
                 End If

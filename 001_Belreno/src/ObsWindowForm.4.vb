@@ -16,8 +16,8 @@ Partial Public Class ObsWindowForm
 
     'Axes numbering controls
     Private LeftAxisLabelsMaxWidth As Integer 'maximal width of left axis labels
-    Private BottomAxisLabels() As Label 'labels for bottom axis
-    Private LeftAxisLabels() As Label 'labels for left axis
+    Private BottomAxisLabels(19) As Label 'labels for bottom axis
+    Private LeftAxisLabels(19) As Label 'labels for left axis
 
     ''' <summary>
     ''' Set by LeftAxisCalibration from the last placed left label and read by
@@ -25,10 +25,6 @@ Partial Public Class ObsWindowForm
     ''' </summary>
     Dim ActualLeftMargin As Integer 'actual left margin of data picture - right edge of the left axis labels
 
-    Public Property DataPicture_Width As Integer
-    Public Property DataPicture_Height As Integer
-    Public Property DataPicture_Top As Integer
-    Public Property DataPicture_Left As Integer
 
 #Region "Internal routines"
 
@@ -56,12 +52,12 @@ Partial Public Class ObsWindowForm
             RightJD = ParentObsWin.GetXAxisMaxVisible
             If PFitExt.ExtX < LeftJD OrElse PFitExt.ExtX > RightJD Then Exit Sub
 
-            p = New Pen(Color.FromName(PFitExt.CurveColorName), ZoomCoeffX(2)) 'define a pen object that will be drawing the extremum line
+            p = New Pen(Color.FromName(PFitExt.CurveColorName), ScaleX(2)) 'define a pen object that will be drawing the extremum line
             ' Four equal entries give dashes and gaps of the same length, scaled with the zoom.
-            p.DashPattern = {ZoomCoeffY(1), ZoomCoeffY(1), ZoomCoeffY(1), ZoomCoeffY(1)}
+            p.DashPattern = {ScaleY(1), ScaleY(1), ScaleY(1), ScaleY(1)}
             ' Vertical lines run from one scaled pixel below the top to one above the bottom of
             ' the picture.
-            ChartAreaGraphics.DrawLine(p, New Point(ValueToPixel(PFitExt.ExtX), ZoomCoeffY(1)), New Point(ValueToPixel(PFitExt.ExtX), DataPicture_Height - ZoomCoeffY(1)))
+            ChartAreaGraphics.DrawLine(p, New Point(PixelFromValueX(PFitExt.ExtX), ScaleY(1)), New Point(PixelFromValueX(PFitExt.ExtX), DataPicture_Height - ScaleY(1)))
             p.Dispose()
 
         Catch e As Exception
@@ -118,7 +114,7 @@ Partial Public Class ObsWindowForm
             If ExtremumCursorVisible Then
                 p = New Pen(ExtremumColor, ExtremumLineWidth) 'define a pen object that will be drawing an extremum cursor
                 p.DashStyle = ConvertDashStyle(ExtremumLineStyle)
-                ChartAreaGraphics.DrawLine(p, New Point(ValueToPixel(ExtremumCursorJD), ZoomCoeffY(1)), New Point(ValueToPixel(ExtremumCursorJD), DataPicture_Height - ZoomCoeffY(1)))
+                ChartAreaGraphics.DrawLine(p, New Point(PixelFromValueX(ExtremumCursorJD), ScaleY(1)), New Point(PixelFromValueX(ExtremumCursorJD), DataPicture_Height - ScaleY(1)))
                 ExtremumCursorVisible = True
                 p.Dispose()
             Else
@@ -182,28 +178,28 @@ Partial Public Class ObsWindowForm
 
             p = New Pen(MarginCursorColor, MarginCursorLineWidth) 'define a pen object that will be drawing a dashed line
             p.DashStyle = ConvertDashStyle(MarginCursorLineStyle)
-            ArrowLength = CShort(ZoomCoeffY(10))
-            ArrowWidth = CShort(ZoomCoeffX(10))
-            ArrowDistanceFromMarginCursor = CShort(ZoomCoeffY(2))
+            ArrowLength = CShort(ScaleY(10))
+            ArrowWidth = CShort(ScaleX(10))
+            ArrowDistanceFromMarginCursor = CShort(ScaleY(2))
             ' The arrow is a triangle at the top of the line. If ZoomCoeffX and ZoomCoeffY return
             ' 10 and 2, the left arrow is (x,2), (x+10,7), (x,12), pointing right. The right arrow
             ' negates the width, so it points left, and both face the region between the cursors.
             If CursorX = LeftOrRightCursor.Left Then 'draw the left margin 
-                ChartAreaGraphics.DrawLine(p, New Point(ValueToPixel(LeftMarginCursorJD), ZoomCoeffY(1)), New Point(ValueToPixel(LeftMarginCursorJD), DataPicture_Height - ZoomCoeffY(1)))
+                ChartAreaGraphics.DrawLine(p, New Point(PixelFromValueX(LeftMarginCursorJD), ScaleY(1)), New Point(PixelFromValueX(LeftMarginCursorJD), DataPicture_Height - ScaleY(1)))
                 'draw the left arrow
                 ChartAreaGraphics.FillPolygon(New SolidBrush(MarginCursorColor),
-                                                  New Point() {New Point(ValueToPixel(LeftMarginCursorJD), ArrowDistanceFromMarginCursor),
-                                                  New Point(ValueToPixel(LeftMarginCursorJD) + ArrowWidth, ArrowDistanceFromMarginCursor + ArrowLength / 2),
-                                                  New Point(ValueToPixel(LeftMarginCursorJD), ArrowDistanceFromMarginCursor + ArrowLength)})
+                                                  New Point() {New Point(PixelFromValueX(LeftMarginCursorJD), ArrowDistanceFromMarginCursor),
+                                                  New Point(PixelFromValueX(LeftMarginCursorJD) + ArrowWidth, ArrowDistanceFromMarginCursor + ArrowLength / 2),
+                                                  New Point(PixelFromValueX(LeftMarginCursorJD), ArrowDistanceFromMarginCursor + ArrowLength)})
                 LeftMarginCursorVisible = True
             Else 'draw the right cursor
-                ChartAreaGraphics.DrawLine(p, New Point(ValueToPixel(RightMarginCursorJD), ZoomCoeffY(1)), New Point(ValueToPixel(RightMarginCursorJD), DataPicture_Height - ZoomCoeffY(1)))
+                ChartAreaGraphics.DrawLine(p, New Point(PixelFromValueX(RightMarginCursorJD), ScaleY(1)), New Point(PixelFromValueX(RightMarginCursorJD), DataPicture_Height - ScaleY(1)))
                 'draw the right arrow
                 ArrowWidth = -ArrowWidth
                 ChartAreaGraphics.FillPolygon(New SolidBrush(MarginCursorColor),
-                                                  New Point() {New Point(ValueToPixel(RightMarginCursorJD), ArrowDistanceFromMarginCursor),
-                                                  New Point(ValueToPixel(RightMarginCursorJD) + ArrowWidth, ArrowDistanceFromMarginCursor + ArrowLength / 2),
-                                                  New Point(ValueToPixel(RightMarginCursorJD), ArrowDistanceFromMarginCursor + ArrowLength)})
+                                                  New Point() {New Point(PixelFromValueX(RightMarginCursorJD), ArrowDistanceFromMarginCursor),
+                                                  New Point(PixelFromValueX(RightMarginCursorJD) + ArrowWidth, ArrowDistanceFromMarginCursor + ArrowLength / 2),
+                                                  New Point(PixelFromValueX(RightMarginCursorJD), ArrowDistanceFromMarginCursor + ArrowLength)})
 
                 RightMarginCursorVisible = True
             End If
@@ -265,24 +261,24 @@ Partial Public Class ObsWindowForm
 
             For Each PFitExt In ParentObsWin.PolyFitsExtrema
                 If Not PFitExt.IsVisible Then Continue For
-                PFitLeft = ValueToPixel(PFitExt.ExtX)
+                PFitLeft = PixelFromValueX(PFitExt.ExtX)
                 If Not IsInRange(PFitLeft, 0, DataPicture_Width) Then Continue For
                 JDText = FormatDecimals(PFitExt.ExtX, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qff
                 JDText = JDText & FormatDecimals(PFitExt.ExtXError, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits) & d.qfh
                 JDText = JDText & d.qfj & FormatDecimals(PFitExt.ExtY, CShort(Maximum(5, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits)))
                 JDLabelSize = TextRenderer.MeasureText(JDText, Font)
                 ' A label that would run past the right edge is pulled left first.
-                If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ZoomCoeffX(3))
+                If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ScaleX(3))
                 ' The label is right-aligned to the line, ending at it. DataPicture_Left 60, line
                 ' at 300 and width 120 give a left edge of 240. It is then held at least
                 ' ZoomCoeffX(5) from the left.
                 LeftTextMargin = DataPicture_Left + PFitLeft - JDLabelSize.Width
-                LeftTextMargin = CInt(Maximum(ZoomCoeffX(5), LeftTextMargin))
+                LeftTextMargin = CInt(Maximum(ScaleX(5), LeftTextMargin))
                 DrawText(ChartAreaGraphics, JDText, Font, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke,
-                                       LeftTextMargin, ZoomCoeffY(7) + TextHeights, False)
+                                       LeftTextMargin, ScaleY(7) + TextHeights, False)
                 ' Each visible extremum stacks its label below the previous one. TextHeights
                 ' starts at 0.
-                TextHeights = TextHeights + (JDLabelSize.Height + ZoomCoeffY(5))
+                TextHeights = TextHeights + (JDLabelSize.Height + ScaleY(5))
             Next
 
             ' The extremum cursor's label goes at the bottom of the picture, so it does not
@@ -290,16 +286,16 @@ Partial Public Class ObsWindowForm
             If Not ExtremumCursorVisible Then Exit Sub
 
             'draw Extremum JD
-            PFitLeft = ValueToPixel(ExtremumCursorJD) 'horizontal location
+            PFitLeft = PixelFromValueX(ExtremumCursorJD) 'horizontal location
             If Not IsInRange(PFitLeft, 0, DataPicture_Width) Then Exit Sub
             JDText = FormatDecimals(ExtremumCursorJD, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
             JDText = JDText & " +/- " & FormatDecimals(ExtremumCursorJDErr, My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
             JDLabelSize = TextRenderer.MeasureText(JDText, Font)
-            If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ZoomCoeffX(3))
+            If PFitLeft + JDLabelSize.Width > DataPicture_Width Then PFitLeft = CInt(DataPicture_Width - JDLabelSize.Width / 2 - ScaleX(3))
             LeftTextMargin = DataPicture_Left + PFitLeft - JDLabelSize.Width
-            LeftTextMargin = CInt(Maximum(ZoomCoeffX(5), LeftTextMargin))
+            LeftTextMargin = CInt(Maximum(ScaleX(5), LeftTextMargin))
             DrawText(ChartAreaGraphics, JDText, Font, Color.FromArgb(255, 20, 20, 20), Color.Black, Color.WhiteSmoke,
-                                       LeftTextMargin, DataPicture_Height - JDLabelSize.Height - ZoomCoeffY(7), False)
+                                       LeftTextMargin, DataPicture_Height - JDLabelSize.Height - ScaleY(7), False)
             Font.Dispose()
 
         Catch e As Exception
@@ -487,22 +483,22 @@ Partial Public Class ObsWindowForm
             ' The order of the branches sets precedence. An AAVSO light curve wins over everything
             ' except ASAS-SN sets, and APASS is tested before ASAS and ASAS-SN.
             If ParentObsWin.IsAAVSOLightCurve AndAlso Not ParentObsWin.IsASASSNObsSet(mObs.ObsSetKey) Then 'AAVSO, ALL AAVSO LightCurve
-                DrawAAVSOLCMimicObservation(mObs, MarkerSize, MagErrorVisible, MagErrorColor, DrawInGrayScale)
+                DrawAAVSOPoint(mObs, MarkerSize, MagErrorVisible, MagErrorColor, DrawInGrayScale)
             ElseIf ParentObsWin.IsAPASSObsSet(mObs.ObsSetKey) Then 'APASS
                 If ParentObsWin.HasThisAPASSObservationProperValueBands(mObs.ObsCode) AndAlso ParentObsWin.IsAPASSFilterActiveInObsWin(mObs.Filter) Then
                     ' In grayscale the colour passed in is kept instead of the per-ObsCode APASS
                     ' colour.
                     If Not DrawInGrayScale Then MarkerColor = ParentObsWin.GetColorForAPASSObsCode(mObs.ObsCode)
-                    DrawAPASSObservation(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
+                    DrawGeneralPoint(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
                 End If
             ElseIf ParentObsWin.IsASASObsSet(mObs.ObsSetKey) Then 'ASAS
-                DrawASASObservation(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
+                DrawGeneralPoint2(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
             ElseIf ParentObsWin.IsASASSNObsSet(mObs.ObsSetKey) Then 'ASAS-SN
-                DrawASASSNObservation(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
+                DrawGeneralPoint(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
             ElseIf Strings.Left(mObs.ObsCode, 3) = d.qfl Then 'LPR
-                DrawLPRObservation(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
+                DrawGeneralLPPoint(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
             Else
-                DrawAPASSObservation(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
+                DrawGeneralPoint(mObs, MarkerSize, MarkerColor, MagErrorVisible, MagErrorColor)
             End If
         Catch e As Exception
         End Try
@@ -588,9 +584,9 @@ Partial Public Class ObsWindowForm
             ' 58 with a gap of 3 put the picture at 61, whatever DataPicture_Left was. Run this
             ' after LeftAxisCalibration has set ActualLeftMargin.
             If ActualWidth > 0 Then
-                DataPicture_Left = ActualLeftMargin + ZoomCoeffX(3)
+                DataPicture_Left = ActualLeftMargin + ScaleX(3)
             Else
-                DataPicture_Left = DataPicture_Left + (ActualWidth + ZoomCoeffX(3))
+                DataPicture_Left = DataPicture_Left + (ActualWidth + ScaleX(3))
             End If
             ' The width always reaches the right edge of the client area, so it must be recomputed
             ' whenever the left edge moves.
@@ -622,8 +618,8 @@ Partial Public Class ObsWindowForm
             LowerMag = ParentObsWin.GetYAxisMaxVisible
             UpperMag = ParentObsWin.GetYAxisMinVisible
             Hstep = 20 'empirical setting of the horizontal step, it should vary according to the errorbar size
-            If Height < ZoomCoeffY(600) Then Hstep = 10 'diminishing the Hstep
-            If Height < ZoomCoeffY(400) Then Hstep = 5 'diminishing the Hstep
+            If Height < ScaleY(600) Then Hstep = 10 'diminishing the Hstep
+            If Height < ScaleY(400) Then Hstep = 5 'diminishing the Hstep
             CalculateScaleParameters(LowerMag, UpperMag, Hstep, ScaleStep, LabelPosition, Precision)
             RoundToSignificantDigitsFloat(LabelPosition, Precision, CurrentPosition)
             i = 0
@@ -659,7 +655,7 @@ Partial Public Class ObsWindowForm
                     'draw labels
                     Select Case Precision
                         Case 3 'show more digits in case of the small precision of the current scale interval
-                            DataPicture_Left = LeftAxisLabelsMaxWidth + ZoomCoeffX(5)
+                            DataPicture_Left = LeftAxisLabelsMaxWidth + ScaleX(5)
                     End Select
 
                     LeftAxisLabels(i).Text = FormatDecimals(CurrentPosition, CShort(Precision))
@@ -672,8 +668,8 @@ Partial Public Class ObsWindowForm
                     LeftAxisLabels(i).Size = TextRenderer.MeasureText(LeftAxisLabels(i).Text, LeftAxisLabels(i).Font)
                     ' Dividing the height by 2.3 instead of 2 places the label a little lower. A
                     ' 23 px label gets its top 10 px above the tick.
-                    LeftAxisLabels(i).Top = CInt(DataPicture_Top + MagToPixel(CurrentPosition) - LeftAxisLabels(i).Height / 2.3)
-                    LeftAxisLabels(i).Left = ZoomCoeffX(18)
+                    LeftAxisLabels(i).Top = CInt(DataPicture_Top + PixelFromValueY(CurrentPosition) - LeftAxisLabels(i).Height / 2.3)
+                    LeftAxisLabels(i).Left = ScaleX(18)
                     ActualLeftMargin = LeftAxisLabels(i).Left + LeftAxisLabels(i).Size.Width
                     ' A label reaching the bottom of the picture is hidden.
                     If LeftAxisLabels(i).Top + LeftAxisLabels(i).Size.Height >= DataPicture_Top + DataPicture_Height Then
@@ -720,8 +716,8 @@ Partial Public Class ObsWindowForm
             LowerMag = ParentObsWin.GetYAxisMaxVisible
             UpperMag = ParentObsWin.GetYAxisMinVisible
             Hstep = 20 'empirical setting of the horizontal step, it should vary according to the errorbar size
-            If Width < ZoomCoeffX(1000) Then Hstep = 10 'diminishing the Hstep
-            If Width < ZoomCoeffX(700) Then Hstep = 5 'diminishing the Hstep
+            If Width < ScaleX(1000) Then Hstep = 10 'diminishing the Hstep
+            If Width < ScaleX(700) Then Hstep = 5 'diminishing the Hstep
             CalculateScaleParameters(LeftJD, RightJD, Hstep, ScaleStep, LabelPosition, Precision)
             RoundToSignificantDigitsFloat(LabelPosition, Precision, CurrentPosition)
 
@@ -746,7 +742,7 @@ Partial Public Class ObsWindowForm
                     BottomAxisLabels(i).Visible = True
                     ' Bottom labels sit just above MouseLabel.
                     BottomAxisLabels(i).Top = ClientSize.Height - MouseLabel.Height - 2 - TextSize.Height
-                    BottomAxisLabels(i).Left = DataPicture_Left + JDToPixel(CurrentPosition)
+                    BottomAxisLabels(i).Left = DataPicture_Left + PixelFromValueX(CurrentPosition)
                     BottomAxisLabels(i).Left = CInt(BottomAxisLabels(i).Left - TextSize.Width / 2)
                     BottomAxisLabels(i).Size = TextSize
                     Dim ActualRightMargin As Integer

@@ -53,7 +53,7 @@ Partial Public Class ObsWindowForm
                 'This form is a modeless form. Show it:
                 ObsWinInfoForm.Show()
 
-                Call CreateTextWindow(Me, ObsWinInfoForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, ObsWinInfoForm, eWindowPlacementMethod.cTopRightPlacement)
 
                 ObsWinInfoForm.UpdateInfo()
 
@@ -110,7 +110,7 @@ Partial Public Class ObsWindowForm
                 'This form is a modeless form. Show it:
                 PeriodMethodForm.Show()
 
-                Call CreateTextWindow(Me, PeriodMethodForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, PeriodMethodForm, eWindowPlacementMethod.cTopRightPlacement)
 
             End If
 
@@ -302,7 +302,7 @@ Partial Public Class ObsWindowForm
 
                 'This form is a modeless form. Show it:
                 LCWBForm.Show()
-                Call CreateTextWindow(Me, LCWBForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, LCWBForm, eWindowPlacementMethod.cTopRightPlacement)
 
             End If
 
@@ -375,31 +375,31 @@ Partial Public Class ObsWindowForm
 
             ' Only the Up button is sized from the scaled 24 px. The other three copy its size, so
             ' this line must come first.
-            ScrollUp_Btn.Size = New System.Drawing.Size(XPixelOffsetLicenseGeneric(24), YPixelOffsetLicenseGeneric(24))
+            ScrollUp_Btn.Size = New System.Drawing.Size(ScaleX(24), ScaleY(24))
 
             ScrollDown_Btn.Size = ScrollUp_Btn.Size
             ScrollLeft_Btn.Size = ScrollUp_Btn.Size
             ScrollRight_Btn.Size = ScrollUp_Btn.Size
 
             'Move Left Scroll Button into position:
-            ScrollLeft_Btn.Top = DataPicture_Top + DataPicture_Height - ScrollLeft_Btn.Height - YPixelOffsetLicenseGeneric(1)
-            ScrollLeft_Btn.Left = DataPicture_Left + XPixelOffsetLicenseGeneric(1)
+            ScrollLeft_Btn.Top = DataPicture_Top + DataPicture_Height - ScrollLeft_Btn.Height - ScaleY(1)
+            ScrollLeft_Btn.Left = DataPicture_Left + ScaleX(1)
             ScrollLeft_Btn.BringToFront()
 
             'Move Right Scroll Button into position:
             ScrollRight_Btn.Top = ScrollLeft_Btn.Top
-            ScrollRight_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollRight_Btn.Width - XPixelOffsetLicenseGeneric(1)
+            ScrollRight_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollRight_Btn.Width - ScaleX(1)
 
             'Move Up Scroll Button into position:
-            ScrollUp_Btn.Top = DataPicture_Top + YPixelOffsetLicenseGeneric(1)
-            ScrollUp_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollUp_Btn.Width - XPixelOffsetLicenseGeneric(1)
+            ScrollUp_Btn.Top = DataPicture_Top + ScaleY(1)
+            ScrollUp_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollUp_Btn.Width - ScaleX(1)
 
             'Move Down Scroll Button into position:
             ScrollDown_Btn.Left = ScrollUp_Btn.Left
             ' The Down button is placed relative to the Left button's Top. The Left button must
             ' therefore be positioned before it. This puts Down just above the bottom-right Right
             ' button.
-            ScrollDown_Btn.Top = ScrollLeft_Btn.Top - ScrollDown_Btn.Height - YPixelOffsetLicenseGeneric(1)
+            ScrollDown_Btn.Top = ScrollLeft_Btn.Top - ScrollDown_Btn.Height - ScaleY(1)
 
             ' Visibility follows ScrollButtonsVisible each time the buttons are laid out.
             SetScrollButtonVisibility(ScrollButtonsVisible)
@@ -526,7 +526,7 @@ Partial Public Class ObsWindowForm
             ' view is kept.
             ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 - ScrollAmount, CurrentX2 - ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -606,7 +606,7 @@ Partial Public Class ObsWindowForm
             ' kept.
             ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 + ScrollAmount, CurrentX2 + ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -685,7 +685,7 @@ Partial Public Class ObsWindowForm
 
             ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 - ScrollAmount, CurrentY2 - ScrollAmount)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -764,7 +764,7 @@ Partial Public Class ObsWindowForm
 
             ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 + ScrollAmount, CurrentY2 + ScrollAmount)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -872,9 +872,9 @@ Partial Public Class ObsWindowForm
                         ' A change in size needs a full layout. Otherwise only the title is moved
                         ' back into place.
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
-                            Call PutBackTitleLabelOnly()
+                            Call PositionTitleLabel()
                         End If
 
                         Call PutBackLabels()
@@ -963,7 +963,7 @@ Partial Public Class ObsWindowForm
 
                         TitleLabel.Text = NewMouseTitle
 
-                        Call PutBackTitleLabelOnly()
+                        Call PositionTitleLabel()
 
                         Call PutBackLabels()
 
@@ -1009,11 +1009,11 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
                             ' With an unchanged size, only the X title is repositioned against the
                             ' current visible JD range.
-                            Call AdjustXAxisTitleLabelPositioning(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
+                            Call OrganizeAxisScalesLabels(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
                         End If
 
                         XAxisFontDialog.Dispose()
@@ -1096,7 +1096,7 @@ Partial Public Class ObsWindowForm
                     If NewXAxisPrefix.Length <> 0 Then
                         XAxisTitleLabelPrefix = NewXAxisPrefix
 
-                        Call AdjustXAxisTitleLabelPositioning(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
+                        Call OrganizeAxisScalesLabels(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
 
                     End If
 
@@ -1142,9 +1142,9 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
-                            Call AdjustYAxisTitleLabelPositioning()
+                            Call OrganizeYAxisTitleLabel()
                         End If
 
                         YAxisFontDialog.Dispose()
@@ -1227,7 +1227,7 @@ Partial Public Class ObsWindowForm
                     If NewYAxisPrefix.Length <> 0 Then
                         YAxisTitleLabelPrefix = NewYAxisPrefix
 
-                        Call AdjustYAxisTitleLabelPositioning()
+                        Call OrganizeYAxisTitleLabel()
 
                     End If
 
@@ -1274,7 +1274,7 @@ Partial Public Class ObsWindowForm
                         MouseLabel.ForeColor = MouseLabelDefaultColor
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
                             Call MoveMouseLabel()
                         End If
@@ -1355,11 +1355,11 @@ Partial Public Class ObsWindowForm
 
             If LeftMarginCursorVisible Then
 
-                LeftMarginCursorOnScreenJD = ComputeXPixelPosition(LeftMarginCursorJD)
+                LeftMarginCursorOnScreenJD = PixelFromValueX(LeftMarginCursorJD)
 
                 ' The hit tolerance is under 8 scaled pixels. The left cursor is tested first, so
                 ' it wins when both cursors are within reach.
-                If Math.Abs(LeftMarginCursorOnScreenJD - X) < XPixelOffsetLicenseGeneric(8) Then
+                If Math.Abs(LeftMarginCursorOnScreenJD - X) < ScaleX(8) Then
 
                     ' Records which margin was hit, as a side effect for the caller.
                     MarginClickDirection = eDirectionOfSelectedLightCurveBounds.Left
@@ -1374,9 +1374,9 @@ Partial Public Class ObsWindowForm
 
                 Dim RightMarginOnScreenJD As Integer
 
-                RightMarginOnScreenJD = ComputeXPixelPosition(RightMarginCursorJD)
+                RightMarginOnScreenJD = PixelFromValueX(RightMarginCursorJD)
 
-                If Math.Abs(RightMarginOnScreenJD - X) < XPixelOffsetLicenseGeneric(8) Then
+                If Math.Abs(RightMarginOnScreenJD - X) < ScaleX(8) Then
 
                     MarginClickDirection = eDirectionOfSelectedLightCurveBounds.Right
 
@@ -1406,16 +1406,16 @@ Partial Public Class ObsWindowForm
                 Return False
             End If
 
-            XExtremumCursorOnScreen = ComputeXPixelPosition(ExtremumCursorJD)
+            XExtremumCursorOnScreen = PixelFromValueX(ExtremumCursorJD)
 
             ' A hit needs to be within 50 scaled pixels horizontally and within 21 scaled pixels
             ' of the bottom of the data picture. Example: with DataPicture_Height 400, only Y
             ' above 379 counts.
-            If Math.Abs(XExtremumCursorOnScreen - X) < XPixelOffsetLicenseGeneric(50) Then
+            If Math.Abs(XExtremumCursorOnScreen - X) < ScaleX(50) Then
 
                 'The user clicked on or VERY close to the line:
 
-                If DataPicture_Height - Y < YPixelOffsetLicenseGeneric(21) Then
+                If DataPicture_Height - Y < ScaleY(21) Then
 
                     Return True
 

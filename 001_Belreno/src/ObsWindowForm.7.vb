@@ -125,14 +125,14 @@ Partial Public Class ObsWindowForm
             ' parse.
             Dim IsVisible0 = IsMouseNearDataPoint(mMouseXDown, mMouseYDown, X0, Y0)
             If IsVisible0 = False Then
-                X0 = XPixelsToJD(mMouseXDown)
-                Y0 = YPixelsToMagnitude(mMouseYDown)
+                X0 = ValueFromPixelX(mMouseXDown)
+                Y0 = ValueFromPixelY(mMouseYDown)
             End If
 
             Dim IsVisible1 = IsMouseNearDataPoint(X1, Y1, X1CutLineJD, Y1CutLineJD)
             If IsVisible1 = False Then
-                X1CutLineJD = XPixelsToJD(X1)
-                Y1CutLineJD = YPixelsToMagnitude(Y1)
+                X1CutLineJD = ValueFromPixelX(X1)
+                Y1CutLineJD = ValueFromPixelY(Y1)
             End If
 
             Dim MouseLabelFont As Font
@@ -195,10 +195,10 @@ Partial Public Class ObsWindowForm
             Dim NewX As Integer = CInt(Minimum(a, DataPicture_Width - DataPictureMargin))
             Dim NewY As Integer = CInt(Minimum(b, DataPicture_Height - DataPictureMargin))
 
-            Dim LeftMarginJD As Double = XPixelsToJD(mMouseXDown)
-            Dim RightMarginJD As Double = XPixelsToJD(NewX)
-            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(mMouseYDown)
-            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(NewY)
+            Dim LeftMarginJD As Double = ValueFromPixelX(mMouseXDown)
+            Dim RightMarginJD As Double = ValueFromPixelX(NewX)
+            Dim UpperMarginMagnitude As Double = ValueFromPixelY(mMouseYDown)
+            Dim LowerMarginMagnitude As Double = ValueFromPixelY(NewY)
 
             ' A plain drag goes through MagnifyChart and a full redraw. A Shift-drag adjusts the
             ' window directly and only refreshes the chart area.
@@ -221,10 +221,10 @@ Partial Public Class ObsWindowForm
         Try
 
             ' The new window spans 2 DPI-scaled pixels on each side of the click, on both axes.
-            Dim LeftMarginJD As Double = XPixelsToJD(a - ScaleX(2))
-            Dim RightMarginJD As Double = XPixelsToJD(a + ScaleX(2))
-            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(b + ScaleY(2))
-            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(b - ScaleY(2))
+            Dim LeftMarginJD As Double = ValueFromPixelX(a - ScaleX(2))
+            Dim RightMarginJD As Double = ValueFromPixelX(a + ScaleX(2))
+            Dim UpperMarginMagnitude As Double = ValueFromPixelY(b + ScaleY(2))
+            Dim LowerMarginMagnitude As Double = ValueFromPixelY(b - ScaleY(2))
 
             ParentObsWin.AdjustObsWindow(LeftMarginJD, RightMarginJD, UpperMarginMagnitude, LowerMarginMagnitude, False, False)
             Call MarginCursorsFrameTopLeft()
@@ -331,7 +331,7 @@ Partial Public Class ObsWindowForm
                 mMouseYDown = e.Location.Y
 
             ElseIf e.Button = MouseButtons.Right Then
-                Call ShowChartContextMenu(Me, e.Location)
+                Call ShowObsWinContextMenu(Me, e.Location)
             End If
 
         Catch ex As Exception
@@ -344,10 +344,10 @@ Partial Public Class ObsWindowForm
             ' In an offset start or end mode, the release point in time and brightness goes to the
             ' offset form. In plain offset mode it moves the left margin cursor instead.
             If MouseInTimeBrightnessOffsetMode_Start = True OrElse MouseInTimeBrightnessOffsetMode_End = True Then
-                TimeBrightnessOffSetForm.TimeBrightnessOffsetFromChart(XPixelsToJD(e.Location.X), YPixelsToMagnitude(e.Location.Y))
+                TimeBrightnessOffSetForm.TimeBrightnessOffsetFromChart(ValueFromPixelX(e.Location.X), ValueFromPixelY(e.Location.Y))
                 Exit Sub
             ElseIf TimeBrightnessOffSetMode = True Then
-                Call ChangeLeftMarginCursorPosition(XPixelsToJD(e.Location.X))
+                Call ChangeLeftMarginCursorPosition(ValueFromPixelX(e.Location.X))
                 Exit Sub
             End If
 
@@ -361,7 +361,7 @@ Partial Public Class ObsWindowForm
                     If LeftMarginCursorVisible = False Then
                         MagnifyChart = False
                         LeftMarginCursorVisible = True
-                        LeftMarginCursorJD = XPixelsToJD(e.X)
+                        LeftMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
                         Exit Sub
                     End If
@@ -371,7 +371,7 @@ Partial Public Class ObsWindowForm
                     If RightMarginCursorVisible = False Then
                         MagnifyChart = False
                         RightMarginCursorVisible = True
-                        RightMarginCursorJD = XPixelsToJD(e.X)
+                        RightMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
                         Exit Sub
                     End If
@@ -473,10 +473,10 @@ Partial Public Class ObsWindowForm
 
             ElseIf MoveMarginCursorMode = True AndAlso (MP.X <> mMouseXDown) AndAlso (MP.Y <> mMouseYDown) Then
                 If MovingMarginCursor = MarginCursorPosition.Left Then
-                    LeftMarginCursorJD = XPixelsToJD(MP.X)
+                    LeftMarginCursorJD = ValueFromPixelX(MP.X)
                 End If
                 If MovingMarginCursor = MarginCursorPosition.Right Then
-                    RightMarginCursorJD = XPixelsToJD(MP.X)
+                    RightMarginCursorJD = ValueFromPixelX(MP.X)
                 End If
 
                 DrawVerticalSeriesBetweenMarginCursors(MarginCursorPosition.Left)
@@ -716,7 +716,7 @@ Partial Public Class ObsWindowForm
                 Exit Sub
             End If
 
-            ApplyObsSetProperties(ObsSeriesProperties)
+            PropagateObsSetChangesInOChart(ObsSeriesProperties)
             If ObsSetPropertiesFormVisible = True Then
                 Call ObsSetPropertiesForm.SetProperties(ObsSeriesProperties)
             End If
@@ -742,7 +742,7 @@ Partial Public Class ObsWindowForm
 
             MesureLargesttooltip = ""
             NumberOfLines = 0
-            Call CalculateNumberOfLines(stooltemp, MesureLargesttooltip, NumberOfLines)
+            Call ShowAllFieldsOfSelectedObservation(stooltemp, MesureLargesttooltip, NumberOfLines)
 
             ' ASAS-SN curves use pToolTip placed in screen coordinates. The form, chart and label
             ' offsets plus the caption height convert chart pixels to screen position.

@@ -33,13 +33,13 @@ Partial Public Class ObsWindowForm
          Dim DefaultThreadCultureInfo As CultureInfo = Thread.CurrentThread.CurrentCulture
          Try
             If Belreno.PM.MainLevel.ObsInfoCallOutTimeFormatIsDecimals Then
-               Dim ObsDateTime As Date = GetDateTimeFromJulianDay(dJD)
+               Dim ObsDateTime As Date = JDToDate(dJD)
                Dim DateText As String = Strings.Left(ObsDateTime.ToString(New System.Globalization.CultureInfo(MSG_GENERAL100)), 10)
-               Dim TimeText As String = TimeToString(Round(FractionOfTheDay(dJD) + 0.5, Belreno.PM.MainLevel.TimeSignificantDigits), Belreno.PM.MainLevel.TimeSignificantDigits)
+               Dim TimeText As String = FormatDecimals(Round(Frac(dJD) + 0.5, Belreno.PM.MainLevel.TimeSignificantDigits), Belreno.PM.MainLevel.TimeSignificantDigits)
                CalloutText = CalloutText & MSG_GENERAL102 & DateText & Mid(TimeText, 2) & MSG_GENERAL97
             Else
                Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(MSG_GENERAL105)
-               CalloutText = CalloutText & MSG_GENERAL107 & GetDateTimeFromJulianDay(dJD).ToString & MSG_GENERAL97 'Date and time
+               CalloutText = CalloutText & MSG_GENERAL107 & JDToDate(dJD).ToString & MSG_GENERAL97 'Date and time
             End If
             Thread.CurrentThread.CurrentCulture = DefaultThreadCultureInfo
          Catch ex As Exception
