@@ -47,7 +47,7 @@ Partial Public Class Belreno
                 Case My.Resources.Constants.ObsWinFormName.ToUpper
                     Dim ObsWinForm As ObsWindowForm = CType(ContMenuStrip.SourceControl, ObsWindowForm)
                     ' Each form type runs its own RippleMonoChromeChartAxes.
-                    ObsWinForm.RippleMonoChromeChartAxes()
+                    ObsWinForm.ShowAll()
                 Case My.Resources.Constants.PerWinFormName.ToUpper
                     Dim PerWinForm As PerWindowForm = CType(ContMenuStrip.SourceControl, PerWindowForm)
                     PerWinForm.FullRefresh()

@@ -122,10 +122,10 @@ Partial Public Class Belreno
                 ' Option Compare Text makes the match ignore case. The label decides the
                 ' direction: a match shows the scroll controls, anything else hides them.
                 If Strings.Left(RightClick_ScrollButtons.Text, 4) = LPCUIMenuOptions(eContextMenuOptions.cContext_ShowScrollButtons) Then
-                    TargetForm.SetVisibility_Scroll_Controls(True)
+                    TargetForm.SetScrollButtonVisibility(True)
                     TargetForm.ScrollButtonsVisible = True
                 Else
-                    TargetForm.SetVisibility_Scroll_Controls(False)
+                    TargetForm.SetScrollButtonVisibility(False)
                     TargetForm.ScrollButtonsVisible = False
                 End If
             Else

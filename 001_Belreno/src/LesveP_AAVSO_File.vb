@@ -448,7 +448,7 @@ Module LesveP_AAVSO_File
             theParentObsWin.ObsWinForm.Left = theParentObsWin.ObsWinForm.ObsWinFormLeft
             theParentObsWin.ObsWinForm.LC_Busy_Working(False)
 
-            theParentObsWin.ObsWinForm.AdjustLayouts()
+            theParentObsWin.ObsWinForm.ShowAll()
 
             LC_Busy_Working(False)
 

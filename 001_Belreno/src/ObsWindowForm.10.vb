@@ -33,8 +33,9 @@ Partial Public Class ObsWindowForm
 
     Const MainSeparatorString As String = " ("
     Const TabulationString As String = vbTab
-    Const GR_C_LABEL09 As String = "Gray"
-    Const GR_C_LABEL10 As String = "LightGray"
+    ' Colour of fainter-than points of LP report sets: scheme of the marker colours, key Gray
+    Shared ReadOnly GR_C_LABEL09 As String = cCaptions.AddObsSetForm_ColorType_MagDotColor
+    Const GR_C_LABEL10 As String = "Gray"
     Const MouseLabelPrompt As String = "Enter the text of the title:"
     Const MouseLabelPromptTitle As String = "Title"
     Const XAxisLabelPrompt As String = "Enter the title of the time axis:"
@@ -261,15 +262,6 @@ Partial Public Class ObsWindowForm
         Call RedrawObsWin(True)
     End Sub
 
-    Public Sub SetVisibility_Scroll_Controls(ByVal Visible As Boolean)
-        ScrollButtonsVisible = Visible
-        If Visible Then Call MakeScrollButtons()
-        ScrollLeft_Btn.Visible = Visible
-        ScrollRight_Btn.Visible = Visible
-        ScrollUp_Btn.Visible = Visible
-        ScrollDown_Btn.Visible = Visible
-    End Sub
-
     ''' <summary>
     ''' Removes the margin and extremum cursors; the zoomed range stays.
     ''' </summary>
@@ -332,18 +324,6 @@ Partial Public Class ObsWindowForm
         Call acru(False)
     End Sub
 
-    Public Sub RippleMonoChromeChartAxes()
-        Dim mono As Boolean = Not (BackColor = Color.White)
-        Dim c As Color = If(mono, Color.Black, Color.White)
-        Chart1.BackColor = c
-        BackColor = c
-        For Each l As Label In {TitleLabel, XAxisTitleLabel, MouseLabel}
-            l.ForeColor = If(mono, Color.White, Color.Black)
-        Next
-        YAxisTitleLabel.ForeColor = TitleLabel.ForeColor
-        Call PutBackLabels()
-    End Sub
-
     ''' <summary>
     ''' Centres the visible time range on JD (phase windows send a point of the phase diagram).
     ''' </summary>
@@ -363,7 +343,7 @@ Partial Public Class ObsWindowForm
         For Each s As ObsSet In ParentObsWin.ObsSets
             s.RescaleYAxisOfObsSet()
         Next
-        Call acrr()
+        Call RedrawObsWin(False)
     End Sub
 
     ''' <summary>
