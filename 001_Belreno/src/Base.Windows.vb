@@ -44,4 +44,10 @@ Partial Public Module Base
         My.Forms.Belreno.LE = True
     End Sub
 
+    ''' <summary>True when a network is up, or always when the user chose to bypass the check (Settings).</summary>
+    Public Function InternetConnectionAvailable() As Boolean
+        If My.Forms.Belreno.PM.MainLevel.ByPassInternetCheck Then Return True
+        Return System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
+    End Function
+
 End Module

@@ -39,11 +39,11 @@ Partial Public Class Belreno
                 Case BelrenoFileType.cLPCBAFile : IsCorrect = IsLesveP_ZALVONORFile(File)
                 Case BelrenoFileType.cBelreno2File : IsCorrect = BelrenoBinary_IsAFormerBelrenoLayoutFile(File)
                 Case BelrenoFileType.cASAS : IsCorrect = IsASASFile(File)
-                Case BelrenoFileType.cASASSN : IsCorrect = ahdt(File)
+                Case BelrenoFileType.cASASSN : IsCorrect = IsASASSNFile(File)
                 Case BelrenoFileType.cAAVSOaid : IsCorrect = ahec(File)
-                Case BelrenoFileType.cAIP4Win2 : IsCorrect = ahnc(File)
+                Case BelrenoFileType.cAIP4Win2 : IsCorrect = IsItLesveP_AAVSO_FileFormat(File)
                 Case BelrenoFileType.cDASCH : IsCorrect = ahef(File)
-                Case BelrenoFileType.cALCDEF : IsCorrect = ahbd(File)
+                Case BelrenoFileType.cALCDEF : IsCorrect = IsALCDEFFile(File)
                 ' cTxt is never confirmed here and never returned by probing.
                 Case BelrenoFileType.cTxt : IsCorrect = False
                 Case Else : IsCorrect = False
@@ -59,11 +59,11 @@ Partial Public Class Belreno
             If IsLesveP_ZALVONORFile(File) Then Return BelrenoFileType.cLPCBAFile
             If BelrenoBinary_IsAFormerBelrenoLayoutFile(File) Then Return BelrenoFileType.cBelreno2File
             If IsASASFile(File) Then Return BelrenoFileType.cASAS
-            If ahdt(File) Then Return BelrenoFileType.cASASSN
+            If IsASASSNFile(File) Then Return BelrenoFileType.cASASSN
             If ahec(File) Then Return BelrenoFileType.cAAVSOaid
-            If ahnc(File) Then Return BelrenoFileType.cAIP4Win2
+            If IsItLesveP_AAVSO_FileFormat(File) Then Return BelrenoFileType.cAIP4Win2
             If ahef(File) Then Return BelrenoFileType.cDASCH
-            If ahbd(File) Then Return BelrenoFileType.cALCDEF
+            If IsALCDEFFile(File) Then Return BelrenoFileType.cALCDEF
             set_wait_cursor(False)
             Return BelrenoFileType.cUnknown
 
@@ -90,11 +90,11 @@ Partial Public Class Belreno
                 Case BelrenoFileType.cLPCBAFile : ImportLesveP_ZALVONORLightCurve(FileName)
                 Case BelrenoFileType.cBelreno2File : BelrenoBinary_OpenAsBelrenoOneDotThreePointSevenLayoutFile(FileName)
                 Case BelrenoFileType.cASAS : ConvertASASFileToDataObjects(FileName, Nothing)
-                Case BelrenoFileType.cASASSN : ahea(FileName)
+                Case BelrenoFileType.cASASSN : OpenASASSNFile(FileName)
                 Case BelrenoFileType.cAAVSOaid : ahee(FileName)
-                Case BelrenoFileType.cAIP4Win2 : ahne(FileName)
+                Case BelrenoFileType.cAIP4Win2 : Read_AAVSOExtendedFileFormat(FileName)
                 Case BelrenoFileType.cDASCH : ahej(FileName)
-                Case BelrenoFileType.cALCDEF : ahbk(FileName, Nothing)
+                Case BelrenoFileType.cALCDEF : OpenALCDEFFile(FileName, Nothing)
                 ' Exiting here means zhy is never called for an unreadable file.
                 Case BelrenoFileType.cUnknown
                     MsgBox(d.nig, , d.nii)

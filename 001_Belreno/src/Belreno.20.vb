@@ -309,32 +309,172 @@ Partial Public Class Belreno
             For Each SourceSet As ObsSet In SourceObsWin.ObsSets
                 If SourceSet.IsBinnedObsSet Then Continue For
                 Dim NewSet As New ObsSet
-                NewSet.Key = GenerateRandomAlphanumericString()
+                TargetForm.ParentObsWin.ObsSetAdd(NewSet, SourceSet.Description, SourceSet.Observer, SourceSet.MarkerColor, SourceSet.MarkerSize, SourceSet.MagErrorColor, SourceSet.MagErrorVisible, SourceSet.HeliocentricCorrected)
                 NewSet.StarName = SourceSet.StarName
-                NewSet.Description = SourceSet.Description
-                NewSet.Observer = SourceSet.Observer
-                NewSet.MarkerColor = SourceSet.MarkerColor
-                NewSet.MarkerSize = SourceSet.MarkerSize
-                NewSet.MagErrorColor = SourceSet.MagErrorColor
-                NewSet.MagErrorVisible = SourceSet.MagErrorVisible
-                NewSet.HeliocentricCorrected = SourceSet.HeliocentricCorrected
                 NewSet.IsASASObsSet = SourceSet.IsASASObsSet
                 NewSet.IsASASSNObsSet = SourceSet.IsASASSNObsSet
+                NewSet.MinJD = SourceSet.MinJD
+                NewSet.MaxJD = SourceSet.MaxJD
                 If SourceSet.obs IsNot Nothing Then
                     NewSet.obs = CType(SourceSet.obs.Clone(), ObsSet.Observation())
                     For i As Integer = 0 To NewSet.obs.Length - 1
                         NewSet.obs(i).ObsSetKey = NewSet.Key
                     Next
                 End If
-                NewSet.ParentObsWin = TargetForm.ParentObsWin
-                TargetForm.PropagateObsSetChangesInOChart(NewSet)
+                NewSet.SetCenterPoints()
             Next
+            TargetForm.ParentObsWin.SetObsSetAreas()
             TargetForm.UpdateChart()
             set_wait_cursor(False)
         Catch ex As Exception
             set_wait_cursor(False)
             LogException(ex, False)
         End Try
+    End Sub
+
+#End Region
+
+#Region " ASAS-SN and ALCDEF files "
+
+    ''' <summary>
+    ''' An ASAS-SN light-curve file: comma separated, its header naming a JD column (HJD or jd)
+    ''' and the mag and mag_err columns.
+    ''' </summary>
+    Private Function IsASASSNFile(FileName As String) As Boolean
+        Try
+            Using Reader As New StreamReader(FileName)
+                Return ASASSNColumns(Reader.ReadLine()) IsNot Nothing
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Indexes of the JD, mag, mag_err and filter columns (filter -1 when absent); Nothing for another header.</summary>
+    Private Function ASASSNColumns(Header As String) As Integer()
+        If Header Is Nothing Then Return Nothing
+        Dim Names As List(Of String) = Header.Split(","c).Select(Function(n) n.Trim().ToLowerInvariant()).ToList()
+        Dim JDCol As Integer = Names.IndexOf("hjd")
+        If JDCol < 0 Then JDCol = Names.IndexOf("jd")
+        Dim FilterCol As Integer = Names.IndexOf("filter")
+        If FilterCol < 0 Then FilterCol = Names.IndexOf("phot_filter")
+        Dim Cols As Integer() = {JDCol, Names.IndexOf("mag"), Names.IndexOf("mag_err"), FilterCol}
+        If Cols(0) < 0 OrElse Cols(1) < 0 OrElse Cols(2) < 0 Then Return Nothing
+        Return Cols
+    End Function
+
+    ''' <summary>One observation set per filter in a new window. A magnitude written "&gt;m" is an upper limit.</summary>
+    Private Sub OpenASASSNFile(FileName As String)
+        Try
+            Dim Sets As New Dictionary(Of String, List(Of ObsSet.Observation))
+            Using Reader As New StreamReader(FileName)
+                Dim Cols As Integer() = ASASSNColumns(Reader.ReadLine())
+                Do Until Reader.EndOfStream
+                    Dim Fields As String() = Reader.ReadLine().Split(","c)
+                    If Fields.Length <= Cols.Max() Then Continue Do
+                    Dim o As New ObsSet.Observation
+                    Dim MagText As String = Fields(Cols(1)).Trim()
+                    o.FainterThan = MagText.StartsWith(">")
+                    If Not Double.TryParse(Fields(Cols(0)), NumberStyles.Float, CultureInfo.InvariantCulture, o.jd) OrElse
+                       Not Double.TryParse(MagText.TrimStart(">"c), NumberStyles.Float, CultureInfo.InvariantCulture, o.mag) Then Continue Do
+                    If Not Double.TryParse(Fields(Cols(2)), NumberStyles.Float, CultureInfo.InvariantCulture, o.mag_error) Then o.mag_error = 9.99E+101
+                    ' Reduced JDs (JD - 2450000) are written out in full.
+                    If o.jd < 2400000 Then o.jd += 2450000
+                    o.Filter = If(Cols(3) >= 0, Fields(Cols(3)).Trim(), "V")
+                    o.Active = True
+                    If Not Sets.ContainsKey(o.Filter) Then Sets.Add(o.Filter, New List(Of ObsSet.Observation))
+                    Sets(o.Filter).Add(o)
+                Loop
+            End Using
+            AddObservationSetsToWindow(Path.GetFileNameWithoutExtension(FileName), "ASAS-SN", Sets, True)
+        Catch ex As Exception
+            set_wait_cursor(False)
+            LogException(ex, False)
+        End Try
+    End Sub
+
+    ''' <summary>An ALCDEF file: key=value lines starting with a STARTMETADATA block.</summary>
+    Private Function IsALCDEFFile(FileName As String) As Boolean
+        Try
+            Using Reader As New StreamReader(FileName)
+                Do Until Reader.EndOfStream
+                    Dim Line As String = Reader.ReadLine().Trim()
+                    If Line.Length > 0 Then Return Line.ToUpperInvariant() = "STARTMETADATA"
+                Loop
+            End Using
+        Catch ex As Exception
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Each metadata block with its DATA=JD|MAG|MAGERR lines becomes one observation set, named
+    ''' after OBJECTNAME and FILTER. Into ObsWin when given, otherwise into a new window.
+    ''' </summary>
+    Private Sub OpenALCDEFFile(FileName As String, Optional ObsWin As ObsWindow = Nothing)
+        Try
+            Dim Sets As New Dictionary(Of String, List(Of ObsSet.Observation))
+            Dim ObjectName As String = "", Filter As String = "", Delimiter As Char = "|"c
+            Dim CurrentSet As List(Of ObsSet.Observation) = Nothing
+            For Each RawLine As String In File.ReadLines(FileName)
+                Dim Pos As Integer = RawLine.IndexOf("="c)
+                Dim Key As String = If(Pos > 0, RawLine.Substring(0, Pos), RawLine).Trim().ToUpperInvariant()
+                Dim Value As String = If(Pos > 0, RawLine.Substring(Pos + 1).Trim(), "")
+                Select Case Key
+                    Case "STARTMETADATA" : CurrentSet = Nothing : Delimiter = "|"c
+                    Case "OBJECTNAME" : ObjectName = Value
+                    Case "FILTER" : Filter = Value
+                    Case "DELIMITER" : Delimiter = If(Value.ToUpperInvariant() = "TAB", ControlChars.Tab, "|"c)
+                    Case "DATA"
+                        If CurrentSet Is Nothing Then
+                            CurrentSet = New List(Of ObsSet.Observation)
+                            Sets.Add(ObjectName & " " & Filter & " #" & (Sets.Count + 1).ToString(), CurrentSet)
+                        End If
+                        Dim Fields As String() = Value.Split(Delimiter)
+                        Dim o As New ObsSet.Observation
+                        If Fields.Length < 2 OrElse Not Double.TryParse(Fields(0), NumberStyles.Float, CultureInfo.InvariantCulture, o.jd) OrElse
+                           Not Double.TryParse(Fields(1), NumberStyles.Float, CultureInfo.InvariantCulture, o.mag) Then Continue For
+                        If Fields.Length < 3 OrElse Not Double.TryParse(Fields(2), NumberStyles.Float, CultureInfo.InvariantCulture, o.mag_error) Then o.mag_error = 9.99E+101
+                        o.Filter = Filter
+                        o.Active = True
+                        CurrentSet.Add(o)
+                End Select
+            Next
+            AddObservationSetsToWindow(ObjectName, "ALCDEF", Sets, False, ObsWin)
+        Catch ex As Exception
+            set_wait_cursor(False)
+            LogException(ex, False)
+        End Try
+    End Sub
+
+    ''' <summary>Adds one observation set per entry (key = set description) to ObsWin or to a new window.</summary>
+    Private Sub AddObservationSetsToWindow(StarName As String, Observer As String, Sets As Dictionary(Of String, List(Of ObsSet.Observation)), IsASASSN As Boolean, Optional ObsWin As ObsWindow = Nothing)
+        If Sets.Count = 0 Then Exit Sub
+        set_wait_cursor(True)
+        If ObsWin Is Nothing Then
+            ObsWin = CreateNewObsWin(True, True)
+            ObsWin.CreationDateJD = GetJulianDateNow()
+        End If
+        ObsWin.ObsWinForm.TitleLabel.Text = StarName
+        For Each Entry As KeyValuePair(Of String, List(Of ObsSet.Observation)) In Sets
+            Dim NewSet As New ObsSet
+            ObsWin.ObsSetAdd(NewSet, Entry.Key, Observer, CM.GetColor(Observer, ObsWin.ObsSets.Count), 5, Color.Silver, True, False)
+            NewSet.StarName = StarName
+            NewSet.IsASASSNObsSet = IsASASSN
+            Dim Obs As ObsSet.Observation() = Entry.Value.ToArray()
+            For i As Integer = 0 To Obs.Length - 1
+                Obs(i).ObsSetKey = NewSet.Key
+            Next
+            NewSet.obs = Obs
+            NewSet.MinJD = Obs.Min(Function(o) o.jd)
+            NewSet.MaxJD = Obs.Max(Function(o) o.jd)
+            NewSet.SetCenterPoints()
+        Next
+        ObsWin.IsASASSNLightCurve = IsASASSN
+        ObsWin.SetObsSetAreas()
+        ObsWin.ObsWinForm.acru(False)
+        ObsWin.ObsWinForm.SetTimeText()
+        set_wait_cursor(False)
     End Sub
 
 #End Region

@@ -72,7 +72,7 @@ Public Class EmailSystem
             mResult = msg(1409)
             Exit Sub
         End If
-        Dim mHasInternet As Boolean = HasValidInternetConnection()
+        Dim mHasInternet As Boolean = InternetConnectionAvailable()
         If Not mHasInternet Then
             mResult = msg(1411)
             Exit Sub
