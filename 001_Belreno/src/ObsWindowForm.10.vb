@@ -119,10 +119,8 @@ Partial Public Class ObsWindowForm
 
     Public Sub ShowAll(Optional ByVal Redraw As Boolean = True)
         ParentObsWin.ZoomMode = False
-        LeftMarginCursorVisible = False
-        RightMarginCursorVisible = False
         ParentObsWin.RescaleXAndYAxes()
-        If Redraw Then UpdateChart(True)
+        If Redraw Then RedrawObsWin(True)
     End Sub
 
     Public Sub OptimizeScale()
@@ -310,13 +308,9 @@ Partial Public Class ObsWindowForm
     End Sub
 
     Public Sub SetObsWinTitle(ByVal Changed As Boolean)
-        Dim t As String = ParentObsWin.Key
-        If TitleLabel.Text.Length > 0 Then t &= " - " & TitleLabel.Text
-        If Changed Then
-            t &= " *"
-            ParentObsWin.ObsWindowSetToChanged()
-        End If
-        Text = t
+        ' The title is the window key (windows are found by it); a change marks the window changed
+        Text = ParentObsWin.Key
+        If Changed Then ParentObsWin.ObsWindowSetToChanged()
     End Sub
 
     Public Sub Resize_LabelSync()
@@ -360,6 +354,9 @@ Partial Public Class ObsWindowForm
 
 #Region "Chart"
 
+    ''' <summary>
+    ''' Builds the chart area, its series and the axis labels on first use.
+    ''' </summary>
     Private Sub PrepareChartUpdate()
         If Chart1.ChartAreas.Count = 0 Then Call acrk()
         If IsNothing(NormalObservationsPointSeries) Then
@@ -370,11 +367,10 @@ Partial Public Class ObsWindowForm
             Special1ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
             Special2ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
         End If
-        Call CleanPlottedDataPicture()
     End Sub
 
     Private Function NewPointSeries(ByVal t As SeriesChartType) As Series
-        Dim s As New Series With {.ChartType = t, .ChartArea = MainChartArea.Name}
+        Dim s As New Series With {.ChartType = t}
         Chart1.Series.Add(s)
         Return s
     End Function

@@ -340,6 +340,8 @@ Partial Public Class ObsWindowForm
             ' reset even when drawing fails.
             Call set_wait_cursor(True)
 
+            Call PrepareChartUpdate()
+
             ' When skipped, the DataPicture size from the previous call is kept.
             If SkipSetFormDimensions = False Then Call acrw()
 
