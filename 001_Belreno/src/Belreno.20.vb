@@ -296,42 +296,6 @@ Partial Public Class Belreno
         RightClick_AAVSOToolStripSeparator.Visible = IsVisible
     End Sub
 
-    ''' <summary>
-    ''' Copies the observation sets of the window named by the clicked item into the active
-    ''' observation window, as new sets.
-    ''' </summary>
-    Public Sub ObsWin_ImportFromOtherObsWin_Click(sender As Object, e As EventArgs)
-        Try
-            Dim SourceObsWin As ObsWindow = FindObsWindow(CType(sender, ToolStripItem).Text)
-            Dim TargetForm As ObsWindowForm = CType(Me.ActiveMdiChild, ObsWindowForm)
-            If SourceObsWin Is Nothing OrElse TargetForm Is Nothing Then Exit Sub
-            set_wait_cursor(True)
-            For Each SourceSet As ObsSet In SourceObsWin.ObsSets
-                If SourceSet.IsBinnedObsSet Then Continue For
-                Dim NewSet As New ObsSet
-                TargetForm.ParentObsWin.ObsSetAdd(NewSet, SourceSet.Description, SourceSet.Observer, SourceSet.MarkerColor, SourceSet.MarkerSize, SourceSet.MagErrorColor, SourceSet.MagErrorVisible, SourceSet.HeliocentricCorrected)
-                NewSet.StarName = SourceSet.StarName
-                NewSet.IsASASObsSet = SourceSet.IsASASObsSet
-                NewSet.IsASASSNObsSet = SourceSet.IsASASSNObsSet
-                NewSet.MinJD = SourceSet.MinJD
-                NewSet.MaxJD = SourceSet.MaxJD
-                If SourceSet.obs IsNot Nothing Then
-                    NewSet.obs = CType(SourceSet.obs.Clone(), ObsSet.Observation())
-                    For i As Integer = 0 To NewSet.obs.Length - 1
-                        NewSet.obs(i).ObsSetKey = NewSet.Key
-                    Next
-                End If
-                NewSet.SetCenterPoints()
-            Next
-            TargetForm.ParentObsWin.SetObsSetAreas()
-            TargetForm.UpdateChart()
-            set_wait_cursor(False)
-        Catch ex As Exception
-            set_wait_cursor(False)
-            LogException(ex, False)
-        End Try
-    End Sub
-
 #End Region
 
 #Region " ASAS-SN and ALCDEF files "

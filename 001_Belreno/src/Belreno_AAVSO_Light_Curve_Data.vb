@@ -751,7 +751,7 @@ Partial Public Class Belreno
                 If objObsWin.ObsWinForm.Text <> ObsWinForm.Text Then
                     ' Every entry is labelled with a window title and routed to one shared
                     ' handler, which receives the clicked item as sender.
-                    RightClick_ImportFromObsWin.DropDownItems.Add(objObsWin.ObsWinForm.Text, Nothing, AddressOf ObsWin_ImportFromOtherObsWin_Click)
+                    RightClick_ImportFromObsWin.DropDownItems.Add(objObsWin.ObsWinForm.Text, Nothing, AddressOf ObsWinMenuItem_ActivateObsSet_Click)
                 End If
             Next
 

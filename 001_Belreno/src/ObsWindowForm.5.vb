@@ -256,7 +256,7 @@ Partial Public Class ObsWindowForm
                 ' window whose caption matches the active child's caption, ignoring case, is left
                 ' out. If the active child is not an ObsWindowForm, the exception is swallowed and
                 ' the submenu stays partly filled.
-                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.ObsWin_ImportFromOtherObsWin_Click)
+                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.ObsWinMenuItem_ActivateObsSet_Click)
             Next
         Catch ex As Exception
         End Try
