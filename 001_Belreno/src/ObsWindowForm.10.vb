@@ -51,12 +51,6 @@ Partial Public Class ObsWindowForm
         End Get
     End Property
 
-    Private ReadOnly Property InternetConnectionAvalProperty As Boolean
-        Get
-            Return System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
-        End Get
-    End Property
-
     ' Position of the pointer on the chart when the context menu was opened
     Private ReadOnly Property MousePositionX As Integer
         Get

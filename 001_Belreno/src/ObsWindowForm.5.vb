@@ -320,7 +320,7 @@ Partial Public Class ObsWindowForm
         Try
             ' The connection check comes first, so with no connection the message appears even if
             ' the form is already open.
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0182, MsgBoxStyle.Exclamation, msg0183)
                 Exit Sub
             End If
@@ -341,7 +341,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ZTFLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZTFLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0184, MsgBoxStyle.Exclamation, msg0185)
                 Exit Sub
             End If
@@ -360,7 +360,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub NSVSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NSVSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0186, MsgBoxStyle.Exclamation, msg0187)
                 Exit Sub
             End If
@@ -379,7 +379,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub TESSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TESSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0188, MsgBoxStyle.Exclamation, msg0189)
                 Exit Sub
             End If
@@ -398,7 +398,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub GaiaLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GaiaLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0190, MsgBoxStyle.Exclamation, msg0191)
                 Exit Sub
             End If
@@ -417,7 +417,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub Kepler1LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Kepler1LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0192, MsgBoxStyle.Exclamation, msg0193)
                 Exit Sub
             End If
@@ -439,7 +439,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub Kepler2LightCurveToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles Kepler2LightCurveToolStripMenuItem1.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0194, MsgBoxStyle.Exclamation, msg0195)
                 Exit Sub
             End If
@@ -458,7 +458,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub CatalinaCSDR2LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CatalinaCSDR2LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0196, MsgBoxStyle.Exclamation, msg0197)
                 Exit Sub
             End If
@@ -477,7 +477,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub SkyMapperLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SkyMapperLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0198, MsgBoxStyle.Exclamation, msg0199)
                 Exit Sub
             End If
@@ -496,7 +496,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub SuperWASPLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SuperWASPLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0200, MsgBoxStyle.Exclamation, msg0201)
                 Exit Sub
             End If
@@ -515,7 +515,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub HipparcosLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HipparcosLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0202, MsgBoxStyle.Exclamation, msg0203)
                 Exit Sub
             End If
@@ -534,7 +534,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ASASSNLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ASASSNLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0204, MsgBoxStyle.Exclamation, msg0205)
                 Exit Sub
             End If
@@ -553,7 +553,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ASAS3LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ASAS3LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0206, MsgBoxStyle.Exclamation, msg0207)
                 Exit Sub
             End If
@@ -572,7 +572,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub PanSTARRSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PanSTARRSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0208, MsgBoxStyle.Exclamation, msg0209)
                 Exit Sub
             End If
