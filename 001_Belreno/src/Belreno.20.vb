@@ -95,7 +95,7 @@ Partial Public Class Belreno
 #Region " Start and quit "
 
     ''' <summary>Reads a value stored under HKCU\Software\Belreno; "" when absent.</summary>
-    Private Function GetSetting(Key As String) As String
+    Friend Function GetSetting(Key As String) As String
         Try
             Using RegKey As RegistryKey = Registry.CurrentUser.OpenSubKey(cRegistrySubKey)
                 If RegKey Is Nothing Then Return ""
@@ -106,7 +106,7 @@ Partial Public Class Belreno
         End Try
     End Function
 
-    Private Sub SaveSetting(Key As String, Value As String)
+    Friend Sub SaveSetting(Key As String, Value As String)
         Try
             Using RegKey As RegistryKey = Registry.CurrentUser.CreateSubKey(cRegistrySubKey)
                 RegKey.SetValue(Key, If(Value, ""))
@@ -137,10 +137,9 @@ Partial Public Class Belreno
         End Using
     End Function
 
-    ''' <summary>Empty title boxes: the window title shows the program name and the given layout file.</summary>
+    ''' <summary>The window title: program name, version, trial mark and the given layout file.</summary>
     Private Sub InitBoxes(LayoutFile As String)
         DisplayLayoutFileLatestSavedDate(LayoutFile)
-        SetRightClickMenuItemsVisible(False)
     End Sub
 
     ''' <summary>Starts watching for layout files handed over by another instance.</summary>
