@@ -148,18 +148,18 @@ Partial Public Class Belreno
     Private Sub ReadObsWindows()
         Try
             set_wait_cursor(True)
-            LayoutFileReader.MoveToSection(d.nio)
-            BelrenoFile_CreatedWithVersion = LayoutFileReader.ReadProperty(d.niq)
+            LayoutFileReader.MoveToSection(cCurrentFileVersion)
+            BelrenoFile_CreatedWithVersion = LayoutFileReader.ReadProperty(cAllowedMinBelrenoVersion)
 
             Dim ObsWin As ObsWindow
             ' The count is parsed as a Short before being widened. A value above 32767 throws and
             ' ends the loading, and a value of 0 creates no windows.
-            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ReadProperty(d.nis))
+            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ReadProperty(cNumObsWins))
             ' Window sections are numbered from 1, and their names are the prefix followed by this
             ' index.
             For ObsNbr As Integer = 1 To NbrObsWindows
                 set_wait_cursor(True)
-                LayoutFileReader.MoveToSection(d.niu & CStr(ObsNbr))
+                LayoutFileReader.MoveToSection(ObsWindow.WinString & CStr(ObsNbr))
                 ObsWin = CreateNewObsWin(True, False)
                 set_wait_cursor(True)
                 ObsWin.ReadAndSetWin_Layout()
