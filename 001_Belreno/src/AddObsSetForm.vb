@@ -1079,7 +1079,7 @@ Public Class AddObsSetForm
         Dim MinJD, MaxJD, MinMag, MaxMag As Double
         Try
             'access file
-            Dim ImportedLeAvsoTargetList As List(Of String) = LesveP_AAVSO_File.List_Object_Ids(FileLocation)
+            Dim ImportedLeAvsoTargetList As List(Of String) = LesveP_AAVSO_File.AAVSOExtFileFormat_FiltersControl(FileLocation)
             Dim LeAvsoTargetElement As String
             Dim LeAvsoCount As Int16 = 0                         'first element must have name of star
             ' A file whose target list cannot be read stops here with the list unchanged.
@@ -1099,7 +1099,7 @@ Public Class AddObsSetForm
                 ObserverCode = ""
 
                 Dim ImportedMultiObs() As ObsSet.Observation = Nothing
-                If LesveP_AAVSO_File.Open_File(FileLocation,
+                If LesveP_AAVSO_File.AAVSOExtFileFormat_Data(FileLocation,
                                             LeAvsoTargetElement,
                                             NewObservationSet.Key,
                                             ObservedStar,
@@ -1136,7 +1136,7 @@ Public Class AddObsSetForm
         Dim MinJD, MaxJD, MinMag, MaxMag As Double
         Try
             'access file
-            Dim ImportedLPTargetList As List(Of String) = File_LesveP_ZALVONOR.List_Object_Ids(FileLocation)
+            Dim ImportedLPTargetList As List(Of String) = File_LesveP_ZALVONOR.GetFilters(FileLocation)
             Dim File_LP_TargetElement As String             'target element iterator
             Dim FileLP_targetCount As Int16 = 0             'first element must have name of star
             Dim NewObservationSet As ObsSet                 ' create new obsset
@@ -1150,7 +1150,7 @@ Public Class AddObsSetForm
                 FileLP_Obs = ""
 
                 Dim ImportedMultiObs() As ObsSet.Observation = Nothing
-                If File_LesveP_ZALVONOR.Open_File(FileLocation,
+                If File_LesveP_ZALVONOR.ImportLesveP_ZALVONOR(FileLocation,
                                             File_LP_TargetElement,
                                             NewObservationSet.Key,
                                             ObservedStar,
@@ -1265,7 +1265,7 @@ Public Class AddObsSetForm
     Private Sub Import_ASAS(FileLocation As String)
         ' On success, the data goes straight to ParentObsWin and the form closes; on failure it
         ' stays open with the list untouched.
-        If File_ASAS.Import(FileLocation, ParentObsWin) Then Me.Close()
+        If File_ASAS.ConvertASASFileToDataObjects(FileLocation, ParentObsWin) Then Me.Close()
     End Sub
 
     Private Sub ImportFile(FileLocation As String, ImportFromFormat As PersistentMemory.cAddObsSet.eColumnAttribute())

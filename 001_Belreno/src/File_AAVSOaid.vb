@@ -32,7 +32,7 @@ Module File_AAVSOaid
     ''' Any data line with a non-numeric date or magnitude, or with fewer than 18 fields, ends the
     ''' read with False. Obs may already be partly filled at that point.
     ''' </summary>
-    Public Function ahed(ByVal FilePath As String, _
+    Public Function ImportData(ByVal FilePath As String, _
                     ByVal ObsSetKey As String, _
                     ByRef ObservedStar As String, _
                     ByRef Observer As String, _
@@ -158,7 +158,7 @@ Module File_AAVSOaid
 
             ObsWin.ObsSetAdd(obsset1)
 
-            If (ahed(DataFilePath, obsset1.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag)) Then
+            If (ImportData(DataFilePath, obsset1.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag)) Then
 
                 obsset1.obs = Obs
                 obsset1.MinJD = MinJD

@@ -306,4 +306,18 @@ Module File_ASAS
             Return False
         End Try
     End Function
+    ' Column-header markers of an ASAS-3 light-curve file ("#  HJD  MAG_4 ... MER_4 ... GRADE FRAME").
+    Private Const ASASObjectLine As String = "#"
+    Private Const ASASCoordinatesLine As String = "MAG_"
+    Private Const ASASasasidLine As String = "MER_"
+    Private Const ASASHeaderLine As String = "HJD"
+    Private Const ASASmindesignation As String = "#desig="
+    ' Returned for a line without a grade field; never a real grade (A to D).
+    Private Const ASASNotFoundMagFlag As String = "?"
+    ' Colour scheme of the grades A, B and D (ColorManager's "ASAS" scheme, as grade C uses).
+    Private Const ASASA As String = "ASAS"
+    Private Const ASASB As String = "ASAS"
+    Private Const ASASD As String = "ASAS"
+    Private Const constStringCaptured1005 As String = "A data line of this ASAS file could not be read."
+    Private Const ConstStringX4096 As String = "ASAS file error"
 End Module

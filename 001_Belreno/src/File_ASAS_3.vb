@@ -204,4 +204,19 @@ Module File_ASAS_3
             asasdata = e.Result
         End If
     End Sub
+
+    ' The id reply is read as text; the search form is posted URL-encoded.
+    Private Const htmlAcceptContentType As String = "text/html"
+    Private Const ASASSearchHeadContentType As String = "application/x-www-form-urlencoded"
+    Private Const ASASSearchAcceptContentType As String = "text/html"
+
+    ''' <summary>
+    ''' "d m s" as decimal degrees: "-5 30 0" gives -5.5. The sign of the degree token applies to
+    ''' the whole value, also for "-0".
+    ''' </summary>
+    Private Function DeclDegMinSecToDouble(ByVal DegMinSec As String) As Double
+        Dim Parts As String() = RemoveExtraSpacesFromString(DegMinSec).Split(" "c)
+        Dim Value As Double = Math.Abs(CDbl(Parts(0))) + CDbl(Parts(1)) / 60.0 + CDbl(Parts(2)) / 3600.0
+        Return If(Left(Parts(0), 1) = "-", -Value, Value)
+    End Function
 End Module

@@ -284,4 +284,9 @@ Module File_DASCH
         End Try
     End Sub
 
+
+    ''' <summary>The flag word as binary digits, most significant first: 18 gives "10010", as ahei compares them.</summary>
+    Private Function zjt(ByVal Flags As Long) As String
+        Return Convert.ToString(Flags, 2)
+    End Function
 End Module

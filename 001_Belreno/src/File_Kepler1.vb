@@ -22,7 +22,7 @@ Module File_Kepler1
     ''' </summary>
     Public Sub Kepler1_LoadData(DataSetKeys() As String, IsK2LightCurve As Boolean)
         Try
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             If IsNothing(DataSetKeys) Then Exit Sub
             Dim actionWasCancelled As Boolean = mObsWin.CancelTheAction(DataSetKeys)
             DataSetKeys = mObsWin.OnlyNewDatasets(DataSetKeys)
@@ -75,9 +75,9 @@ Module File_Kepler1
                     Application.DoEvents()
                 End If
             End If
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
         Catch ex As Exception
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
         End Try
     End Sub
 
@@ -112,7 +112,7 @@ Module File_Kepler1
     ''' </summary>
     Private Function InitializeKEPLER1(LightCurve As String, starName As String, DataSetKey As String, IsK2LightCurve As Boolean) As Boolean
         Try
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             Dim ObsSetA As New ObsSet
             If IsK2LightCurve Then
                 mObsWin.ObsSetAdd(ObsSetA, K2_EMPTY_OBSSET_DESCRIPTION, "", Belreno.CM.ChooseNextColor(), Belreno.PM.Kepler1lcg.MarkerSize, Color.Silver, Belreno.PM.Kepler1lcg.ShowMagErrorBars, False)
@@ -129,7 +129,7 @@ Module File_Kepler1
             End If
             ' An empty array, or a first element without a set key, means no row was parsed.
             If ObsSetA.obs.Count = 0 OrElse IsNothing(ObsSetA.obs(0).ObsSetKey) Then
-                Call NoEvents(False)
+                Call set_wait_cursor(False)
                 If IsK2LightCurve Then
                     MsgBox(k2_error4, vbCritical, k2_error5)
                 Else
@@ -139,11 +139,11 @@ Module File_Kepler1
             Else
                 ' Events stay suppressed on success. Kepler1_LoadData restores them after its
                 ' loop.
-                Call NoEvents(True)
+                Call set_wait_cursor(True)
                 InitializeKEPLER1 = True
             End If
         Catch ex As Exception
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
             InitializeKEPLER1 = False
         End Try
     End Function
@@ -228,14 +228,14 @@ Module File_Kepler1
             End If
 
 
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             If searchRes.Status.Equals(SurveyRequestStatus.LOAD_FAILED) OrElse searchRes.Records.Count = 0 Then
                 If IsK2LC Then
                     MsgBox(k2_error7, MsgBoxStyle.Critical, k2_error8)
                 Else
                     MsgBox(kep1_error7, MsgBoxStyle.Critical, kep1_error8)
                 End If
-                Call NoEvents(False)
+                Call set_wait_cursor(False)
                 Exit Sub
             End If
 
@@ -248,7 +248,7 @@ Module File_Kepler1
             End If
 
             Dim OK As Boolean = iPSID >= 0
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             If OK Then
                 ' The chosen record is stored for Kepler1_LoadData, which builds its star names
                 ' from it.
@@ -260,9 +260,9 @@ Module File_Kepler1
                 Call ShowKeplerDatasetSelector(KeplerResult, IsK2LC)
             End If
             searchRes = Nothing
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
         Catch ex As Exception
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
         End Try
     End Sub
 
@@ -316,4 +316,35 @@ Module File_Kepler1
             Kepler1_SelectOneObjectFromHitList = -1
         End Try
     End Function
+
+    ' Search-box prefixes, filter, observatory codes, observers and set descriptions.
+    Private Const K2PLUS_QUERY_PREFIX As String = "KIC"
+    Private Const K2PLUS_PREFIX As String = "EPIC"
+    Private Const DUMMY_OBJECT_NAME_START_KEPLER1 As String = "Kepler "
+    Private Const CON_CLEAR As String = "CLEAR"
+    Private Const KEPLER1_OBSERVATORY_CODE As String = "[Kepler]"
+    Private Const K2_OBSERVATORY_CODE As String = "[K2]"
+    Private Const KEPLER1_BLABEL As String = "Kepler"
+    Private Const K2_BLABEL As String = "K2"
+    Private Const KEPLER1_EMPTY_OBSSET_DESCRIPTION As String = "Kepler light curve"
+    Private Const K2_EMPTY_OBSSET_DESCRIPTION As String = "K2 light curve"
+    ' Y-axis title prefixes: flux (raw SAP, corrected PDCSAP) and the magnitudes made from them.
+    Private Const y_raw_flux As String = "SAP flux"
+    Private Const y_cor_flux As String = "PDCSAP flux"
+    Private Const y_kep_raw_flux As String = "Kepler magnitude (SAP)"
+    Private Const y_kep_cor_flux As String = "Kepler magnitude (PDCSAP)"
+    Private Const g_objs_txt As String = " objects found - choose one"
+    ' Dataset download failed (1/2), no observations read (4/5), search found nothing (7/8).
+    Private Const kep1_error1 As String = "The Kepler light curve could not be downloaded."
+    Private Const kep1_error2 As String = "Kepler download error"
+    Private Const kep1_error4 As String = "The Kepler light curve contains no observations."
+    Private Const kep1_error5 As String = "Kepler light curve error"
+    Private Const kep1_error7 As String = "No Kepler target was found for this name or position."
+    Private Const kep1_error8 As String = "Kepler search error"
+    Private Const k2_error1 As String = "The K2 light curve could not be downloaded."
+    Private Const k2_error2 As String = "K2 download error"
+    Private Const k2_error4 As String = "The K2 light curve contains no observations."
+    Private Const k2_error5 As String = "K2 light curve error"
+    Private Const k2_error7 As String = "No K2 target was found for this name or position."
+    Private Const k2_error8 As String = "K2 search error"
 End Module

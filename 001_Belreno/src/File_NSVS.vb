@@ -25,10 +25,10 @@ Module File_NSVS
             Dim nsvsResult As AstroSurveySearchResult(Of NsvsSearchResult) = provider.SearchAtCoordinates(ra, dec, radius)
             ' Every exit below must call NoEvents(False), including the Catch, or events stay
             ' suppressed after a failed download.
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             If nsvsResult.Status.Equals(SurveyRequestStatus.LOAD_FAILED) OrElse nsvsResult.Records.Count = 0 Then
                 MsgBox(download_error1, MsgBoxStyle.Critical, download_error2)
-                Call NoEvents(False)
+                Call set_wait_cursor(False)
                 Return False
             End If
 
@@ -58,9 +58,9 @@ Module File_NSVS
                 End If
             End If
             nsvsResult = Nothing
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
         Catch ex As Exception
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
             NSVS_DownloadData = False
         End Try
     End Function
@@ -142,4 +142,13 @@ Module File_NSVS
             NSVS_SelectOneObjectFromHitList = -1
         End Try
     End Function
+
+    Private Const NSVS_STR_LABEL As String = "NSVS "
+    Private Const NSVS_FILTER_CSST As String = "CV"
+    Private Const NSVS_BLABEL As String = "NSVS"
+    Private Const download_qst3 As String = " NSVS objects found - choose one"
+    Private Const download_error1 As String = "No NSVS object was found at this position."
+    Private Const download_error2 As String = "NSVS search error"
+    Private Const download_error3 As String = "The NSVS light curve could not be downloaded."
+    Private Const download_error4 As String = "NSVS download error"
 End Module

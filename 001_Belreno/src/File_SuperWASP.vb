@@ -10,7 +10,7 @@ Module File_SuperWASP
 
     Public Function Wasp_DownloadData(ByRef gObsSet As ObsSet, ByRef ObjectName As String) As Boolean
         Try
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             Dim ra, dec As Double
             ' Input is "ra dec radius" with single spaces. A malformed token throws, and the Catch
             ' returns False without a message.
@@ -23,9 +23,9 @@ Module File_SuperWASP
             provider.ParentObsWin = ObsWin
             Dim waspResult As AstroSurveySearchResult(Of SuperWaspSearchResult) = provider.SearchAtCoordinates(ra, dec, radius)
             ' Each exit path below must call NoEvents(False) to undo this.
-            Call NoEvents(True)
+            Call set_wait_cursor(True)
             If waspResult.Status.Equals(SurveyRequestStatus.LOAD_FAILED) OrElse waspResult.Records.Count = 0 Then
-                Call NoEvents(False)
+                Call set_wait_cursor(False)
                 Return False
             End If
 
@@ -52,10 +52,10 @@ Module File_SuperWASP
                 End If
             End If
             waspResult = Nothing
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
             Wasp_DownloadData = True
         Catch ex As Exception
-            Call NoEvents(False)
+            Call set_wait_cursor(False)
             Wasp_DownloadData = False
         End Try
     End Function
@@ -134,4 +134,11 @@ Module File_SuperWASP
             WASP_SelectOneObjectFromHitList = -1
         End Try
     End Function
+
+    Private Const WASP_FILTER As String = "V"
+    Private Const WASP_OBSERVATORY_CODE As String = "[SuperWASP]"
+    Private Const WASP_BLABEL As String = "SuperWASP"
+    Private Const download_qst10 As String = " SuperWASP objects found - choose one"
+    Private Const download_qst6 As String = "The SuperWASP light curve could not be downloaded."
+    Private Const download_qst7 As String = "SuperWASP download error"
 End Module

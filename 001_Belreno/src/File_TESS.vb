@@ -32,7 +32,7 @@ Module File_TESS
         Dim Counter As Int16
 
         Try
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             If (IsNothing(DataSetKeys)) Then Exit Sub
 
@@ -44,7 +44,7 @@ Module File_TESS
             ' With no keys left to download, the run continues only if the cache already holds
             ' data; that path still refreshes titles and labels below.
             If (DataSetKeys.Length = 0) AndAlso (Not (DataAvailableOnTessCacheServer)) Then
-                LC_Busy_Working(False)
+                set_wait_cursor(False)
                 Exit Sub
             End If
 
@@ -134,14 +134,14 @@ Module File_TESS
 
             End If
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
         Catch ex As Exception
 
             ' Every exception ends here without a message. The loading box is closed so it does
             ' not stay on screen.
             show_wait_cursor(False, "", Nothing, "")
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
         End Try
 
@@ -226,18 +226,18 @@ Module File_TESS
             ' Only a sector number above zero counts as found data.
             If (Not TESS_SectorsPresent(stars)) Then
 
-                LC_Busy_Working(False)
+                set_wait_cursor(False)
                 MsgBox(Loc.JSONLoadingNoSCTsFound, MsgBoxStyle.Critical, Loc.JSONLoadingNoSCTsFoundTitle)
                 Exit Sub
 
             End If
 
             TESS_DisplayDataselector(stars)
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
         Catch ex As Exception
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
         End Try
 
@@ -294,7 +294,7 @@ Module File_TESS
 
         Try
 
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             Dim TESSObsSet As New ObsSet()
 
@@ -330,19 +330,19 @@ Module File_TESS
             If (TESSObsSet.obs.Count = 0) OrElse
            (IsNothing(TESSObsSet.obs(0).ObsSetKey)) Then
 
-                LC_Busy_Working(False)
+                set_wait_cursor(False)
                 MsgBox(Loc.TESSErrorBadData, MsgBoxStyle.Critical, Loc.TESSErrorBadDataTitle)
                 Return (False)
 
             End If
 
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             Return (True)
 
         Catch ex As Exception
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
             Return False
 
         End Try

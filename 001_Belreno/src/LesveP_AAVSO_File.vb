@@ -149,7 +149,7 @@ Module LesveP_AAVSO_File
 
             Dim ListOfFilters As New List(Of String)
 
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             Dim Delimiter As String = IdentifyDelimiter(aFile)
 
@@ -215,7 +215,7 @@ Module LesveP_AAVSO_File
         'This reads *.txt AAVSO Extended File Format files (.txt file)
 
         Try
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             Dim InFile As StreamReader = My.Computer.FileSystem.OpenTextFileReader(FilePath)
 
@@ -321,7 +321,7 @@ Module LesveP_AAVSO_File
                 ' The name from the last matching line wins.
                 ObservedStar = ar(0)
                 Obs(LineCount).jd = CDbl(ar(1))
-                SetMinMaxJD(Obs(LineCount).jd, MinJD, MaxJD)
+                UpdateMinMaxValue(Obs(LineCount).jd, MinJD, MaxJD)
 
                 ' A leading "<" marks a fainter-than estimate; "<14.2" stores 14.2 with
                 ' FainterThan set.
@@ -332,7 +332,7 @@ Module LesveP_AAVSO_File
                     Obs(LineCount).FainterThan = False
                     Obs(LineCount).Mag = CDbl(ar(2))
                 End If
-                SetMinMaxMag(Obs(LineCount).mag, MinMag, MaxMag)
+                UpdateMinMaxValue(Obs(LineCount).mag, MinMag, MaxMag)
 
                 If Not IsNumeric(ar(3)) Then
                     ' A non-numeric error is stored as the 9.99E+101 sentinel, which the next test
@@ -343,8 +343,8 @@ Module LesveP_AAVSO_File
                 End If
                 ' Real errors widen the range to mag ± error.
                 If Math.Abs(Obs(LineCount).mag_error) <> 9.99E+101 Then
-                    SetMinMaxMag(Obs(LineCount).mag + Obs(LineCount).mag_error, MinMag, MaxMag)
-                    SetMinMaxMag(Obs(LineCount).mag - Obs(LineCount).mag_error, MinMag, MaxMag)
+                    UpdateMinMaxValue(Obs(LineCount).mag + Obs(LineCount).mag_error, MinMag, MaxMag)
+                    UpdateMinMaxValue(Obs(LineCount).mag - Obs(LineCount).mag_error, MinMag, MaxMag)
                 End If
 
                 Obs(LineCount).Active = True
@@ -362,7 +362,7 @@ Module LesveP_AAVSO_File
 
             Loop
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
             InFile.Close()
 
@@ -370,7 +370,7 @@ Module LesveP_AAVSO_File
 
         Catch ex As Exception
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
             LogException(ex, False)
             Return False
 
@@ -393,7 +393,7 @@ Module LesveP_AAVSO_File
         Dim MaxMag As Double
 
         Try
-            LC_Busy_Working(True)
+            set_wait_cursor(True)
 
             ObserverName = ""
             StarName = ""
@@ -411,7 +411,7 @@ Module LesveP_AAVSO_File
                 Dim NewObsSet As New ObsSet()
 
                 ' Added before reading so its Key can be stamped on each observation.
-                Call theParentObsWin.Add_ObserverSet(NewObsSet)
+                Call theParentObsWin.ObsSetAdd(NewObsSet)
 
                 If AAVSOExtFileFormat_Data(DataFilePath, nextfilter, NewObsSet.Key,
                                StarName, ObserverName, Obs,
@@ -431,10 +431,10 @@ Module LesveP_AAVSO_File
 
                 Else
 
-                    LC_Busy_Working(False)
-                    theParentObsWin.Remove_ObserverSet(NewObsSet.Key)
+                    set_wait_cursor(False)
+                    theParentObsWin.ObsSetDelete(NewObsSet.Key)
                     MsgBox(Loc.JSONObservationWrongFileFormatError, MsgBoxStyle.Critical, Loc.JSONObservationWrongFileFormatErrorTitle)
-                    theParentObsWin.ObsWinDisposed()
+                    theParentObsWin.StartWithDotsAndCrosses()
                     theParentObsWin.ObsWinForm.Close()
                     Exit Sub
 
@@ -450,16 +450,30 @@ Module LesveP_AAVSO_File
 
             theParentObsWin.ObsWinForm.ShowAll()
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
 
         Catch ex As Exception
 
-            LC_Busy_Working(False)
+            set_wait_cursor(False)
             MsgBox("This is not a proper AAVSO Extended File Format file",
                        MsgBoxStyle.Critical, "File type error")
 
         End Try
 
     End Sub
+
+    ''' <summary>The header value after Tag: "#OBSCODE=ABC" with Tag "#OBSCODE" gives "ABC".</summary>
+    Private Function StripComments(ByVal OneLine As String, ByVal Tag As String) As String
+        Dim Value As String = Mid(OneLine, InStr(OneLine, Tag, CompareMethod.Text) + Tag.Length)
+        If Left(Value, 1) = "=" Then Value = Mid(Value, 2)
+        Return Value
+    End Function
+
+    ''' <summary>The data line without its in-line remark: everything from the first "#" on is dropped.</summary>
+    Private Function StripAllRemarks(ByVal OneLine As String) As String
+        Dim RemarkPos As Integer = InStr(OneLine, "#")
+        If RemarkPos = 0 Then Return OneLine
+        Return Left(OneLine, RemarkPos - 1)
+    End Function
 
 End Module
