@@ -123,7 +123,7 @@ Partial Public Class Belreno
         End If
 
         ' Try to get at beginning of app the "Belreno.set" file located in MyDocuments  folder
-        BelrenoSettingsFile = GetSetting(SettingsFileHKEY_CURRENT_USER)
+        BelrenoSettingsFile = PersistentMemory.GetSettingValue(SettingsFileHKEY_CURRENT_USER)
         ' Decided from the registry value alone, before the default path is substituted, so a
         ' stored path to a missing file still counts as a returning user.
         mySiLP.FirstTimeUser = String.IsNullOrEmpty(BelrenoSettingsFile)

@@ -94,18 +94,7 @@ Partial Public Class Belreno
 
 #Region " Start and quit "
 
-    ''' <summary>Reads a value stored under HKCU\Software\Belreno; "" when absent.</summary>
-    Friend Function GetSetting(Key As String) As String
-        Try
-            Using RegKey As RegistryKey = Registry.CurrentUser.OpenSubKey(cRegistrySubKey)
-                If RegKey Is Nothing Then Return ""
-                Return CStr(RegKey.GetValue(Key, ""))
-            End Using
-        Catch ex As Exception
-            Return ""
-        End Try
-    End Function
-
+    ''' <summary>Stores a value under HKCU\Software\Belreno, where PersistentMemory.GetSettingValue reads it.</summary>
     Friend Sub SaveSetting(Key As String, Value As String)
         Try
             Using RegKey As RegistryKey = Registry.CurrentUser.CreateSubKey(cRegistrySubKey)
