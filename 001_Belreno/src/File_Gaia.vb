@@ -150,4 +150,7 @@ Module File_Gaia
 
     End Function
 
+
+    ' Module name shown with the wait and status messages (as gModuleName_WinPanama for SkyMapper).
+    Private Const Con_GaiaModuleName As String = "Gaia"
 End Module
