@@ -32,6 +32,13 @@ Public Class WWZMaxValuesForm
     ''' Number of rows written so far, which is also the index of the next one.
     ''' </summary>
     Private DGVRowCountTotal As Integer = 0
+    ''' <summary>
+    ''' Tags of the marker cells (column 7); the click handler's own constants hold the same text.
+    ''' </summary>
+    Private Const MarkerRowIsSelectedTag As String = "Marker-cell of row is selected"
+    Private Const MarkerRowIsUnselctedTag As String = "Marker-cell of row is unselcted"
+    Private Const DGV_MsgBoxTitel As String = "Best-fit values from WWZ"
+    Private Const DGV_MsgBoxText As String = "The table has more than 10000 rows and may take a long time to fill. Show it anyway?"
 
     ' ****************************************************************************************
     ' "Access" to Objects and Variables in ascending "components"
@@ -156,7 +163,7 @@ Public Class WWZMaxValuesForm
                 .EditMode = DataGridViewEditMode.EditOnEnter
                 .RowHeadersVisible = False
                 .RowsDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .RowTemplate.Height = DScale(18)
+                .RowTemplate.Height = ScaleY(18)
                 .SelectionMode = DataGridViewSelectionMode.CellSelect
                 .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
@@ -264,7 +271,7 @@ Public Class WWZMaxValuesForm
 
             ' The first two terms reduce to Close_Btn.Top (339 in the designer layout). Border and
             ' caption heights are then taken off, and DScale(12) is added back.
-            DGV.Height = Me.Height - (Me.Height - Close_Btn.Top) - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight + DScale(12)
+            DGV.Height = Me.Height - (Me.Height - Close_Btn.Top) - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height - SystemInformation.CaptionHeight + ScaleY(12)
 
             Base.SetWindowPlacement(WWZPerWinForm, Me, Base.eWindowPlacementMethod.cTopRightPlacement)
             ' force a total repaint of the Form, and display its child controls
