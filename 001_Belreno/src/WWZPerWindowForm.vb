@@ -608,7 +608,6 @@ Public Class WWZPerWindowForm
         Dim Bounds As Rectangle = New Rectangle(Left, Top, Width, Height)
         Show()
         Me.Bounds = Bounds
-        UpdateWWZ()
     End Sub
 
 #End Region
