@@ -401,7 +401,7 @@ Partial Public Class Belreno
 
     ''' <summary>Adds one observation set per entry (key = set description) to ObsWin or to a new window.</summary>
     Private Sub AddObservationSetsToWindow(StarName As String, Observer As String, Sets As Dictionary(Of String, List(Of ObsSet.Observation)), IsASASSN As Boolean, Optional ObsWin As ObsWindow = Nothing)
-        If Sets.Count = 0 Then Exit Sub
+        If Sets.Values.All(Function(v) v.Count = 0) Then Exit Sub
         set_wait_cursor(True)
         If ObsWin Is Nothing Then
             ObsWin = CreateNewObsWin(True, True)
@@ -409,8 +409,9 @@ Partial Public Class Belreno
         End If
         ObsWin.ObsWinForm.TitleLabel.Text = StarName
         For Each Entry As KeyValuePair(Of String, List(Of ObsSet.Observation)) In Sets
+            If Entry.Value.Count = 0 Then Continue For
             Dim NewSet As New ObsSet
-            ObsWin.ObsSetAdd(NewSet, Entry.Key, Observer, CM.GetColor(Observer, ObsWin.ObsSets.Count), 5, Color.Silver, True, False)
+            ObsWin.ObsSetAdd(NewSet, Entry.Key, Observer, CM.GetColor(Lop.cfmFilter, Entry.Value(0).Filter), 5, Color.Silver, True, False)
             NewSet.StarName = StarName
             NewSet.IsASASSNObsSet = IsASASSN
             Dim Obs As ObsSet.Observation() = Entry.Value.ToArray()
@@ -422,7 +423,7 @@ Partial Public Class Belreno
             NewSet.MaxJD = Obs.Max(Function(o) o.jd)
             NewSet.SetCenterPoints()
         Next
-        ObsWin.IsASASSNLightCurve = IsASASSN
+        If IsASASSN Then ObsWin.IsASASSNLightCurve = True
         ObsWin.SetObsSetAreas()
         ObsWin.ObsWinForm.acru(False)
         ObsWin.ObsWinForm.SetTimeText()
