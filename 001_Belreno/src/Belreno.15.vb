@@ -171,7 +171,7 @@ Partial Public Class Belreno
             End If
             TransitCalculatorForm = New TransitEphemerisCalculator
             TransitCalculatorFormVisible = True
-            TransitCalculatorForm.InitializeForm()
+            TransitCalculatorForm.DoInit()
             TransitCalculatorForm.Show()
             TransitCalculatorForm.Left = ChildFormLeft(100)
             TransitCalculatorForm.Top = ChildFormTop(100)

@@ -186,7 +186,7 @@ Partial Public Class Belreno
                     ObsForm.AAVSOContributorsForm.SetCheckBoxValues(ObsForm.AAVSOContributorsForm_DeferredHighlightCheckBoxes, True)
                     ObsForm.AAVSOContributorsForm.Form_Update()
                     ObsForm.AAVSOContributorsForm.TotalNbrVisibleObs = ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs
-                    ObsForm.AAVSOContributorsForm.TotalNbrObs_Lbl.Text = d.niw & CStr(ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs)
+                    ObsForm.AAVSOContributorsForm.TotalNbrObs_Lbl.Text = AAVSOContributorsForm.cTotalObsLabel & CStr(ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs)
                 End If
                 'reclose Contributors form (if needed)
                 If ObsWin.IsAAVSOLightCurve = True Then

@@ -488,7 +488,7 @@ Partial Public Class Belreno
 
     Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
         Try
-            My.Forms.GlobalSettingsForm.PrepareTabs()
+            My.Forms.GlobalSettingsForm.UpDateGUI()
             My.Forms.GlobalSettingsForm.Show()
             My.Forms.GlobalSettingsForm.BringToFront()
         Catch ex As Exception

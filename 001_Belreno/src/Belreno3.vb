@@ -192,7 +192,7 @@ Partial Public Class Belreno
             tCurActiveObsWinForm.ObsWinPropertiesForm = New ObsWinPropertiesForm()
             ' The new form is bound to its observation window before Show, so it has its source
             ' when it first displays.
-            tCurActiveObsWinForm.ObsWinPropertiesForm.spyObsWinForm(tCurActiveObsWinForm)
+            tCurActiveObsWinForm.ObsWinPropertiesForm.InitializeForm(tCurActiveObsWinForm)
             tCurActiveObsWinForm.ObsWinPropertiesForm.Show()
             ' The form is positioned after Show, at the top right of the active observation
             ' window.

@@ -68,7 +68,7 @@ Partial Public Class Belreno
                     Exit Sub
                 End If
                 TargetForm.ObsWinPropertiesForm = New ObsWinPropertiesForm()
-                TargetForm.ObsWinPropertiesForm.Initialize_Form(TargetForm)
+                TargetForm.ObsWinPropertiesForm.InitializeForm(TargetForm)
                 TargetForm.ObsWinPropertiesForm.Show()
                 SetWindowPlacement(TargetForm, TargetForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             ElseIf SourceControlName = LPCWindowsNames(eLPChildWindowsNames.cPerWindowForm).ToUpper Then
