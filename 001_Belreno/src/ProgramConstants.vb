@@ -152,7 +152,7 @@ Public Module ProgramConstants
         {1407, "Connected to the mail server."},
         {1408, "The connection to the mail server failed."},
         {1409, "Not connected to a mail server."},
-        {1410, "The e-mail was sent."},
+        {1410, "Your email has been succesfully sent."},
         {1411, "No internet connection: the e-mail was not sent."},
         {1412, "The e-mail could not be sent."}}
 
