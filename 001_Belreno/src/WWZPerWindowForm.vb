@@ -172,10 +172,8 @@ Public Class WWZPerWindowForm
     Private Sub SetHeatMapData()
         MapShowsPeriods = (YAxisLabel.Text = "Period")
         Dim NT As Integer = Times.Length, NF As Integer = Freqs.Length
-        If NT = 0 OrElse NF = 0 Then
-            HeatMap.Data = New Double(0, 0) {}
-            Exit Sub
-        End If
+        HeatMap.IsVisible = (NT > 0 AndAlso NF > 0)
+        If Not HeatMap.IsVisible Then Exit Sub
         Dim TimeIndex As New Dictionary(Of Double, Integer)
         For i As Integer = 0 To NT - 1
             TimeIndex.Add(Times(i), i)
@@ -241,14 +239,17 @@ Public Class WWZPerWindowForm
             Model.PlotAreaBackground = ToOxyColor(ChartAreaBackColor)
             DisplayTitle()
             UpdateAxisTitles()
-            XAxis.Minimum = JDMin + ZoomJDMin
-            XAxis.Maximum = JDMin + ZoomJDMax
-            If MapShowsPeriods Then
-                YAxis.Minimum = ZoomPeriodMin
-                YAxis.Maximum = ZoomPeriodMax
-            Else
-                YAxis.Minimum = 1 / ZoomPeriodMax
-                YAxis.Maximum = 1 / ZoomPeriodMin
+            ' A map without frequencies (run canceled at once) keeps the automatic axis ranges.
+            If Freqs.Length > 0 Then
+                XAxis.Minimum = JDMin + ZoomJDMin
+                XAxis.Maximum = JDMin + ZoomJDMax
+                If MapShowsPeriods Then
+                    YAxis.Minimum = ZoomPeriodMin
+                    YAxis.Maximum = ZoomPeriodMax
+                Else
+                    YAxis.Minimum = 1 / ZoomPeriodMax
+                    YAxis.Maximum = 1 / ZoomPeriodMin
+                End If
             End If
             Model.ResetAllAxes()
             MarkerUpdate()
