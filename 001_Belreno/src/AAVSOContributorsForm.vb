@@ -34,6 +34,33 @@ Public Class AAVSOContributorsForm
     ''' </summary>
     Private OverrideSetVisibleCore As Boolean = True
 
+    Private Const cTextPre As String = "AAVSO Contributors - "
+    Public Const cTotalObsLabel As String = "Total Observations: "
+    ''' <summary>Count used for a blank count cell when sorting.</summary>
+    Private Const cBlankNbrColumn As String = "0"
+    ' Columns of ObsWindow.GetAAVSOContributorsRows (the Display and Highlight names also name the
+    ' grid's check-box columns).
+    Private Const cObsCodeCol As String = d.ooj
+    Private Const cObsCodeNameCol As String = d.ool
+    Private Const cCountCol As String = d.oon
+    Private Const cDisplayCol As String = d.oov
+    Private Const cHighlightCol As String = d.oox
+    ' Grid column names and header texts.
+    Private Const cObsCode As String = "ObsCode"
+    Private Const cObsCodeP As String = "Obs Code"
+    Private Const cObsCodeName As String = "ObsName"
+    Private Const cObsCodePH As String = "Observer"
+    Private Const cObsCount As String = "ObsCount"
+    Private Const cObsCountP As String = "# Obs"
+    Private Const cPeakDate As String = "PeakDate"
+    Private Const cPeakDateP As String = "Peak Date"
+    Private Const cPeakMag As String = "PeakMag"
+    Private Const cPeakMagP As String = "Peak Mag"
+    Private Const cFirstMagDate As String = "FirstMagDate"
+    Private Const cFirstMagDateP As String = "First Date"
+    Private Const cDisplayColP As String = "Show"
+    Private Const cHighlightColH As String = "Highlight"
+
     ''' <summary>
     ''' Sort Comparer object for Sort method of the DGV.
     ''' </summary>
@@ -104,7 +131,7 @@ Public Class AAVSOContributorsForm
         'Special case: For MdiChild forms, MUST Cancel rather than let it set AAVSOContributorsForm.Close
         e.Cancel = True
         Me.Hide()
-        DisplayAutoCorPeriods()
+        ReleaseMemory()
     End Sub
 
     Private Sub AAVSOContributorsForm_MouseClick(ByVal sender As Object, 
@@ -123,7 +150,7 @@ Public Class AAVSOContributorsForm
             ' outside any column gives ColI -1; Columns(-1) then throws and the empty Catch
             ' ignores the click.
             If RowI = -1 AndAlso e.Button = Windows.Forms.MouseButtons.Left Then
-                If ColName = cObsCountH Then
+                If ColName = cObsCount Then
                     SortMyDGV() 'toggle sort order
                 End If
             End If
@@ -236,8 +263,8 @@ Public Class AAVSOContributorsForm
             'Go from top to bottom dealing only with non-blank Observation Code values
             set_wait_cursor(True)
             For Each rw As DataRow In myTempDT.Rows
-                If Not IsDBNull(rw(cObsCodeH)) Then
-                    Dim CurrentObsCode As String = rw(cObsCodeH)
+                If Not IsDBNull(rw(cObsCodeCol)) Then
+                    Dim CurrentObsCode As String = rw(cObsCodeCol)
                     'Set the new Count column
                     If rw(cDisplayCol) Then
                         NbrObs = myParentObsWin.GetNotHiddenVisiblePointsCount(LowLimitDate, HighLimitDate, 
@@ -745,4 +772,21 @@ Public Class AAVSOContributorsForm
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
+
+    ''' <summary>The cell's value as text; "" for an empty cell.</summary>
+    Private Function GetCurrentDGVCell(Grid As DataGridView, Row As Integer, Col As Integer) As String
+        Dim Value As Object = Grid.Rows(Row).Cells(Col).Value
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return ""
+        Return CStr(Value)
+    End Function
+
+    ''' <summary>True when a check-box cell's text is "True".</summary>
+    Private Function CBValIsTrue(CellText As String) As Boolean
+        Dim Checked As Boolean
+        Return Boolean.TryParse(CellText, Checked) AndAlso Checked
+    End Function
+
+    Private Function CBValIsFalse(CellText As String) As Boolean
+        Return Not CBValIsTrue(CellText)
+    End Function
 End Class

@@ -437,7 +437,7 @@ Public Class AddObsSetForm
             Me.Dispose()
         Catch ex As Exception
             set_wait_cursor(False)
-            ErrorMsg(ex, False)   'unhandled exception
+            LogException(ex, False)   'unhandled exception
         End Try
     End Sub
 
@@ -573,7 +573,7 @@ Public Class AddObsSetForm
             ModifyFormat_Clipboard_Form.Initialize(Me, True)
             ModifyFormat_Clipboard_Form.InitializeForm()
             ModifyFormat_Clipboard_Form.Show()
-            SetToAreaUtilizationMode(Me, ModifyFormat_Clipboard_Form, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ModifyFormat_Clipboard_Form, eWindowPlacementMethod.cTopRightPlacement)
 
             ListView1.Enabled = True
             Collapse_Btn1.Enabled = True
@@ -603,7 +603,7 @@ Public Class AddObsSetForm
             ModifyFormat_File_Form.Initialize(Me, False)
             ModifyFormat_File_Form.InitializeForm()
             ModifyFormat_File_Form.Show()
-            SetToAreaUtilizationMode(Me, ModifyFormat_File_Form, eWindowPlacementMethod.cTopRightPlacement)
+            SetWindowPlacement(Me, ModifyFormat_File_Form, eWindowPlacementMethod.cTopRightPlacement)
 
 
             ListView1.Enabled = True
@@ -1731,5 +1731,68 @@ Public Class AddObsSetForm
         Belreno.PM.AddObsSet.MagErrorColorName = MagErrorColorCB.SelectedItem.Name        'save latest used color
     End Sub
 
+    ''' <summary>
+    ''' Column width: at least MinWidth pixels, in whole pixels.
+    ''' </summary>
+    Private Function RoundOff(MinWidth As Integer, Width As Double) As Double
+        Return Math.Round(Math.Max(MinWidth, Width))
+    End Function
+
+    ' Column kinds of the rows (PM.AddObsSet.ColumnAttributes): a time, a plain number (the
+    ' magnitude error), a magnitude that may carry the fainter-than "<", a column not read.
+    Private Function Columns_ColumnStateJD(Col As Integer) As Boolean
+        Return ColumnAttributeAt(Col) = PersistentMemory.cAddObsSet.eColumnAttribute.cTime
+    End Function
+
+    Private Function Columns_ColumnStateMag(Col As Integer) As Boolean
+        Return ColumnAttributeAt(Col) = PersistentMemory.cAddObsSet.eColumnAttribute.cMagError
+    End Function
+
+    Private Function Columns_ColumnStateMagFainer(Col As Integer) As Boolean
+        Return ColumnAttributeAt(Col) = PersistentMemory.cAddObsSet.eColumnAttribute.cMag
+    End Function
+
+    Private Function Columns_ColumnStateInactive(Col As Integer) As Boolean
+        Return ColumnAttributeAt(Col) = PersistentMemory.cAddObsSet.eColumnAttribute.cIgnore
+    End Function
+
+    ''' <summary>The attribute of column Col; 0 (none) for a column without one.</summary>
+    Private Function ColumnAttributeAt(Col As Integer) As PersistentMemory.cAddObsSet.eColumnAttribute
+        Dim Attributes = Belreno.PM.AddObsSet.ColumnAttributes
+        If Attributes Is Nothing OrElse Col < 0 OrElse Col >= Attributes.Length Then Return 0
+        Return Attributes(Col)
+    End Function
+
+    ''' <summary>
+    ''' The text without control characters other than tab, CR and LF (tab is a delimiter, the
+    ''' line ends are replaced later) and without byte-order marks.
+    ''' </summary>
+    Private Function CleanUpString(Text As String) As String
+        If Text Is Nothing Then Return ""
+        Dim sb As New System.Text.StringBuilder(Text.Length)
+        For Each c As Char In Text
+            If c = vbTab OrElse c = vbCr OrElse c = vbLf OrElse Not (Char.IsControl(c) OrElse c = ChrW(&HFEFF)) Then sb.Append(c)
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>True when Text starts with Prefix (any case); an empty Prefix matches nothing.</summary>
+    Private Function LeftCompare(Text As String, Prefix As String) As Boolean
+        Return Not String.IsNullOrEmpty(Prefix) AndAlso Text.StartsWith(Prefix, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' Drops the slots the file reader reserved but never filled (no set key), e.g. the spare
+    ''' last slot left when the file ends with a comment line.
+    ''' </summary>
+    Private Sub Modify_Delete_List(ByRef Obs() As ObsSet.Observation)
+        If Obs Is Nothing Then Exit Sub
+        Obs = Obs.Where(Function(o) o.ObsSetKey IsNot Nothing).ToArray
+    End Sub
+
+    ''' <summary>Days to add to JD for the light time between Earth and Sun towards the star.</summary>
+    Private Function BjdCorrection(JD As Double, RAdegrees As Double, Decdegrees As Double) As Double
+        Return ObsSet.HeliocentricJD(JD, RAdegrees, Decdegrees) - JD
+    End Function
 
 End Class

@@ -619,7 +619,7 @@ Public Class ObsSet
     ''' JD plus the light time between Earth and Sun towards the star (low-precision solar
     ''' coordinates, accurate to a few seconds).
     ''' </summary>
-    Private Shared Function HeliocentricJD(JD As Double, RAdegrees As Double, Decdegrees As Double) As Double
+    Friend Shared Function HeliocentricJD(JD As Double, RAdegrees As Double, Decdegrees As Double) As Double
         Const Rad As Double = Math.PI / 180
         Dim T As Double = (JD - 2451545.0) / 36525
         Dim M As Double = (357.52911 + 35999.05029 * T) * Rad                        'mean anomaly

@@ -295,7 +295,7 @@ Partial Public Class ObsWindowForm
                 Exit Sub
             End If
             AddObsSetForm = New AddObsSetForm
-            AddObsSetForm.InitializeForm(Me)
+            AddObsSetForm.Initialize(Me)
             AddObsSetForm.Show()
             SetWindowPlacement(Me, AddObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
