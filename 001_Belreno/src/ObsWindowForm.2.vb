@@ -770,10 +770,10 @@ Partial Public Class ObsWindowForm
 			' close it, and the set is passed after Form_Load and Show.
 			CopyToClipboardForm = New ObsWinExportObsForm
 			CopyToClipboardFormVisible = True
-			CopyToClipboardForm.Form_Load(Me, False)
+			CopyToClipboardForm.Initialize_Form(Me, False)
 			CopyToClipboardForm.Show()
 			CopyToClipboardForm.SetObsSet(mObsSet)
-			CopyToClipboardForm.SetCopyToClipboard(True)
+			CopyToClipboardForm.Set_CopyToClipboard_Mode(True)
 			SetWindowPlacement(Me, CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception
@@ -790,10 +790,10 @@ Partial Public Class ObsWindowForm
 
 			ExportToFileForm = New ObsWinExportObsForm
 			ExportToFileFormVisible = True
-			ExportToFileForm.Form_Load(Me, False)
+			ExportToFileForm.Initialize_Form(Me, False)
 			ExportToFileForm.Show()
 			ExportToFileForm.SetObsSet(mObsSet)
-			ExportToFileForm.SetCopyToClipboard(False)
+			ExportToFileForm.Set_CopyToClipboard_Mode(False)
 			SetWindowPlacement(Me, ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception

@@ -1,0 +1,108 @@
+Option Compare Text
+
+''' <summary>
+''' Cleans the LP report file a window was read from: the observations made inactive in the window
+''' are removed from the file's data lines (and from the window). The file can be marked as
+''' cleaned and given a comment; both lines go right after the file's second line, where the
+''' report reader skips free text. The choices are kept in PM.CleanReportFiles.
+''' </summary>
+Public Class CleanLPReportFileForm
+
+    Private ParentObsWinForm As ObsWindowForm
+    Private Const CleanedMark As String = "# Cleaned "
+    Private Const CommentMark As String = "# "
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Private Sub CleanLPReportFileForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        StartPosition = FormStartPosition.Manual
+        Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+        MdiParent = Belreno
+    End Sub
+
+    Private Sub CleanLPReportFileForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If Not IsNothing(ParentObsWinForm) Then ParentObsWinForm.CleanLPReportFileFormVisible = False
+    End Sub
+
+    Private Sub CleanLPReportFileForm_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
+        BringToFront()
+    End Sub
+
+    Public Sub Initialize_Form(ByVal pObsWinForm As ObsWindowForm)
+        Try
+            ParentObsWinForm = pObsWinForm
+            File_TB.Text = ParentObsWinForm.ParentObsWin.LPReportFile
+            Comment_TB.Text = Belreno.PM.CleanReportFiles.CommentField
+            MarkAsCleaned_CB.Checked = Belreno.PM.CleanReportFiles.MarkFileAsCleaned
+            Dim Inactive As Integer = ParentObsWinForm.ParentObsWin.GetObservationList(False).Where(Function(o) Not o.Active).Count
+            Inactive_Lbl.Text = Inactive & " inactive observation(s) will be removed from the file."
+            Text = "Clean LP report file of " & ParentObsWinForm.Text
+        Catch ex As Exception
+            LogException(ex, False)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The data lines follow the "T (JD)" header; a line is dropped when the window holds an
+    ''' inactive observation with its JD and filter.
+    ''' </summary>
+    Public Function CleanReportFile(ByVal FilePath As String) As Integer
+        Dim Inactive As List(Of ObsSet.Observation) = ParentObsWinForm.ParentObsWin.GetObservationList(False).Where(Function(o) Not o.Active).ToList
+        GetFilters(FilePath)
+        Dim FilterPos As Integer = GetCalibrator(FilePath)
+        Dim Lines As String() = System.IO.File.ReadAllLines(FilePath)
+        Dim Result As New List(Of String)
+        Dim InData As Boolean = False
+        Dim Removed As Integer = 0
+        For i As Integer = 0 To Lines.Length - 1
+            Dim OneLine As String = Lines(i)
+            If i = 2 Then
+                If MarkAsCleaned_CB.Checked Then Result.Add(CleanedMark & Now.ToString("yyyy-MM-dd HH:mm"))
+                If Comment_TB.Text.Trim <> "" Then Result.Add(CommentMark & Comment_TB.Text.Trim)
+            End If
+            If InData AndAlso OneLine.Trim <> "" Then
+                Dim JD As Double
+                Dim Filter As String = GetField(OneLine.Trim, FilterPos)
+                If Double.TryParse(Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" "c)(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, JD) AndAlso
+                   Inactive.Any(Function(o) Math.Abs(o.jd - JD) < 0.000001 AndAlso o.Filter = Filter) Then
+                    Removed += 1
+                    Continue For
+                End If
+            End If
+            If OneLine.Contains("T (JD)") Then InData = True
+            Result.Add(OneLine)
+        Next
+        System.IO.File.WriteAllLines(FilePath, Result)
+        Return Removed
+    End Function
+
+    Private Sub Clean_Btn_Click(sender As Object, e As EventArgs) Handles Clean_Btn.Click
+        Try
+            If IsNothing(ParentObsWinForm) OrElse ParentObsWinForm.IsDisposed Then Exit Sub
+            Dim FilePath As String = ParentObsWinForm.ParentObsWin.LPReportFile
+            If String.IsNullOrEmpty(FilePath) OrElse Not System.IO.File.Exists(FilePath) Then
+                MsgBox("The LP report file " & FilePath & " was not found.", MsgBoxStyle.Exclamation, Text)
+                Exit Sub
+            End If
+            Belreno.PM.CleanReportFiles.CommentField = Comment_TB.Text
+            Belreno.PM.CleanReportFiles.MarkFileAsCleaned = MarkAsCleaned_CB.Checked
+            set_wait_cursor(True)
+            Dim Removed As Integer = CleanReportFile(FilePath)
+            ParentObsWinForm.ParentObsWin.DeleteInactiveObservationsAllObsSets()
+            ParentObsWinForm.RedrawObsWin(True)
+            set_wait_cursor(False)
+            MsgBox(Removed & " observation line(s) removed from " & FilePath, MsgBoxStyle.Information, Text)
+            Close()
+        Catch ex As Exception
+            set_wait_cursor(False)
+            LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Sub Cancel_Btn_Click(sender As Object, e As EventArgs) Handles Cancel_Btn.Click
+        Close()
+    End Sub
+
+End Class
