@@ -47,13 +47,13 @@ Partial Public Class Belreno
                 Case My.Resources.Constants.ObsWinFormName.ToUpper
                     Dim ObsWinForm As ObsWindowForm = CType(ContMenuStrip.SourceControl, ObsWindowForm)
                     ' Each form type runs its own RippleMonoChromeChartAxes.
-                    ObsWinForm.RippleMonoChromeChartAxes()
+                    ObsWinForm.ShowAll()
                 Case My.Resources.Constants.PerWinFormName.ToUpper
                     Dim PerWinForm As PerWindowForm = CType(ContMenuStrip.SourceControl, PerWindowForm)
-                    PerWinForm.RippleMonoChromeChartAxes()
+                    PerWinForm.FullRefresh()
                 Case My.Resources.Constants.PhaseWinFormName.ToUpper
                     Dim PhaseWinForm As PhaseWindowForm = CType(ContMenuStrip.SourceControl, PhaseWindowForm)
-                    PhaseWinForm.RippleMonoChromeChartAxes()
+                    PhaseWinForm.SetFullView()
                 ' Any other source form leaves the view unchanged.
                 Case Else
                     Exit Sub

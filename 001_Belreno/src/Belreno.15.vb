@@ -138,7 +138,7 @@ Partial Public Class Belreno
             End If
             ObsWinForm.FalcWBForm = New FalcWBForm
             ObsWinForm.FalcWBFormVisible = True
-            ObsWinForm.FalcWBForm.InitializeForm(ObsWinForm)
+            ObsWinForm.FalcWBForm.showFalcWBForm(ObsWinForm)
             ObsWinForm.FalcWBForm.Show()
             ' Placed after Show, to the top right of its own observation window rather than the
             ' main window.
@@ -171,7 +171,7 @@ Partial Public Class Belreno
             End If
             TransitCalculatorForm = New TransitEphemerisCalculator
             TransitCalculatorFormVisible = True
-            TransitCalculatorForm.InitializeForm()
+            TransitCalculatorForm.DoInit()
             TransitCalculatorForm.Show()
             TransitCalculatorForm.Left = ChildFormLeft(100)
             TransitCalculatorForm.Top = ChildFormTop(100)

@@ -34,16 +34,16 @@ Partial Public Class Belreno
         Try
             Dim IsCorrect As Boolean = False
             Select Case FileTypeHint
-                Case BelrenoFileType.cBelreno3File : IsCorrect = zpq(File)
-                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : IsCorrect = agyt(File)
-                Case BelrenoFileType.cLPCBAFile : IsCorrect = agzd(File)
-                Case BelrenoFileType.cBelreno2File : IsCorrect = ahom(File)
-                Case BelrenoFileType.cASAS : IsCorrect = agwj(File)
-                Case BelrenoFileType.cASASSN : IsCorrect = ahdt(File)
+                Case BelrenoFileType.cBelreno3File : IsCorrect = IsBelreno3LayoutFile(File)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : IsCorrect = IsItLesveP_AAVSO_FileFormat(File)
+                Case BelrenoFileType.cLPCBAFile : IsCorrect = IsLesveP_ZALVONORFile(File)
+                Case BelrenoFileType.cBelreno2File : IsCorrect = BelrenoBinary_IsAFormerBelrenoLayoutFile(File)
+                Case BelrenoFileType.cASAS : IsCorrect = IsASASFile(File)
+                Case BelrenoFileType.cASASSN : IsCorrect = IsASASSNFile(File)
                 Case BelrenoFileType.cAAVSOaid : IsCorrect = ahec(File)
-                Case BelrenoFileType.cAIP4Win2 : IsCorrect = ahnc(File)
+                Case BelrenoFileType.cAIP4Win2 : IsCorrect = IsItLesveP_AAVSO_FileFormat(File)
                 Case BelrenoFileType.cDASCH : IsCorrect = ahef(File)
-                Case BelrenoFileType.cALCDEF : IsCorrect = ahbd(File)
+                Case BelrenoFileType.cALCDEF : IsCorrect = IsALCDEFFile(File)
                 ' cTxt is never confirmed here and never returned by probing.
                 Case BelrenoFileType.cTxt : IsCorrect = False
                 Case Else : IsCorrect = False
@@ -54,16 +54,16 @@ Partial Public Class Belreno
             set_wait_cursor(True)
             ' The probes run in a fixed order and the first match wins, so reordering them changes
             ' how a file that fits several formats is classified.
-            If zpq(File) Then Return BelrenoFileType.cBelreno3File
-            If agyt(File) Then Return BelrenoFileType.cLPAAVSOFile
-            If agzd(File) Then Return BelrenoFileType.cLPCBAFile
-            If ahom(File) Then Return BelrenoFileType.cBelreno2File
-            If agwj(File) Then Return BelrenoFileType.cASAS
-            If ahdt(File) Then Return BelrenoFileType.cASASSN
+            If IsBelreno3LayoutFile(File) Then Return BelrenoFileType.cBelreno3File
+            If IsItLesveP_AAVSO_FileFormat(File) Then Return BelrenoFileType.cLPAAVSOFile
+            If IsLesveP_ZALVONORFile(File) Then Return BelrenoFileType.cLPCBAFile
+            If BelrenoBinary_IsAFormerBelrenoLayoutFile(File) Then Return BelrenoFileType.cBelreno2File
+            If IsASASFile(File) Then Return BelrenoFileType.cASAS
+            If IsASASSNFile(File) Then Return BelrenoFileType.cASASSN
             If ahec(File) Then Return BelrenoFileType.cAAVSOaid
-            If ahnc(File) Then Return BelrenoFileType.cAIP4Win2
+            If IsItLesveP_AAVSO_FileFormat(File) Then Return BelrenoFileType.cAIP4Win2
             If ahef(File) Then Return BelrenoFileType.cDASCH
-            If ahbd(File) Then Return BelrenoFileType.cALCDEF
+            If IsALCDEFFile(File) Then Return BelrenoFileType.cALCDEF
             set_wait_cursor(False)
             Return BelrenoFileType.cUnknown
 
@@ -86,15 +86,15 @@ Partial Public Class Belreno
             PM.MainLevel.LatestBelrenoLayoutFile = FileName
             Select Case zia(FileName, CType(FileTypeCode, BelrenoFileType))
                 Case BelrenoFileType.cBelreno3File : OpenBelreno3File(FileName)
-                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : agza(FileName)
-                Case BelrenoFileType.cLPCBAFile : agzp(FileName)
-                Case BelrenoFileType.cBelreno2File : ahon(FileName)
-                Case BelrenoFileType.cASAS : agws(FileName, Nothing)
-                Case BelrenoFileType.cASASSN : ahea(FileName)
+                Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : Read_AAVSOExtendedFileFormat(FileName)
+                Case BelrenoFileType.cLPCBAFile : ImportLesveP_ZALVONORLightCurve(FileName)
+                Case BelrenoFileType.cBelreno2File : BelrenoBinary_OpenAsBelrenoOneDotThreePointSevenLayoutFile(FileName)
+                Case BelrenoFileType.cASAS : ConvertASASFileToDataObjects(FileName, Nothing)
+                Case BelrenoFileType.cASASSN : OpenASASSNFile(FileName)
                 Case BelrenoFileType.cAAVSOaid : ahee(FileName)
-                Case BelrenoFileType.cAIP4Win2 : ahne(FileName)
+                Case BelrenoFileType.cAIP4Win2 : Read_AAVSOExtendedFileFormat(FileName)
                 Case BelrenoFileType.cDASCH : ahej(FileName)
-                Case BelrenoFileType.cALCDEF : ahbk(FileName, Nothing)
+                Case BelrenoFileType.cALCDEF : OpenALCDEFFile(FileName, Nothing)
                 ' Exiting here means zhy is never called for an unreadable file.
                 Case BelrenoFileType.cUnknown
                     MsgBox(d.nig, , d.nii)
@@ -102,7 +102,7 @@ Partial Public Class Belreno
                     Exit Sub
             End Select
 
-            zhy(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
+            MRUFileList.AddFile(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
             set_wait_cursor(False)
         Catch ex As Exception
 
@@ -116,9 +116,9 @@ Partial Public Class Belreno
     Private Sub OpenBelreno3File(FileName As String)
         Try
             set_wait_cursor(True)
-            If zpr(FileName) Then
-                ReadBelreno3File(zpl(FileName))
-                zpm(FileName)
+            If IsZippedLayoutFile(FileName) Then
+                ReadBelreno3File(ExtractLayoutFileFromZipFile(FileName))
+                DeleteLayoutFile(FileName)
             Else
                 ReadBelreno3File(FileName)
             End If
@@ -148,25 +148,25 @@ Partial Public Class Belreno
     Private Sub ReadObsWindows()
         Try
             set_wait_cursor(True)
-            LayoutFileReader.MoveToSection(d.nio)
-            BelrenoFile_CreatedWithVersion = LayoutFileReader.ReadProperty(d.niq)
+            LayoutFileReader.MoveToSection(cCurrentFileVersion)
+            BelrenoFile_CreatedWithVersion = LayoutFileReader.ReadProperty(cAllowedMinBelrenoVersion)
 
             Dim ObsWin As ObsWindow
             ' The count is parsed as a Short before being widened. A value above 32767 throws and
             ' ends the loading, and a value of 0 creates no windows.
-            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ReadProperty(d.nis))
+            Dim NbrObsWindows As Integer = CShort(LayoutFileReader.ReadProperty(cNumObsWins))
             ' Window sections are numbered from 1, and their names are the prefix followed by this
             ' index.
             For ObsNbr As Integer = 1 To NbrObsWindows
                 set_wait_cursor(True)
-                LayoutFileReader.MoveToSection(d.niu & CStr(ObsNbr))
-                ObsWin = zai(True, False)
+                LayoutFileReader.MoveToSection(ObsWindow.WinString & CStr(ObsNbr))
+                ObsWin = CreateNewObsWin(True, False)
                 set_wait_cursor(True)
-                ObsWin.agbq()
+                ObsWin.ReadAndSetWin_Layout()
                 set_wait_cursor(True)
                 Dim ObsForm As ObsWindowForm = ObsWin.ObsWinForm
-                If ObsWin.afxk() Then
-                    ObsForm.Text &= ObsWin.afxl()
+                If ObsWin.HasParentObsWin() Then
+                    ObsForm.Text &= ObsWin.GetParentProperties()
                 End If
                 ObsForm.acrr()
                 ObsForm.acru(False)
@@ -186,7 +186,7 @@ Partial Public Class Belreno
                     ObsForm.AAVSOContributorsForm.SetCheckBoxValues(ObsForm.AAVSOContributorsForm_DeferredHighlightCheckBoxes, True)
                     ObsForm.AAVSOContributorsForm.Form_Update()
                     ObsForm.AAVSOContributorsForm.TotalNbrVisibleObs = ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs
-                    ObsForm.AAVSOContributorsForm.TotalNbrObs_Lbl.Text = d.niw & CStr(ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs)
+                    ObsForm.AAVSOContributorsForm.TotalNbrObs_Lbl.Text = AAVSOContributorsForm.cTotalObsLabel & CStr(ObsForm.AAVSOContributorsForm_DeferredTotalVisibleObs)
                 End If
                 'reclose Contributors form (if needed)
                 If ObsWin.IsAAVSOLightCurve = True Then

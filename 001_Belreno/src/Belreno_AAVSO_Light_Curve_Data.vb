@@ -68,7 +68,7 @@ Partial Public Class Belreno
                     Exit Sub
                 End If
                 TargetForm.ObsWinPropertiesForm = New ObsWinPropertiesForm()
-                TargetForm.ObsWinPropertiesForm.Initialize_Form(TargetForm)
+                TargetForm.ObsWinPropertiesForm.InitializeForm(TargetForm)
                 TargetForm.ObsWinPropertiesForm.Show()
                 SetWindowPlacement(TargetForm, TargetForm.ObsWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             ElseIf SourceControlName = LPCWindowsNames(eLPChildWindowsNames.cPerWindowForm).ToUpper Then
@@ -90,7 +90,7 @@ Partial Public Class Belreno
                     Exit Sub
                 End If
                 TargetForm.PhaseWinPropertiesForm = New PhaseWinPropertiesForm()
-                TargetForm.PhaseWinPropertiesForm.Initialize_Form(TargetForm)
+                TargetForm.PhaseWinPropertiesForm.InitAfterLoading(TargetForm)
                 TargetForm.PhaseWinPropertiesForm.Show()
                 SetWindowPlacement(TargetForm, TargetForm.PhaseWinPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)
             Else
@@ -122,10 +122,10 @@ Partial Public Class Belreno
                 ' Option Compare Text makes the match ignore case. The label decides the
                 ' direction: a match shows the scroll controls, anything else hides them.
                 If Strings.Left(RightClick_ScrollButtons.Text, 4) = LPCUIMenuOptions(eContextMenuOptions.cContext_ShowScrollButtons) Then
-                    TargetForm.SetVisibility_Scroll_Controls(True)
+                    TargetForm.SetScrollButtonVisibility(True)
                     TargetForm.ScrollButtonsVisible = True
                 Else
-                    TargetForm.SetVisibility_Scroll_Controls(False)
+                    TargetForm.SetScrollButtonVisibility(False)
                     TargetForm.ScrollButtonsVisible = False
                 End If
             Else
@@ -203,7 +203,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Show_Hide_EEBLS_Fit()
+            TargetForm.ShowHideEEBLSfit()
 
         Catch ex As Exception
         End Try
@@ -217,7 +217,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Set_Epoch()
+            TargetForm.CopyEpochToClipboard()
 
         Catch ex As Exception
         End Try
@@ -231,7 +231,7 @@ Partial Public Class Belreno
             'Retrieve a reference to the ContextMenuStrip container. This workflow allows distinguish the actual window from where the right-click event was triggered
             Dim cms As ContextMenuStrip = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip)
             Dim TargetForm As PhaseWindowForm = DirectCast(cms.SourceControl, PhaseWindowForm)
-            TargetForm.Export_Mean_Curve_To_File()
+            TargetForm.ExportMeanCurvePoints()
 
         Catch ex As Exception
         End Try
@@ -246,7 +246,7 @@ Partial Public Class Belreno
 
         Try
             Dim BMP As Bitmap
-            BMP = obsWinForm.CopyObsWindowImagetoBMP
+            BMP = obsWinForm.GetObsWinDataBitmap
             ' Passing True leaves the image on the clipboard after the application exits. The data
             ' is handed over before Dispose runs, so freeing the bitmap on the next line does not
             ' empty the clipboard.
@@ -289,7 +289,7 @@ Partial Public Class Belreno
 
         Try
             Dim BMP As Bitmap
-            BMP = phaseWinForm.CopyPhaseWindowImagetoBMP
+            BMP = phaseWinForm.CopyChartAndLabelsToBmp
             System.Windows.Forms.Clipboard.SetDataObject(BMP, True)
             BMP.Dispose()
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageCopiedToClipboard))
@@ -468,7 +468,7 @@ Partial Public Class Belreno
         Try
             winForm.ExportForm = New PerWinExportForm()
             winForm.ExportFormVisible = True
-            winForm.ExportForm.Initialize_Form(winForm)
+            winForm.ExportForm.LoadData(winForm)
             winForm.ExportForm.Show()
             SetWindowPlacement(winForm, winForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 
@@ -484,7 +484,7 @@ Partial Public Class Belreno
             ' phase window.
             phaseWinForm.ExportForm = New PerWinExportForm()
             phaseWinForm.ExportFormVisible = True
-            phaseWinForm.ExportForm.Initialize_Form(phaseWinForm)
+            phaseWinForm.ExportForm.LoadData(phaseWinForm)
             phaseWinForm.ExportForm.Show()
             SetWindowPlacement(phaseWinForm, phaseWinForm.ExportForm, eWindowPlacementMethod.cTopRightPlacement)
 
@@ -600,7 +600,7 @@ Partial Public Class Belreno
 
                 ' The chosen path is stored before the bitmap is made, so it is remembered even if
                 ' saving fails.
-                BMP = obsWinForm.CopyObsWindowImagetoBMP
+                BMP = obsWinForm.GetObsWinDataBitmap
 
                 ' The file is always written as PNG, whatever extension the user typed.
                 BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
@@ -675,7 +675,7 @@ Partial Public Class Belreno
                 'Retrieve and save the user file selection for future runs
                 PM.ExportForm.ExportObsFilePath = dialog.FileName
 
-                BMP = phaseWinForm.CopyPhaseWindowImagetoBMP
+                BMP = phaseWinForm.CopyChartAndLabelsToBmp
 
                 BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
                 BMP.Dispose()
@@ -751,7 +751,7 @@ Partial Public Class Belreno
                 If objObsWin.ObsWinForm.Text <> ObsWinForm.Text Then
                     ' Every entry is labelled with a window title and routed to one shared
                     ' handler, which receives the clicked item as sender.
-                    RightClick_ImportFromObsWin.DropDownItems.Add(objObsWin.ObsWinForm.Text, Nothing, AddressOf ObsWin_ImportFromOtherObsWin_Click)
+                    RightClick_ImportFromObsWin.DropDownItems.Add(objObsWin.ObsWinForm.Text, Nothing, AddressOf ObsWinMenuItem_ActivateObsSet_Click)
                 End If
             Next
 

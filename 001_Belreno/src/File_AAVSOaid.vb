@@ -32,7 +32,7 @@ Module File_AAVSOaid
     ''' Any data line with a non-numeric date or magnitude, or with fewer than 18 fields, ends the
     ''' read with False. Obs may already be partly filled at that point.
     ''' </summary>
-    Public Function ahed(ByVal FilePath As String, _
+    Public Function ImportData(ByVal FilePath As String, _
                     ByVal ObsSetKey As String, _
                     ByRef ObservedStar As String, _
                     ByRef Observer As String, _
@@ -151,14 +151,14 @@ Module File_AAVSOaid
             Dim Obs() As ObsSet.Observation = Nothing
             Dim MinJD As Double, MaxJD As Double, MinMag As Double, MaxMag As Double
 
-            Dim ObsWin As ObsWindow = Belreno.zai(True, True)
+            Dim ObsWin As ObsWindow = Belreno.CreateNewObsWin(True, True)
 
             ''AID files will have infinite time span, so define the CreationDate explicitly here
             ObsWin.CreationDateJD = GetJulianDateNow()
 
-            ObsWin.afwp(obsset1)
+            ObsWin.ObsSetAdd(obsset1)
 
-            If (ahed(DataFilePath, obsset1.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag)) Then
+            If (ImportData(DataFilePath, obsset1.Key, ObservedStar, Observer, Obs, MinJD, MaxJD, MinMag, MaxMag)) Then
 
                 obsset1.obs = Obs
                 obsset1.MinJD = MinJD
@@ -170,12 +170,12 @@ Module File_AAVSOaid
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.ObsWinForm.acru(False)
-                ObsWin.ObsWinForm.acqk()
+                ObsWin.ObsWinForm.SetTimeText()
             Else
                 set_wait_cursor(False)
-                ObsWin.afwq(obsset1.Key)
+                ObsWin.ObsSetDelete(obsset1.Key)
                 MsgBox(d.iqs, vbCritical, "File type error")
-                ObsWin.afwk()
+                ObsWin.StartWithDotsAndCrosses()
                 ObsWin.ObsWinForm.Close()
             End If
             set_wait_cursor(False)

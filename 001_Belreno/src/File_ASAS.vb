@@ -235,7 +235,7 @@ Module File_ASAS
             If Not IsNothing(mObsWin) Then
                 aParentObsWin = mObsWin
             Else
-                aParentObsWin = My.Forms.Belreno.CreateNewObsWindow(True, True)
+                aParentObsWin = My.Forms.Belreno.CreateNewObsWin(True, True)
                 aParentObsWin.CreationDateJD = GetJulianDateNow()
             End If
             If tDesignation <> "" Then
@@ -245,7 +245,7 @@ Module File_ASAS
             aParentObsWin.ASASFilterNames = FilterNamesFromAsasFile(DataFilePath)
             ' AddJDdata reads this module field, so it must be set before the read loop.
             asasFilternames = aParentObsWin.ASASFilterNames
-            aParentObsWin.RemoveObsSetsFromDisplayAndObsWinInARow()
+            aParentObsWin.DeleteAllObsSets()
             aParentObsWin.ASASGradesVisible(0) = True
             aParentObsWin.ASASGradesVisible(1) = True
             aParentObsWin.ASASGradesVisible(2) = False
@@ -272,7 +272,7 @@ Module File_ASAS
                     Dim ts As New ObsSet
                     ' The set joins the window before it is filled, so the failure branch must
                     ' remove it by key.
-                    aParentObsWin.AddObsSetToObsWin(ts)
+                    aParentObsWin.ObsSetAdd(ts)
                     If AddJDdata(objReader, ts.Key, tObs, tMixMin, tMinMin, tMixMax, tMinMax) Then
                         ' By argument order, tMixMin holds the minimum JD and tMinMin the maximum
                         ' JD.
@@ -284,7 +284,7 @@ Module File_ASAS
                         ts.obs = tObs
                         ts.HeliocentricCorrected = True
                     Else
-                        aParentObsWin.RemoveObsSetFromObsWin(ts.Key)
+                        aParentObsWin.ObsSetDelete(ts.Key)
                         MsgBox(constStringCaptured1005, MsgBoxStyle.Critical, ConstStringX4096)
                         aParentObsWin.StartWithDotsAndCrosses()
                         aParentObsWin.ObsWinForm.Close()
@@ -294,7 +294,7 @@ Module File_ASAS
             End While
             objReader.Close()
             aParentObsWin.SetObsSetAreas()
-            aParentObsWin.ObsWinForm.ShowColors(False)
+            aParentObsWin.ObsWinForm.acru(False)
             aParentObsWin.ObsWinForm.SetTimeText()
             Base.set_wait_cursor(False)
             Return True
@@ -306,4 +306,18 @@ Module File_ASAS
             Return False
         End Try
     End Function
+    ' Column-header markers of an ASAS-3 light-curve file ("#  HJD  MAG_4 ... MER_4 ... GRADE FRAME").
+    Private Const ASASObjectLine As String = "#"
+    Private Const ASASCoordinatesLine As String = "MAG_"
+    Private Const ASASasasidLine As String = "MER_"
+    Private Const ASASHeaderLine As String = "HJD"
+    Private Const ASASmindesignation As String = "#desig="
+    ' Returned for a line without a grade field; never a real grade (A to D).
+    Private Const ASASNotFoundMagFlag As String = "?"
+    ' Colour scheme of the grades A, B and D (ColorManager's "ASAS" scheme, as grade C uses).
+    Private Const ASASA As String = "ASAS"
+    Private Const ASASB As String = "ASAS"
+    Private Const ASASD As String = "ASAS"
+    Private Const constStringCaptured1005 As String = "A data line of this ASAS file could not be read."
+    Private Const ConstStringX4096 As String = "ASAS file error"
 End Module

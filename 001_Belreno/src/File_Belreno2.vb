@@ -535,7 +535,7 @@ Module File_Belreno2
         Layout_OpenObsWinSection()
         Layout_OpenObsWinSections2to4()
 
-        mObsWin = My.Forms.Belreno.ObsWin_New(True, False)
+        mObsWin = My.Forms.Belreno.CreateNewObsWin(True, False)
         mObsWin.CreationDateJD = Base.GetJulianDateNow
 
         mObsWinForm = mObsWin.ObsWinForm
@@ -583,7 +583,7 @@ Module File_Belreno2
 
         Base.set_wait_cursor(True)
 
-        mObsWin.SetAxisLimits(myObsWinForm.XAxisMin, myObsWinForm.XAxisMax, myObsWinForm.YAxisMin, myObsWinForm.YAxisMax)
+        mObsWin.SetMinMaxJDBrightnessVisible(myObsWinForm.XAxisMin, myObsWinForm.XAxisMax, myObsWinForm.YAxisMin, myObsWinForm.YAxisMax)
 
         mObsWin.ZoomMode = True
         mObsWin.ObsWinForm.ResetCrossBarsAndSetVisibility(False)
@@ -607,7 +607,7 @@ Module File_Belreno2
 
         ' The data set is created through the window with its display settings. Its points are
         ' copied in afterwards.
-        mObsWin.ObsSet_New(ObsSet_Overlay, myObsSet.Description, myObsSet.Observer, myObsSet.LineColor, CShort(myObsSet.LineWidth), myObsSet.MagErrorColor, myObsSet.MagErrorVisible, myObsSet.Heliocentric)
+        mObsWin.ObsSetAdd(ObsSet_Overlay, myObsSet.Description, myObsSet.Observer, myObsSet.LineColor, CShort(myObsSet.LineWidth), myObsSet.MagErrorColor, myObsSet.MagErrorVisible, myObsSet.Heliocentric)
 
         ' Exactly NbrObs elements; an NbrObs of 0 gives an empty array.
         ReDim ObsSet_Overlay.obs(CInt(myObsSet.NbrObs - 1))
@@ -624,7 +624,7 @@ Module File_Belreno2
         ' is added to the window.
         ObsSet_Overlay.CalculateExtremumValuesDataOnly()
         ObsSet_Overlay.ParentObsWin = mObsWin
-        mObsWin.ObsWinForm.ObsSets_Add(ObsSet_Overlay)
+        mObsWin.ObsWinForm.PropagateObsSetChangesInOChart(ObsSet_Overlay)
 
     End Sub
 
@@ -856,7 +856,7 @@ Module File_Belreno2
             Coefficients = New List(Of Double)
             ' The degree comes from JDActiveMin, where Layout_OpenOverlay stored Degree. The
             ' returned coefficients stand in for the coefficient lines skipped in the file.
-            Coefficients = Fitter.Fit(Points, CInt(LayoutPolyFit.JDActiveMin))
+            Coefficients = Fitter.PolynomialLeastSquaresFit(Points, CInt(LayoutPolyFit.JDActiveMin))
             Points = Nothing
             NewPolyFit.Coef = Coefficients
             mObsWin.PolyFits.Add(NewPolyFit)
@@ -1429,12 +1429,12 @@ Module File_Belreno2
         Dim mPerWinForm As PerWindowForm
 
 
-        mPerWin = mObsWin.ObsWin_Period_New(False)
+        mPerWin = mObsWin.PerWinCreateNew(False)
         mPerWin.PeriodAnalysisMethod = GetMethodfromInteger(myPerWinFormS.AnalMethod)
         ' Set for the duration of the build and cleared at the end of this method.
         ' OpenPhaseWinLayout_OpenPhaseWin clears it again.
         mObsWin.LoadLayoutOngoing = True
-        mPerWinForm = mObsWin.CreateBelrenoPerWindow(mPerWin, False)
+        mPerWinForm = mObsWin.PerWindowFormCreateNew(mPerWin, False)
         mPerWinForm.ParentObsWin = mObsWin
         mPerWin.PerWinForm = mPerWinForm
         mPerWin.Is2DWWZPerWin = False
@@ -1529,7 +1529,7 @@ Module File_Belreno2
 
         mPerWinForm.IsPreWhitened = myPerWinFormS.PreWhitened
 
-        mPerWinForm.Text = mPerWinForm.GetTitleBarCaption(Base.GetPeriodMethodName(mPerWin.PeriodAnalysisMethod))
+        mPerWinForm.Text = mPerWinForm.ProposePerWinCloneName(Base.GetPeriodMethodName(mPerWin.PeriodAnalysisMethod))
 
 
         mPerWinForm.MouseLabel.Visible = myPerWinFormS.MouseLabelVisible
@@ -1694,12 +1694,12 @@ Module File_Belreno2
             ' created and initialized from that periodogram.
             mPerWinForm.FrequencyIndicatorFreq = myPhaseWinFormS.FreqVal
 
-            mPhaseWin = ParentObsWindow.ObsWin_Phase_New(False)
+            mPhaseWin = ParentObsWindow.PhaseWinCreateNew(False)
             mPhaseWin.CreationDateJD = Base.GetJulianDateNow
 
-            mPhaseWinForm = ParentObsWindow.CreateBelrenoPhaseWindow(mPhaseWin, False)
+            mPhaseWinForm = ParentObsWindow.PhaseWindowFormCreateNew(mPhaseWin, False)
 
-            mPhaseWinForm.InitFromPerWin(mPerWinForm, mPhaseWin)
+            mPhaseWinForm.InitAfterLoading(mPerWinForm, mPhaseWin)
 
             mPerWinForm.PhaseWinForm = mPhaseWinForm
 
@@ -1722,10 +1722,10 @@ Module File_Belreno2
             mPhaseWinForm.DoublePhaseView = myPhaseWinFormS.DoubleSidedView
             mPhaseWinForm.ToolStrip1.Visible = myPhaseWinFormS.ToolbarVisible
 
-            mPhaseWinForm.RefreshPhasePlot()
+            mPhaseWinForm.RefreshPhaseWindowForm()
 
 
-            mPhaseWinForm.PlotPhaseDiagram(False)
+            mPhaseWinForm.ResizeAndRecreateEverything(False)
             mPerWin.LoadLayoutOngoing = True
 
             If mPhaseWinForm.StickyNoteFormVisible Then

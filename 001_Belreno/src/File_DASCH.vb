@@ -205,16 +205,16 @@ Module File_DASCH
             Dim weHaveRedData As Boolean = False
             Dim MinJD As Double, MaxJD As Double, MinMag As Double, MaxMag As Double
 
-            Dim ObsWin As ObsWindow = Belreno.zai(True, True)
+            Dim ObsWin As ObsWindow = Belreno.CreateNewObsWin(True, True)
 
             ''DASCH files will contain their own ephemeris, so define the CreationDate explicitly here
             ObsWin.CreationDateJD = GetJulianDateNow()
 
 
             ObsWin.IsDASCHLightCurve = True
-            ObsWin.afwp(BlackObset)
+            ObsWin.ObsSetAdd(BlackObset)
 
-            ObsWin.afwp(RedObsset)
+            ObsWin.ObsSetAdd(RedObsset)
 
 
             ''Fetch the red observations first
@@ -238,7 +238,7 @@ Module File_DASCH
             Else
                 weHaveRedData = False
                 set_wait_cursor(False)
-                ObsWin.afwq(RedObsset.Key)
+                ObsWin.ObsSetDelete(RedObsset.Key)
                 MsgBox(d.fst, vbCritical, d.fsv)
             End If
 
@@ -259,7 +259,7 @@ Module File_DASCH
                     BlackObset.StarName = ObservedStar
                 Else
                     set_wait_cursor(False)
-                    ObsWin.afwq(BlackObset.Key)
+                    ObsWin.ObsSetDelete(BlackObset.Key)
                     MsgBox(d.fsz, vbCritical, "File type error")
                 End If
 
@@ -272,9 +272,9 @@ Module File_DASCH
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.ObsWinForm.acru(False)
-                ObsWin.ObsWinForm.acqk()
+                ObsWin.ObsWinForm.SetTimeText()
             Else
-                ObsWin.afwk()
+                ObsWin.StartWithDotsAndCrosses()
                 ObsWin.ObsWinForm.Close()
             End If
             set_wait_cursor(False)
@@ -284,4 +284,9 @@ Module File_DASCH
         End Try
     End Sub
 
+
+    ''' <summary>The flag word as binary digits, most significant first: 18 gives "10010", as ahei compares them.</summary>
+    Private Function zjt(ByVal Flags As Long) As String
+        Return Convert.ToString(Flags, 2)
+    End Function
 End Module

@@ -68,7 +68,7 @@ Partial Public Class ObsWindowForm
 					m_Response = MsgBox(d.qdv & Text & d.qdx, MsgBoxStyle.YesNoCancel, d.qdz)
 
 					If m_Response = MsgBoxResult.Yes Then
-						mStopLatestBelrenoLayoutTracking = My.Forms.Belreno.SaveCurrentLayout()
+						mStopLatestBelrenoLayoutTracking = My.Forms.Belreno.AutoSaveLayoutFile()
 
 					ElseIf m_Response = MsgBoxResult.Cancel Then
 						b.Cancel = True
@@ -302,7 +302,7 @@ Partial Public Class ObsWindowForm
 		HideZoomToolTip()
 	End Sub
 
-	Private Sub UpdateChart(Optional ByVal DoRescaleChart As Boolean = False)
+	Public Sub UpdateChart(Optional ByVal DoRescaleChart As Boolean = False)
 		Try
 			set_wait_cursor(True)
 
@@ -349,7 +349,7 @@ Partial Public Class ObsWindowForm
 			' is swallowed, which can leave the copy half done.
 			ParentObsWin = New ObsWindow
 			ParentObsWin.SetObsWinForm(Me)
-			ParentObsWin.CopyPropertiesFrom(DonorObsWinForm.ParentObsWin)
+			ParentObsWin.CloneParametersToObsWindow(DonorObsWinForm.ParentObsWin)
 
 			' A new creation date keeps this copy distinct from the donor when zoomed charts are
 			' matched to their parent on close.
@@ -525,7 +525,7 @@ Partial Public Class ObsWindowForm
 		Try
 			' The stored mouse position is turned into axis values. With no set under the mouse,
 			' nothing changes.
-			bmp = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			bmp = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(bmp) Then
 				Exit Sub
@@ -550,15 +550,15 @@ Partial Public Class ObsWindowForm
 	Public Sub RemoveMultiObsSet()
 		Dim bmp As ObsSet
 		Try
-			bmp = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			bmp = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If bmp Is Nothing = False Then
-				ParentObsWin.RemoveObsSet(bmp.Key)
+				ParentObsWin.ObsSetDelete(bmp.Key)
 				PrepareChartUpdate()
 				PerformVisualUpdateOfChart(True)
 				PropagateObsSetChangesInOChart(ParentObsWin.ObsSets.Item(0))
 
-				RefreshManagerOfOneDataSetLightCurve()
+				RefreshObsSetGrid()
 
 			End If
 
@@ -568,7 +568,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub SplitMultiObsSetIntoSingles()
 		Try
-			Dim MultiObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim MultiObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(MultiObsSet) Then
 				Exit Sub
@@ -633,13 +633,13 @@ Partial Public Class ObsWindowForm
 				mSingleObsSet.MarkerColor = My.Forms.Belreno.CM.ChooseNextColor()
 			End If
 
-			ParentObsWin.AddNewObsSet(mSingleObsSet)
+			ParentObsWin.ObsSetAdd(mSingleObsSet)
 
 			PrepareChartUpdate()
 			PerformVisualUpdateOfChart(True)
 			PropagateObsSetChangesInOChart(SplitMultiObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 			LogException(ex, False)
@@ -648,7 +648,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub JoinMultiObsSetToSingleObsSet()
 		Try
-			Dim mSingleObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mSingleObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mSingleObsSet) = False Then
 				ParentObsWin.JoinObsSetRightClick(mSingleObsSet)
@@ -662,7 +662,7 @@ Partial Public Class ObsWindowForm
 		Dim mReductionInMagnitudes As Double
 		Dim mReductionInDays As Double
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			'mObsSet is nothing if the right mouse button is clicked at a chart location where no Observation point is plotted:
 			If IsNothing(mObsSet) Then
@@ -684,7 +684,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try
@@ -692,7 +692,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub Show3DTrendlineRegression()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -712,7 +712,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub ZeroAndStandardizeObsSet()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -728,7 +728,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try
@@ -736,7 +736,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub StandardizeObsSet()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -752,7 +752,7 @@ Partial Public Class ObsWindowForm
 
 			PropagateObsSetChangesInOChart(mObsSet)
 
-			RefreshManagerOfOneDataSetLightCurve()
+			RefreshObsSetGrid()
 
 		Catch ex As Exception
 		End Try
@@ -760,7 +760,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub CopyObsSetToClipboard()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -770,10 +770,10 @@ Partial Public Class ObsWindowForm
 			' close it, and the set is passed after Form_Load and Show.
 			CopyToClipboardForm = New ObsWinExportObsForm
 			CopyToClipboardFormVisible = True
-			CopyToClipboardForm.Form_Load(Me, False)
+			CopyToClipboardForm.Initialize_Form(Me, False)
 			CopyToClipboardForm.Show()
 			CopyToClipboardForm.SetObsSet(mObsSet)
-			CopyToClipboardForm.SetCopyToClipboard(True)
+			CopyToClipboardForm.Set_CopyToClipboard_Mode(True)
 			SetWindowPlacement(Me, CopyToClipboardForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception
@@ -782,7 +782,7 @@ Partial Public Class ObsWindowForm
 
 	Public Sub ExportObsSetToFile()
 		Try
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub
@@ -790,10 +790,10 @@ Partial Public Class ObsWindowForm
 
 			ExportToFileForm = New ObsWinExportObsForm
 			ExportToFileFormVisible = True
-			ExportToFileForm.Form_Load(Me, False)
+			ExportToFileForm.Initialize_Form(Me, False)
 			ExportToFileForm.Show()
 			ExportToFileForm.SetObsSet(mObsSet)
-			ExportToFileForm.SetCopyToClipboard(False)
+			ExportToFileForm.Set_CopyToClipboard_Mode(False)
 			SetWindowPlacement(Me, ExportToFileForm, eWindowPlacementMethod.cTopRightPlacement)
 
 		Catch ex As Exception
@@ -803,7 +803,7 @@ Partial Public Class ObsWindowForm
 	Public Sub RerunObsSetPropertiesForm()
 		Try
 
-			Dim mObsSet As ObsSet = ParentObsWin.GetObsSetByPosition(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
+			Dim mObsSet As ObsSet = ParentObsWin.GetNearestObsSet(ValueFromPixelX(MousePositionX), ValueFromPixelY(MousePositionY))
 
 			If IsNothing(mObsSet) Then
 				Exit Sub

@@ -97,8 +97,10 @@ Partial Public Class ObsWindowForm
         End Try
     End Sub
 
-    Private Sub RedrawObsWin()
+    Public Sub RedrawObsWin(Optional ByVal Recompute As Boolean = False)
         Try
+            ' True: the data changed, so the chart is rebuilt before it is repainted.
+            If Recompute Then Call acru(False)
             ' Invalidate only queues a repaint. Chart1 is redrawn later on the message loop, not
             ' inside this call.
             Chart1.Invalidate()
@@ -174,13 +176,13 @@ Partial Public Class ObsWindowForm
             ' True while the window holds an AAVSO, ASAS-SN, DASCH or ZTF curve, or while the
             ' AAVSO, ASAS or ZTF fetch form is open. While it is true, adding observation sets is
             ' disabled.
-            ControlLock = ParentObsWin.IsAAVSOLightCurve OrElse ParentObsWin.IsASASSNLightCurve() OrElse ParentObsWin.IsDASCHLightCurve OrElse AAVSOlcgFormVisible OrElse ASASlcgFormVisible OrElse ZTFlcgFormVisible OrElse ParentObsWin.IsZTFLightCurve
+            ControlLock = ParentObsWin.IsAAVSOLightCurve OrElse ParentObsWin.IsASASSNLightCurve OrElse ParentObsWin.IsDASCHLightCurve OrElse AAVSOlcgFormVisible OrElse ASASlcgFormVisible OrElse ZTFlcgFormVisible OrElse ParentObsWin.IsZTFLightCurve
             Me.AddObservationSetToolStripButton.Enabled = Not ControlLock
             Me.AddMultipleObservationSetsToolStripButton.Enabled = Not ControlLock
             ' Per-set zooming needs more than one set. An AAVSO curve is allowed through even
             ' though ControlLock is set. This line must run before the four lines below, which
             ' copy its result.
-            Me.ZoomOnFirstObsSetToolStripButton.Enabled = (Not ControlLock OrElse ParentObsWin.IsAAVSOLightCurve) AndAlso ParentObsWin.GetObsSetCount > 1
+            Me.ZoomOnFirstObsSetToolStripButton.Enabled = (Not ControlLock OrElse ParentObsWin.IsAAVSOLightCurve) AndAlso ParentObsWin.GetObsSetsCount > 1
             Me.ZoomOnPreviousObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
             Me.ZoomOnActiveObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
             Me.ZoomOnNextObsSetToolStripButton.Enabled = ZoomOnFirstObsSetToolStripButton.Enabled
@@ -188,15 +190,15 @@ Partial Public Class ObsWindowForm
             ' Extremum work needs both margin cursors.
             Me.ExtremumToolStripButton.Enabled = LeftMarginCursorVisible AndAlso RightMarginCursorVisible
             ' The buttons from here down need at least one observation set.
-            Me.LightCurveWorkBenchToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.FullViewToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.LeftMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.RightMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.ObsSetPropertiesToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.PeriodToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.InfoToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            Me.TextualViewToolStripButton.Enabled = ParentObsWin.GetObsSetCount > 0
-            My.Forms.Belreno.EnableDisableMenuExportPowerPointOverlay()
+            Me.LightCurveWorkBenchToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.FullViewToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.LeftMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.RightMarginCursorToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.ObsSetPropertiesToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.PeriodToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.InfoToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            Me.TextualViewToolStripButton.Enabled = ParentObsWin.GetObsSetsCount > 0
+            My.Forms.Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
         Catch ex As Exception
         End Try
     End Sub
@@ -212,7 +214,7 @@ Partial Public Class ObsWindowForm
             ' This runs before the empty-window check, so it also happens when no menu is shown.
             My.Forms.Belreno.SetStopExecution(True)
             ' With no observation sets, the shared menu is never shown.
-            If ParentObsWin.GetObsSetCount = 0 Then Exit Sub
+            If ParentObsWin.GetObsSetsCount = 0 Then Exit Sub
             If ScrollButtonsVisible Then
                 My.Forms.Belreno.RightClick_ScrollButtons.Text = msg0178
             Else
@@ -254,7 +256,7 @@ Partial Public Class ObsWindowForm
                 ' window whose caption matches the active child's caption, ignoring case, is left
                 ' out. If the active child is not an ObsWindowForm, the exception is swallowed and
                 ' the submenu stays partly filled.
-                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.RightClick_ImportFromObsWinItem_Click)
+                If CType(My.Forms.Belreno.ActiveMdiChild, ObsWindowForm).Text <> myObsWin.ObsWinForm.Text Then My.Forms.Belreno.RightClick_ImportFromObsWin.DropDownItems.Add(myObsWin.ObsWinForm.Text, Nothing, AddressOf Belreno.ObsWinMenuItem_ActivateObsSet_Click)
             Next
         Catch ex As Exception
         End Try
@@ -293,7 +295,7 @@ Partial Public Class ObsWindowForm
                 Exit Sub
             End If
             AddObsSetForm = New AddObsSetForm
-            AddObsSetForm.InitializeForm(Me)
+            AddObsSetForm.Initialize(Me)
             AddObsSetForm.Show()
             SetWindowPlacement(Me, AddObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
@@ -318,7 +320,7 @@ Partial Public Class ObsWindowForm
         Try
             ' The connection check comes first, so with no connection the message appears even if
             ' the form is already open.
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0182, MsgBoxStyle.Exclamation, msg0183)
                 Exit Sub
             End If
@@ -339,7 +341,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ZTFLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZTFLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0184, MsgBoxStyle.Exclamation, msg0185)
                 Exit Sub
             End If
@@ -358,7 +360,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub NSVSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NSVSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0186, MsgBoxStyle.Exclamation, msg0187)
                 Exit Sub
             End If
@@ -377,7 +379,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub TESSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TESSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0188, MsgBoxStyle.Exclamation, msg0189)
                 Exit Sub
             End If
@@ -396,7 +398,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub GaiaLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GaiaLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0190, MsgBoxStyle.Exclamation, msg0191)
                 Exit Sub
             End If
@@ -415,7 +417,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub Kepler1LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Kepler1LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0192, MsgBoxStyle.Exclamation, msg0193)
                 Exit Sub
             End If
@@ -437,7 +439,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub Kepler2LightCurveToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles Kepler2LightCurveToolStripMenuItem1.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0194, MsgBoxStyle.Exclamation, msg0195)
                 Exit Sub
             End If
@@ -456,7 +458,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub CatalinaCSDR2LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CatalinaCSDR2LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0196, MsgBoxStyle.Exclamation, msg0197)
                 Exit Sub
             End If
@@ -475,7 +477,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub SkyMapperLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SkyMapperLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0198, MsgBoxStyle.Exclamation, msg0199)
                 Exit Sub
             End If
@@ -494,7 +496,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub SuperWASPLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SuperWASPLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0200, MsgBoxStyle.Exclamation, msg0201)
                 Exit Sub
             End If
@@ -513,7 +515,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub HipparcosLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HipparcosLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0202, MsgBoxStyle.Exclamation, msg0203)
                 Exit Sub
             End If
@@ -532,7 +534,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ASASSNLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ASASSNLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0204, MsgBoxStyle.Exclamation, msg0205)
                 Exit Sub
             End If
@@ -551,7 +553,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub ASAS3LightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ASAS3LightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0206, MsgBoxStyle.Exclamation, msg0207)
                 Exit Sub
             End If
@@ -570,7 +572,7 @@ Partial Public Class ObsWindowForm
 
     Private Sub PanSTARRSLightCurveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PanSTARRSLightCurveToolStripMenuItem.Click
         Try
-            If InternetConnectionAvalProperty = False Then
+            If InternetConnectionAvailable = False Then
                 MsgBox(msg0208, MsgBoxStyle.Exclamation, msg0209)
                 Exit Sub
             End If

@@ -53,7 +53,7 @@ Partial Public Class ObsWindowForm
                 'This form is a modeless form. Show it:
                 ObsWinInfoForm.Show()
 
-                Call CreateTextWindow(Me, ObsWinInfoForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, ObsWinInfoForm, eWindowPlacementMethod.cTopRightPlacement)
 
                 ObsWinInfoForm.UpdateInfo()
 
@@ -105,12 +105,12 @@ Partial Public Class ObsWindowForm
                 PeriodMethodForm = New PeriodMethodForm
                 ' The parent must be set before Show, so the form can reach this window when it
                 ' loads.
-                PeriodMethodForm.SetParentObsWindowForm(Me)
+                PeriodMethodForm.ActualizePeriodMethods(Me)
 
                 'This form is a modeless form. Show it:
                 PeriodMethodForm.Show()
 
-                Call CreateTextWindow(Me, PeriodMethodForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, PeriodMethodForm, eWindowPlacementMethod.cTopRightPlacement)
 
             End If
 
@@ -148,7 +148,7 @@ Partial Public Class ObsWindowForm
                 RightMarginJD = Base.Maximum(LeftMarginCursorJD, RightMarginCursorJD)
 
                 'Find all observations falling between the left and right margins:
-                LCObsSet = ParentObsWin.GetAllObservationsBetweenLimits(LeftMarginJD, RightMarginJD, ParentObsWin.MaxBrightness, ParentObsWin.MinBrightness)
+                LCObsSet = ParentObsWin.GetVisiblePoints(LeftMarginJD, RightMarginJD, ParentObsWin.GetYAxisMinVisible, ParentObsWin.GetYAxisMaxVisible)
 
                 ' Needs at least one observation between the margins, because JD0 is read from
                 ' element 0 below.
@@ -302,7 +302,7 @@ Partial Public Class ObsWindowForm
 
                 'This form is a modeless form. Show it:
                 LCWBForm.Show()
-                Call CreateTextWindow(Me, LCWBForm, eWindowPlacementMethod.cTopRightPlacement)
+                Call SetWindowPlacement(Me, LCWBForm, eWindowPlacementMethod.cTopRightPlacement)
 
             End If
 
@@ -347,7 +347,7 @@ Partial Public Class ObsWindowForm
     Private Sub ZoomOnLastObsSetToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles ZoomOnLastObsSetToolStripButton.Click
 
         ' NObsSets - 1 is the last index. This requires NObsSets to be at least 1.
-        MostRecentActiveObsSet = ParentObsWin.ObsSets(ParentObsWin.NObsSets - 1)
+        MostRecentActiveObsSet = ParentObsWin.ObsSets(ParentObsWin.GetObsSetsCount - 1)
 
         ParentObsWin.ZoomOnOneObsSet(MostRecentActiveObsSet)
 
@@ -375,31 +375,31 @@ Partial Public Class ObsWindowForm
 
             ' Only the Up button is sized from the scaled 24 px. The other three copy its size, so
             ' this line must come first.
-            ScrollUp_Btn.Size = New System.Drawing.Size(XPixelOffsetLicenseGeneric(24), YPixelOffsetLicenseGeneric(24))
+            ScrollUp_Btn.Size = New System.Drawing.Size(ScaleX(24), ScaleY(24))
 
             ScrollDown_Btn.Size = ScrollUp_Btn.Size
             ScrollLeft_Btn.Size = ScrollUp_Btn.Size
             ScrollRight_Btn.Size = ScrollUp_Btn.Size
 
             'Move Left Scroll Button into position:
-            ScrollLeft_Btn.Top = DataPicture_Top + DataPicture_Height - ScrollLeft_Btn.Height - YPixelOffsetLicenseGeneric(1)
-            ScrollLeft_Btn.Left = DataPicture_Left + XPixelOffsetLicenseGeneric(1)
+            ScrollLeft_Btn.Top = DataPicture_Top + DataPicture_Height - ScrollLeft_Btn.Height - ScaleY(1)
+            ScrollLeft_Btn.Left = DataPicture_Left + ScaleX(1)
             ScrollLeft_Btn.BringToFront()
 
             'Move Right Scroll Button into position:
             ScrollRight_Btn.Top = ScrollLeft_Btn.Top
-            ScrollRight_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollRight_Btn.Width - XPixelOffsetLicenseGeneric(1)
+            ScrollRight_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollRight_Btn.Width - ScaleX(1)
 
             'Move Up Scroll Button into position:
-            ScrollUp_Btn.Top = DataPicture_Top + YPixelOffsetLicenseGeneric(1)
-            ScrollUp_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollUp_Btn.Width - XPixelOffsetLicenseGeneric(1)
+            ScrollUp_Btn.Top = DataPicture_Top + ScaleY(1)
+            ScrollUp_Btn.Left = DataPicture_Left + DataPicture_Width - ScrollUp_Btn.Width - ScaleX(1)
 
             'Move Down Scroll Button into position:
             ScrollDown_Btn.Left = ScrollUp_Btn.Left
             ' The Down button is placed relative to the Left button's Top. The Left button must
             ' therefore be positioned before it. This puts Down just above the bottom-right Right
             ' button.
-            ScrollDown_Btn.Top = ScrollLeft_Btn.Top - ScrollDown_Btn.Height - YPixelOffsetLicenseGeneric(1)
+            ScrollDown_Btn.Top = ScrollLeft_Btn.Top - ScrollDown_Btn.Height - ScaleY(1)
 
             ' Visibility follows ScrollButtonsVisible each time the buttons are laid out.
             SetScrollButtonVisibility(ScrollButtonsVisible)
@@ -430,10 +430,10 @@ Partial Public Class ObsWindowForm
         Try
 
             'Get current min and max X & Y limits:
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
-            CurrentY1 = ParentObsWin.MaxBrightness
-            CurrentY2 = ParentObsWin.MinBrightness
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
+            CurrentY1 = ParentObsWin.GetYAxisMinVisible
+            CurrentY2 = ParentObsWin.GetYAxisMaxVisible
 
             ' Writes the current limits back and turns on zoom mode before any scroll step. Each
             ' step then starts from what is on screen.
@@ -517,16 +517,16 @@ Partial Public Class ObsWindowForm
             ' One step is the visible JD range divided by XShift. Example: a 2.0 day range with
             ' XShift 20 moves 0.1 day per step. If XShift is 0, the Double division gives
             ' Infinity.
-            ScrollAmount = Math.Abs(ParentObsWin.MaxJDVisible - ParentObsWin.MinJDVisible) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetXAxisMaxVisible - ParentObsWin.GetXAxisMinVisible) / XShift
 
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
 
             ' Subtracting moves both JD limits earlier by the same amount, so the width of the
             ' view is kept.
-            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 - ScrollAmount, CurrentX2 - ScrollAmount, ParentObsWin.MinBrightness, ParentObsWin.MaxBrightness)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 - ScrollAmount, CurrentX2 - ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -597,16 +597,16 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            ScrollAmount = Math.Abs(ParentObsWin.MaxJDVisible - ParentObsWin.MinJDVisible) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetXAxisMaxVisible - ParentObsWin.GetXAxisMinVisible) / XShift
 
-            CurrentX1 = ParentObsWin.MinJDVisible
-            CurrentX2 = ParentObsWin.MaxJDVisible
+            CurrentX1 = ParentObsWin.GetXAxisMinVisible
+            CurrentX2 = ParentObsWin.GetXAxisMaxVisible
 
             ' Adding moves both JD limits later by the same amount, so the width of the view is
             ' kept.
-            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 + ScrollAmount, CurrentX2 + ScrollAmount, ParentObsWin.MinBrightness, ParentObsWin.MaxBrightness)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(CurrentX1 + ScrollAmount, CurrentX2 + ScrollAmount, ParentObsWin.GetYAxisMaxVisible, ParentObsWin.GetYAxisMinVisible)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -678,14 +678,14 @@ Partial Public Class ObsWindowForm
         Try
             ' Same stepping rule as the horizontal scroll, applied to the brightness range. Both
             ' limits move together, so the visible span does not change.
-            ScrollAmount = Math.Abs(ParentObsWin.MaxBrightness - ParentObsWin.MinBrightness) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetYAxisMinVisible - ParentObsWin.GetYAxisMaxVisible) / XShift
 
-            CurrentY1 = ParentObsWin.MinBrightness
-            CurrentY2 = ParentObsWin.MaxBrightness
+            CurrentY1 = ParentObsWin.GetYAxisMaxVisible
+            CurrentY2 = ParentObsWin.GetYAxisMinVisible
 
-            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible, CurrentY1 - ScrollAmount, CurrentY2 - ScrollAmount)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 - ScrollAmount, CurrentY2 - ScrollAmount)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -757,14 +757,14 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            ScrollAmount = Math.Abs(ParentObsWin.MaxBrightness - ParentObsWin.MinBrightness) / XShift
+            ScrollAmount = Math.Abs(ParentObsWin.GetYAxisMinVisible - ParentObsWin.GetYAxisMaxVisible) / XShift
 
-            CurrentY1 = ParentObsWin.MinBrightness
-            CurrentY2 = ParentObsWin.MaxBrightness
+            CurrentY1 = ParentObsWin.GetYAxisMaxVisible
+            CurrentY2 = ParentObsWin.GetYAxisMinVisible
 
-            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible, CurrentY1 + ScrollAmount, CurrentY2 + ScrollAmount)
+            ParentObsWin.SetMinMaxJDBrightnessVisible(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible, CurrentY1 + ScrollAmount, CurrentY2 + ScrollAmount)
 
-            Call PlotGraph(True)
+            Call RedrawObsWin(True)
 
         Catch ex As Exception
 
@@ -872,9 +872,9 @@ Partial Public Class ObsWindowForm
                         ' A change in size needs a full layout. Otherwise only the title is moved
                         ' back into place.
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
-                            Call PutBackTitleLabelOnly()
+                            Call PositionTitleLabel()
                         End If
 
                         Call PutBackLabels()
@@ -963,7 +963,7 @@ Partial Public Class ObsWindowForm
 
                         TitleLabel.Text = NewMouseTitle
 
-                        Call PutBackTitleLabelOnly()
+                        Call PositionTitleLabel()
 
                         Call PutBackLabels()
 
@@ -1009,11 +1009,11 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
                             ' With an unchanged size, only the X title is repositioned against the
                             ' current visible JD range.
-                            Call AdjustXAxisTitleLabelPositioning(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible)
+                            Call OrganizeAxisScalesLabels(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
                         End If
 
                         XAxisFontDialog.Dispose()
@@ -1096,7 +1096,7 @@ Partial Public Class ObsWindowForm
                     If NewXAxisPrefix.Length <> 0 Then
                         XAxisTitleLabelPrefix = NewXAxisPrefix
 
-                        Call AdjustXAxisTitleLabelPositioning(ParentObsWin.MinJDVisible, ParentObsWin.MaxJDVisible)
+                        Call OrganizeAxisScalesLabels(ParentObsWin.GetXAxisMinVisible, ParentObsWin.GetXAxisMaxVisible)
 
                     End If
 
@@ -1142,9 +1142,9 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
-                            Call AdjustYAxisTitleLabelPositioning()
+                            Call OrganizeYAxisTitleLabel()
                         End If
 
                         YAxisFontDialog.Dispose()
@@ -1227,7 +1227,7 @@ Partial Public Class ObsWindowForm
                     If NewYAxisPrefix.Length <> 0 Then
                         YAxisTitleLabelPrefix = NewYAxisPrefix
 
-                        Call AdjustYAxisTitleLabelPositioning()
+                        Call OrganizeYAxisTitleLabel()
 
                     End If
 
@@ -1274,7 +1274,7 @@ Partial Public Class ObsWindowForm
                         MouseLabel.ForeColor = MouseLabelDefaultColor
 
                         If FontSizeChanged Then
-                            RecomputeLayout(False)
+                            acru(False)
                         Else
                             Call MoveMouseLabel()
                         End If
@@ -1355,11 +1355,11 @@ Partial Public Class ObsWindowForm
 
             If LeftMarginCursorVisible Then
 
-                LeftMarginCursorOnScreenJD = ComputeXPixelPosition(LeftMarginCursorJD)
+                LeftMarginCursorOnScreenJD = PixelFromValueX(LeftMarginCursorJD)
 
                 ' The hit tolerance is under 8 scaled pixels. The left cursor is tested first, so
                 ' it wins when both cursors are within reach.
-                If Math.Abs(LeftMarginCursorOnScreenJD - X) < XPixelOffsetLicenseGeneric(8) Then
+                If Math.Abs(LeftMarginCursorOnScreenJD - X) < ScaleX(8) Then
 
                     ' Records which margin was hit, as a side effect for the caller.
                     MarginClickDirection = eDirectionOfSelectedLightCurveBounds.Left
@@ -1374,9 +1374,9 @@ Partial Public Class ObsWindowForm
 
                 Dim RightMarginOnScreenJD As Integer
 
-                RightMarginOnScreenJD = ComputeXPixelPosition(RightMarginCursorJD)
+                RightMarginOnScreenJD = PixelFromValueX(RightMarginCursorJD)
 
-                If Math.Abs(RightMarginOnScreenJD - X) < XPixelOffsetLicenseGeneric(8) Then
+                If Math.Abs(RightMarginOnScreenJD - X) < ScaleX(8) Then
 
                     MarginClickDirection = eDirectionOfSelectedLightCurveBounds.Right
 
@@ -1406,16 +1406,16 @@ Partial Public Class ObsWindowForm
                 Return False
             End If
 
-            XExtremumCursorOnScreen = ComputeXPixelPosition(ExtremumCursorJD)
+            XExtremumCursorOnScreen = PixelFromValueX(ExtremumCursorJD)
 
             ' A hit needs to be within 50 scaled pixels horizontally and within 21 scaled pixels
             ' of the bottom of the data picture. Example: with DataPicture_Height 400, only Y
             ' above 379 counts.
-            If Math.Abs(XExtremumCursorOnScreen - X) < XPixelOffsetLicenseGeneric(50) Then
+            If Math.Abs(XExtremumCursorOnScreen - X) < ScaleX(50) Then
 
                 'The user clicked on or VERY close to the line:
 
-                If DataPicture_Height - Y < YPixelOffsetLicenseGeneric(21) Then
+                If DataPicture_Height - Y < ScaleY(21) Then
 
                     Return True
 

@@ -125,14 +125,14 @@ Partial Public Class ObsWindowForm
             ' parse.
             Dim IsVisible0 = IsMouseNearDataPoint(mMouseXDown, mMouseYDown, X0, Y0)
             If IsVisible0 = False Then
-                X0 = XPixelsToJD(mMouseXDown)
-                Y0 = YPixelsToMagnitude(mMouseYDown)
+                X0 = ValueFromPixelX(mMouseXDown)
+                Y0 = ValueFromPixelY(mMouseYDown)
             End If
 
             Dim IsVisible1 = IsMouseNearDataPoint(X1, Y1, X1CutLineJD, Y1CutLineJD)
             If IsVisible1 = False Then
-                X1CutLineJD = XPixelsToJD(X1)
-                Y1CutLineJD = YPixelsToMagnitude(Y1)
+                X1CutLineJD = ValueFromPixelX(X1)
+                Y1CutLineJD = ValueFromPixelY(Y1)
             End If
 
             Dim MouseLabelFont As Font
@@ -195,10 +195,10 @@ Partial Public Class ObsWindowForm
             Dim NewX As Integer = CInt(Minimum(a, DataPicture_Width - DataPictureMargin))
             Dim NewY As Integer = CInt(Minimum(b, DataPicture_Height - DataPictureMargin))
 
-            Dim LeftMarginJD As Double = XPixelsToJD(mMouseXDown)
-            Dim RightMarginJD As Double = XPixelsToJD(NewX)
-            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(mMouseYDown)
-            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(NewY)
+            Dim LeftMarginJD As Double = ValueFromPixelX(mMouseXDown)
+            Dim RightMarginJD As Double = ValueFromPixelX(NewX)
+            Dim UpperMarginMagnitude As Double = ValueFromPixelY(mMouseYDown)
+            Dim LowerMarginMagnitude As Double = ValueFromPixelY(NewY)
 
             ' A plain drag goes through MagnifyChart and a full redraw. A Shift-drag adjusts the
             ' window directly and only refreshes the chart area.
@@ -221,10 +221,10 @@ Partial Public Class ObsWindowForm
         Try
 
             ' The new window spans 2 DPI-scaled pixels on each side of the click, on both axes.
-            Dim LeftMarginJD As Double = XPixelsToJD(a - ScaleX(2))
-            Dim RightMarginJD As Double = XPixelsToJD(a + ScaleX(2))
-            Dim UpperMarginMagnitude As Double = YPixelsToMagnitude(b + ScaleY(2))
-            Dim LowerMarginMagnitude As Double = YPixelsToMagnitude(b - ScaleY(2))
+            Dim LeftMarginJD As Double = ValueFromPixelX(a - ScaleX(2))
+            Dim RightMarginJD As Double = ValueFromPixelX(a + ScaleX(2))
+            Dim UpperMarginMagnitude As Double = ValueFromPixelY(b + ScaleY(2))
+            Dim LowerMarginMagnitude As Double = ValueFromPixelY(b - ScaleY(2))
 
             ParentObsWin.AdjustObsWindow(LeftMarginJD, RightMarginJD, UpperMarginMagnitude, LowerMarginMagnitude, False, False)
             Call MarginCursorsFrameTopLeft()
@@ -255,8 +255,8 @@ Partial Public Class ObsWindowForm
             ' Runs SetMagnification first when both RightMarginJD and LowerMarginMagnitude are
             ' zero, or either exceeds 1e102 in size. Otherwise the wheel would scale a window that
             ' has no usable bounds.
-            If Not ((ParentObsWin.RightMarginJD() <> 0 OrElse ParentObsWin.LowerMarginMagnitude() <> 0) AndAlso Not (Math.Abs(ParentObsWin.RightMarginJD()) > 1.0E+102)) OrElse
-                Math.Abs(ParentObsWin.LowerMarginMagnitude()) > 1.0E+102 Then
+            If Not ((ParentObsWin.GetXAxisMaxVisible() <> 0 OrElse ParentObsWin.GetYAxisMaxVisible() <> 0) AndAlso Not (Math.Abs(ParentObsWin.GetXAxisMaxVisible()) > 1.0E+102)) OrElse
+                Math.Abs(ParentObsWin.GetYAxisMaxVisible()) > 1.0E+102 Then
                 ParentObsWin.SetMagnification()
                 ParentObsWin.ZoomMode = True
             End If
@@ -264,17 +264,17 @@ Partial Public Class ObsWindowForm
             ' Wheel up widens each side by half the span, so the span doubles. Wheel down narrows
             ' each side by a quarter, so the span halves. Example: JD 100 to 110 becomes 95 to 115
             ' on wheel up, and 102.5 to 107.5 on wheel down.
-            excludedBorderZoomOut = Math.Abs(ParentObsWin.RightMarginJD() - ParentObsWin.LeftMarginJD()) / pRatio
-            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.LowerMarginMagnitude() - ParentObsWin.UpperMarginMagnitude()) / pRatio
+            excludedBorderZoomOut = Math.Abs(ParentObsWin.GetXAxisMaxVisible() - ParentObsWin.GetXAxisMinVisible()) / pRatio
+            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.GetYAxisMaxVisible() - ParentObsWin.GetYAxisMinVisible()) / pRatio
 
             If 0 < e.Delta Then
-                ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() - excludedBorderZoomOut, ParentObsWin.RightMarginJD() + excludedBorderZoomOut, ParentObsWin.LowerMarginMagnitude() + excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() - excludedBorderZoomOut2)
+                ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() - excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() + excludedBorderZoomOut, ParentObsWin.GetYAxisMaxVisible() + excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() - excludedBorderZoomOut2)
 
             Else
                 excludedBorderZoomOut = excludedBorderZoomOut / pRatio
                 excludedBorderZoomOut2 = excludedBorderZoomOut2 / pRatio
 
-                ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() + excludedBorderZoomOut, ParentObsWin.RightMarginJD() - excludedBorderZoomOut, ParentObsWin.LowerMarginMagnitude() - excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() + excludedBorderZoomOut2)
+                ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() + excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() - excludedBorderZoomOut, ParentObsWin.GetYAxisMaxVisible() - excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() + excludedBorderZoomOut2)
 
             End If
 
@@ -307,7 +307,7 @@ Partial Public Class ObsWindowForm
             End If
 
             If e.Button = MouseButtons.Left Then
-                If ParentObsWin.ObservationCount() = 0 Then Exit Sub
+                If ParentObsWin.GetPointsCount() = 0 Then Exit Sub
 
                 ' Order of checks matters. Grabbing a margin cursor wins over modifiers. Shift
                 ' wins over any other modifier, so Shift+Ctrl zooms rather than cutting. Any other
@@ -331,7 +331,7 @@ Partial Public Class ObsWindowForm
                 mMouseYDown = e.Location.Y
 
             ElseIf e.Button = MouseButtons.Right Then
-                Call ShowChartContextMenu(Me, e.Location)
+                Call ShowObsWinContextMenu(Me, e.Location)
             End If
 
         Catch ex As Exception
@@ -344,10 +344,10 @@ Partial Public Class ObsWindowForm
             ' In an offset start or end mode, the release point in time and brightness goes to the
             ' offset form. In plain offset mode it moves the left margin cursor instead.
             If MouseInTimeBrightnessOffsetMode_Start = True OrElse MouseInTimeBrightnessOffsetMode_End = True Then
-                TimeBrightnessOffSetForm.TimeBrightnessOffsetFromChart(XPixelsToJD(e.Location.X), YPixelsToMagnitude(e.Location.Y))
+                TimeBrightnessOffSetForm.TimeBrightnessOffsetFromChart(ValueFromPixelX(e.Location.X), ValueFromPixelY(e.Location.Y))
                 Exit Sub
             ElseIf TimeBrightnessOffSetMode = True Then
-                Call ChangeLeftMarginCursorPosition(XPixelsToJD(e.Location.X))
+                Call ChangeLeftMarginCursorPosition(ValueFromPixelX(e.Location.X))
                 Exit Sub
             End If
 
@@ -361,7 +361,7 @@ Partial Public Class ObsWindowForm
                     If LeftMarginCursorVisible = False Then
                         MagnifyChart = False
                         LeftMarginCursorVisible = True
-                        LeftMarginCursorJD = XPixelsToJD(e.X)
+                        LeftMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
                         Exit Sub
                     End If
@@ -371,7 +371,7 @@ Partial Public Class ObsWindowForm
                     If RightMarginCursorVisible = False Then
                         MagnifyChart = False
                         RightMarginCursorVisible = True
-                        RightMarginCursorJD = XPixelsToJD(e.X)
+                        RightMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
                         Exit Sub
                     End If
@@ -473,10 +473,10 @@ Partial Public Class ObsWindowForm
 
             ElseIf MoveMarginCursorMode = True AndAlso (MP.X <> mMouseXDown) AndAlso (MP.Y <> mMouseYDown) Then
                 If MovingMarginCursor = MarginCursorPosition.Left Then
-                    LeftMarginCursorJD = XPixelsToJD(MP.X)
+                    LeftMarginCursorJD = ValueFromPixelX(MP.X)
                 End If
                 If MovingMarginCursor = MarginCursorPosition.Right Then
-                    RightMarginCursorJD = XPixelsToJD(MP.X)
+                    RightMarginCursorJD = ValueFromPixelX(MP.X)
                 End If
 
                 DrawVerticalSeriesBetweenMarginCursors(MarginCursorPosition.Left)
@@ -512,8 +512,8 @@ Partial Public Class ObsWindowForm
 
             ' Same bounds check as the wheel handler: both margins zero, or either above 1e102 in
             ' size, resets the magnification before scaling.
-            If Not ((ParentObsWin.RightMarginJD() <> 0 OrElse ParentObsWin.LowerMarginMagnitude() <> 0) AndAlso Not (Math.Abs(ParentObsWin.RightMarginJD()) > 1.0E+102)) OrElse
-                Math.Abs(ParentObsWin.LowerMarginMagnitude()) > 1.0E+102 Then
+            If Not ((ParentObsWin.GetXAxisMaxVisible() <> 0 OrElse ParentObsWin.GetYAxisMaxVisible() <> 0) AndAlso Not (Math.Abs(ParentObsWin.GetXAxisMaxVisible()) > 1.0E+102)) OrElse
+                Math.Abs(ParentObsWin.GetYAxisMaxVisible()) > 1.0E+102 Then
                 ParentObsWin.SetMagnification()
                 ParentObsWin.ZoomMode = True
             End If
@@ -522,11 +522,11 @@ Partial Public Class ObsWindowForm
             Dim excludedBorderZoomOut As Double
             ' Doubles both spans about their centres, like one wheel-up step. Example: JD 100 to
             ' 110 becomes 95 to 115.
-            excludedBorderZoomOut = Math.Abs(ParentObsWin.RightMarginJD() - ParentObsWin.LeftMarginJD()) / 2
-            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.LowerMarginMagnitude() - ParentObsWin.UpperMarginMagnitude()) / 2
+            excludedBorderZoomOut = Math.Abs(ParentObsWin.GetXAxisMaxVisible() - ParentObsWin.GetXAxisMinVisible()) / 2
+            Dim excludedBorderZoomOut2 As Double = Math.Abs(ParentObsWin.GetYAxisMaxVisible() - ParentObsWin.GetYAxisMinVisible()) / 2
 
-            ParentObsWin.MagnifyChart(ParentObsWin.LeftMarginJD() - excludedBorderZoomOut, ParentObsWin.RightMarginJD() + excludedBorderZoomOut,
-            ParentObsWin.LowerMarginMagnitude() + excludedBorderZoomOut2, ParentObsWin.UpperMarginMagnitude() - excludedBorderZoomOut2)
+            ParentObsWin.MagnifyChart(ParentObsWin.GetXAxisMinVisible() - excludedBorderZoomOut, ParentObsWin.GetXAxisMaxVisible() + excludedBorderZoomOut,
+            ParentObsWin.GetYAxisMaxVisible() + excludedBorderZoomOut2, ParentObsWin.GetYAxisMinVisible() - excludedBorderZoomOut2)
 
             Call RedrawObsWin(True)
 
@@ -570,10 +570,10 @@ Partial Public Class ObsWindowForm
         Try
             If MouseLabel.Visible = False Then Exit Sub
             If PhotometricSystemSeriesExist() = True Then Exit Sub
-            If ParentObsWin.ObservationCount() < 1 Then Exit Sub 'No observations in this JD range. 
+            If ParentObsWin.GetPointsCount() < 1 Then Exit Sub 'No observations in this JD range. 
             ' A left margin above 9.99e101 in size is treated as no usable window, and no label is
             ' shown.
-            If Math.Abs(ParentObsWin.LeftMarginJD()) > 9.99E+101 Then Exit Sub
+            If Math.Abs(ParentObsWin.GetXAxisMinVisible()) > 9.99E+101 Then Exit Sub
 
             ' Right of the plot area the default cursor returns, unless an offset mode is using
             ' the cursor.
@@ -612,7 +612,7 @@ Partial Public Class ObsWindowForm
                     f = Split(MouseLabel.Text, ",")
                     DaschTag = f(0) & "," & f(1) & "]"
                     MouseLabel.Text = DaschTag
-                ElseIf ParentObsWin.IsASASSNLightCurve() = True Then
+                ElseIf ParentObsWin.IsASASSNLightCurve = True Then
                     Dim pPos As Integer
                     Dim ASASSNTag As String
                     ' The label is cut a fixed number of characters past the search text. If the
@@ -631,7 +631,7 @@ Partial Public Class ObsWindowForm
 
                 MouseLabel.Refresh()
 
-                Call My.Forms.Belreno.WriteObservationInfo(MouseLabel.Text)
+                Call My.Forms.Belreno.UpdateJDcalculatorFromMouseLabel(MouseLabel.Text)
 
                 ' The tooltip gets the full Tag, while the label shows the shortened text.
                 ShowChartToolTip(CStr(ObsSeriesPlotted.Points(n.PointIndex).Tag), b.X, b.Y)
@@ -645,17 +645,17 @@ Partial Public Class ObsWindowForm
 
                 MouseLabel.Refresh()
 
-                Call My.Forms.Belreno.WriteObservationInfo(MouseLabel.Text)
+                Call My.Forms.Belreno.UpdateJDcalculatorFromMouseLabel(MouseLabel.Text)
                 ShowChartToolTip(MouseLabel.Text, b.X, b.Y)
 
             Else
 
                 HideChartToolTip()
-                Dim mLeftMarginReal As Double = ParentObsWin.LeftMarginJD()
-                Dim mRightMarginReal As Double = ParentObsWin.RightMarginJD()
+                Dim mLeftMarginReal As Double = ParentObsWin.GetXAxisMinVisible()
+                Dim mRightMarginReal As Double = ParentObsWin.GetXAxisMaxVisible()
                 Dim UpperMarginMagnitude As Double
-                UpperMarginMagnitude = ParentObsWin.UpperMarginMagnitude()
-                Dim LowerMarginMagnitude As Double = ParentObsWin.LowerMarginMagnitude()
+                UpperMarginMagnitude = ParentObsWin.GetYAxisMinVisible()
+                Dim LowerMarginMagnitude As Double = ParentObsWin.GetYAxisMaxVisible()
 
                 Dim JDRange As Double = mRightMarginReal - mLeftMarginReal
                 Dim MagTRange As Double = LowerMarginMagnitude - UpperMarginMagnitude
@@ -711,12 +711,12 @@ Partial Public Class ObsWindowForm
         Try
             Dim ObsSeriesProperties As ObsSet
 
-            ObsSeriesProperties = ParentObsWin.GetObsSet()
+            ObsSeriesProperties = ParentObsWin.GetFirstTypingSelectedObsSet()
             If (IsNothing(ObsSeriesProperties)) Then
                 Exit Sub
             End If
 
-            ApplyObsSetProperties(ObsSeriesProperties)
+            PropagateObsSetChangesInOChart(ObsSeriesProperties)
             If ObsSetPropertiesFormVisible = True Then
                 Call ObsSetPropertiesForm.SetProperties(ObsSeriesProperties)
             End If
@@ -742,11 +742,11 @@ Partial Public Class ObsWindowForm
 
             MesureLargesttooltip = ""
             NumberOfLines = 0
-            Call CalculateNumberOfLines(stooltemp, MesureLargesttooltip, NumberOfLines)
+            Call ShowAllFieldsOfSelectedObservation(stooltemp, MesureLargesttooltip, NumberOfLines)
 
             ' ASAS-SN curves use pToolTip placed in screen coordinates. The form, chart and label
             ' offsets plus the caption height convert chart pixels to screen position.
-            If ParentObsWin.IsASASSNLightCurve() = True Then
+            If ParentObsWin.IsASASSNLightCurve = True Then
                 pToolTip.SetToolTipOwner(My.Forms.Belreno.ActiveMdiChild, Me)
 
                 pToolTip.ShowPointInfo(MesureLargesttooltip)
@@ -817,7 +817,7 @@ Partial Public Class ObsWindowForm
         Try
             ' Picks the same tooltip path as ShowChartToolTip, so the light-curve type and
             ' MyToolTipIsActive must not change between show and hide.
-            If ParentObsWin.IsASASSNLightCurve() = True Then
+            If ParentObsWin.IsASASSNLightCurve = True Then
                 Call pToolTip.ClearToolTipReallocateMemory()
             ElseIf MyToolTipIsActive = True Then
                 MyToolTip.Active = False

@@ -85,7 +85,7 @@ Public Class Period_BGLS
 
 
                     If SignificanceCalcOngoing Then
-                        ParentPerWinForm.PeriodSignificanceForm.adps(FreqCounter, CInt(Len))
+                        ParentPerWinForm.PeriodSignificanceForm.ShowStatusSignificanceCalculations(FreqCounter, CInt(Len))
                     Else
                         ProgressBarForm.UpdateProgressBar(FreqCounter, False)
                         If (FreqCounter Mod 50) = 0 Then ProgressBarForm.Refresh()

@@ -129,7 +129,7 @@ Public Class Period_EASolver
                     End If
 
                     If SignificanceCalcOngoing Then
-                        ParentPerWinForm.PeriodSignificanceForm.adps(FreqCounter, CInt(Len))
+                        ParentPerWinForm.PeriodSignificanceForm.ShowStatusSignificanceCalculations(FreqCounter, CInt(Len))
                     Else
                         ProgressBarForm.UpdateProgressBar(FreqCounter, True)
                     End If

@@ -572,17 +572,23 @@ Public Class PhaseWindowForm
 
             Dim MouseLabelWasVisible As Boolean = MouseLabel.Visible
             MouseLabel.Visible = False
-            Dim FullBmp As New Bitmap(Me.Width, Me.Height)
-            Me.DrawToBitmap(FullBmp, New Rectangle(0, 0, Me.Width, Me.Height))
+            ' The client area is composed from the visible child controls, lowest in the z-order
+            ' first, since Form.DrawToBitmap draws no child controls under Mono.
+            Dim FullBmp As New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
+            Using g As Graphics = Graphics.FromImage(FullBmp)
+                g.Clear(Me.BackColor)
+            End Using
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Dim Ctl As Control = Me.Controls(i)
+                If Ctl.Visible AndAlso Ctl IsNot ToolStrip1 Then Ctl.DrawToBitmap(FullBmp, Ctl.Bounds)
+            Next
             MouseLabel.Visible = MouseLabelWasVisible
 
-            ' The window frame, caption and tool strip are cropped away. With a frame border of 4,
-            ' a border of 1, a caption of 23 and a strip of 30, X is cut by 5 on each side, and Y
-            ' by 58 at the top and 5 at the bottom.
-            Dim OffsetX As Integer = SystemInformation.FrameBorderSize.Width + SystemInformation.BorderSize.Width
-            Dim OffsetY As Integer = SystemInformation.BorderSize.Height + SystemInformation.FrameBorderSize.Height + SystemInformation.CaptionHeight + ToolStrip1.Height
-            Dim BmpWidth As Integer = Me.Width - 2 * OffsetX
-            Dim BmpHeight As Integer = Me.Height - OffsetY - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height
+            ' A visible tool strip is cropped away.
+            Dim OffsetX As Integer = 0
+            Dim OffsetY As Integer = If(ToolStrip1.Visible, ToolStrip1.Height, 0)
+            Dim BmpWidth As Integer = Me.ClientSize.Width
+            Dim BmpHeight As Integer = Me.ClientSize.Height - OffsetY
             Dim CropRect As New Rectangle(OffsetX, OffsetY, BmpWidth, BmpHeight)
             Dim ChartBmp As New Bitmap(BmpWidth, BmpHeight)
             ChartBmp = FullBmp.Clone(CropRect, FullBmp.PixelFormat)
@@ -1588,7 +1594,7 @@ Public Class PhaseWindowForm
             ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             qpen = New Pen(MeanCurveColor, MeanCurveLineWidth)
-            qpen.DashStyle = CType(MeanCurveLineStyle, Drawing2D.DashStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(MeanCurveLineStyle)
 
             ' DrawLines needs at least two points. A shorter curve throws here, and the Catch
             ' below reports it.
@@ -1638,7 +1644,7 @@ Public Class PhaseWindowForm
             ChartAreaGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             Dim qpen As Pen = New Pen(MeanCurveColor, MeanCurveLineWidth)
-            qpen.DashStyle = CType(MeanCurveLineStyle, Drawing2D.DashStyle)
+            qpen.DashStyle = Base.ConvertDashStyle(MeanCurveLineStyle)
 
             ' Draws a box profile: out-of-eclipse level from phase 0 to the start, two vertical
             ' edges, the in-eclipse level between start and end, then back out to phase 1.
@@ -1706,7 +1712,7 @@ Public Class PhaseWindowForm
         ' The extremum search needs a range, so its button is enabled only while both margin
         ' cursors are shown.
         ExtremumToolStripButton.Enabled = (LeftMarginCursorVisible AndAlso RightMarginCursorVisible)
-        Belreno.zas()
+        Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
     End Sub
 
     Private Sub RightMouseClickPopUp_CMS(ByVal sender As Object, ByVal clickPoint As Point)
@@ -1719,7 +1725,7 @@ Public Class PhaseWindowForm
                 Exit Sub
             End If
 
-            Belreno.SetAllToolStripMenusToInvisible(False)
+            Belreno.SetRightClickMenuItemsVisible(False)
 
             Belreno.RightClick_SinglePhase.Visible = True
             Belreno.RightClick_DoublePhase.Visible = True
@@ -1854,7 +1860,7 @@ Public Class PhaseWindowForm
             End If
             RefreshPhaseWindowForm()
             If PhaseWinInfoFormVisible Then
-                PhaseWinInfoForm.ResetLabelText()
+                PhaseWinInfoForm.UpdateWindow()
             End If
             Base.set_wait_cursor(False)
 
@@ -1896,6 +1902,22 @@ Public Class PhaseWindowForm
         ResizeAndRecreateEverything(True)
     End Sub
 
+    ''' <summary>
+    ''' Redraws the phase points with the current settings (marker size, border colour). With
+    ''' RefitMeanCurve a shown mean curve is fitted again, e.g. after the bin settings changed.
+    ''' </summary>
+    Public Sub DisplayPhaseCurves(ByVal RefitMeanCurve As Boolean)
+        Try
+            SetPhasePoints()
+            If RefitMeanCurve AndAlso MeanCurveVisible Then
+                FitMeanCurveToPoints()
+            End If
+            RefreshPhaseWindowForm()
+        Catch ex As Exception
+            Base.LogException(ex, False)
+        End Try
+    End Sub
+
     Private Sub FitCurveToolStripButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FitCurveToolStripButton.Click
         Try
             If MeanCurveVisible = True Then
@@ -1903,7 +1925,7 @@ Public Class PhaseWindowForm
                 FitCurveToolStripButton.Checked = False
                 RefreshPhaseWindowForm()
                 If PhaseWinInfoFormVisible Then
-                    PhaseWinInfoForm.ResetLabelText()
+                    PhaseWinInfoForm.UpdateWindow()
                 End If
                 Exit Sub
             End If
@@ -2006,7 +2028,7 @@ Public Class PhaseWindowForm
             RefreshPhaseWindowForm()
             SetFocusBackOnParentObsWinForm()
             If PhaseWinInfoFormVisible Then
-                PhaseWinInfoForm.ResetLabelText()
+                PhaseWinInfoForm.UpdateWindow()
             End If
 
         Catch ex As Exception
@@ -2147,7 +2169,7 @@ Public Class PhaseWindowForm
                 Exit Sub
             End If
             PhaseWinInfoForm = New PerWinInfoForm()
-            PhaseWinInfoForm.InitAfterLoading(Me, ParentPerWin.Is3DWWZPerWin)
+            PhaseWinInfoForm.InitPhaseInfo(Me, ParentPerWin.Is3DWWZPerWin)
             PhaseWinInfoForm.Show()
             Base.SetWindowPlacement(Me, PhaseWinInfoForm, Base.eWindowPlacementMethod.cTopRightPlacement)
 
@@ -2566,6 +2588,22 @@ Public Class PhaseWindowForm
         result &= d.xpf
         result &= Base.FormatDecimals(ExtremumCursorPhaseErr, Belreno.PM.MainLevel.PhaseSignificantDigits)
         System.Windows.Forms.Clipboard.SetText(result)
+    End Sub
+
+    Private Sub CopyToPngFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyToPngFileToolStripMenuItem.Click
+        Try
+            Dim SaveFileDlg As New SaveFileDialog
+            SaveFileDlg.Filter = "PNG image (*.png)|*.png"
+            SaveFileDlg.RestoreDirectory = True
+            SaveFileDlg.InitialDirectory = Belreno.DocumentsFolder
+            If SaveFileDlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+            Dim BMP As Bitmap = CopyChartAndLabelsToBmp()
+            BMP.Save(SaveFileDlg.FileName, System.Drawing.Imaging.ImageFormat.Png)
+            BMP.Dispose()
+            MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageSavedToFile))
+        Catch ex As Exception
+            Base.LogException(ex, False)
+        End Try
     End Sub
 
     Private Sub DrawmouseDragRectangle(highX As Integer, highY As Integer)
