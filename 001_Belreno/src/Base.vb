@@ -89,6 +89,7 @@ Public Module Base
 #Region "Wait cursor and download wait timer"
 
     Private WaitDeadline As Date = Date.MinValue
+    Private WaitSeconds As Double
 
     ''' <summary>Shows the wait cursor over the whole program (True) or restores the normal one.</summary>
     Public Sub set_wait_cursor(Busy As Boolean)
@@ -98,7 +99,13 @@ Public Module Base
 
     ''' <summary>Starts the download timer: circular_wait_cursor stays True for this many seconds.</summary>
     Public Sub set_wait_time(Seconds As Double)
+        WaitSeconds = Seconds
         WaitDeadline = Date.Now.AddSeconds(Seconds)
+    End Sub
+
+    ''' <summary>Starts the download timer again with the time last set, so the wait counts from the request.</summary>
+    Public Sub zrm()
+        WaitDeadline = Date.Now.AddSeconds(WaitSeconds)
     End Sub
 
     ''' <summary>True while the timer started by set_wait_time runs; False once it expired or was stopped.</summary>
@@ -128,6 +135,31 @@ Public Module Base
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub
+
+    ''' <summary>Cone search in the Hipparcos main catalogue (VizieR, tab-separated answer) for zmy.</summary>
+    Public Const HipparcosCatalogueUrl As String = "https://vizier.cds.unistra.fr/viz-bin/asu-tsv?-source=I/239/hip_main&-out=HD&-sort=_r&-out.max=1"
+
+    ''' <summary>
+    ''' The HD number of the Hipparcos star nearest to RA, Dec (degrees) within Radius (degrees);
+    ''' False when the catalogue can't be reached or has no star there.
+    ''' </summary>
+    Public Function zmy(RA As Double, Dec As Double, Radius As Double, ByRef HDNumber As String) As Boolean
+        Try
+            Dim Url As String = HipparcosCatalogueUrl & "&-c=" & Uri.EscapeDataString(RA.ToString(CultureInfo.InvariantCulture) & " " & Dec.ToString(CultureInfo.InvariantCulture)) & "&-c.rd=" & Radius.ToString(CultureInfo.InvariantCulture)
+            Using Client As New Net.WebClient
+                For Each Line As String In Client.DownloadString(Url).Split(CChar(vbLf))
+                    Line = Line.Trim
+                    If Line.Length > 0 AndAlso Not Line.StartsWith("#") AndAlso Long.TryParse(Line, Nothing) Then
+                        HDNumber = Line
+                        Return True
+                    End If
+                Next
+            End Using
+        Catch ex As Exception
+            LogException(ex, True)
+        End Try
+        Return False
+    End Function
 
 #End Region
 
