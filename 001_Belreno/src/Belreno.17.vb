@@ -203,7 +203,7 @@ Partial Public Class Belreno
                 End If
                 If ObsForm.StickyNoteFormVisible Then
                     ObsForm.StickyNoteForm = New StickyNote
-                    ObsForm.StickyNoteForm.aezh(ObsForm)
+                    ObsForm.StickyNoteForm.ShowForm(ObsForm)
                     ObsForm.StickyNoteForm.Show()
                 End If
                 ' OrElse keeps CDbl away from an empty version string. CDbl parses with the

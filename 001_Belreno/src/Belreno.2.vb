@@ -92,7 +92,7 @@ Partial Public Class Belreno
         On Error Resume Next
 
         ' Initialize  PMMA determination of Primed subtraction average differences
-        mySiLP.GetPrimedSubtractionAverageDifferences()
+        mySiLP.CheckBelrenoCopySLN()
 
         ' Forces the culture used to make sure DOT or COMMA are correctly dealt with
         Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(CultureUsed)

@@ -949,7 +949,7 @@ Module File_Belreno2
 
         mStickyNoteForm = New StickyNote
         mObsWin.ObsWinForm.StickyNoteForm = mStickyNoteForm
-        mObsWin.ObsWinForm.StickyNoteForm.SetObsWindowInstance(mObsWin.ObsWinForm)
+        mObsWin.ObsWinForm.StickyNoteForm.ShowForm(mObsWin.ObsWinForm)
         mObsWin.ObsWinForm.StickyNoteForm.Visible = myNotePadS.IsVisible
 
         mObsWin.ObsWinForm.StickyNoteFormVisible = myNotePadS.IsVisible
@@ -975,7 +975,7 @@ Module File_Belreno2
         mStickyNoteForm = New StickyNote
 
         mPerWin.PerWinForm.StickyNoteForm = mStickyNoteForm
-        mPerWin.PerWinForm.StickyNoteForm.SetPerWindowInstance(mPerWin.PerWinForm)
+        mPerWin.PerWinForm.StickyNoteForm.ShowForm(mPerWin.PerWinForm)
         mPerWin.PerWinForm.StickyNoteForm.Visible = myNotePadS.IsVisible
 
         mPerWin.PerWinForm.StickyNoteFormVisible = myNotePadS.IsVisible
@@ -998,7 +998,7 @@ Module File_Belreno2
 
         mStickyNoteForm = New StickyNote
         mPhaseWin.PhaseWinForm.StickyNoteForm = mStickyNoteForm
-        mPhaseWin.PhaseWinForm.StickyNoteForm.SetPhaseWindowInstance(mPhaseWin.PhaseWinForm)
+        mPhaseWin.PhaseWinForm.StickyNoteForm.ShowForm(mPhaseWin.PhaseWinForm)
         mPhaseWin.PhaseWinForm.StickyNoteForm.Visible = myNotePadS.IsVisible
 
         mPhaseWin.PhaseWinForm.StickyNoteFormVisible = myNotePadS.IsVisible
@@ -1546,7 +1546,7 @@ Module File_Belreno2
         If mPerWinForm.StickyNoteFormVisible Then
 
             mPerWinForm.StickyNoteForm = New StickyNote
-            mPerWinForm.StickyNoteForm.SetPerWindowInstance(mPerWinForm)
+            mPerWinForm.StickyNoteForm.ShowForm(mPerWinForm)
             mPerWinForm.StickyNoteForm.Show()
 
         End If
@@ -1731,7 +1731,7 @@ Module File_Belreno2
             If mPhaseWinForm.StickyNoteFormVisible Then
 
                 mPhaseWinForm.StickyNoteForm = New StickyNote
-                mPhaseWinForm.StickyNoteForm.SetPhaseWindowInstance(mPhaseWinForm)
+                mPhaseWinForm.StickyNoteForm.ShowForm(mPhaseWinForm)
                 mPhaseWinForm.StickyNoteForm.Show()
 
             End If

@@ -268,7 +268,7 @@ Partial Public Class ObsWindow
             ' visible window.
             If NewPerWinForm.StickyNoteFormVisible Then
                 NewPerWinForm.StickyNoteForm = New StickyNote()
-                NewPerWinForm.StickyNoteForm.AttachToPerWinForm(NewPerWinForm)
+                NewPerWinForm.StickyNoteForm.ShowForm(NewPerWinForm)
                 NewPerWinForm.StickyNoteForm.Show()
             End If
         Catch ex As Exception
@@ -302,7 +302,7 @@ Partial Public Class ObsWindow
             set_wait_cursor(True)
             If NewWWZPerWinForm.StickyNoteFormVisible Then
                 NewWWZPerWinForm.StickyNoteForm = New StickyNote()
-                NewWWZPerWinForm.StickyNoteForm.AttachToWWZPerWinForm(NewWWZPerWinForm)
+                NewWWZPerWinForm.StickyNoteForm.ShowForm(NewWWZPerWinForm)
                 NewWWZPerWinForm.StickyNoteForm.Show()
             End If
         Catch ex As Exception

@@ -256,7 +256,7 @@ Partial Public Class ObsWindow
     Private Sub SaveStickyNote()
 
         Try
-            If ObsWinForm.StickyNoteFormVisible Then ObsWinForm.StickyNoteForm.HideStickyNote()
+            If ObsWinForm.StickyNoteFormVisible Then ObsWinForm.StickyNoteForm.SaveStickyNote()
 
             ' An empty note ends here: nothing is added to the zip archive and no StickyNote
             ' section is written.

@@ -136,7 +136,7 @@ Partial Public Class ObsWindowForm
             StickyNoteForm.BringToFront()
          Else
             StickyNoteForm = New StickyNote
-            StickyNoteForm.SetOwnerObsWindowForm(Me)
+            StickyNoteForm.ShowForm(Me)
             StickyNoteFormVisible = True
             StickyNoteForm.Show()
             ' Top-right placement happens only when StickyNoteTop and StickyNoteLeft are both 0. A

@@ -2616,7 +2616,7 @@ Public Class PerWindowForm
                 Exit Sub
             End If
             StickyNoteForm = New StickyNote
-            StickyNoteForm.LinkPerWinToStickyNote(Me)
+            StickyNoteForm.ShowForm(Me)
             StickyNoteFormVisible = True
 
             StickyNoteForm.Show()

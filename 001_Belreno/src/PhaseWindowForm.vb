@@ -838,7 +838,7 @@ Public Class PhaseWindowForm
         SetPhasePoints()
 
         If StickyNoteFormVisible Then
-            StickyNoteForm.SetReferenceRowIndexAndTitleLeftCaption()
+            StickyNoteForm.SetTitleLblText()
         End If
     End Sub
 
@@ -2223,7 +2223,7 @@ Public Class PhaseWindowForm
                 Exit Sub
             End If
             StickyNoteForm = New StickyNote
-            StickyNoteForm.InitAfterLoading(Me)
+            StickyNoteForm.ShowForm(Me)
             StickyNoteFormVisible = True
             StickyNoteForm.Show()
             ' A sticky note with a saved position keeps it. Only one at 0,0 is placed at the top

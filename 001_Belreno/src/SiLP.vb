@@ -92,6 +92,10 @@ Public Class SiLP
     Private ReadOnly mMediaCap As String = d.blz
     Private ReadOnly mMessageDevice As String = d.bmb
     Private ReadOnly mMessageValidFor As String = "trial will expire in "
+    Private ReadOnly mCopyToClipboard As String = "Copy to clipboard"
+    Private mIsClipboardButtonVisible As Boolean = False
+    Private mShownMessage As String = ""
+    Private mShownButtons As String() = {}
 #End Region
 
 #Region "RegKeyCheck SiLP 20220428"
@@ -101,7 +105,7 @@ Public Class SiLP
     Public Sub CheckBelrenoVersion()
         If Diagnostics.Debugger.IsAttached = False Then Exit Sub
 
-        WriteSettingValue(d.bmd, mSettingsValue)
+        My.Forms.Belreno.SaveSetting(d.bmd, mSettingsValue)
     End Sub
 
     ''' <summary>
@@ -111,9 +115,9 @@ Public Class SiLP
         On Error Resume Next
         My.Computer.Registry.CurrentUser.CreateSubKey(mSwBelreno)
         My.Computer.Registry.SetValue(mDefaultKey, mErrorFailedToReadLastRunDate, "")
-        mSettingsValue = ReadSettingValue(d.bmf)
-        WriteSettingValue("Belreno_Latest_SettingsFilePath", "")
-        WreUu(mErrorUserPasted, CStr(GenSeTi() + mF))
+        mSettingsValue = PersistentMemory.GetSettingValue(d.bmf)
+        My.Forms.Belreno.SaveSetting("Belreno_Latest_SettingsFilePath", "")
+        WreUu(mErrorUserPasted, CStr(GetJulianDateNow() + mF))
     End Sub
 
     ''' <summary>
@@ -128,7 +132,7 @@ Public Class SiLP
     ''' This procedure resets key with encrypted value.
     ''' </summary>
     Private Sub ResetKeyWithEncryptedVal(mF As Integer)
-        Dim mKey As String = CrRegK(GetRegestry(), GenSeTi() + mF)
+        Dim mKey As String = CrRegK(GetRegestry(), GetJulianDateNow() + mF)
         StoreReadRegKey(mKey)
     End Sub
 
@@ -241,7 +245,7 @@ Public Class SiLP
 
             Dim tr6s As String = rkc(0) & rkc(1) & rkc(3) & rkc(4) & rkc(6)
             tr6s = Encryption.Decrypt(tr6s)
-            LEJD = BaTn1(CDbl(tr6s))
+            LEJD = Int(CDbl(tr6s))
             Dim serialString As String = rkc(2) & "-" & rkc(5)
             HWFP = DCSN(serialString)
             DebugLogger.DebugLog(d.bmt, d.bmv)
@@ -289,7 +293,7 @@ Public Class SiLP
                 Return -1
             End If
 
-            If Not IsDate(ConLE5tConv(LEJD)) Then
+            If Not IsDate(JDToDate(LEJD)) Then
                 DebugLogger.DebugLog("", d.bnl)
                 Return -1
             End If
@@ -316,8 +320,8 @@ Public Class SiLP
             Dim ErrorMessage2 As String = d.bnv
             Dim GetDateEr As Integer = CheckNumberWithAlgorithm(lejd, ErrorMessage2)
             If GetDateEr = -1 Then Exit Sub
-            If lejd < GenSeTi() Then Exit Sub
-            Dim tempDate As Date = ConLE5tConv(lejd)
+            If lejd < GetJulianDateNow() Then Exit Sub
+            Dim tempDate As Date = JDToDate(lejd)
             l = tempDate.Year
             m = tempDate.Month
             n = tempDate.Day
@@ -355,17 +359,17 @@ Public Class SiLP
             Dim RegKeyStr As String = GetPsDlgVl(mErrorUserPasted)
 
             If RegKeyStr = "" Then
-                WreUu(mErrorUserPasted, CStr(GenSeTi() + 10.0))
+                WreUu(mErrorUserPasted, CStr(GetJulianDateNow() + 10.0))
                 NumMaxDays = 1
                 NumRemoved = 10
             Else
                 Dim EncDoFr As Double = CDbl(RegKeyStr)
-                If EncDoFr - GenSeTi() < 0 Then
+                If EncDoFr - GetJulianDateNow() < 0 Then
                     NumMaxDays = 1
                     NumRemoved = -1
                 Else
                     NumMaxDays = 1
-                    NumRemoved = CInt(EncDoFr - GenSeTi())
+                    NumRemoved = CInt(EncDoFr - GetJulianDateNow())
                 End If
             End If
         Catch
@@ -458,8 +462,8 @@ Public Class SiLP
                 DebugLogger.DebugLog(d.bot, d.bov)
                 FirstTimeUser = False
                 GetInitialDaysNum(NumMaxDays, NumRemoved, NumGDBTPe)
-                Dim mODK1 As Boolean = (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GenSeTi())
-                Dim mODK2 As Boolean = ((Not mODK1) AndAlso (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GenSeTi() + 20))
+                Dim mODK1 As Boolean = (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GetJulianDateNow())
+                Dim mODK2 As Boolean = ((Not mODK1) AndAlso (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) <= GetJulianDateNow() + 20))
 
                 DebugLogger.DebugLog("", d.box & mODK1.ToString())
 
@@ -470,7 +474,7 @@ Public Class SiLP
                 If mODK2 Then
                     DebugLogger.DebugLog("", d.bpd)
                     WritoR0TiTI(False)
-                    Dim mDaysLeft As Integer = CInt(GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GenSeTi())
+                    Dim mDaysLeft As Integer = CInt(GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GetJulianDateNow())
                     Dim MessageArray As String() = {mCPMess21 & mDaysLeft.ToString() & mCPMess22, mCPMess23, mCPMess24, mCPMess25, mCPC31, mCPC32}
                     Dim ButtonArray As String() = {mCPC33, mCPMess11, mCPMess12, mErrorUserPressedOK}
                     Dim CaptionP As String = mCPC34
@@ -486,7 +490,7 @@ Public Class SiLP
                     MyMessageBox(CaptionP, MessageArray, ButtonArray, MessageBoxIcon.Warning, mErrorUserPressedOK)
                     Return mErrorBadErr
                 End If
-                If (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GenSeTi()) > 500 Then
+                If (GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GetJulianDateNow()) > 500 Then
                     DebugLogger.DebugLog("", d.bph)
                     MsgBox(mCPC42, MsgBoxStyle.Critical, mErrorQuit)
                     Return mErrorQuit
@@ -528,7 +532,7 @@ Public Class SiLP
             If (CheckNumberWithAlgorithm(mLEJD, ErrorMessage) = 0) Then
                 GetInitialDaysNum(NumMaxDays, NumRemoved, NumGDBTPe)
                 If NumMaxDays = 0 Then Return mCPReMess12
-                Dim mDaysMath As Double = GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GenSeTi()
+                Dim mDaysMath As Double = GetDatFoDMY(CShort(NumMaxDays), CShort(NumRemoved), NumGDBTPe, 0, 0, 0) - GetJulianDateNow()
                 Return CInt(Math.Abs(mDaysMath)).ToString() & mCPReMess13
             End If
             Return mErrorUnableToDecSN
@@ -630,7 +634,7 @@ Public Class SiLP
                     RegKeyStr = mErrorUserPressedCancel
                     DebugLogger.DebugLog(d.bpx, d.bpz)
                 Else
-                    ExpDate = ExpYear.ToString() & " " & LocalMonthName(ExpMonth) & " " & ExpDay.ToString()
+                    ExpDate = ExpYear.ToString() & " " & MonthName(ExpMonth) & " " & ExpDay.ToString()
                     HWFP = ErrorMessage
                     RegKeyStr = mRegKeyText
                     DebugLogger.DebugLog(d.bqb, d.bqd)
@@ -661,6 +665,62 @@ Public Class SiLP
 
     Public Sub LiBoXB()
         mForm.Controls.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' This procedure gives the main form's save block (TM) and update-check block (LE) their
+    ''' default values (off); ToCheckRegOnStartup then decides them.
+    ''' </summary>
+    Public Sub GetDefaultSaveBelrenoUpdaterValues()
+        My.Forms.Belreno.TM = False
+        My.Forms.Belreno.LE = False
+    End Sub
+
+    ''' <summary>
+    ''' This function returns the expiry text of the license or the trial, as RegKeyCheck gives it.
+    ''' </summary>
+    Public Function RegistrationInfoDetermination() As String
+        Dim RegKeyStr As String = "", HWFP As String = "", ExpDate As String = ""
+        RegKeyCheck(RegKeyStr, HWFP, ExpDate)
+        Return ExpDate
+    End Function
+
+    ''' <summary>
+    ''' This procedure returns the processor ID, the processor identifier and the processor name of this computer.
+    ''' </summary>
+    Public Sub CpuProcessorID(ByRef ProcessorID As String, ByRef ProcessorIdentifier As String, ByRef ProcessorName As String)
+        ProcessorIdentifier = Environment.GetEnvironmentVariable("PROCESSOR_IDENTIFIER")
+        Try
+            For Each Processor As ManagementBaseObject In New ManagementObjectSearcher("SELECT ProcessorId, Name FROM Win32_Processor").Get()
+                ProcessorID = CStr(Processor("ProcessorId"))
+                ProcessorName = CStr(Processor("Name"))
+                Exit For
+            Next
+        Catch
+            DebugLogger.DebugLog("", "CPID outEx")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The next ShowMessage gets a button that copies its text to the clipboard.
+    ''' </summary>
+    Public Sub SetIsClipboardButtonVisible()
+        mIsClipboardButtonVisible = True
+    End Sub
+
+    ''' <summary>
+    ''' This procedure shows a message (a first line and more lines) under the given title; each of
+    ''' the given buttons closes it.
+    ''' </summary>
+    Public Sub ShowMessage(Message As String, Lines As String(), Buttons As String(), mIcon As MessageBoxIcon, Title As String)
+        Dim Mess As String() = {Message}.Concat(Lines).ToArray()
+        mShownMessage = Join(Mess, vbCrLf)
+        mShownButtons = Buttons
+        If mIsClipboardButtonVisible Then Buttons = Buttons.Concat({mCopyToClipboard}).ToArray()
+        mIsClipboardButtonVisible = False
+        LiBoXB()
+        MyMessageBox(Title, Mess, Buttons, mIcon, mErrorUserPressedOK)
+        mShownButtons = {}
     End Sub
 
     ''' <summary>
@@ -753,6 +813,29 @@ Public Class SiLP
         Return Enumerable.Range(0, CInt(Math.Ceiling(s.Length / X))).Select(Function(i) s.Substring(i * X, If(s.Length - i * X >= X, X, Math.Abs(s.Length - i * X))))
     End Function
 
+    ''' <summary>
+    ''' This function returns a random integer from mMin to mMax (both included).
+    ''' </summary>
+    Private Function BaPT1_(mMin As Integer, mMax As Integer) As Integer
+        Return CInt(Int((mMax - mMin + 1) * Rnd() + mMin))
+    End Function
+
+    ''' <summary>
+    ''' This function returns the Julian Date of a Gregorian calendar date and time. It is computed
+    ''' without a Date, so the zeros GetInitialDaysNum gives without a valid license yield a past date.
+    ''' </summary>
+    Private Function GetDatFoDMY(mYear As Short, mMonth As Short, mDay As Integer, mHour As Integer, mMinute As Integer, mSecond As Integer) As Double
+        Dim y As Integer = mYear
+        Dim m As Integer = mMonth
+        If m <= 2 Then
+            y -= 1
+            m += 12
+        End If
+        Dim a As Double = Math.Floor(y / 100)
+        Dim b As Double = 2 - a + Math.Floor(a / 4)
+        Return Math.Floor(365.25 * (y + 4716)) + Math.Floor(30.6001 * (m + 1)) + mDay + b - 1524.5 + (mHour + (mMinute + mSecond / 60) / 60) / 24
+    End Function
+
 #End Region
 
 #Region "Register form and messages"
@@ -786,6 +869,10 @@ Public Class SiLP
                 mForm.Close()
             ElseIf mName = mCPCRegKeyMess13 Then
                 My.Computer.Clipboard.SetText(GetRegestry())
+                mForm.Close()
+            ElseIf mName = mCopyToClipboard Then
+                My.Computer.Clipboard.SetText(mShownMessage)
+            ElseIf mShownButtons.Contains(mName) Then
                 mForm.Close()
             ElseIf mName = mCPCRegKeyMess221 Then
                 Dim SerialNumText As String = Rexa0(mCPCRegKeyMess222)

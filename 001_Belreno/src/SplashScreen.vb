@@ -58,6 +58,15 @@ Public Class SplashScreen
     ''' </summary>
     Private zzyCounter As Short = 0
 
+    ''' <summary>
+    ''' Program name and version, e.g. "Belreno 3.044"
+    ''' </summary>
+    Private ReadOnly Property zDisplayTitle As String
+        Get
+            Return zzyWindowTitle & " " & My.Forms.Belreno.BelrenoVersionNumber
+        End Get
+    End Property
+
 #End Region
 
 #Region "Timer1"
@@ -192,6 +201,13 @@ Public Class SplashScreen
         ' Exit from Belreno
         ExitProgram()
 
+    End Sub
+
+    ''' <summary>
+    ''' Closing the main form runs its quit sequence (settings saved) and ends the program.
+    ''' </summary>
+    Private Sub ExitProgram()
+        My.Forms.Belreno.Close()
     End Sub
 #End Region
 

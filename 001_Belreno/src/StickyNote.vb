@@ -118,6 +118,16 @@ Public Class StickyNote
 
     End Sub
 
+    ''' <summary>
+    ''' Takes the note's current position and size (set directly by a layout reader) into its
+    ''' controls and its parent window.
+    ''' </summary>
+    Public Sub ApplySettings()
+        Me.AdjustStickyControlSizes()
+        Me.ReturnToParentVariables()
+
+    End Sub
+
     Public Overloads Sub ShowForm(ByVal mParentObsWinForm As ObsWindowForm)
         Try
             mParentWinFormTypeID = WindowTypeID.Obs
@@ -452,7 +462,7 @@ Public Class StickyNote
                 Exit Sub
             Else
                 Me.StickyNoteSettingsForm = New StickyNoteSettingsForm
-                Me.StickyNoteSettingsForm.InitializeSettings(Me)
+                Me.StickyNoteSettingsForm.PrepareShow(Me)
                 mStickyNoteSettingsFormVisible = True
                 Base.SetWindowPlacement(Me, StickyNoteSettingsForm, Base.eWindowPlacementMethod.cTopRightPlacement)
             End If

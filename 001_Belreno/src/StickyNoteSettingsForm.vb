@@ -57,7 +57,7 @@ Public Class StickyNoteSettingsForm
 
             ' Only the first colour of each pair is compared with the note. If none matches, no
             ' radio button is checked.
-            Select Case mParentSNForm.GetRichTBSelColor
+            Select Case mParentSNForm.GetParentColor
                 Case Color1a_PB.BackColor
                     RadioButton1.Checked = True
                 Case Color2a_PB.BackColor
@@ -80,23 +80,23 @@ Public Class StickyNoteSettingsForm
         Try
             ' With no scheme checked, neither colour is set, but SelectColor still runs.
             If RadioButton1.Checked = True Then
-                mParentSNForm.SetRichTBSelColor(Color1a_PB.BackColor)
-                mParentSNForm.SetRichTBDefColor(Color1b_PB.BackColor)
+                mParentSNForm.SetParentColor(Color1a_PB.BackColor)
+                mParentSNForm.SetParentRTBColor(Color1b_PB.BackColor)
             ElseIf RadioButton2.Checked = True Then
-                mParentSNForm.SetRichTBSelColor(Color2a_PB.BackColor)
-                mParentSNForm.SetRichTBDefColor(Color2b_PB.BackColor)
+                mParentSNForm.SetParentColor(Color2a_PB.BackColor)
+                mParentSNForm.SetParentRTBColor(Color2b_PB.BackColor)
             ElseIf RadioButton3.Checked = True Then
-                mParentSNForm.SetRichTBSelColor(Color3a_PB.BackColor)
-                mParentSNForm.SetRichTBDefColor(Color3b_PB.BackColor)
+                mParentSNForm.SetParentColor(Color3a_PB.BackColor)
+                mParentSNForm.SetParentRTBColor(Color3b_PB.BackColor)
             ElseIf RadioButton4.Checked = True Then
-                mParentSNForm.SetRichTBSelColor(Color4a_PB.BackColor)
-                mParentSNForm.SetRichTBDefColor(Color4b_PB.BackColor)
+                mParentSNForm.SetParentColor(Color4a_PB.BackColor)
+                mParentSNForm.SetParentRTBColor(Color4b_PB.BackColor)
             ElseIf RadioButton5.Checked = True Then
-                mParentSNForm.SetRichTBSelColor(Color5a_PB.BackColor)
-                mParentSNForm.SetRichTBDefColor(Color5b_PB.BackColor)
+                mParentSNForm.SetParentColor(Color5a_PB.BackColor)
+                mParentSNForm.SetParentRTBColor(Color5b_PB.BackColor)
             End If
             ' Runs after both colours are set, so the note redraws with the new pair.
-            mParentSNForm.SelectColor()
+            mParentSNForm.UndoChanges()
         Catch ex As Exception
         End Try
     End Sub
