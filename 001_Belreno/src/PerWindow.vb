@@ -902,6 +902,57 @@ Public Class PerWindow
         End If
     End Sub
 
+    ''' <summary>
+    ''' Writes what LoadLayoutPerWin (or LoadLayoutWWZPerWin and the WWZ form's InitializeFromLayout)
+    ''' reads back, under the same names and in the same order, into the open section of the layout file.
+    ''' </summary>
+    Public Sub SaveLayoutPerWin(ByVal Index As Integer)
+        Try
+            For Each Name As String In {NameOf(PeriodAnalysisMethod), NameOf(CreationDateJD), NameOf(BaseIsDays), NameOf(UnitIsTime), NameOf(Is2DWWZPerWin), NameOf(RangeStart), NameOf(RangeEnd), NameOf(RangeSteps), NameOf(PeriodStartValue), NameOf(PeriodEndValue), NameOf(PeriodResolutionValue), NameOf(Nb), NameOf(Nc), NameOf(Nh), NameOf(dm), NameOf(MinFrac), NameOf(MaxFrac), NameOf(TrNb), NameOf(TrNc), NameOf(DecayConstant), NameOf(TimeDivisions), NameOf(RayleighHarmonic), NameOf(UserDefinedEpoch), NameOf(UserDefinedEpochValue), NameOf(FAPcalculated), NameOf(FAP1), NameOf(FAP1error), NameOf(FAP2), NameOf(FAP2error), NameOf(GLS_FAP10), NameOf(GLS_FAP5), NameOf(GLS_FAP1), NameOf(EEBLS_in), NameOf(EEBLS_out), NameOf(qtran), NameOf(depth), NameOf(XAxisMinZoomValue), NameOf(XAxisMaxZoomValue), NameOf(YAxisMinZoomValue), NameOf(YAxisMaxZoomValue), NameOf(XAxisMinOvershootValue), NameOf(XAxisMaxOvershootValue), NameOf(YAxisMinOvershootValue), NameOf(YAxisMaxOvershootValue), NameOf(ZoomMode)}
+                Dim Value As Object = CallByName(Me, Name, CallType.Get)
+                If TypeOf Value Is [Enum] Then Value = CInt(Value)
+                WriteLayout(Name, Value)
+            Next
+            WriteLayoutArray(NameOf(a), a)
+            If Is3DWWZPerWin Then
+                WriteLayoutArray(NameOf(WWZStatisticList), WWZStatisticList.ToArray)
+                WWZPerWinForm.SaveLayoutWWZPerWinForm()
+                Exit Sub
+            End If
+            WriteLayoutArray(NameOf(Frequencies), Frequencies)
+            WriteLayoutArray(NameOf(Thetas), Thetas)
+            WriteLayoutArray(NameOf(FALC_U1), FALC_U1)
+            WriteLayoutArray(NameOf(FALC_U2), FALC_U2)
+            WriteLayoutArray(NameOf(PeakMatrix), PeakMatrix)
+            WriteLayout(NameOf(PerWinForm.PerWinFormLeft), PerWinForm.Left)
+            WriteLayout(NameOf(PerWinForm.PerWinFormTop), PerWinForm.Top)
+            WriteLayout(NameOf(PerWinForm.Width), PerWinForm.Width)
+            WriteLayout(NameOf(PerWinForm.Height), PerWinForm.Height)
+            WriteLayout(NameOf(PerWinForm.TitleLabel), PerWinForm.TitleLabel.Text)
+            WriteLayout(NameOf(PerWinForm.IsPreWhitened), PerWinForm.IsPreWhitened)
+            WriteLayout(NameOf(PerWinForm.FrequencyIndicatorFreq), PerWinForm.FrequencyIndicatorFreq)
+            WriteLayout(NameOf(PerWinForm.FrequencyIndicatorVisible), PerWinForm.FrequencyIndicatorVisible)
+            WriteLayout(NameOf(PerWinForm.StickyNoteFormVisible), PerWinForm.StickyNoteFormVisible)
+        Catch ex As Exception
+            Base.LogException(ex, False)
+        End Try
+    End Sub
+
+    ''' <summary>Numbers are written with a point, as Val reads them back.</summary>
+    Private Sub WriteLayout(ByVal Name As String, ByVal Value As Object)
+        If TypeOf Value Is IFormattable Then Value = CType(Value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
+        Belreno.LayoutFileWriter.WriteXmValue(Name, Value)
+    End Sub
+
+    Private Sub WriteLayoutArray(Of T)(ByVal Name As String, ByVal Values As T())
+        If IsNothing(Values) Then Exit Sub
+        Using Writer As New IO.StringWriter(Globalization.CultureInfo.InvariantCulture)
+            Dim Serializer As New XmlSerializer(GetType(T()))
+            Serializer.Serialize(Writer, Values)
+            WriteLayout(Name, Writer.ToString)
+        End Using
+    End Sub
+
     Private Function ReadLayout(ByVal Name As String) As String
         Return Belreno.LayoutFileReader.ReadProperty(Name)
     End Function
