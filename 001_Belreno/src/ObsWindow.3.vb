@@ -370,7 +370,7 @@ Partial Public Class ObsWindow
             ObsWinForm.PropagateObsSetChangesInOChart(mObsSet)
 
             If (ObsWinForm.ObsSetPropertiesFormVisible) Then
-                ObsWinForm.ObsSetPropertiesForm.aclh(mObsSet)
+                ObsWinForm.ObsSetPropertiesForm.UpdateControls(mObsSet)
             End If
 
             Call set_wait_cursor(False)

@@ -73,7 +73,7 @@ Partial Public Class ObsWindowForm
             If ObsWinInfoFormVisible Then ObsWinInfoForm.UpdateInfo()
             If ObsWinTextualViewFormVisible Then ObsWinTextualViewForm.CreateDataSource(Me)
             If AAVSOContributorsFormVisible Then AAVSOContributorsForm.Form_Update()
-            If ObsSetPropertiesFormVisible Then ObsSetPropertiesForm.Form_Reset(MostRecentActiveObsSet)
+            If ObsSetPropertiesFormVisible Then ObsSetPropertiesForm.UpdateControls(MostRecentActiveObsSet)
             CalculateTotalObservations_ToolStripStatusLabel(False)
         Catch ex As Exception
             LogException(ex, True)

@@ -446,7 +446,7 @@ Partial Public Class ObsWindowForm
 
 			' The properties form is refreshed only when it is already open.
 			If ObsSetPropertiesFormVisible Then
-				ObsSetPropertiesForm.Form_Reset(MostRecentActiveObsSet)
+				ObsSetPropertiesForm.UpdateControls(MostRecentActiveObsSet)
 			End If
 
 		Catch ex As Exception
@@ -812,14 +812,14 @@ Partial Public Class ObsWindowForm
 			' An open properties form is reused and brought to the front instead of opening a
 			' second one.
 			If ObsSetPropertiesFormVisible Then
-				ObsSetPropertiesForm.Form_Reset(mObsSet)
+				ObsSetPropertiesForm.UpdateControls(mObsSet)
 				ObsSetPropertiesForm.BringToFront()
 				PropagateObsSetChangesInOChart(mObsSet)
 				Exit Sub
 			End If
 
 			ObsSetPropertiesForm = New ObsSetPropertiesForm
-			ObsSetPropertiesForm.Form_Load(Me, mObsSet)
+			ObsSetPropertiesForm.InitializeForm(Me, mObsSet)
 			ObsSetPropertiesForm.Show()
 			ObsSetPropertiesFormVisible = True
 			SetWindowPlacement(Me, ObsSetPropertiesForm, eWindowPlacementMethod.cTopRightPlacement)

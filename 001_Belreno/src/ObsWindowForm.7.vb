@@ -718,7 +718,7 @@ Partial Public Class ObsWindowForm
 
             PropagateObsSetChangesInOChart(ObsSeriesProperties)
             If ObsSetPropertiesFormVisible = True Then
-                Call ObsSetPropertiesForm.SetProperties(ObsSeriesProperties)
+                Call ObsSetPropertiesForm.UpdateControls(ObsSeriesProperties)
             End If
 
         Catch ex As Exception
