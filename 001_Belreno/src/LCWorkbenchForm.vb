@@ -30,7 +30,6 @@ Public Class LCWorkbenchForm
     End Sub
 
     Private Sub LCWorkbenchForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        LowessCancelClicked = True
         SaveSettings()
         If IsNothing(ParentObsWinForm) Then Exit Sub
         ParentObsWinForm.LCWBFormVisible = False
@@ -339,6 +338,37 @@ Public Class LCWorkbenchForm
         Finally
             LowessRun_Btn.Enabled = True
             LowessCancel_Btn.Enabled = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Unchecking undoes the deactivation of the LOWESS outliers (after the undo warning, unless
+    ''' it was switched off): they become active again.
+    ''' </summary>
+    Private Sub LowessOutliersDeactivate_CB_Click(sender As Object, e As EventArgs) Handles LowessOutliersDeactivate_CB.Click
+        Try
+            If LowessOutliersDeactivate_CB.Checked OrElse IsNothing(ParentObsWinForm) OrElse ParentObsWinForm.IsDisposed Then Exit Sub
+            Dim ObsWin As ObsWindow = ParentObsWinForm.ParentObsWin
+            If Not ObsWin.Lowess_Parameters.OutliersDeactivated Then Exit Sub
+            If Not Belreno.PM.MainLevel.DoNotShowOutlierDeactivateUndoForm Then
+                Using Confirm As New UndoForm
+                    If Confirm.ShowDialog(Me) <> DialogResult.OK Then
+                        LowessOutliersDeactivate_CB.Checked = True
+                        Exit Sub
+                    End If
+                End Using
+            End If
+            For Each s As ObsSet In ObsWin.ObsSets
+                If IsNothing(s.obs) Then Continue For
+                For i As Long = 0 To s.obs.LongLength - 1
+                    If Not s.obs(i).Active AndAlso ObsWin.IsLowess_Outlier(s.obs(i).jd, s.obs(i).mag) Then s.obs(i).Active = True
+                Next
+            Next
+            ObsWin.Lowess_Parameters.OutliersDeactivated = False
+            ObsWin.ObsWindowSetToChanged()
+            ParentObsWinForm.RedrawObsWin(True)
+        Catch ex As Exception
+            LogException(ex, False)
         End Try
     End Sub
 

@@ -226,7 +226,7 @@ Partial Class ObsWinExportObsForm
         '
         'Export_Btn
         '
-        Me.Export_Btn.Location = New System.Drawing.Point(8, 295)
+        Me.Export_Btn.Location = New System.Drawing.Point(8, 262)
         Me.Export_Btn.Name = "Export_Btn"
         Me.Export_Btn.Size = New System.Drawing.Size(75, 23)
         Me.Export_Btn.TabIndex = 8
@@ -235,7 +235,7 @@ Partial Class ObsWinExportObsForm
         '
         'Close_Btn
         '
-        Me.Close_Btn.Location = New System.Drawing.Point(277, 295)
+        Me.Close_Btn.Location = New System.Drawing.Point(277, 262)
         Me.Close_Btn.Name = "Close_Btn"
         Me.Close_Btn.Size = New System.Drawing.Size(75, 23)
         Me.Close_Btn.TabIndex = 9
@@ -246,7 +246,7 @@ Partial Class ObsWinExportObsForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(360, 330)
+        Me.ClientSize = New System.Drawing.Size(360, 294)
         Me.Controls.Add(Me.Close_Btn)
         Me.Controls.Add(Me.Export_Btn)
         Me.Controls.Add(Me.Browse_Btn)

@@ -330,7 +330,7 @@ Partial Class ObsWinPropertiesForm
         Me.Lines_GB.Controls.Add(Me.Color_Lbl)
         Me.Lines_GB.Location = New System.Drawing.Point(8, 246)
         Me.Lines_GB.Name = "Lines_GB"
-        Me.Lines_GB.Size = New System.Drawing.Size(424, 160)
+        Me.Lines_GB.Size = New System.Drawing.Size(424, 178)
         Me.Lines_GB.TabIndex = 2
         Me.Lines_GB.Text = "Lines"
         '
@@ -552,7 +552,7 @@ Partial Class ObsWinPropertiesForm
         Me.Options_GB.Controls.Add(Me.HideCallOut_CB)
         Me.Options_GB.Controls.Add(Me.HideInactive_CB)
         Me.Options_GB.Controls.Add(Me.ReverseYAxis_CB)
-        Me.Options_GB.Location = New System.Drawing.Point(8, 412)
+        Me.Options_GB.Location = New System.Drawing.Point(8, 430)
         Me.Options_GB.Name = "Options_GB"
         Me.Options_GB.Size = New System.Drawing.Size(424, 70)
         Me.Options_GB.TabIndex = 3
@@ -620,7 +620,7 @@ Partial Class ObsWinPropertiesForm
         '
         'OK_Btn
         '
-        Me.OK_Btn.Location = New System.Drawing.Point(8, 492)
+        Me.OK_Btn.Location = New System.Drawing.Point(8, 510)
         Me.OK_Btn.Name = "OK_Btn"
         Me.OK_Btn.Size = New System.Drawing.Size(75, 23)
         Me.OK_Btn.TabIndex = 4
@@ -629,7 +629,7 @@ Partial Class ObsWinPropertiesForm
         '
         'Apply_Btn
         '
-        Me.Apply_Btn.Location = New System.Drawing.Point(182, 492)
+        Me.Apply_Btn.Location = New System.Drawing.Point(182, 510)
         Me.Apply_Btn.Name = "Apply_Btn"
         Me.Apply_Btn.Size = New System.Drawing.Size(75, 23)
         Me.Apply_Btn.TabIndex = 5
@@ -638,7 +638,7 @@ Partial Class ObsWinPropertiesForm
         '
         'Cancel_Btn
         '
-        Me.Cancel_Btn.Location = New System.Drawing.Point(357, 492)
+        Me.Cancel_Btn.Location = New System.Drawing.Point(357, 510)
         Me.Cancel_Btn.Name = "Cancel_Btn"
         Me.Cancel_Btn.Size = New System.Drawing.Size(75, 23)
         Me.Cancel_Btn.TabIndex = 6
@@ -649,7 +649,7 @@ Partial Class ObsWinPropertiesForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(440, 524)
+        Me.ClientSize = New System.Drawing.Size(440, 542)
         Me.Controls.Add(Me.Cancel_Btn)
         Me.Controls.Add(Me.Apply_Btn)
         Me.Controls.Add(Me.OK_Btn)
