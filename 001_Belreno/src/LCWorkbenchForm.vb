@@ -220,17 +220,17 @@ Public Class LCWorkbenchForm
                 Next
                 Dim Binned As New ObsSet
                 Binned.IsBinnedObsSet = True
+                Binned.obs = Means.ToArray
+                Binned.CalculateExtremumValuesDataOnly()
                 ObsWin.ObsSetAdd(Binned, Trim("Binned " & UnitText & " " & Group.Key), "", BinColor_Btn.BackColor, CShort(BinDotSize_UD.Value),
                                  BinErrorColor_Btn.BackColor, BinErrorBars_CB.Checked, ObsWin.ObsSets.All(Function(x) x.HeliocentricCorrected))
-                Dim BinObs As ObsSet.Observation() = Means.ToArray
-                For i As Integer = 0 To BinObs.Length - 1
-                    BinObs(i).ObsSetKey = Binned.Key
+                For i As Integer = 0 To Binned.obs.Length - 1
+                    Binned.obs(i).ObsSetKey = Binned.Key
                 Next
-                Binned.obs = BinObs
-                Binned.CalculateExtremumValuesDataOnly()
             Next
             ObsWin.GrayScaleObs = GrayOut_CB.Checked
             ObsWin.ObsWindowSetToChanged()
+            ParentObsWinForm.RefreshObsSetGrid()
             ParentObsWinForm.UpdateMenuItems(False)
             ParentObsWinForm.UpdateChart()
         Catch ex As Exception

@@ -13,8 +13,7 @@ Public Class ObsWinExportObsForm
     Private CopyToClipboardMode As Boolean
 
     Private ReadOnly FieldNames As String() = {"(none)", "JD", "Brightness", "Error", "Filter", "Code", "Observer", "Set"}
-    Private ReadOnly SeparatorNames As String() = {"Tab", "Comma", "Semicolon", "Space"}
-    Private ReadOnly Separators As String() = {vbTab, ",", ";", " "}
+    Private ReadOnly SeparatorNames As String() = {"TAB", "Space", "Comma", "Semicolon"}
 
     Public Sub New()
         InitializeComponent()
@@ -147,7 +146,7 @@ Public Class ObsWinExportObsForm
         Dim YMin As Double = Math.Min(ObsWin.GetYAxisMinVisible, ObsWin.GetYAxisMaxVisible)
         Dim YMax As Double = Math.Max(ObsWin.GetYAxisMinVisible, ObsWin.GetYAxisMaxVisible)
         Dim Fields As Integer() = FieldComboBoxes().Select(Function(cb) cb.SelectedIndex).Where(Function(f) f > 0).ToArray
-        Dim Sep As String = Separators(Math.Max(0, Separator_CB.SelectedIndex))
+        Dim Sep As String = PerWinExportForm.Separator_Selector(CStr(Separator_CB.SelectedItem))
         Dim Rows As New List(Of KeyValuePair(Of Double, String))
         Dim Sets As IEnumerable(Of ObsSet) = If(IsNothing(OnlyObsSet), ObsWin.ObsSets, {OnlyObsSet})
         For Each s As ObsSet In Sets
