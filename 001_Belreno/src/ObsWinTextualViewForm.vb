@@ -7,7 +7,7 @@ Option Compare Text
 ''' </summary>
 Public Class ObsWinTextualViewForm
 
-    Public ParentObsWinForm As ObsWindowForm
+    Private ParentObsWinForm As ObsWindowForm
 
     Public Sub New()
         InitializeComponent()
