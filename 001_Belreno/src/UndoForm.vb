@@ -17,7 +17,7 @@ Public Class UndoForm
     Private Sub DoNotShowAgain_CB_CheckedChanged(sender As Object, e As EventArgs) Handles DoNotShowAgain_CB.CheckedChanged
 
         ' Written to saved options at once, so it persists into later sessions.
-        Belreno.PM.MainLevel.DoNotShowOutlierDeactivateUndoForm = True
+        Belreno.PM.MainLevel.DoNotShowOutlierDeactivateUndoForm = DoNotShowAgain_CB.Checked
         Belreno.PM.SaveMemoryNow()
 
     End Sub

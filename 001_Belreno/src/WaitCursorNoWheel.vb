@@ -22,4 +22,11 @@ Public Class WaitCursorNoWheel
 
     End Sub
 
+    ''' <summary>Escape cancels the wait: the owner's download loop stops at its next check.</summary>
+    Private Sub WaitCursorNoWheel_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+
+        If e.KeyCode = Keys.Escape AndAlso ParentObsWin IsNot Nothing Then ParentObsWin.CircularWaitCursorCanceled = True
+
+    End Sub
+
 End Class
