@@ -1,0 +1,7 @@
+''' <summary>
+''' The hit-list picker with room for longer entries.
+''' </summary>
+Public Class ZTFLasairObjectSelectorWide
+    Inherits ZTFLasairObjectSelector
+
+End Class
