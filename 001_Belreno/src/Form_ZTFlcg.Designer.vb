@@ -115,7 +115,7 @@ Partial Class Form_ZTFlcg
         Me.Irsa_GB.Controls.Add(Me.g_CB)
         Me.Irsa_GB.Location = New System.Drawing.Point(10, 90)
         Me.Irsa_GB.Name = "Irsa_GB"
-        Me.Irsa_GB.Size = New System.Drawing.Size(160, 100)
+        Me.Irsa_GB.Size = New System.Drawing.Size(160, 122)
         Me.Irsa_GB.TabIndex = 6
         Me.Irsa_GB.Text = "IRSA"
         '
@@ -171,7 +171,7 @@ Partial Class Form_ZTFlcg
         'ShowMagErrorBars_CB
         '
         Me.ShowMagErrorBars_CB.AutoSize = True
-        Me.ShowMagErrorBars_CB.Location = New System.Drawing.Point(150, 45)
+        Me.ShowMagErrorBars_CB.Location = New System.Drawing.Point(10, 71)
         Me.ShowMagErrorBars_CB.Name = "ShowMagErrorBars_CB"
         Me.ShowMagErrorBars_CB.Size = New System.Drawing.Size(100, 17)
         Me.ShowMagErrorBars_CB.TabIndex = 12
@@ -188,7 +188,7 @@ Partial Class Form_ZTFlcg
         Me.Lasair_GB.Controls.Add(Me.gLasair_CB)
         Me.Lasair_GB.Location = New System.Drawing.Point(180, 90)
         Me.Lasair_GB.Name = "Lasair_GB"
-        Me.Lasair_GB.Size = New System.Drawing.Size(160, 100)
+        Me.Lasair_GB.Size = New System.Drawing.Size(160, 122)
         Me.Lasair_GB.TabIndex = 13
         Me.Lasair_GB.Text = "Lasair"
         '
@@ -234,7 +234,7 @@ Partial Class Form_ZTFlcg
         'ShowMagErrorBarsLasair_CB
         '
         Me.ShowMagErrorBarsLasair_CB.AutoSize = True
-        Me.ShowMagErrorBarsLasair_CB.Location = New System.Drawing.Point(150, 45)
+        Me.ShowMagErrorBarsLasair_CB.Location = New System.Drawing.Point(10, 71)
         Me.ShowMagErrorBarsLasair_CB.Name = "ShowMagErrorBarsLasair_CB"
         Me.ShowMagErrorBarsLasair_CB.Size = New System.Drawing.Size(100, 17)
         Me.ShowMagErrorBarsLasair_CB.TabIndex = 18
@@ -244,7 +244,7 @@ Partial Class Form_ZTFlcg
         'DiffMag_CB
         '
         Me.DiffMag_CB.AutoSize = True
-        Me.DiffMag_CB.Location = New System.Drawing.Point(10, 72)
+        Me.DiffMag_CB.Location = New System.Drawing.Point(10, 96)
         Me.DiffMag_CB.Name = "DiffMag_CB"
         Me.DiffMag_CB.Size = New System.Drawing.Size(140, 17)
         Me.DiffMag_CB.TabIndex = 19
@@ -253,7 +253,7 @@ Partial Class Form_ZTFlcg
         '
         'Download_Btn
         '
-        Me.Download_Btn.Location = New System.Drawing.Point(180, 200)
+        Me.Download_Btn.Location = New System.Drawing.Point(180, 222)
         Me.Download_Btn.Name = "Download_Btn"
         Me.Download_Btn.Size = New System.Drawing.Size(80, 23)
         Me.Download_Btn.TabIndex = 20
@@ -262,7 +262,7 @@ Partial Class Form_ZTFlcg
         '
         'Close_Btn
         '
-        Me.Close_Btn.Location = New System.Drawing.Point(265, 200)
+        Me.Close_Btn.Location = New System.Drawing.Point(265, 222)
         Me.Close_Btn.Name = "Close_Btn"
         Me.Close_Btn.Size = New System.Drawing.Size(75, 23)
         Me.Close_Btn.TabIndex = 21
@@ -275,7 +275,7 @@ Partial Class Form_ZTFlcg
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.Close_Btn
-        Me.ClientSize = New System.Drawing.Size(350, 233)
+        Me.ClientSize = New System.Drawing.Size(350, 255)
         Me.Controls.Add(Me.Close_Btn)
         Me.Controls.Add(Me.Download_Btn)
         Me.Controls.Add(Me.Lasair_GB)

@@ -9,6 +9,18 @@ Partial Class ZTFLasairObjectSelectorSuperWide
     Private Sub InitializeComponent()
         Me.SuspendLayout()
         '
+        'ObjectNames_CB
+        '
+        Me.ObjectNames_CB.Size = New System.Drawing.Size(676, 21)
+        '
+        'OK_Btn
+        '
+        Me.OK_Btn.Location = New System.Drawing.Point(532, 48)
+        '
+        'Cancel_Btn
+        '
+        Me.Cancel_Btn.Location = New System.Drawing.Point(613, 48)
+        '
         'ZTFLasairObjectSelectorSuperWide
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)

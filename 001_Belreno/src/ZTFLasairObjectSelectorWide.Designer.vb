@@ -9,6 +9,18 @@ Partial Class ZTFLasairObjectSelectorWide
     Private Sub InitializeComponent()
         Me.SuspendLayout()
         '
+        'ObjectNames_CB
+        '
+        Me.ObjectNames_CB.Size = New System.Drawing.Size(456, 21)
+        '
+        'OK_Btn
+        '
+        Me.OK_Btn.Location = New System.Drawing.Point(312, 48)
+        '
+        'Cancel_Btn
+        '
+        Me.Cancel_Btn.Location = New System.Drawing.Point(393, 48)
+        '
         'ZTFLasairObjectSelectorWide
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
