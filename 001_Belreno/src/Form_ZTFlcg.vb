@@ -45,7 +45,7 @@ Public Class Form_ZTFlcg
         Dim RA, Dec As Double
         Dim Target As String = StarName_CB.Text.Trim
         ' A Lasair object is asked for by its ZTF name; anything else is a position.
-        Dim ByName As Boolean = Lasair_RB.Checked AndAlso Target.StartsWith("ZTF") AndAlso Not Target.Contains(" ")
+        Dim ByName As Boolean = Lasair_RB.Checked AndAlso Target Like "ZTF*" AndAlso Not Target.Contains(" ")
         If Not ByName AndAlso Not ReadPosition(Target, RA, Dec) Then Exit Sub
         With Belreno.PM.ZTFlcg
             .StarName = Target
