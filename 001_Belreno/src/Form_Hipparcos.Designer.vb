@@ -1,0 +1,156 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Form_Hipparcos
+    Inherits SurveyLcgForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.StarName_Lbl = New System.Windows.Forms.Label()
+        Me.StarName_CB = New System.Windows.Forms.ComboBox()
+        Me.Radius_Lbl = New System.Windows.Forms.Label()
+        Me.Radius_UD = New System.Windows.Forms.NumericUpDown()
+        Me.MarkerSize_Lbl = New System.Windows.Forms.Label()
+        Me.MarkerSize_UD = New System.Windows.Forms.NumericUpDown()
+        Me.ShowMagErrorBars_CB = New System.Windows.Forms.CheckBox()
+        Me.Download_Btn = New System.Windows.Forms.Button()
+        Me.Close_Btn = New System.Windows.Forms.Button()
+        CType(Me.Radius_UD, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.MarkerSize_UD, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'StarName_Lbl
+        '
+        Me.StarName_Lbl.AutoSize = True
+        Me.StarName_Lbl.Location = New System.Drawing.Point(10, 12)
+        Me.StarName_Lbl.Name = "StarName_Lbl"
+        Me.StarName_Lbl.Size = New System.Drawing.Size(110, 13)
+        Me.StarName_Lbl.TabIndex = 0
+        Me.StarName_Lbl.Text = "HIP number or RA Dec:"
+        '
+        'StarName_CB
+        '
+        Me.StarName_CB.Location = New System.Drawing.Point(130, 9)
+        Me.StarName_CB.Name = "StarName_CB"
+        Me.StarName_CB.Size = New System.Drawing.Size(210, 21)
+        Me.StarName_CB.TabIndex = 1
+        '
+        'Radius_Lbl
+        '
+        Me.Radius_Lbl.AutoSize = True
+        Me.Radius_Lbl.Location = New System.Drawing.Point(10, 40)
+        Me.Radius_Lbl.Name = "Radius_Lbl"
+        Me.Radius_Lbl.Size = New System.Drawing.Size(100, 13)
+        Me.Radius_Lbl.TabIndex = 2
+        Me.Radius_Lbl.Text = "Radius [arcmin]:"
+        '
+        'Radius_UD
+        '
+        Me.Radius_UD.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.Radius_UD.Maximum = New Decimal(New Integer() {60, 0, 0, 0})
+        Me.Radius_UD.Location = New System.Drawing.Point(130, 38)
+        Me.Radius_UD.Name = "Radius_UD"
+        Me.Radius_UD.Size = New System.Drawing.Size(60, 20)
+        Me.Radius_UD.TabIndex = 3
+        '
+        'MarkerSize_Lbl
+        '
+        Me.MarkerSize_Lbl.AutoSize = True
+        Me.MarkerSize_Lbl.Location = New System.Drawing.Point(10, 68)
+        Me.MarkerSize_Lbl.Name = "MarkerSize_Lbl"
+        Me.MarkerSize_Lbl.Size = New System.Drawing.Size(70, 13)
+        Me.MarkerSize_Lbl.TabIndex = 4
+        Me.MarkerSize_Lbl.Text = "Marker size"
+        '
+        'MarkerSize_UD
+        '
+        Me.MarkerSize_UD.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.MarkerSize_UD.Maximum = New Decimal(New Integer() {9, 0, 0, 0})
+        Me.MarkerSize_UD.Value = New Decimal(New Integer() {3, 0, 0, 0})
+        Me.MarkerSize_UD.Location = New System.Drawing.Point(90, 66)
+        Me.MarkerSize_UD.Name = "MarkerSize_UD"
+        Me.MarkerSize_UD.Size = New System.Drawing.Size(45, 20)
+        Me.MarkerSize_UD.TabIndex = 5
+        '
+        'ShowMagErrorBars_CB
+        '
+        Me.ShowMagErrorBars_CB.AutoSize = True
+        Me.ShowMagErrorBars_CB.Location = New System.Drawing.Point(150, 67)
+        Me.ShowMagErrorBars_CB.Name = "ShowMagErrorBars_CB"
+        Me.ShowMagErrorBars_CB.Size = New System.Drawing.Size(100, 17)
+        Me.ShowMagErrorBars_CB.TabIndex = 6
+        Me.ShowMagErrorBars_CB.Text = "Error bars"
+        Me.ShowMagErrorBars_CB.UseVisualStyleBackColor = True
+        '
+        'Download_Btn
+        '
+        Me.Download_Btn.Location = New System.Drawing.Point(180, 96)
+        Me.Download_Btn.Name = "Download_Btn"
+        Me.Download_Btn.Size = New System.Drawing.Size(80, 23)
+        Me.Download_Btn.TabIndex = 7
+        Me.Download_Btn.Text = "Download"
+        Me.Download_Btn.UseVisualStyleBackColor = True
+        '
+        'Close_Btn
+        '
+        Me.Close_Btn.Location = New System.Drawing.Point(265, 96)
+        Me.Close_Btn.Name = "Close_Btn"
+        Me.Close_Btn.Size = New System.Drawing.Size(75, 23)
+        Me.Close_Btn.TabIndex = 8
+        Me.Close_Btn.Text = "Close"
+        Me.Close_Btn.UseVisualStyleBackColor = True
+        '
+        'Form_Hipparcos
+        '
+        Me.AcceptButton = Me.Download_Btn
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Close_Btn
+        Me.ClientSize = New System.Drawing.Size(350, 129)
+        Me.Controls.Add(Me.Close_Btn)
+        Me.Controls.Add(Me.Download_Btn)
+        Me.Controls.Add(Me.ShowMagErrorBars_CB)
+        Me.Controls.Add(Me.MarkerSize_UD)
+        Me.Controls.Add(Me.MarkerSize_Lbl)
+        Me.Controls.Add(Me.Radius_UD)
+        Me.Controls.Add(Me.Radius_Lbl)
+        Me.Controls.Add(Me.StarName_CB)
+        Me.Controls.Add(Me.StarName_Lbl)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "Form_Hipparcos"
+        Me.Text = "Hipparcos light curve"
+        CType(Me.Radius_UD, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MarkerSize_UD, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents StarName_Lbl As Label
+    Friend WithEvents StarName_CB As ComboBox
+    Friend WithEvents Radius_Lbl As Label
+    Friend WithEvents Radius_UD As NumericUpDown
+    Friend WithEvents MarkerSize_Lbl As Label
+    Friend WithEvents MarkerSize_UD As NumericUpDown
+    Friend WithEvents ShowMagErrorBars_CB As CheckBox
+    Friend WithEvents Download_Btn As Button
+    Friend WithEvents Close_Btn As Button
+End Class
