@@ -43,9 +43,9 @@ Partial Class Form_ASASlcg
         '
         'StarName_CB
         '
-        Me.StarName_CB.Location = New System.Drawing.Point(130, 9)
+        Me.StarName_CB.Location = New System.Drawing.Point(140, 9)
         Me.StarName_CB.Name = "StarName_CB"
-        Me.StarName_CB.Size = New System.Drawing.Size(210, 21)
+        Me.StarName_CB.Size = New System.Drawing.Size(200, 21)
         Me.StarName_CB.TabIndex = 1
         '
         'MarkerSize_Lbl

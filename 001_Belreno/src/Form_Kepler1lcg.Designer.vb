@@ -50,13 +50,13 @@ Partial Class Form_Kepler1lcg
         Me.StarName_Lbl.Name = "StarName_Lbl"
         Me.StarName_Lbl.Size = New System.Drawing.Size(110, 13)
         Me.StarName_Lbl.TabIndex = 0
-        Me.StarName_Lbl.Text = "KIC/EPIC name or RA Dec:"
+        Me.StarName_Lbl.Text = "KIC/EPIC or RA Dec:"
         '
         'StarName_CB
         '
-        Me.StarName_CB.Location = New System.Drawing.Point(130, 9)
+        Me.StarName_CB.Location = New System.Drawing.Point(140, 9)
         Me.StarName_CB.Name = "StarName_CB"
-        Me.StarName_CB.Size = New System.Drawing.Size(210, 21)
+        Me.StarName_CB.Size = New System.Drawing.Size(200, 21)
         Me.StarName_CB.TabIndex = 1
         '
         'Radius_Lbl
@@ -72,7 +72,7 @@ Partial Class Form_Kepler1lcg
         '
         Me.Radius_UD.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.Radius_UD.Maximum = New Decimal(New Integer() {60, 0, 0, 0})
-        Me.Radius_UD.Location = New System.Drawing.Point(130, 38)
+        Me.Radius_UD.Location = New System.Drawing.Point(140, 38)
         Me.Radius_UD.Name = "Radius_UD"
         Me.Radius_UD.Size = New System.Drawing.Size(60, 20)
         Me.Radius_UD.TabIndex = 3

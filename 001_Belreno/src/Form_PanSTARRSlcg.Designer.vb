@@ -56,9 +56,9 @@ Partial Class Form_PanSTARRSlcg
         '
         'StarName_CB
         '
-        Me.StarName_CB.Location = New System.Drawing.Point(130, 9)
+        Me.StarName_CB.Location = New System.Drawing.Point(140, 9)
         Me.StarName_CB.Name = "StarName_CB"
-        Me.StarName_CB.Size = New System.Drawing.Size(210, 21)
+        Me.StarName_CB.Size = New System.Drawing.Size(200, 21)
         Me.StarName_CB.TabIndex = 1
         '
         'Radius_Lbl
@@ -74,7 +74,7 @@ Partial Class Form_PanSTARRSlcg
         '
         Me.Radius_UD.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.Radius_UD.Maximum = New Decimal(New Integer() {60, 0, 0, 0})
-        Me.Radius_UD.Location = New System.Drawing.Point(130, 38)
+        Me.Radius_UD.Location = New System.Drawing.Point(140, 38)
         Me.Radius_UD.Name = "Radius_UD"
         Me.Radius_UD.Size = New System.Drawing.Size(60, 20)
         Me.Radius_UD.TabIndex = 3
