@@ -36,7 +36,7 @@ Partial Class Form_KeplerDatasetSelector
         'Dataset_CH
         '
         Me.Dataset_CH.Text = "Dataset"
-        Me.Dataset_CH.Width = 150
+        Me.Dataset_CH.Width = 195
         '
         'Quarter_CH
         '
@@ -46,12 +46,12 @@ Partial Class Form_KeplerDatasetSelector
         'Start_CH
         '
         Me.Start_CH.Text = "Start"
-        Me.Start_CH.Width = 95
+        Me.Start_CH.Width = 80
         '
         'End_CH
         '
         Me.End_CH.Text = "End"
-        Me.End_CH.Width = 95
+        Me.End_CH.Width = 80
         '
         'Points_CH
         '
