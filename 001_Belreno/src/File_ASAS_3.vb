@@ -210,6 +210,37 @@ Module File_ASAS_3
     Private Const ASASSearchHeadContentType As String = "application/x-www-form-urlencoded"
     Private Const ASASSearchAcceptContentType As String = "text/html"
 
+    ' The ASAS-3 light-curve service: the data file of an ASAS id is "<address><id><ext>".
+    Public Const ASASWebAddress As String = "http://www.astrouw.edu.pl/cgi-asas/asas_cgi_get_data?"
+    Public Const ASASFileExt As String = ",asas3"
+    ' The ASAS catalogue search form (DownloadASASResult): its cookie, headers, field names and values.
+    Private Const ASASsearchCookieKey As String = "asas_search"
+    Private Const ASASSearchHeadUserAgent As String = "Mozilla/5.0 (compatible; Belreno)"
+    Private Const ASASSearchHeadRefererContent As String = "http://www.astrouw.edu.pl/asas/?page=aasc"
+    Private Const ASASEventNameKey As String = "eventname"
+    Private Const ASASAddFilterKey As String = "addfilter"
+    Private Const ASASQueryByASASIDKey As String = "querybyasasid"
+    Private Const ASASVisualToolKey As String = "visualtool"
+    Private Const ASASPhotometryKey As String = "photometry"
+    Private Const ASASFilterKey As String = "filter"
+    Private Const ASASFrameKey As String = "frame"
+    Private Const ASASGroupKey As String = "group"
+    Private Const ASASArchiveKey As String = "archive"
+    Private Const ASASDownloadKey As String = "download"
+    Private Const ASASSubmitKey As String = "submit"
+    Private Const ASASSearchQueryByASASidFlag As String = "1"
+    Private Const ASASSearchVisualToolFlag As String = "0"
+    Private Const ASASSearchPhotometryFlag As String = "1"
+    Private Const ASASSearchFilterFlag As String = "V"
+    Private Const ASASSearchGroupFlag As String = "0"
+    Private Const ASASSearchArchiveFlag As String = "asas3"
+    Private Const ASASSearchDownloadFlag As String = "1"
+    Private Const ASASSearchSubmitFlag As String = "Search"
+    ' A reply that found the star holds, after "<pre>", a line "asas_id = <id> ...".
+    Private Const ASASAsasIdNotFound As String = "asas_id"
+    Private Const TextIfASASIdNotFound As String = "<pre>"
+    Private Const ASASAsasIdStartTag As String = "asas_id"
+
     ''' <summary>
     ''' "d m s" as decimal degrees: "-5 30 0" gives -5.5. The sign of the degree token applies to
     ''' the whole value, also for "-0".
