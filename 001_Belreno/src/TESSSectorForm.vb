@@ -3,7 +3,7 @@ Option Compare Text
 ''' <summary>
 ''' Shows the TESS sector cache on disk (TessTargets.Cache: TIC id to the sectors it was observed
 ''' in, a code above 128 meaning 20 s cadence) and updates it with the 2-minute target list of
-''' every sector not yet in it, up to TessMetadata.NumberOfSectors.
+''' every sector not yet in it, up to TessMetadata.NumberOfSectors (the sector table).
 ''' </summary>
 Public Class TESSSectorForm
 
@@ -56,7 +56,12 @@ Public Class TESSSectorForm
                 Sectors_LV.Items.Add(New ListViewItem({Sector.Key.ToString, Sector.Value(0).ToString, Sector.Value(1).ToString}))
             Next
             Sectors_LV.EndUpdate()
-            Info_Lbl.Text = TessTargets.Cache.GetInstance().Targets.Count & " targets in " & Counts.Count & " of " & TessMetadata.NumberOfSectors & " sectors."
+            Dim Stored As String = TessTargets.Cache.GetInstance().Targets.Count & " targets, "
+            Info_Lbl.Text = Stored & Counts.Count & " sectors."
+            ' The sector table is downloaded on its first use.
+            Info_Lbl.Text = Stored & Counts.Count & " of " & TessMetadata.NumberOfSectors & " sectors."
+        Catch ex As Net.WebException
+            MsgBox(My.Resources.Constants.TessSectorNoInternet, MsgBoxStyle.Exclamation, My.Resources.Constants.TessSectorNoInternetTitle)
         Catch ex As Exception
             Base.LogException(ex, False)
         End Try
@@ -116,7 +121,7 @@ Public Class TESSSectorForm
             Base.LogException(ex, False)
         End Try
         Try
-            If Added > 0 Then Cache.Save()
+            If Added > 0 Then SaveCache(Cache)
         Catch ex As Exception
             Base.LogException(ex, False)
         End Try
@@ -125,6 +130,12 @@ Public Class TESSSectorForm
         Update_Btn.Enabled = True
         Stop_Btn.Enabled = False
         ShowCache()
+    End Sub
+
+    ''' <summary>Writes the cache file in the form TessTargets.Cache reads: one "ticid,code,code,..." line a target.</summary>
+    Private Sub SaveCache(Cache As TessTargets.Cache)
+        IO.Directory.CreateDirectory(TessTargets.CacheFolder)
+        IO.File.WriteAllLines(TessTargets.Cache.FileName, Cache.Targets.Select(Function(t) t.Key & "," & String.Join(",", t.Value)))
     End Sub
 
     ''' <summary>The closing form stops the download; its controls are then gone.</summary>
