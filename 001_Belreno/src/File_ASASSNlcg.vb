@@ -107,7 +107,7 @@ Module File_ASASSNlcg
 
             ' Pieces are split on single spaces, so a record containing a space is broken apart.
             ' Empty pieces have no comma and are skipped below.
-            Dim lines() As String = Split(Replace(csv, d.btr, " "), " ",, CompareMethod.Text)
+            Dim lines() As String = Split(Replace(csv, LightCurveCsvModel.NEW_LINE, " "), " ",, CompareMethod.Text)
 
             ' Always one more than the rows stored. Each row grows obs to this upper bound,
             ' leaving one spare slot; after 3 rows obs has upper bound 3 and NumberOfObservations

@@ -43,7 +43,7 @@ Module File_Gaia
             Base.show_wait_cursor(True, gUserInteraction_SearchingSurveyData_str, GaiaObsWin, Con_GaiaModuleName)
             ' The search always asks for DR3. gSource only affects the ID override and the
             ' light-curve request below.
-            Dim SearchResult As AstroSurveySearchResult(Of GaiaSearchResult) = SurveyProvider.SearchForLatestDataSinceDate(
+            Dim SearchResult As AstroSurveySearchResult(Of GaiaSearchResult) = SurveyProvider.SearchStarsForRaDecRadius(
                 sName(0),
                 sName(1),
                 sName(2) / 60.0,
@@ -65,7 +65,7 @@ Module File_Gaia
 
             Base.show_wait_cursor(True, gUserInteraction_WaitingForSurveyDataServerResponse_str, GaiaObsWin, Con_GaiaModuleName)
 
-            Dim LcRecord As AstroSurveyRecord(Of LightCurveCsvModel) = SurveyProvider.GetLightCurveCSVByRecord(GaiaSearchRecord.ID, gUnits, gSource, GaiaIdConvertedToAlerts)
+            Dim LcRecord As AstroSurveyRecord(Of LightCurveCsvModel) = SurveyProvider.GetLightcurveForTarget(GaiaSearchRecord.ID, gUnits, gSource, GaiaIdConvertedToAlerts)
             Base.show_wait_cursor(False, Con_GaiaModuleName, Nothing, gUserInteraction_Ready_str)
 
             If Not LcRecord.Status.Equals(SurveyRequestStatus.LOAD_SUCCESS) OrElse SearchResult.Records.Count = 0 Then

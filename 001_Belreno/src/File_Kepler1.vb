@@ -26,7 +26,7 @@ Module File_Kepler1
             If IsNothing(DataSetKeys) Then Exit Sub
             Dim actionWasCancelled As Boolean = mObsWin.CancelTheAction(DataSetKeys)
             DataSetKeys = mObsWin.OnlyNewDatasets(DataSetKeys)
-            Dim options As KeplerSearchOptions = KeplerSearchOptions.Initialize
+            Dim options As KeplerSearchOptions = KeplerSearchOptions.CreateInstance
             options.FluxType = KeplerFluxType.PDCSAP
             If Belreno.PM.Kepler1lcg.RawFlux Then options.FluxType = KeplerFluxType.SAP
             options.FluxUnits = KeplerFluxUnits.MAGNITUDES
@@ -200,7 +200,7 @@ Module File_Kepler1
 
             Dim searchRes As AstroSurveySearchResult(Of KeplerSearchResult) = New AstroSurveySearchResult(Of KeplerSearchResult)()
 
-            Dim options As KeplerSearchOptions = KeplerSearchOptions.Initialize()
+            Dim options As KeplerSearchOptions = KeplerSearchOptions.CreateInstance()
 
             ' The 3-character prefix is tested before the 4-character one. Any name that matches
             ' neither is read as coordinates.

@@ -77,7 +77,7 @@ Module File_TESS
 
             For Counter = 0 To DataSetKeys.Length - 1
 
-                Dim datafromserver = TESSsurvey.GetSectorLightcurve(DataSetKeys(Counter).TICId, {DataSetKeys(Counter).SectorId}, options)
+                Dim datafromserver = TESSsurvey.GetLightCurve(DataSetKeys(Counter).TICId, {DataSetKeys(Counter).SectorId}, options)
 
                 If (datafromserver.Status.Equals(SurveyRequestStatus.LOAD_SUCCESS)) Then
 
@@ -219,7 +219,7 @@ Module File_TESS
 
             show_wait_cursor(True, Loc.JSONLookUp, ParentObsWin, Loc.JSONLookUpTitle)
 
-            stars = TESSsurvey.SearchForCoordinate(str(0), str(1), str(2))
+            stars = TESSsurvey.Search(str(0), str(1), str(2))
 
             show_wait_cursor(False, "", Nothing, "")
 
@@ -358,7 +358,7 @@ Module File_TESS
     Private Function TESS_SetupObsSet(ByVal data As String, ByRef TargetObsSet As ObsSet) As Boolean
 
         Try
-            Dim ar() As String = Split(Replace(data, "\n", " ", , , CompareMethod.Text), " ", , CompareMethod.Text)
+            Dim ar() As String = Split(Replace(data, LightCurveCsvModel.NEW_LINE, " ", , , CompareMethod.Text), " ", , CompareMethod.Text)
 
             Dim counter As Long
 

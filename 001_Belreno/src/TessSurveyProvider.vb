@@ -42,7 +42,7 @@ Public Class TessSurveyProvider
 	''' </summary>
 	Public Function Search(TicId As String, Optional ByRef options As TessSearchOptions = Nothing) As AstroSurveySearchResult(Of TessSearchResult)
 			If options Is Nothing Then
-				options = TessSearchOptions.Default()
+				options = TessSearchOptions.GetDefaults()
 			End If
 
 			Dim result As AstroSurveySearchResult(Of TessSearchResult) = New AstroSurveySearchResult(Of TessSearchResult) With {
@@ -63,7 +63,7 @@ Public Class TessSurveyProvider
 		''' Radius is in arcminutes.
 		''' </summary>
 		Public Function Search(ra As Double, dec As Double, Optional radius As Double = 0.5) As AstroSurveySearchResult(Of TessSearchResult)
-			Dim options As TessSearchOptions = TessSearchOptions.Default()
+			Dim options As TessSearchOptions = TessSearchOptions.GetDefaults()
 			options.Radius = radius
 			Return InternalSearchByCoordinates(ra, dec, options)
 		End Function
@@ -249,7 +249,7 @@ Public Class TessSurveyProvider
 		''' </summary>
 		Public Function GetLightCurve(ticId As String, sectors() As Byte, Optional options As TessSearchOptions = Nothing) As AstroSurveyRecord(Of LightCurveCsvModel)
 			If options Is Nothing Then
-				options = TessSearchOptions.Default()
+				options = TessSearchOptions.GetDefaults()
 			End If
 
 			''normalize tic id
@@ -431,7 +431,7 @@ Public Class TessSurveyProvider
 
 			Dim sect As TessSector = TessCutResolver.GetTessSector(sector)
 			lc.Notes &= String.Format("Sector {0}: {1} obs. between {2} and {3}{4}", sector, records, sect.StartDate, sect.EndDate, Environment.NewLine)
-			lc.ParseCsv(buff, True)
+			lc.InitFromText(buff, True)
 			Return records
 		End Function
 

@@ -1,0 +1,7 @@
+''' <summary>
+''' One NSVS object of a cone search; Title is the label shown in the object picker.
+''' </summary>
+Public Class NsvsSearchResult
+    Public Property ID As String = String.Empty
+    Public Property Title As String = String.Empty
+End Class

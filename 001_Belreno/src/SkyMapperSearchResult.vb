@@ -1,0 +1,7 @@
+''' <summary>
+''' One SkyMapper object of a cone search; Title is the label shown in the object picker.
+''' </summary>
+Public Class SkyMapperSearchResult
+    Public Property ID As String = String.Empty
+    Public Property Title As String = String.Empty
+End Class
