@@ -47,7 +47,7 @@ Public NotInheritable Class TessMetadata
                 res(sectorNum) = New TessSector With {.Sector = sectorNum, .StartDate = startDate.ToString("yyyy-MM-dd")}
             End If
             res(sectorNum).EndDate = endDate.ToString("yyyy-MM-dd")
-            res(sectorNum).DaysDuration = CInt(Math.Round((endDate - Date.Parse(res(sectorNum).StartDate, Globalization.CultureInfo.InvariantCulture)).TotalDays))
+            res(sectorNum).DaysDuration = CInt(Math.Round((endDate.Date - Date.Parse(res(sectorNum).StartDate, Globalization.CultureInfo.InvariantCulture)).TotalDays))
         Next
         Return res
     End Function
