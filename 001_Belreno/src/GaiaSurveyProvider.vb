@@ -14,6 +14,10 @@ Public Class GaiaSurveyProvider
     ''' </summary>
     Private Const UndefinedCoordinate As Integer = -999
 
+    ' GAVO DaCHS ADQL query form (Gaia tables) and the Gaia Science Alerts pages.
+    Public Shared AdqlFormAddress As String = "http://dc.zah.uni-heidelberg.de/__system__/adql/query/form"
+    Public Shared AlertsAddress As String = "http://gsaweb.ast.cam.ac.uk/alerts"
+
     Public Sub New()
         ' Sets the process-wide protocol list, so it affects every later HttpWebRequest in the
         ' application, not only this provider's.
@@ -39,7 +43,7 @@ Public Class GaiaSurveyProvider
                 gaiaTable = "gaiaedr3.gaia_source"
         End Select
 
-        Dim url As String = "http://dc.zah.uni-heidelberg.de/__system__/adql/query/form"
+        Dim url As String = AdqlFormAddress
 
         Dim respstr As String = ""
         Dim resp As WebResponse = Nothing
@@ -286,7 +290,7 @@ Public Class GaiaSurveyProvider
                     gaiatable1 = "gaiadr2.gaia_source"
             End Select
 
-            Dim url As String = "http://dc.zah.uni-heidelberg.de/__system__/adql/query/form"
+            Dim url As String = AdqlFormAddress
             Dim request As HttpWebRequest = WebRequest.Create(url)
             request.CookieContainer = New CookieContainer()
             request.Method = "POST"
@@ -378,7 +382,7 @@ Public Class GaiaSurveyProvider
                 gaiaTable = "gaiaedr3.epoch_photometry"
         End Select
 
-        Dim query As String = "http://dc.zah.uni-heidelberg.de/__system__/adql/query/form?query=SELECT * FROM {0} WHERE source_id={1}&_DBNAME=gaia&Format=csv"
+        Dim query As String = AdqlFormAddress & "?query=SELECT * FROM {0} WHERE source_id={1}&_DBNAME=gaia&Format=csv"
         Dim url As String = String.Format(query, gaiaTable, gaiaId)
 
         Dim firstEntry As Boolean = True
@@ -429,11 +433,11 @@ Public Class GaiaSurveyProvider
         Dim lc As New LightCurveCsvModel()
         lc.Extra(LightCurveCsvModel.KEY_LC_RADECSYS) = LightCurveCsvModel.VALUE_LC_RADECSYS
 
-        Dim url As String = "http://gsaweb.ast.cam.ac.uk/alerts/alertsindex"
+        Dim url As String = AlertsAddress & "/alertsindex"
         Dim urln3 As String = String.Format(url)
 
         Dim request3 As HttpWebRequest
-        request3 = WebRequest.Create("http://gsaweb.ast.cam.ac()")
+        request3 = WebRequest.Create(url)
 
         request3.CookieContainer = New CookieContainer
         request3.Method = "GET"
@@ -458,14 +462,14 @@ Public Class GaiaSurveyProvider
         End Using
 
         Dim updateRequest As HttpWebRequest
-        updateRequest = WebRequest.Create("http://gsaweb.ast.cam.ac.uk/alerts/alertsupdate")
+        updateRequest = WebRequest.Create(AlertsAddress & "/alertsupdate")
         ' Shares the cookie container with the index request, so cookies set there are sent with
         ' this post.
         updateRequest.CookieContainer = request3.CookieContainer
         updateRequest.Method = "POST"
         updateRequest.KeepAlive = True
         updateRequest.ContentType = "application/x-www-form-urlencoded; charset=UTF-8"
-        updateRequest.Referer = "http://gsaweb.ast.cam.ac()"
+        updateRequest.Referer = url
         updateRequest.ContentType = "application/json; charset=UTF-8"
 
         Dim sb As New StringBuilder()
@@ -563,7 +567,7 @@ Public Class GaiaSurveyProvider
                 request.Method = "GET"
                 request.ContentType = "application/x-www-form-urlencoded"
                 request.KeepAlive = True
-                request.Referer = "http://gsaweb.ast.cam.ac()"
+                request.Referer = url
 
                 Dim photCSV As String = String.Empty
                 Using response As WebResponse = request.GetResponse
