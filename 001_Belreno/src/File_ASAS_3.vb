@@ -210,9 +210,6 @@ Module File_ASAS_3
     Private Const ASASSearchHeadContentType As String = "application/x-www-form-urlencoded"
     Private Const ASASSearchAcceptContentType As String = "text/html"
 
-    ' The ASAS-3 light-curve service: the data file of an ASAS id is "<address><id><ext>".
-    Public Const ASASWebAddress As String = "http://www.astrouw.edu.pl/cgi-asas/asas_cgi_get_data?"
-    Public Const ASASFileExt As String = ",asas3"
     ' The ASAS catalogue search form (DownloadASASResult): its cookie, headers, field names and values.
     Private Const ASASsearchCookieKey As String = "asas_search"
     Private Const ASASSearchHeadUserAgent As String = "Mozilla/5.0 (compatible; Belreno)"
