@@ -110,6 +110,7 @@ Module DebugLogger
          DL.WriteLine(" ")
          DL.Close()
       Catch ex As Exception
+         If DL IsNot Nothing Then DL.Close()
       End Try
    End Sub
 
