@@ -108,14 +108,14 @@ Public Class GaiaSurveyProvider
                         Dim tokens = sline.Split(",")
                         If tokens.Length >= 4 Then
                             Dim r As New GaiaSearchResult
-                            r.ID = tokens(2)
+                            r.ID = tokens(0)
                             r.Title = tokens(1).Trim.Replace("""", String.Empty)
-                            r.RA = Convert.ToDouble(tokens(3))
-                            r.DEC = Convert.ToDouble(tokens(4))
+                            r.RA = Convert.ToDouble(tokens(2))
+                            r.DEC = Convert.ToDouble(tokens(3))
 
                             ' Rounds to two decimals by formatting and reparsing: 12.3456 becomes
                             ' 12.35.
-                            r.MedianMag = Convert.ToDouble(String.Format("{0:0.00}", Convert.ToDouble(tokens(6))))
+                            r.MedianMag = Convert.ToDouble(String.Format("{0:0.00}", Convert.ToDouble(tokens(4))))
                             r.PointsNum = Convert.ToInt32(tokens(5))
 
                             r.CrossMatching = New SurveyCrossMatching

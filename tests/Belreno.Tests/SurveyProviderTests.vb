@@ -1,0 +1,247 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Text
+Imports System.Text.RegularExpressions
+Imports Belreno
+
+' Survey searches and downloads against a made-up service on 127.0.0.1: one star at RR Lyr's
+' position; a search elsewhere finds nothing. The light curves go on through the File_* reader.
+Public Class SurveyProviderTests
+
+    Private Const StarRA As Double = 291.366, StarDec As Double = 42.784
+
+    ' A small HTTP service on a free loopback port; reply gets (method, path and query, body),
+    ' both URL-decoded, and returns the reply bytes (Nothing = 404).
+    Private NotInheritable Class LoopbackService
+        Implements IDisposable
+        Private ReadOnly Listener As New HttpListener
+        Public ReadOnly Address As String
+        Public ReadOnly Requests As New List(Of String)
+
+        Public Sub New(reply As Func(Of String, String, String, Byte()))
+            Dim probe As New TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Address = "http://127.0.0.1:" & CType(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+            Listener.Prefixes.Add(Address & "/")
+            Listener.Start()
+            Dim t As New Threading.Thread(Sub() Serve(reply)) With {.IsBackground = True}
+            t.Start()
+        End Sub
+
+        Private Sub Serve(reply As Func(Of String, String, String, Byte()))
+            Try
+                Do
+                    Dim ctx = Listener.GetContext()
+                    Dim body = WebUtility.UrlDecode(New IO.StreamReader(ctx.Request.InputStream).ReadToEnd())
+                    Dim pq = WebUtility.UrlDecode(ctx.Request.RawUrl)
+                    SyncLock Requests
+                        Requests.Add(ctx.Request.HttpMethod & " " & pq & " " & body)
+                    End SyncLock
+                    Dim data As Byte() = Nothing
+                    Try
+                        data = reply(ctx.Request.HttpMethod, pq, body)
+                    Catch
+                    End Try
+                    If data Is Nothing Then
+                        ctx.Response.StatusCode = 404
+                        data = {}
+                    End If
+                    ctx.Response.ContentLength64 = data.Length
+                    ctx.Response.OutputStream.Write(data, 0, data.Length)
+                    ctx.Response.Close()
+                Loop
+            Catch
+            End Try
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Listener.Close()
+        End Sub
+    End Class
+
+    Private Shared Function Text(s As String) As Byte()
+        Return Encoding.UTF8.GetBytes(s.Replace("|", vbLf))
+    End Function
+
+    ' True when the two numbers after the given names (or the first two of a list) are the star's.
+    Private Shared Function AtStar(raText As String, decText As String) As Boolean
+        Dim inv = Globalization.CultureInfo.InvariantCulture
+        Return Math.Abs(Double.Parse(raText, inv) - StarRA) < 0.01 AndAlso Math.Abs(Double.Parse(decText, inv) - StarDec) < 0.01
+    End Function
+
+    Private Shared Function QueryValue(pq As String, name As String) As String
+        Return Regex.Match(pq, "[?&]" & name & "=([^&]*)").Groups(1).Value
+    End Function
+
+    ' The File_* readers are modules of the program (Friend): called as the survey forms call them.
+    Private Shared Function CallReader(moduleName As String, method As String, args As Object()) As Object
+        Dim m = GetType(ObsSet).Assembly.GetType("Belreno." & moduleName).GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
+        Return m.Invoke(Nothing, args)
+    End Function
+
+    Private Shared Function NewSet() As ObsSet
+        Return New ObsSet With {.Key = "k" & Guid.NewGuid.ToString("N")}
+    End Function
+
+    Private Shared Function PositionText(ra As Double, dec As Double, radius As Double) As String
+        Return CStr(ra) & " " & CStr(dec) & " " & CStr(radius)
+    End Function
+
+    <Fact>
+    Public Sub AsasSnSearchFindsTheStarAndItsBandsAreRead()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If pq.StartsWith("/photometry/search.csv") Then
+                                                 Return Text("id,name,ra,dec,mean_mag,n_points,distance,source|" &
+                                                     If(AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")), "661427528902,RR Lyr,291.3659,42.7843,7.65,2,0.01,sky|", ""))
+                                             End If
+                                             If pq.StartsWith("/photometry/661427528902.csv") Then Return Text("jd,mag,mag_err,filter|2458000.5,7.61,0.02,V|2458001.5,7.95,0.03,g|")
+                                             Return Nothing
+                                         End Function)
+            Dim saved = AsasSnSurveyProvider.ServiceAddress
+            AsasSnSurveyProvider.ServiceAddress = svc.Address
+            Try
+                Dim found = New AsasSnSurveyProvider().afwe(StarRA, StarDec, 1.0)
+                Assert.Equal("661427528902", found.Records.Single.ID)
+                Assert.Empty(New AsasSnSurveyProvider().afwe(10.0, -20.0, 1.0).Records)
+
+                Dim s = NewSet()
+                Dim args As Object() = {s, StarRA, StarDec, 1.0, "291.366 42.784"}
+                Assert.True(CBool(CallReader("File_ASASSNlcg", "GetASASSNLightCurve", args)))
+                Assert.Equal("RR Lyr", args(4))
+                Assert.Equal(2, s.obs.Length)
+                Assert.Equal(2458001.5, s.obs(1).jd)
+                Assert.Equal(7.95, s.obs(1).mag)
+                Assert.Equal("g", s.obs(1).Filter)
+                Assert.Contains(svc.Requests, Function(r) r.Contains("?quality=0"))
+            Finally
+                AsasSnSurveyProvider.ServiceAddress = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NsvsDownloadLeavesOutFlaggedObservations()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If pq.StartsWith("/nsvs/cone_search.php") AndAlso AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")) Then
+                                                 Return Text("id,ra,dec,mean_mag,n_points|14712345,291.3659,42.7843,7.7,3|")
+                                             End If
+                                             If pq.StartsWith("/nsvs/star.php?num=14712345") Then Return Text("jd,mag,err,flag|2451300.75,7.70,0.01,0|2451301.75,7.80,0.01,4|2451302.75,7.90,0.02,0|")
+                                             Return Nothing
+                                         End Function)
+            Dim saved = NsvsSurveyProvider.ServiceAddress
+            NsvsSurveyProvider.ServiceAddress = svc.Address
+            Try
+                Dim s = NewSet()
+                Dim args As Object() = {s, PositionText(StarRA, StarDec, 0.5), True}
+                Assert.True(CBool(CallReader("File_NSVS", "NSVS_DownloadData", args)))
+                Assert.Equal("NSVS 14712345", args(1))
+                Assert.Equal({2451300.75, 2451302.75}, s.obs.Select(Function(o) o.jd))
+                Assert.Equal("[0]", s.obs(1).ObsCode)
+                Assert.Contains(svc.Requests, Function(r) r.Contains("rad=" & (0.5 / 60).ToString(Globalization.CultureInfo.InvariantCulture)))
+                Assert.Empty(New NsvsSurveyProvider().SearchAtCoordinates(10.0, -20.0, 0.01).Records)
+            Finally
+                NsvsSurveyProvider.ServiceAddress = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SuperWaspDownloadAndNothingFoundElsewhere()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If pq.StartsWith("/search?") Then
+                                                 Return Text("id,ra,dec,mean_mag,n_points|" & If(AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")), "1SWASP J192527.88+424703.2,291.3662,42.7842,7.6,2|", ""))
+                                             End If
+                                             If pq = "/csv/1SWASP J192527.88+424703.2" Then Return Text("hjd,mag,mag_err|2454000.1,7.60,0.01|2454000.2,7.70,0.01|")
+                                             Return Nothing
+                                         End Function)
+            Dim saved = SuperWaspSurveyProvider.ServiceAddress
+            SuperWaspSurveyProvider.ServiceAddress = svc.Address
+            Try
+                Dim s = NewSet()
+                Dim args As Object() = {s, PositionText(StarRA, StarDec, 0.5)}
+                Assert.True(CBool(CallReader("File_SuperWASP", "Wasp_DownloadData", args)))
+                Assert.Equal("1SWASP J192527.88+424703.2", args(1))
+                Assert.Equal({7.6, 7.7}, s.obs.Select(Function(o) o.mag))
+
+                Dim nothingThere = NewSet()
+                args = {nothingThere, PositionText(10.0, -20.0, 0.5)}
+                Assert.False(CBool(CallReader("File_SuperWASP", "Wasp_DownloadData", args)))
+                Assert.Null(nothingThere.obs)
+            Finally
+                SuperWaspSurveyProvider.ServiceAddress = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SkyMapperRowsGoToTheirFilterSetsAsJulianDates()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If pq.Contains("FROM dr4.master") Then
+                                                 Dim c = Regex.Match(pq, "CIRCLE\('ICRS', ([-\d.]+), ([-\d.]+)")
+                                                 Return Text("object_id,raj2000,dej2000,g_psf,dist|" & If(AtStar(c.Groups(1).Value, c.Groups(2).Value), "500123456,291.3659,42.7843,7.9,0.0001|", ""))
+                                             End If
+                                             If pq.Contains("FROM dr4.photometry WHERE object_id = 500123456") Then Return Text("date,mag_psf,e_mag_psf,filter|57000.25,7.9,0.01,g|57000.5,7.5,0.02,r|57001.25,8.0,0.01,g|")
+                                             Return Nothing
+                                         End Function)
+            Dim saved = SkyMapperSurveyProvider.ServiceAddress
+            SkyMapperSurveyProvider.ServiceAddress = svc.Address
+            Try
+                Dim sets = Enumerable.Range(0, 6).Select(Function(i) NewSet()).ToArray()
+                Dim args As Object() = {sets(0), sets(1), sets(2), sets(3), sets(4), sets(5), StarRA, StarDec, 3.0, ""}
+                Assert.True(CBool(CallReader("File_SkyMapper", "SkyMapper_GetObservations", args)))
+                Assert.Equal("SMSS 500123456 (g 7.9)", args(9))
+                Dim g = sets(2), r = sets(3)
+                Assert.Equal({2457000.75, 2457001.75}, g.obs.Select(Function(o) o.jd))
+                Assert.Equal(7.5, r.obs.Single.mag)
+                Assert.Empty(New SkyMapperSurveyProvider().SearchForLatestDataSinceDate(10.0, -20.0, 0.05).Records)
+            Finally
+                SkyMapperSurveyProvider.ServiceAddress = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GaiaSearchCrossMatchAndEpochPhotometry()
+        Const Id As String = "2125982599343482624"
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If m = "POST" AndAlso body.Contains("dr3_neighbourhood") Then
+                                                 Dim c = Regex.Match(body, "DISTANCE\(ra, dec, ([-\d.]+), ([-\d.]+)\)")
+                                                 Return Text("source_id,designation,ra,dec,Gmag,cntr,ruwe,dr2Id,dr3Id,dist|" &
+                                                     If(AtStar(c.Groups(1).Value, c.Groups(2).Value), Id & ",Gaia DR3 " & Id & ",291.36596,42.78436,7.644,1,1.05," & Id & "," & Id & ",0.0001|", ""))
+                                             End If
+                                             If m = "POST" AndAlso body.Contains("source_id = " & Id) Then Return Text("dr2Id,dr3Id,dRa,dDec|" & Id & "," & Id & ",291.36596,42.78436|")
+                                             If m = "GET" AndAlso pq.Contains("epoch_photometry WHERE source_id=" & Id) Then
+                                                 Return Text("solution_id,source_id,band,time,mag,flux,flux_error,flux_over_error|1," & Id & ",G,1700.25,7.650,1000000.0,1000.0,1000.0|")
+                                             End If
+                                             Return Nothing
+                                         End Function)
+            Dim saved = GaiaSurveyProvider.AdqlFormAddress
+            GaiaSurveyProvider.AdqlFormAddress = svc.Address & "/adql/form"
+            Try
+                Dim p As New GaiaSurveyProvider
+                Dim found = p.SearchStarsForRaDecRadius(StarRA, StarDec, 0.01)
+                Dim star = found.Records.Single
+                Assert.Equal(Id, star.ID)
+                Assert.Equal(291.36596, star.RA, 5)
+                Assert.Equal(42.78436, star.DEC, 5)
+                Assert.Equal(7.64, star.MedianMag, 5)
+                Assert.Empty(p.SearchStarsForRaDecRadius(10.0, -20.0, 0.01).Records)
+
+                Dim lc = p.GetLightcurveForTarget(star.ID)
+                Assert.Equal(SurveyRequestStatus.LOAD_SUCCESS, lc.Status)
+                Assert.Equal("2456897.750000,7.650,0.001" & vbLf, lc.LC.AsCsvString)
+
+                Dim s = NewSet()
+                CallReader("File_Gaia", "GaiaInitializeModuleVariables", {New ObsWindow})
+                Dim args As Object() = {s, PositionText(StarRA, StarDec, 0.6), GaiaFluxUnits.MAGNITUDES, GaiaSource.GaiaDR3, ""}
+                Assert.True(CBool(CallReader("File_Gaia", "GetGaiaObservations", args)))
+                Assert.Equal(7.65, s.obs.Single.mag)
+            Finally
+                GaiaSurveyProvider.AdqlFormAddress = saved
+            End Try
+        End Using
+    End Sub
+
+End Class
