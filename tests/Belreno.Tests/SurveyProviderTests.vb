@@ -244,4 +244,78 @@ Public Class SurveyProviderTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub KeplerSearchGroupsDatasetsAndTheirFitsFilesAreJoined()
+        Dim fits = KeplerFits()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If pq.StartsWith("/kepler/data_search/search.php") Then
+                                                 Return Text("Kepler ID,Dataset Name,Quarter,Start,End,Kp,2MASS,RA,Dec|integer,string,integer,string,string,float,string,ra,dec|" &
+                                                     If(AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")),
+                                                        "7198959,KPLR007198959-2009131105131,1,2009-05-13,2009-06-15,7.862,19252790+4247039,291.366,42.784|" &
+                                                        "7198959,KPLR007198959-2009166043257,2,2009-06-20,2009-09-16,7.862,19252790+4247039,291.366,42.784|", ""))
+                                             End If
+                                             If pq.StartsWith("/pub/kepler/lightcurves/0071/007198959/kplr007198959-") AndAlso pq.EndsWith("_llc.fits") Then Return fits
+                                             Return Nothing
+                                         End Function)
+            Dim saved = KeplerSurveyProvider.ArchiveAddress
+            KeplerSurveyProvider.ArchiveAddress = svc.Address
+            Try
+                Dim p As New KeplerSurveyProvider
+                Dim target = p.SearchByCoordinates("291.366", "42.784", 0.01, KeplerMission.KEPLER).Records.Single
+                Assert.Equal("KIC 7198959", target.Title)
+                Assert.Equal({CByte(1), CByte(2)}, target.Datasets.Select(Function(d) d.Quarter))
+                Assert.Empty(p.SearchByCoordinates("10.0", "-20.0", 0.01, KeplerMission.KEPLER).Records)
+
+                Dim lc = p.SearchByDatasets(target.Datasets.Select(Function(d) d.DatasetKey).ToArray, New KeplerSearchOptions)
+                Assert.Equal(SurveyRequestStatus.LOAD_SUCCESS, lc.Status)
+                Assert.Equal("2454933.500000,12.00000,0.01086" & vbLf & "2454933.500000,12.00000,0.01086" & vbLf, lc.LC.AsCsvString)
+            Finally
+                KeplerSurveyProvider.ArchiveAddress = saved
+            End Try
+        End Using
+    End Sub
+
+    ' A one-row Kepler light-curve FITS file, made with the FITS helpers of SurveyParsingTests.
+    Private Shared Function KeplerFits() As Byte()
+        Dim helpers = GetType(SurveyParsingTests)
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Static
+        Dim fits As New List(Of Byte)
+        helpers.GetMethod("AddHeader", flags).Invoke(Nothing, {fits, New String() {"SIMPLE  =                    T", "NAXIS   =                    0"}})
+        helpers.GetMethod("AddHeader", flags).Invoke(Nothing, {fits, New String() {"XTENSION= 'BINTABLE'", "NAXIS1  =                   16", "NAXIS2  =                    1", "TFIELDS =                    3",
+                         "TTYPE1  = 'TIME    '", "TFORM1  = 'D       '", "TTYPE2  = 'PDCSAP_FLUX'", "TFORM2  = 'E       '",
+                         "TTYPE3  = 'PDCSAP_FLUX_ERR'", "TFORM3  = 'E       '", "BJDREFI =              2454833 / integer part", "BJDREFF =   0.00000000"}})
+        helpers.GetMethod("AddRow", flags).Invoke(Nothing, {fits, 100.5, 174000.0F, 1740.0F})
+        Return fits.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TessConeSearchGivesTheTicStar()
+        Using svc As New LoopbackService(Function(m, pq, body)
+                                             If m = "POST" AndAlso pq = "/api/v0/invoke" AndAlso body.Contains("Mast.Catalogs.Tic.Cone") Then
+                                                 Dim c = Regex.Match(body, """ra"":([-\d.]+),""dec"":([-\d.]+)")
+                                                 Dim row = Enumerable.Repeat("", 62).ToArray()
+                                                 row(0) = "159717514" : row(1) = "291.365878" : row(2) = "42.784357" : row(5) = "7.1233" : row(6) = "STAR"
+                                                 row(9) = "95497" : row(61) = "0.0061"
+                                                 Return Text("a|b|c|d|e|" & If(AtStar(c.Groups(1).Value, c.Groups(2).Value), String.Join(",", row) & "|", ""))
+                                             End If
+                                             If pq.StartsWith("/tesscut/api/v0.1/sector?") Then Return Text("{""results"":[]}")
+                                             Return Nothing
+                                         End Function)
+            Dim saved = TessCutResolver.MastAddress
+            TessCutResolver.MastAddress = svc.Address
+            Try
+                Dim found = New TessSurveyProvider().Search(StarRA, StarDec, 0.5)
+                Dim star = found.Records.Single
+                Assert.Equal("TIC 159717514", star.Title)
+                Assert.Equal(291.365878, star.RA, 6)
+                Assert.Equal(7.123, star.MedianMag, 6)
+                Assert.Equal("95497", star.CrossMatching.HipparcosId)
+                Assert.Contains(svc.Requests, Function(r) r.Contains("radius=" & (0.5 / 60).ToString(Globalization.CultureInfo.InvariantCulture) & "d"))
+                Assert.Empty(New TessSurveyProvider().Search(10.0, -20.0, 0.5).Records)
+            Finally
+                TessCutResolver.MastAddress = saved
+            End Try
+        End Using
+    End Sub
+
 End Class
