@@ -69,6 +69,13 @@ Public Class SplashScreen
 
 #End Region
 
+    ' The MDI parent is set before the handle exists: set in Load, Mono recreates the handle, runs
+    ' Load twice and leaves an orphan window that is painted after Dispose (ObjectDisposedException).
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = My.Forms.Belreno
+    End Sub
+
 #Region "Timer1"
     Private Sub Timer1_CounterBase_Tick(ByVal sender As Object,
                                         ByVal e As System.EventArgs) Handles Timer1.Tick
