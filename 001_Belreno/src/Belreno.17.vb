@@ -136,7 +136,7 @@ Partial Public Class Belreno
             ' This replaces the culture of the whole thread and nothing here restores it. Every
             ' later CShort and CDbl on this thread, including the version check below, parses with
             ' it.
-            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(d.nim)
+            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(CultureUsed)
             ReadObsWindows()
             LayoutFileReader.CloseXmlFile()
 
