@@ -295,7 +295,9 @@ Partial Public Class Belreno
     End Sub
 
     Private Sub Belreno_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        QuitScript()
+        ' Mono's Application.Exit, unlike .NET's, has no guard against being called again from the
+        ' FormClosing it raises: QuitScript would recurse without end.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then QuitScript()
     End Sub
 
     Private Sub QuitScript()

@@ -156,7 +156,8 @@ Partial Public Class Belreno
         Next
         For Each Writer As XmWriter In {LayoutFileWriter, LayoutFileWriter2}
             Try
-                Writer.CloseXmlFile()
+                ' SetAFile sets the path and CloseXmlFile clears it, so only a writer still open has one.
+                If Writer.TheStorageFile <> "" Then Writer.CloseXmlFile()
             Catch ex As Exception
             End Try
         Next
