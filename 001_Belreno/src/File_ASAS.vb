@@ -162,7 +162,7 @@ Module File_ASAS
             aMinMag = 9.99 * 10 ^ 101
             aMaxMag = -9.99 * 10 ^ 101
             Dim tFirst As Boolean = True
-            While Not aReader.EndOfStream AndAlso Not IsCommentLine(aLineString)
+            While aLineString <> "" AndAlso Not IsCommentLine(aLineString)
                 Dim tLineJD As Double = GetFilterFromASASAsASASlong(aLineString)
                 Dim aLastMag As String = GetLastMagFromASASAsASASlong(aLineString)
                 If tLineJD < 0 OrElse aLastMag = ASASNotFoundMagFlag Then

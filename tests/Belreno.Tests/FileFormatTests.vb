@@ -57,9 +57,10 @@ Public Class FileFormatTests
         Run(main, "AutoSaveLayoutFile", file)
         Assert.True(New aZipArchive().TestForZipArchive(file))
 
+        ' Every open window was saved, so each comes back once more.
         Dim before As Integer = main.ObsWins.Count
         Run(main, "OpenLayoutFile", file, CShort(1))
-        Assert.Equal(before + 1, main.ObsWins.Count)
+        Assert.Equal(2 * before, main.ObsWins.Count)
         Dim back As ObsWindow = main.ObsWins.Last
         Assert.Equal(2, back.GetObsSetsCount())
         Assert.Equal({"first", "second"}, back.ObsSets.Select(Function(s) s.Description))
@@ -77,5 +78,87 @@ Public Class FileFormatTests
         Assert.Equal(2459002.9, back.ObsWinForm.RightMarginCursorJD)
         Assert.Equal(Color.Green.ToArgb, back.ObsWinForm.GridColor.ToArgb)
         Assert.Equal(ChartDashStyle.Dash, back.ObsWinForm.GridLineStyle)
+    End Sub
+
+    ' Opens a file as File > Open does with no type chosen (the format is detected) and returns the
+    ' new window.
+    Private Shared Function OpenImport(name As String, text As String) As ObsWindow
+        Dim main = MainForm()
+        Dim before As Integer = main.ObsWins.Count
+        Run(main, "OpenLayoutFile", TempFile(name, text), CShort(13))
+        Assert.Equal(before + 1, main.ObsWins.Count)
+        Return main.ObsWins.Last
+    End Function
+
+    Private Shared Function Points(s As ObsSet) As String
+        Return String.Join(" ", s.obs.Select(Function(o) String.Format(Globalization.CultureInfo.InvariantCulture, "{0}/{1}/{2}/{3}{4}{5}",
+                                o.jd, o.mag, If(Math.Abs(o.mag_error) = 9.99E+101, "-", CStr(o.mag_error)), o.Filter, If(o.FainterThan, "<", ""), If(o.Active, "", "x"))))
+    End Function
+
+    <Fact>
+    Public Sub AAVSOExtendedFormatGivesOneSetPerFilter()
+        Dim win = OpenImport("report.txt", String.Join(vbCrLf,
+            "#DELIM=,", "#TYPE=EXTENDED", "#OBSCODE=XYZ", "#SOFTWARE=Delimited AAVSO File", "#DELIM=,", "#DATE=JD", "#OBSTYPE=CCD",
+            "#STARID,DATE,MAGNITUDE,MAGERR,FILTER,TRANS,MTYPE,CNAME,CMAG,KNAME,KMAG,AMASS,GROUP,CHART,NOTES",
+            "RR LYR,2459000.5,7.512,0.005,V,NO,STD,na,na,na,na,na,na,X1,na",
+            "RR LYR,2459000.6,8.012,na,B,NO,STD,na,na,na,na,na,na,X1,na",
+            "# a remark",
+            "RR LYR,2459000.7,<7.9,0.010,V,NO,STD,na,na,na,na,na,na,X1,na") & vbCrLf)
+        Assert.Equal(2, win.GetObsSetsCount())
+        Assert.Equal("2459000.5/7.512/0.005/V 2459000.7/7.9/0.01/V<", Points(win.ObsSets(0)))
+        Assert.Equal("2459000.6/8.012/-/B", Points(win.ObsSets(1)))
+        Assert.Equal({"XYZ"}, win.ObsSets(0).obs.Select(Function(o) o.ObsCode).Distinct())
+    End Sub
+
+    <Fact>
+    Public Sub AAVSODataDownloadKeepsUnvalidatedObservationsInactive()
+        Dim win = OpenImport("aid.csv", String.Join(vbLf,
+            "JD,Magnitude,Uncertainty,HQuncertainty,Band,Observer Code,Comment Code(s),Comp Star 1,Comp Star 2,Charts,Comments,Transfomed,Airmass,Validation Flag,Cmag,Kmag,HJD,Star Name,Observer Affiliation",
+            "2459000.5,7.5,0.01,,V,ABC,,,,,,0,,V,,,,RR Lyr,AAVSO",
+            "2459001.5,<9.0,,,Vis.,DEF,,,,,,0,,T,,,,RR Lyr,AAVSO") & vbLf)
+        Assert.Equal(1, win.GetObsSetsCount())
+        Assert.Equal("2459000.5/7.5/0.01/V 2459001.5/9/-/Vis.<x", Points(win.ObsSets(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ASAS3FileGivesOneSetPerDatasetWithEveryLine()
+        Dim win = OpenImport("asas.txt", String.Join(vbLf,
+            "#desig= 183952-3327.4",
+            "#dataset= 1",
+            "#     HJD      MAG_0  MAG_1    MER_0 MER_1 GRADE FRAME",
+            "  1952.61464 11.520 11.683  0.050 0.043 A 12345",
+            "  1953.60000 29.999 11.700  0.050 0.040 B 12346",
+            "#dataset= 2",
+            "#     HJD      MAG_0  MAG_1    MER_0 MER_1 GRADE FRAME",
+            "  2000.50000 11.600 11.650  0.030 0.031 A 22345") & vbLf)
+        Assert.Equal(2, win.GetObsSetsCount())
+        Assert.Equal("2451952.61464/11.52/0.05/MAG_0 2451952.61464/11.683/0.043/MAG_1 2451953.6/11.7/0.04/MAG_1", Points(win.ObsSets(0)))
+        Assert.Equal("2452000.5/11.6/0.03/MAG_0 2452000.5/11.65/0.031/MAG_1", Points(win.ObsSets(1)))
+        Assert.Equal({"A", "A", "B"}, win.ObsSets(0).obs.Select(Function(o) o.ObsCode))
+    End Sub
+
+    <Fact>
+    Public Sub ASASSNFileGivesOneSetPerFilterWithFullJDsAndUpperLimits()
+        Dim win = OpenImport("asassn.csv", String.Join(vbLf,
+            "HJD,UT Date,Camera,FWHM,Limit,mag,mag_err,flux(mJy),flux_err,Filter",
+            "2458000.5,2017-09-04,bd,1.5,17.1,13.20,0.02,20.1,0.4,V",
+            "8001.5,2017-09-05,bd,1.5,17.1,>17.10,99.99,0.1,0.4,V",
+            "2458002.5,2017-09-06,bq,1.5,17.1,13.50,0.03,18.1,0.4,g") & vbLf)
+        Assert.Equal(2, win.GetObsSetsCount())
+        Assert.Equal("2458000.5/13.2/0.02/V 2458001.5/17.1/99.99/V<", Points(win.ObsSets(0)))
+        Assert.Equal("2458002.5/13.5/0.03/g", Points(win.ObsSets(1)))
+        Assert.True(win.ObsSets(0).IsASASSNObsSet)
+    End Sub
+
+    <Fact>
+    Public Sub ALCDEFFileGivesOneSetPerMetadataBlock()
+        Dim win = OpenImport("lc.alcdef", String.Join(vbLf,
+            "STARTMETADATA", "OBJECTNAME=1234 Asteroid", "FILTER=R", "ENDMETADATA",
+            "DATA=2459000.10|14.20|0.02", "DATA=2459000.20|14.30", "ENDDATA",
+            "STARTMETADATA", "OBJECTNAME=1234 Asteroid", "FILTER=V", "DELIMITER=TAB", "ENDMETADATA",
+            "DATA=2459001.10" & vbTab & "14.60" & vbTab & "0.03", "ENDDATA") & vbLf)
+        Assert.Equal({"1234 Asteroid R #1", "1234 Asteroid V #2"}, win.ObsSets.Select(Function(s) s.Description))
+        Assert.Equal("2459000.1/14.2/0.02/R 2459000.2/14.3/-/R", Points(win.ObsSets(0)))
+        Assert.Equal("2459001.1/14.6/0.03/V", Points(win.ObsSets(1)))
     End Sub
 End Class
