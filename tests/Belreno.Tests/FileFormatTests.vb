@@ -161,4 +161,74 @@ Public Class FileFormatTests
         Assert.Equal("2459000.1/14.2/0.02/R 2459000.2/14.3/-/R", Points(win.ObsSets(0)))
         Assert.Equal("2459001.1/14.6/0.03/V", Points(win.ObsSets(1)))
     End Sub
+
+    ' The readers of downloaded data, fed the text they parse after the download.
+    Private Shared Function Keyed(ParamArray keys() As String) As ObsSet()
+        Return keys.Select(Function(k) New ObsSet With {.Key = k}).ToArray
+    End Function
+
+    <Fact>
+    Public Sub NSVSAndSuperWASPRowsBecomeObservationsUntilTheFirstEmptyRow()
+        For Each reader In {("File_NSVS", "NSVS_Get_LC", "CV", "[7]"), ("File_SuperWASP", "WASP_Get_LC", "V", "[SuperWASP]")}
+            Dim s = Keyed("1")(0)
+            Assert.True(CBool(Run(reader.Item1, reader.Item2, "2451300.5,12.10,0.02,7" & vbLf & "2451301.5,12.30,0.03,7" & vbLf & vbLf & "2451302.5,12.5,0.03,7", s, "star")))
+            Assert.Equal("2451300.5/12.1/0.02/" & reader.Item3 & " 2451301.5/12.3/0.03/" & reader.Item3, Points(s))
+            Assert.Equal({reader.Item4}, s.obs.Select(Function(o) o.ObsCode).Distinct())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub GaiaRowsGoToTheGSetAndSkyMapperRowsToTheirFilterSets()
+        Dim gaia = Keyed("1")(0)
+        Assert.True(CBool(Run("File_Gaia", "LoadGaiaCsvData", "2457000.5,15.1,0.01" & vbLf & "2457001.5,15.2,0.02" & vbLf, gaia, "Gaia DR3", GaiaFluxUnits.MAGNITUDES, GaiaSource.GaiaDR3)))
+        Assert.Equal("2457000.5/15.1/0.01/G 2457001.5/15.2/0.02/G", Points(gaia))
+        Dim sets = Keyed("u", "v", "g", "r", "i", "z")
+        Dim args As Object() = {"2457000.5,15.1,0.01,g" & vbLf & "2457001.5,14.8,0.02,r" & vbLf & "2457002.5,15.0,0.02,g" & vbLf,
+                                sets(0), sets(1), sets(2), sets(3), sets(4), sets(5), "SMSS J1"}
+        Assert.True(CBool(Run("File_SkyMapper", "LoadSkyMapperCsvData", args)))
+        Assert.Equal("2457000.5/15.1/0.01/g 2457002.5/15/0.02/g", Points(sets(2)))
+        Assert.Equal("2457001.5/14.8/0.02/r", Points(sets(3)))
+        Assert.Empty(sets(4).obs)
+    End Sub
+
+    <Fact>
+    Public Sub PanSTARRSFluxesBecomeMagnitudesAndBadFramesAreDropped()
+        Dim parse As Object() = {0.5, New String() {"58000.0,1,36.31,0.3631,0.9", "58001.0,2,3.631,0.03631,0.2", "58002.0,1,-999,-999,-999", ""}, Nothing}
+        Assert.True(CBool(Run("File_PanSTARRS", "Parse_PanSTARRS_LC_json", parse)))
+        Dim sets = Keyed("g", "r", "i", "z", "y")
+        Assert.True(CBool(Run("File_PanSTARRS", "PlaceObs_on_ObsSet", sets(0), sets(1), sets(2), sets(3), sets(4), parse(2), "PSO J1,x")))
+        Assert.Equal("2458000.5/5/0.0108574/g", Points(sets(0)).Replace("0.010857362", "0.0108574"))
+        Assert.Equal(1, sets(1).obs.Length)
+        Assert.Equal(7.5, sets(1).obs(0).mag, 9)
+        Assert.False(sets(1).obs(0).Active)
+    End Sub
+
+    <Fact>
+    Public Sub KeplerAndTESSFitsLightCurvesBecomeObservations()
+        Dim fits As New List(Of Byte)
+        For Each header As String() In {New String() {"SIMPLE  =                    T", "NAXIS   =                    0"},
+                            New String() {"XTENSION= 'BINTABLE'", "NAXIS1  =                   16", "NAXIS2  =                    2", "TFIELDS =                    3",
+                             "TTYPE1  = 'TIME    '", "TFORM1  = 'D       '", "TTYPE2  = 'SAP_FLUX'", "TFORM2  = 'E       '",
+                             "TTYPE3  = 'SAP_FLUX_ERR'", "TFORM3  = 'E       '", "BJDREFI =              2454833", "BJDREFF =   0.00000000"}}
+            For Each c In header.Concat({"END"})
+                fits.AddRange(System.Text.Encoding.ASCII.GetBytes(c.PadRight(80)))
+            Next
+            While fits.Count Mod 2880 <> 0
+                fits.Add(32)
+            End While
+        Next
+        For Each row In {(100.5, 1000.0F, 10.0F), (101.5, 2000.0F, 20.0F)}
+            For Each b In {BitConverter.GetBytes(row.Item1), BitConverter.GetBytes(row.Item2), BitConverter.GetBytes(row.Item3)}
+                Array.Reverse(b)
+                fits.AddRange(b)
+            Next
+        Next
+        Dim rows As String = FitsLightCurve.ReadRows(fits.ToArray(), "SAP_FLUX", False).ToString
+        Dim kepler = Keyed("1")(0)
+        Assert.True(CBool(Run("File_Kepler1", "Kepler1_GetLC", rows, kepler, "KIC 1", False)))
+        Assert.Equal("2454933.5/1000/10/CLEAR 2454934.5/2000/20/CLEAR", Points(kepler))
+        Dim tess = Keyed("1")(0)
+        Assert.True(CBool(Run("File_TESS", "TESS_SetupObsSet", rows, tess)))
+        Assert.Equal("2454933.5/1000/10/TESS 2454934.5/2000/20/TESS", Points(tess))
+    End Sub
 End Class
