@@ -262,9 +262,9 @@ Public Class TransitEphemerisCalculator
             Loop
             Dim loworder As Integer = cycletmp
 
-            ' cycletmp is not reset, so the search for highorder continues from loworder; only JD
-            ' goes back to T₀.
-            JD = Epoch
+            ' The search for highorder starts one cycle before loworder, so a range without a
+            ' transit gives highorder = loworder and no row; JD goes back to T₀.
+            JD = Epoch : cycletmp = loworder - 1
 
             If Epoch > JDEnd Then
                 Do Until JD <= JDEnd
