@@ -192,7 +192,7 @@ Public Class Period_LombScargle
                 sum_sin2 += Math.Sin(xwc)
                 sum_cos2 += Math.Cos(xwc)
             Next i
-            sw = ArcTan2(sum_sin2, sum_cos2) / 2.0 * xw
+            sw = ArcTan2(sum_sin2, sum_cos2) / (2.0 * xw)
             For i = 0 To BigN
                 cos_arg = xw * (ParentPerWin.a(i).jd - ParentPerWin.a(0).jd - sw)
                 cos_wc = Math.Cos(cos_arg)

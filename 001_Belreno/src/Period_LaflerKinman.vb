@@ -53,9 +53,9 @@ Public Class Period_LaflerKinman
     End Function
 
     ''' <summary>
-    ''' x squared, keeping the sign of x (-0.3 gives -0.09).
+    ''' x squared by multiplication, so the result is never negative (-0.3 gives 0.09).
     ''' </summary>
     Private Function SquareMyVariableWithoutLosingSign(ByVal x As Double) As Double
-        Return x * Math.Abs(x)
+        Return x * x
     End Function
 End Class
