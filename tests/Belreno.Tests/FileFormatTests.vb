@@ -162,7 +162,9 @@ Public Class FileFormatTests
         Assert.Equal("2459001.1/14.6/0.03/V", Points(win.ObsSets(1)))
     End Sub
 
-    ' The readers of downloaded data, fed the text they parse after the download.
+    ' The readers of downloaded data, fed the text they parse after the download. Not tested: formats
+    ' recognised or split by hidden tokens no real file can hold (LP ZALVONOR report, DASCH, ZTF
+    ' IRSA and Lasair, CSDR2, Hipparcos); AIP4Win 2 shares the AAVSO extended reader.
     Private Shared Function Keyed(ParamArray keys() As String) As ObsSet()
         Return keys.Select(Function(k) New ObsSet With {.Key = k}).ToArray
     End Function
