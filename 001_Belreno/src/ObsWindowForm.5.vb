@@ -291,13 +291,13 @@ Partial Public Class ObsWindowForm
             ' Only one such form exists at a time. If it is already visible, it is brought forward
             ' instead of being created again.
             If AddObservationSetFormVisible Then
-                AddObsSetForm.BringToFront()
+                AddObservationSetForm.BringToFront()
                 Exit Sub
             End If
-            AddObsSetForm = New AddObsSetForm
-            AddObsSetForm.Initialize(Me)
-            AddObsSetForm.Show()
-            SetWindowPlacement(Me, AddObsSetForm, eWindowPlacementMethod.cTopRightPlacement)
+            AddObservationSetForm = New AddObsSetForm
+            AddObservationSetForm.Initialize(Me)
+            AddObservationSetForm.Show()
+            SetWindowPlacement(Me, AddObservationSetForm, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try
     End Sub
