@@ -7,6 +7,7 @@ Imports Belreno
 
 ' Survey searches and downloads against a made-up service on 127.0.0.1: one star at RR Lyr's
 ' position; a search elsewhere finds nothing. The light curves go on through the File_* reader.
+<Collection("Main form")>
 Public Class SurveyProviderTests
 
     Private Const StarRA As Double = 291.366, StarDec As Double = 42.784

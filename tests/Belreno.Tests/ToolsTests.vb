@@ -6,6 +6,7 @@ Imports Belreno
 
 ' The checks and conversions behind the Tools menu: JD calculator, transit calculator and the
 ' e-mail of observation files.
+<Collection("Main form")>
 Public Class ToolsTests
     <Fact>
     Public Sub JulianDaysConvertBothWaysToTheSecond()
