@@ -45,6 +45,7 @@ Public Class FileFormatTests
     <Fact>
     Public Sub LayoutWithTwoSetsAndCursorsIsSavedAndOpenedAgain()
         Dim main = MainForm()
+        main.ObsWins.Clear() ' the layout holds only this window, not those other tests left
         Dim win As ObsWindow = main.CreateNewObsWin(False, True)
         win.ObsSetAdd(NewSet(2459000.1, 12.1, 2459000.6, 12.5, 2459001.2, 12.3), "first", "AB", Color.Red, 7, Color.Silver, True, False)
         win.ObsSetAdd(NewSet(2459002.4, 11.9, 2459003.0, 12.0), "second", "CD", Color.Blue, 4, Color.Gray, False, True)
@@ -57,10 +58,8 @@ Public Class FileFormatTests
         Run(main, "AutoSaveLayoutFile", file)
         Assert.True(New aZipArchive().TestForZipArchive(file))
 
-        ' Every open window was saved, so each comes back once more.
-        Dim before As Integer = main.ObsWins.Count
         Run(main, "OpenLayoutFile", file, CShort(1))
-        Assert.Equal(2 * before, main.ObsWins.Count)
+        Assert.Equal(2, main.ObsWins.Count)
         Dim back As ObsWindow = main.ObsWins.Last
         Assert.Equal(2, back.GetObsSetsCount())
         Assert.Equal({"first", "second"}, back.ObsSets.Select(Function(s) s.Description))
