@@ -18,7 +18,7 @@ Public Class SuperWaspSurveyProvider
     ''' camera 0 takes the observations of all cameras; another number only that camera's.
     ''' </summary>
     Public Function GetLightCurve(id As String, camera As Integer) As AstroSurveyRecord(Of LightCurveCsvModel)
-        Dim url = String.Format("{0}/csv/{1}", ServiceAddress, SurveyCsv.Q(id))
+        Dim url = String.Format("{0}/csv/{1}", ServiceAddress, Uri.EscapeDataString(id))
         If camera <> 0 Then url &= "?camera=" & camera
         Return SurveyCsv.LoadLightCurve(url, "SuperWASP " & id, "SuperWASP (Butters et al. 2010)", Function(c) String.Join(",", c.Take(3)))
     End Function

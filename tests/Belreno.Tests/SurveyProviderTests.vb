@@ -13,7 +13,8 @@ Public Class SurveyProviderTests
     Private Const StarRA As Double = 291.366, StarDec As Double = 42.784
 
     ' A small HTTP service on a free loopback port; reply gets (method, path and query, body),
-    ' both URL-decoded, and returns the reply bytes (Nothing = 404).
+    ' decoded as a server does ("+" is a space only in the query and body), and returns the
+    ' reply bytes (Nothing = 404).
     Private NotInheritable Class LoopbackService
         Implements IDisposable
         Private ReadOnly Listener As New HttpListener
@@ -36,7 +37,8 @@ Public Class SurveyProviderTests
                 Do
                     Dim ctx = Listener.GetContext()
                     Dim body = WebUtility.UrlDecode(New IO.StreamReader(ctx.Request.InputStream).ReadToEnd())
-                    Dim pq = WebUtility.UrlDecode(ctx.Request.RawUrl)
+                    Dim raw = ctx.Request.RawUrl.Split({"?"c}, 2)
+                    Dim pq = Uri.UnescapeDataString(raw(0)) & If(raw.Length > 1, "?" & WebUtility.UrlDecode(raw(1)), "")
                     SyncLock Requests
                         Requests.Add(ctx.Request.HttpMethod & " " & pq & " " & body)
                     End SyncLock
