@@ -721,6 +721,7 @@ Partial Public Class ObsWindow
             End If
 
             AddObsWinAttributes2(NewObsSet, Description, Observer, MagColor, MagDotSize, MagErrorColor, MagErrorBarsVisible, HelioCorrected)
+            ObsSetAdd(NewObsSet)
 
             ' Only when the list-view lines were added is the set wired to this window and the
             ' form. The binned set is rebuilt before the plot refresh so that the refresh includes
@@ -735,7 +736,7 @@ Partial Public Class ObsWindow
                 CreateBinnedObsSet()
 
                 ObsWinForm.UpdateMenuItems(False)
-                ObsWinForm.UpdateChart()
+                ObsWinForm.UpdateChart(True)
 
             Else
                 ' A set whose lines could not be added is removed by key, so no partial set

@@ -526,7 +526,7 @@ Partial Public Class ObsWindow
         Next
         CreateBinnedObsSet()
         ObsWinForm.UpdateMenuItems(False)
-        ObsWinForm.UpdateChart()
+        ObsWinForm.UpdateChart(True)
     End Sub
 
     ''' <summary>

@@ -1,0 +1,61 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Belreno
+
+' The light-curve window: adding a set the way the add-set dialog hands it over, and the set's means.
+<Collection("Main form")>
+Public Class LightCurveTests
+
+    ' Rows as the add-set dialog lists them: JD, magnitude, error (a sinusoid, period 0.7 d, 30 days).
+    Private Shared Function DialogRows(n As Integer) As ListView
+        Dim lv As New ListView
+        For i As Integer = 0 To n - 1
+            Dim jd As Double = 2460000.0 + 30.0 * i / n
+            Dim row As New ListViewItem(jd.ToString(Globalization.CultureInfo.InvariantCulture))
+            row.SubItems.Add((11.0 + 0.5 * Math.Sin(2 * Math.PI * (jd - 2460000.0) / 0.7)).ToString("0.000", Globalization.CultureInfo.InvariantCulture))
+            row.SubItems.Add("0.02")
+            lv.Items.Add(row)
+        Next
+        Return lv
+    End Function
+
+    <Fact>
+    Public Sub SetFromTheAddDialogIsStoredInTheWindowAndDrawn()
+        Dim main = FileFormatTests.MainForm()
+        main.PM.AddObsSet.ColumnAttributes = Nothing
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        win.AddNewObsSetWithDescription(DialogRows(200), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+
+        Assert.Equal(1, win.GetObsSetsCount())
+        Dim s As ObsSet = win.ObsSets(0)
+        Assert.Equal(200, s.GetObservationsCount())
+        Assert.All(s.obs, Sub(x) Assert.Equal(s.Key, x.ObsSetKey))
+        Assert.Equal(2460000.0, s.MinJD, 6)
+        Assert.InRange(s.MaxMagnitude(), 11.45, 11.5)
+        Assert.Equal(0.02, s.obs(0).mag_error, 6)
+        Dim chart = win.ObsWinForm.Chart1
+        Dim drawn As Integer = chart.Series.Sum(Function(x) x.Points.Count)
+        Assert.True(drawn >= 200, "points drawn: " & drawn)
+        Dim o As ObsSet.Observation = s.obs(100)
+        Dim hit = chart.HitTest(CInt(FileFormatTests.Run(win.ObsWinForm, "PixelFromValueX", o.jd)), CInt(FileFormatTests.Run(win.ObsWinForm, "PixelFromValueY", o.mag)))
+        Assert.Equal(DataVisualization.Charting.ChartElementType.DataPoint, hit.ChartElementType)
+        Assert.Equal(o.jd, hit.Series.Points(hit.PointIndex).XValue, 1)
+    End Sub
+
+    <Fact>
+    Public Sub NightlyMeansSkipHiddenAndFainterThanObservations()
+        Dim s As New ObsSet With {.Key = "ObsSet1"}
+        s.obs = {New ObsSet.Observation With {.jd = 2460000.1, .mag = 10.0, .Active = True},
+                 New ObsSet.Observation With {.jd = 2460000.3, .mag = 10.2, .Active = True},
+                 New ObsSet.Observation With {.jd = 2460000.4, .mag = 15.0, .Active = False},
+                 New ObsSet.Observation With {.jd = 2460000.5, .mag = 9.0, .Active = True, .FainterThan = True},
+                 New ObsSet.Observation With {.jd = 2460001.2, .mag = 11.0, .mag_error = 0.05, .Active = True}}
+        Dim means = s.GetVisibleNormalPointsForNightlyMeans()
+        Assert.Equal(2, means.Count)
+        Assert.Equal(2460000.2, means(0).jd, 6)
+        Assert.Equal(10.1, means(0).mag, 6)
+        Assert.Equal(0.1, means(0).mag_error, 6)      ' standard error of the mean of 10.0 and 10.2
+        Assert.Equal(0.05, means(1).mag_error, 6)     ' a single point keeps its own error
+        Assert.Equal(4, s.GetObsNotHiddenCount())
+    End Sub
+End Class
