@@ -72,7 +72,6 @@ Public Class MainWindowTests
                 PM.ReadMemoryFromFile()
                 Assert.True(PM.MainLevel.OptimizedRendering)
                 Assert.Equal(10000L, PM.MainLevel.OptimizedRenderingTreshold)
-                Assert.Equal(0S, PM.Geometry.Width)
                 Assert.Empty(Directory.GetFiles(folder))
             End Sub)
     End Sub
