@@ -58,4 +58,37 @@ Public Class LightCurveTests
         Assert.Equal(0.05, means(1).mag_error, 6)     ' a single point keeps its own error
         Assert.Equal(4, s.GetObsNotHiddenCount())
     End Sub
+
+    <Fact>
+    Public Sub ExportTextListsActiveMeasuredObservationsOfAllSetsInTimeOrder()
+        Dim main = FileFormatTests.MainForm()
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        Dim a As New ObsSet With {.obs = {New ObsSet.Observation With {.jd = 2460002.5, .mag = 11.2, .mag_error = 0.01, .Active = True},
+                                          New ObsSet.Observation With {.jd = 2460000.5, .mag = 11.0, .mag_error = 0.01, .Active = False}}}
+        Dim b As New ObsSet With {.obs = {New ObsSet.Observation With {.jd = 2460001.5, .mag = 11.1, .mag_error = 9.99E+101, .Active = True},
+                                          New ObsSet.Observation With {.jd = 2460003.5, .mag = 12.0, .Active = True, .FainterThan = True}}}
+        win.ObsSetAdd(a, "a", "AB", Color.Red, 5, Color.Gray, True, False)
+        win.ObsSetAdd(b, "b", "CD", Color.Blue, 5, Color.Gray, True, False)
+        Dim Digits = {main.PM.MainLevel.TimeSignificantDigits, main.PM.MainLevel.BrightnessSignificantDigits}
+        main.PM.MainLevel.TimeSignificantDigits = 5
+        main.PM.MainLevel.BrightnessSignificantDigits = 3
+        Dim f As New ObsWinExportObsForm
+        f.Initialize_Form(win.ObsWinForm, False)
+        Dim Ctl = Function(name As String) GetType(ObsWinExportObsForm).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+        Dim Fields = {1, 2, 3, 0, 0, 0}
+        For i As Integer = 0 To 5
+            CType(Ctl("Field" & (i + 1) & "_CB"), ComboBox).SelectedIndex = Fields(i)
+        Next
+        CType(Ctl("Separator_CB"), ComboBox).SelectedIndex = Array.IndexOf(CType(Ctl("Separator_CB"), ComboBox).Items.Cast(Of Object).Select(Function(x) CStr(x)).ToArray, "Semicolon")
+        CType(Ctl("Active_RB"), RadioButton).Checked = True
+        CType(Ctl("SkipFainterThan_CB"), CheckBox).Checked = True
+        Dim lines = CStr(FileFormatTests.Run(f, "GetExportText")).Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+        main.PM.MainLevel.TimeSignificantDigits = Digits(0)
+        main.PM.MainLevel.BrightnessSignificantDigits = Digits(1)
+        Assert.Equal(2, lines.Length)
+        Assert.StartsWith("2460001.50000;11.100;", lines(0))
+        Assert.StartsWith("2460002.5", lines(1))
+        Assert.Equal(3, lines(1).Split(";"c).Length)
+        Assert.Equal("", lines(0).Split(";"c)(2))   ' no error value: empty field
+    End Sub
 End Class
