@@ -86,8 +86,8 @@ Public Class PerWindow
     Public YAxisMaxOvershootValue As Double
     Public XAxisMinZoomValue As Double
     Public XAxisMaxZoomValue As Double
-    Private YAxisMinZoomValue As Double
-    Private YAxisMaxZoomValue As Double
+    Public YAxisMinZoomValue As Double
+    Public YAxisMaxZoomValue As Double
     Public ZoomMode As Boolean
 
     Public UserDefinedEpoch As Boolean = False
