@@ -91,4 +91,27 @@ Public Class LightCurveTests
         Assert.Equal(3, lines(1).Split(";"c).Length)
         Assert.Equal("", lines(0).Split(";"c)(2))   ' no error value: empty field
     End Sub
+
+    ' The add dialog's heliocentric correction of its listed times: for a star on the ecliptic at the
+    ' equinox point the shift is about +/-0.0058 d (Earth on the star's side in September, opposite
+    ' in March); at the ecliptic pole it stays near zero.
+    <Fact>
+    Public Sub AddDialogHeliocentricCorrectionOfListedTimes()
+        Dim main = FileFormatTests.MainForm()
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        main.ScaleX = 1 : main.ScaleY = 1   ' as the form's Load sets them at 96 DPI
+        Dim Shift = Function(jd As Double, ra As Double, dec As Double) As Double
+                        Dim f As New AddObsSetForm
+                        f.Initialize(win.ObsWinForm)     ' reads the saved settings; the columns are set after it
+                        main.PM.AddObsSet.NbrColumns = 2
+                        main.PM.AddObsSet.ColumnAttributes = {PersistentMemory.cAddObsSet.eColumnAttribute.cTime, PersistentMemory.cAddObsSet.eColumnAttribute.cMag}
+                        Dim lv = CType(GetType(AddObsSetForm).GetProperty("ListView1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ListView)
+                        lv.Items.Add(New ListViewItem({CStr(jd), "11.0"}))
+                        f.ApplyHC_Btn_Update(ra, dec)
+                        Return CDbl(lv.Items(0).SubItems(0).Text) - jd
+                    End Function
+        Assert.InRange(Shift(2460211.0, 0, 0), 0.0054, 0.0059)       ' 2023 Sep 23
+        Assert.InRange(Shift(2460390.0, 0, 0), -0.0059, -0.0054)     ' 2024 Mar 20
+        Assert.InRange(Shift(2460211.0, 270, 66.56), -0.0002, 0.0002)
+    End Sub
 End Class
