@@ -57,6 +57,7 @@ Partial Public Class ObsWindowForm
 	End Sub
 
 	Private Sub acqc(a As Object, b As FormClosingEventArgs) Handles Me.FormClosing
+		If IsDisposed Then Exit Sub
 		Try
 			Dim mStopLatestBelrenoLayoutTracking As Boolean = False
 			Dim m_Response As MsgBoxResult
@@ -162,7 +163,7 @@ Partial Public Class ObsWindowForm
 
 			If mCloseCleanAllLPReportFilesForm Then
 				My.Forms.Belreno.CleanAllLPReportFilesFormVisible = False
-				My.Forms.Belreno.CleanAllLPReportFilesForm.Close()
+				My.Forms.Belreno.CleanAllLPReportFilesForm?.Close()
 			End If
 
 			MyBase.Dispose()
