@@ -7,6 +7,13 @@ Option Compare Text
 ''' </summary>
 Public Class PeriodMethodForm
 
+    ' Mono rebuilds a form's window when MdiParent is first set inside its Load, and then fails to
+    ' activate it; set before the window exists, the assignment in Load changes nothing.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     ' A bunch of vars
     ' ****************************************************************************************************
     Dim LObsWinForm As ObsWindowForm
