@@ -101,8 +101,14 @@ Public Class ModifyFormatForm
         Close()
     End Sub
 
-    Private Sub ModifyFormatForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ' The MDI parent is set before the window exists: set inside Load, Mono rebuilds the window and
+    ' fails to activate it.
+    Public Sub New()
+        InitializeComponent()
         MdiParent = Belreno
+    End Sub
+
+    Private Sub ModifyFormatForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SetVisibleFlag(True)
     End Sub
 
