@@ -407,6 +407,7 @@ Partial Public Class Belreno
         If ObsWin Is Nothing Then
             ObsWin = CreateNewObsWin(True, True)
             ObsWin.CreationDateJD = GetJulianDateNow()
+            ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
         End If
         ObsWin.ObsWinForm.TitleLabel.Text = StarName
         For Each Entry As KeyValuePair(Of String, List(Of ObsSet.Observation)) In Sets
