@@ -1115,7 +1115,7 @@ Public Class PerWindowForm
 
             ' Entries 1 to PeakMatrix.Count are read, so entry 0 is never drawn. Each visible peak
             ' is a vertical line from the bottom of the data area up to its power.
-            For Idx As Integer = 1 To PeaksCount
+            For Idx As Integer = 1 To PeaksCount - 1
 
                 If Not ParentPerWin.PeakMatrix(Idx).Visible Then
                     Continue For

@@ -56,6 +56,8 @@ Public Class ProminentPeriodsForm
             Me.Text = cHdrText & ParentPerWinForm.Text
             ' Columns must exist before FillTable writes to cells 0 to 3.
             ProminentPeriods_DrawTable()
+            ' Showing the table repaints the parent, whose paint may already have filled it.
+            Prominent_Periods_AddRow()
             ProminentPeriods_FillTable(False)
         Catch ex As Exception
         End Try
@@ -243,7 +245,7 @@ Public Class ProminentPeriodsForm
                 If DGV.Rows(i - 1).Cells(3).Tag = cDataGridView_FreqIndicator_Sel Then
                     ParentPerWinForm.FrequencyIndicatorVisible = True  '12-15-2019
                     ParentPerWinForm.FrequencyIndicatorFreq = ParentPerWin.PeakMatrix(i).Freq
-                    ParentPerWinForm.DrawFrequencyIndicator(True)
+                    ParentPerWinForm.RefreshChart()
                     CurrSelRowId = i - 1
                     Exit For
                 End If
