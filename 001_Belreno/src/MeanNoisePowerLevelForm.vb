@@ -7,6 +7,12 @@ Public Class MeanNoisePowerLevelForm
     Private ParentInfoForm As PerWinInfoForm
     Private PW As PerWindow
 
+    ' Mono fails to activate a form whose MdiParent is first set inside its Load.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub MeanNoisePowerLevelForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)

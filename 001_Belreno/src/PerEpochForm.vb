@@ -8,6 +8,12 @@ Public Class PerEpochForm
     Private PW As PerWindow
     Private PhaseWinForm As PhaseWindowForm
 
+    ' Mono fails to activate a form whose MdiParent is first set inside its Load.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub PerEpochForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)

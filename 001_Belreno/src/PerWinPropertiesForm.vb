@@ -6,6 +6,12 @@ Public Class PerWinPropertiesForm
 
     Private ParentPerWinForm As PerWindowForm
 
+    ' Mono fails to activate a form whose MdiParent is first set inside its Load.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub PerWinPropertiesForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)

@@ -110,7 +110,7 @@ Public Class PeriodSignificanceForm
             ' thre progressbar ProgressBarPeriodCalcAll will have been used to show progress in periodogram 
             ' construcyion which might run slightly in parallel when the proram is using parallel threads.
             ' the progresbuar slow is reused for the current permutation in the nested for-loop below that shows status for each frequencies.
-            SigCalcFast_PB.Minimum = 1
+            If SigCalcFast_PB.Minimum <> 1 Then SigCalcFast_PB.Minimum = 1   ' Mono repaints the bar on every set
             ' Value must lie between Minimum (1) and Maximum, so a FreqCounter of 0 or above
             ' MaxNbrFreqs throws and the catch skips the update.
             SigCalcFast_PB.Maximum = MaxNbrFreqs
