@@ -17,6 +17,12 @@ Public Class CLEANestWBForm
     ''' <summary>Period_DCDFT holds at most 20 frequencies.</summary>
     Private Const MaxFrequencies As Integer = 20
 
+    ' Mono fails to activate a form whose MdiParent is first set inside its Load.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub CLEANestWBForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)

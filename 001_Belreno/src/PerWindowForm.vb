@@ -2211,6 +2211,8 @@ Public Class PerWindowForm
                 Exit Sub
             End If
 
+            ' The shared menu keeps the items the last window showed (phase or light-curve ones).
+            My.Forms.Belreno.SetRightClickMenuItemsVisible(False)
             My.Forms.Belreno.ShowFilterIDAutherCorMenuItem(False)
             My.Forms.Belreno.RightClick_CopyImageToClipboard.Visible = True
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Text = ""

@@ -73,6 +73,8 @@ Public Class WWZPerWindowForm
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        ' Mono fails to activate a form whose MdiParent is first set inside its Load.
+        MdiParent = My.Forms.Belreno
         Model.Axes.Add(XAxis)
         Model.Axes.Add(YAxis)
         Model.Axes.Add(ZAxis)
