@@ -12,6 +12,13 @@ Public Class TransitEphemerisCalculator
 
     Private mStarNameLoading As Boolean
 
+    ' The MDI parent is set before the window exists: set first inside Load, Mono crashed placing
+    ' the rebuilt window; the assignment in Load then changes nothing.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub TransitCalculatorForm_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Try
@@ -335,6 +342,8 @@ Public Class TransitEphemerisCalculator
             End If
 
             ExportForm = New PerWinExportForm
+            ' Set before the window exists (see New): set in the export form's Load, Mono left it unshown.
+            ExportForm.MdiParent = My.Forms.Belreno
             ExportForm.LoadData(Me)
             ExportForm.Show()
             Base.SetWindowPlacement(Me, ExportForm, Base.eWindowPlacementMethod.cBottomLeftPlacement)
