@@ -12,6 +12,13 @@ Public Class GlobalSettingsForm
     ''' </summary>
     Dim Loading As Boolean
 
+    ' The MDI parent is set before the window exists: set first inside Load, Mono failed to
+    ' activate the rebuilt window and the settings never came up.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub GlobalSettingsForm_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Me.MdiParent = Belreno

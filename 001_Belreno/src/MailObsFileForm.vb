@@ -9,10 +9,16 @@ Public Class MailObsFileForm
 
     Private Const MailedMark As String = "# Mailed "
 
+    ' The MDI parent is set before the window exists: set inside Load, Mono failed to activate the
+    ' rebuilt window and the error box crashed the program.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub MailObsFileForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.StartPosition = FormStartPosition.Manual
         Me.Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        Me.MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub MailObsFileForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
