@@ -9,8 +9,7 @@ Public Class MailObsFileForm
 
     Private Const MailedMark As String = "# Mailed "
 
-    ' The MDI parent is set before the window exists: set inside Load, Mono failed to activate the
-    ' rebuilt window and the error box crashed the program.
+    ' MDI parent given before the window exists, as in JDcalculatorForm (in Load it crashed Mono).
     Public Sub New()
         InitializeComponent()
         MdiParent = My.Forms.Belreno
