@@ -8,10 +8,15 @@ Option Compare Text
 ''' </summary>
 Public Class CleanAllLPReportFilesForm
 
+    ' Set in Load, the MDI parent crashed Mono; it is given before the window exists.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub CleanAllLPReportFilesForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.StartPosition = FormStartPosition.Manual
         Me.Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        Me.MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub CleanAllLPReportFilesForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

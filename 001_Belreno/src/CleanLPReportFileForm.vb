@@ -45,8 +45,9 @@ Public Class CleanLPReportFileForm
     End Sub
 
     ''' <summary>
-    ''' The data lines follow the "T (JD)" header; a line is dropped when the window holds an
-    ''' inactive observation with its JD and filter.
+    ''' The data lines follow the "T (JD)" header, or in a report in the AAVSO extended format are
+    ''' the lines that are no comment (JD and filter in the 2nd and 5th field); a line is dropped
+    ''' when the window holds an inactive observation with its JD and filter.
     ''' </summary>
     Public Function CleanReportFile(ByVal FilePath As String) As Integer
         Dim Inactive As List(Of ObsSet.Observation) = ParentObsWinForm.ParentObsWin.GetObservationList(False).Where(Function(o) Not o.Active).ToList
@@ -56,20 +57,23 @@ Public Class CleanLPReportFileForm
         Dim Result As New List(Of String)
         Dim InData As Boolean = False
         Dim Removed As Integer = 0
+        Dim AAVSODelimiter As String = If(IsItLesveP_AAVSO_FileFormat(FilePath), IdentifyDelimiter(FilePath), "")
+        Dim IsInactive = Function(JDText As String, Filter As String) As Boolean
+                             Dim JD As Double
+                             Return Double.TryParse(JDText, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, JD) AndAlso
+                                 Inactive.Any(Function(o) Math.Abs(o.jd - JD) < 0.000001 AndAlso o.Filter = Filter)
+                         End Function
         For i As Integer = 0 To Lines.Length - 1
             Dim OneLine As String = Lines(i)
             If i = 2 Then
                 If MarkAsCleaned_CB.Checked Then Result.Add(CleanedMark & Now.ToString("yyyy-MM-dd HH:mm"))
                 If Comment_TB.Text.Trim <> "" Then Result.Add(CommentMark & Comment_TB.Text.Trim)
             End If
-            If InData AndAlso OneLine.Trim <> "" Then
-                Dim JD As Double
-                Dim Filter As String = GetField(OneLine.Trim, FilterPos)
-                If Double.TryParse(Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" "c)(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, JD) AndAlso
-                   Inactive.Any(Function(o) Math.Abs(o.jd - JD) < 0.000001 AndAlso o.Filter = Filter) Then
-                    Removed += 1
-                    Continue For
-                End If
+            Dim Fields As String() = If(AAVSODelimiter = "" OrElse Not NotCommentLine(OneLine), {}, OneLine.Split(AAVSODelimiter))
+            If (Fields.Length > 4 AndAlso IsInactive(Fields(1).Trim, Fields(4).Trim)) OrElse
+               (InData AndAlso OneLine.Trim <> "" AndAlso IsInactive(Base.RemoveExtraSpacesFromString(OneLine.Trim).Split(" "c)(0), GetField(OneLine.Trim, FilterPos))) Then
+                Removed += 1
+                Continue For
             End If
             If OneLine.Contains("T (JD)") Then InData = True
             Result.Add(OneLine)
