@@ -45,6 +45,8 @@ Public Class FalcWBForm
 
         ' This call is required by the designer.
         InitializeComponent()
+        ' Given before the window exists: set first in Load, Mono left the workbench unshown.
+        MdiParent = My.Forms.Belreno
 
     End Sub
 
