@@ -324,7 +324,15 @@ Partial Public Class Belreno
 
       Try
          Dim tCurObsWinForm As ObsWindowForm = CType(ActiveMdiChild, ObsWindowForm)
-         tCurObsWinForm.ParentObsWin.HeliocentricCorrectAllObsSets()
+         ' The form sets, clears or applies the correction of all sets, with the star position it asks for.
+         If tCurObsWinForm.HelioCorrectAllFormVisible Then
+            tCurObsWinForm.HelioCorrectAllForm.BringToFront()
+            Exit Sub
+         End If
+         tCurObsWinForm.HelioCorrectAllForm = New HeliocentricCorrectAllForm
+         tCurObsWinForm.HelioCorrectAllForm.StartHelioCorrectAll1(tCurObsWinForm)
+         tCurObsWinForm.HelioCorrectAllForm.Show()
+         SetWindowPlacement(tCurObsWinForm, tCurObsWinForm.HelioCorrectAllForm, eWindowPlacementMethod.cCenteredPlacement)
          tCurObsWinForm.RefreshObsSetGrid()
          tCurObsWinForm.RedrawObsWin(True)
          tCurObsWinForm.ClearDependentWindows()

@@ -6,6 +6,8 @@ Public Class HeliocentricCorrectAllForm
 
     Public Sub New()
         InitializeComponent()
+        ' Given before the window exists: set first in Load, Mono left the form unshown.
+        MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub HeliocentricCorrectAllForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -162,6 +164,9 @@ Public Class HeliocentricCorrectAllForm
             ' The grid and totals are refreshed after the loop, so they show the corrected data.
             ObsWinForm.RefreshObsSetGrid()
             ObsWinForm.CalculateTotalObservations_ToolStripStatusLabel(False)
+            ObsWinForm.ParentObsWin.RescaleXAndYAxes()
+            ObsWinForm.ParentObsWin.ObsWindowSetToChanged()
+            ObsWinForm.RedrawObsWin(True)
         Catch ex As Exception
         End Try
     End Sub
@@ -185,6 +190,8 @@ Public Class HeliocentricCorrectAllForm
             Else
                 StarIDForm = New StarIdentificationForm
                 StarIDForm.SetHelioCorrectAllForm(Me)
+                ' Given before the window exists: set in that form's Load, Mono crashed showing it.
+                StarIDForm.MdiParent = My.Forms.Belreno
                 StarIDForm.Show()
                 StarIDForm.BringToFront()
             End If
