@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Belreno
@@ -36,13 +34,6 @@ Public Class ToolsTests
         Assert.Equal("Your email has been succesfully sent.", ProgramConstants.msg(1410))
     End Sub
 
-    ' The program's main form (My.Forms.Belreno), whose PM holds the settings the tools read.
-    Private Shared Function MainForm() As Object
-        Dim my = GetType(ObsSet).Assembly.GetType("Belreno.My.MyProject")
-        Dim forms = my.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return forms.GetType().GetProperty("Belreno").GetValue(forms)
-    End Function
-
     Private Shared Function Ctl(f As Form, name As String) As Control
         Return f.Controls.Find(name, True).Single
     End Function
@@ -68,7 +59,7 @@ Public Class ToolsTests
                            End Using
                        End Function
         ' The calculator saves the settings; they go to a folder of the test.
-        Dim main = MainForm()
+        Dim main = FileFormatTests.MainForm()
         Dim savedFolder As String = main.DocumentsFolder
         main.DocumentsFolder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "BelrenoToolsTests")).FullName
         Try
@@ -82,24 +73,31 @@ Public Class ToolsTests
         End Try
     End Sub
 
+    ' Cleans the report file with the window holding these observations (inactive ones are removed).
+    Private Shared Function CleanReport(file As String, lines As String(), observations As ObsSet.Observation(), mark As Boolean, comment As String) As Integer
+        IO.File.WriteAllLines(file, lines)
+        Dim win As New ObsWindow
+        win.ObsSets.Add(New ObsSet With {.Key = "k1", .obs = observations})
+        Using f As New CleanLPReportFileForm, wf As New ObsWindowForm With {.ParentObsWin = win}
+            GetType(CleanLPReportFileForm).GetField("ParentObsWinForm", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, wf)
+            CType(Ctl(f, "MarkAsCleaned_CB"), CheckBox).Checked = mark
+            Ctl(f, "Comment_TB").Text = comment
+            Return f.CleanReportFile(file)
+        End Using
+    End Function
+
+    Private Shared Function Obs(jd As Double, filter As String, active As Boolean) As ObsSet.Observation
+        Return New ObsSet.Observation With {.jd = jd, .mag = 12, .Filter = filter, .Active = active}
+    End Function
+
     ' Inactive observations of the window are taken out of the report's data lines; the mark and
     ' the comment go after the second line.
     <Fact>
     Public Sub CleaningAnLPReportRemovesInactiveLinesAndMarksTheFile()
         Dim file = Path.GetTempFileName()
         Try
-            IO.File.WriteAllLines(file, {"LP report", "Star: RR Lyr", "T (JD)     Mag    Err", "2459000.50000 12.10 0.01", "2459000.60000 12.20 0.01", ""})
-            Dim s As New ObsSet With {.Key = "k1", .obs = {
-                New ObsSet.Observation With {.jd = 2459000.5, .mag = 12.1, .Filter = "", .Active = False},
-                New ObsSet.Observation With {.jd = 2459000.6, .mag = 12.2, .Filter = "", .Active = True}}}
-            Dim win As New ObsWindow
-            win.ObsSets.Add(s)
-            Using f As New CleanLPReportFileForm, wf As New ObsWindowForm With {.ParentObsWin = win}
-                GetType(CleanLPReportFileForm).GetField("ParentObsWinForm", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, wf)
-                CType(Ctl(f, "MarkAsCleaned_CB"), CheckBox).Checked = True
-                Ctl(f, "Comment_TB").Text = "checked by hand"
-                Assert.Equal(1, f.CleanReportFile(file))
-            End Using
+            Assert.Equal(1, CleanReport(file, {"LP report", "Star: RR Lyr", "T (JD)     Mag    Err", "2459000.50000 12.10 0.01", "2459000.60000 12.20 0.01", ""},
+                                        {Obs(2459000.5, "", False), Obs(2459000.6, "", True)}, True, "checked by hand"))
             Dim lines = IO.File.ReadAllLines(file)
             Assert.StartsWith("# Cleaned ", lines(2))
             Assert.Equal("# checked by hand", lines(3))
@@ -109,67 +107,76 @@ Public Class ToolsTests
         End Try
     End Sub
 
-    ' A sent message reaches the SMTP server with the observation file attached.
+    ' A report in the AAVSO extended format (the one File > Open reads as an LP report): JD and
+    ' filter are its 2nd and 5th fields, so an active observation of another filter at the same JD stays.
+    <Fact>
+    Public Sub CleaningAnAAVSOFormatReportMatchesJDAndFilter()
+        Dim file = Path.GetTempFileName()
+        Try
+            Dim header = {"#DELIM=,", "#TYPE=EXTENDED", "#OBSCODE=XYZ", "#SOFTWARE=Delimited AAVSO File", "#DATE=JD", "#OBSTYPE=CCD", "#STARID,DATE,MAGNITUDE,MAGERR,FILTER,TRANS,MTYPE,CNAME,CMAG,KNAME,KMAG,AMASS,GROUP,CHART,NOTES"}
+            Dim data = {"RR LYR,2459000.5,7.5,0.005,V,NO,STD,na,na,na,na,na,na,X1,na", "RR LYR,2459000.5,8.0,0.005,B,NO,STD,na,na,na,na,na,na,X1,na", "RR LYR,2459000.6,7.6,0.005,V,NO,STD,na,na,na,na,na,na,X1,na"}
+            Assert.Equal(1, CleanReport(file, header.Concat(data).ToArray, {Obs(2459000.5, "V", False), Obs(2459000.5, "B", True), Obs(2459000.6, "V", True)}, False, ""))
+            Assert.Equal(header.Concat(data.Skip(1)), IO.File.ReadAllLines(file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' Heliocentric correction of all sets (Observations Window > Observation Sets): Apply, with the
+    ' star position given, corrects each set not corrected yet and leaves a corrected one as it is.
+    <Fact>
+    Public Sub HeliocentricCorrectionOfAllSetsCorrectsEachSetOnce()
+        FileFormatTests.MainForm()
+        Dim open As ObsSet = New ObsSet With {.Key = "a", .obs = {Obs(2460211.0, "V", True)}}
+        Dim done As ObsSet = New ObsSet With {.Key = "b", .HeliocentricCorrected = True, .obs = {Obs(2460211.0, "V", True)}}
+        Dim win As New ObsWindow
+        win.ObsSets.AddRange({open, done})
+        Using f As New HeliocentricCorrectAllForm, wf As New ObsWindowForm With {.ParentObsWin = win}
+            f.StartHelioCorrectAll1(wf)
+            f.StartHelioCorrectAll2(0, 0)       ' a star at the equinox point, seen on 2023 Sep 23
+            GetType(HeliocentricCorrectAllForm).GetMethod("Apply_Btn_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+        End Using
+        Assert.InRange(open.obs(0).jd - 2460211.0, 0.0054, 0.0059)
+        Assert.True(open.HeliocentricCorrected)
+        Assert.Equal(2460211.0, done.obs(0).jd)
+    End Sub
+
+    ' A sent message reaches the SMTP stand-in (stubs/SmtpServer) with the observation file attached.
     <Fact>
     Public Sub ObservationFileIsMailedAsAttachment()
-        ' The settings keep the port as a Short, so the listener takes a free port below 32768.
-        Dim listener As TcpListener = Nothing
+        Dim folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        ' The settings keep the port as a Short, so the server takes a free port below 32768.
+        Dim server As SmtpServer = Nothing
         For port = 20000 + New Random().Next(5000) To 32767
             Try
-                listener = New TcpListener(IPAddress.Loopback, port)
-                listener.Start()
+                server = New SmtpServer(port, folder)
                 Exit For
-            Catch ex As SocketException
+            Catch ex As Net.Sockets.SocketException
             End Try
         Next
-        Dim received As New Text.StringBuilder
-        Dim server As New Threading.Thread(
-            Sub()
-                Using client = listener.AcceptTcpClient(), stream = client.GetStream(),
-                      reader As New StreamReader(stream), writer As New StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
-                    writer.WriteLine("220 localhost")
-                    Do
-                        Dim line = reader.ReadLine()
-                        If line Is Nothing Then Exit Do
-                        If line.StartsWith("DATA") Then
-                            writer.WriteLine("354 go on")
-                            Do
-                                line = reader.ReadLine()
-                                If line Is Nothing OrElse line = "." Then Exit Do
-                                received.AppendLine(line)
-                            Loop
-                            writer.WriteLine("250 queued")
-                        ElseIf line.StartsWith("QUIT") Then
-                            writer.WriteLine("221 bye")
-                            Exit Do
-                        Else
-                            writer.WriteLine("250 localhost")
-                        End If
-                    Loop
-                End Using
-            End Sub) With {.IsBackground = True}
-        server.Start()
         Dim file = Path.Combine(Path.GetTempPath(), "RRLyr_obs.txt")
-        Dim main = MainForm()
+        Dim main = FileFormatTests.MainForm()
         Dim level = main.PM.MainLevel
         Dim saved = (level.ByPassInternetCheck, level.EmailFromAddress)
         Try
             IO.File.WriteAllText(file, "2459000.5 12.1")
             level.ByPassInternetCheck = True
             level.EmailFromAddress = "observer@example.org"
-            Dim mail As New EmailSystem With {.SMTP_Server = "127.0.0.1", .Authenticate = True, .UserName = "observer", .PassWord = "secret", .SMTP_Port = CStr(CType(listener.LocalEndpoint, IPEndPoint).Port)}
+            Dim mail As New EmailSystem With {.SMTP_Server = "127.0.0.1", .Authenticate = True, .UserName = "observer", .PassWord = "secret", .SMTP_Port = CStr(server.Port)}
             Assert.True(mail.Connect())
             Dim result As String = ""
             mail.SendEmail("aavso@example.org", "Observations", "Attached.", file, result)
             Assert.Equal(ProgramConstants.msg(1410), result)
-            ' The message is complete once the server accepted it (the client keeps its connection).
-            Assert.Contains("aavso@example.org", received.ToString)
-            Assert.Contains("RRLyr_obs.txt", received.ToString)
+            Dim stored = IO.File.ReadAllText(Directory.GetFiles(folder, "*.eml").Single)
+            Assert.Contains("To: aavso@example.org", stored)
+            Assert.Contains("filename=RRLyr_obs.txt", stored)
+            Assert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("2459000.5 12.1")), stored)
         Finally
             level.ByPassInternetCheck = saved.ByPassInternetCheck
             level.EmailFromAddress = saved.EmailFromAddress
-            listener.Stop()
+            server.Stop()
             IO.File.Delete(file)
+            Directory.Delete(folder, True)
         End Try
     End Sub
 End Class
