@@ -2,6 +2,12 @@ Public Class WaitCursorNoWheel
 
     Public ParentObsWin As ObsWindow
 
+    ' Given before the window exists: set first in Load, Mono left the wait window unshown.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.StartPosition = FormStartPosition.Manual
