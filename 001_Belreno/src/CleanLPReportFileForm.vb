@@ -12,14 +12,15 @@ Public Class CleanLPReportFileForm
     Private Const CleanedMark As String = "# Cleaned "
     Private Const CommentMark As String = "# "
 
+    ' The MDI parent is given here, before the window exists: set in Load, Mono left the form unshown.
     Public Sub New()
         InitializeComponent()
+        MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub CleanLPReportFileForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub CleanLPReportFileForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
