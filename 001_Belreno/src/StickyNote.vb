@@ -28,6 +28,8 @@ Public Class StickyNote
     Public Sub New()
         InitializeComponent()
 
+        ' Given before the window exists: set first in Load, Mono crashed showing the note.
+        MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub StickyNote_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles Me.Load
