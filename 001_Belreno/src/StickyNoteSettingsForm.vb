@@ -1,5 +1,10 @@
 Public Class StickyNoteSettingsForm
     Dim mParentSNForm As StickyNote
+    ' Given before the window exists: set first in Load, Mono crashed showing the settings.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
     Private Sub StickyNoteSettingsForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Manual start position is needed, or Windows Forms ignores the Location set below on
