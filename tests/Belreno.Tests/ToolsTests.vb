@@ -75,6 +75,7 @@ Public Class ToolsTests
 
     ' Cleans the report file with the window holding these observations (inactive ones are removed).
     Private Shared Function CleanReport(file As String, lines As String(), observations As ObsSet.Observation(), mark As Boolean, comment As String) As Integer
+        FileFormatTests.MainForm()
         IO.File.WriteAllLines(file, lines)
         Dim win As New ObsWindow
         win.ObsSets.Add(New ObsSet With {.Key = "k1", .obs = observations})
