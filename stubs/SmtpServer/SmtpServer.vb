@@ -10,7 +10,7 @@ Public Class SmtpServer
     Private Count As Integer
     Public ReadOnly Folder As String
 
-    ''' <summary>Starts listening at once; port 0 takes a free port (see Port).</summary>
+    ''' <summary>Starts listening at once.</summary>
     Public Sub New(Port As Integer, Folder As String)
         Me.Folder = Directory.CreateDirectory(Folder).FullName
         Listener = New TcpListener(IPAddress.Loopback, Port)
@@ -32,7 +32,13 @@ Public Class SmtpServer
         Try
             Do
                 Dim Client As TcpClient = Listener.AcceptTcpClient()
-                Call New Threading.Thread(Sub() Serve(Client)) With {.IsBackground = True}.Start()
+                ' A dropped connection only ends its own thread, never the process.
+                Call New Threading.Thread(Sub()
+                                              Try
+                                                  Serve(Client)
+                                              Catch ex As IOException
+                                              End Try
+                                          End Sub) With {.IsBackground = True}.Start()
             Loop
         Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
         End Try
