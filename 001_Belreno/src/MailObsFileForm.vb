@@ -9,10 +9,15 @@ Public Class MailObsFileForm
 
     Private Const MailedMark As String = "# Mailed "
 
+    ' MDI parent given before the window exists, as in JDcalculatorForm (in Load it crashed Mono).
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub MailObsFileForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.StartPosition = FormStartPosition.Manual
         Me.Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        Me.MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub MailObsFileForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
