@@ -106,8 +106,8 @@ Partial Public Class Belreno
         ScaleX = g.DpiX / 96
         ScaleY = g.DpiY / 96
         Dim nh As Integer = ScaleIconSize(20)
-        BlackCrosshairCursor = New Cursor(ToScaledIcon(My.Resources.BlackCrosshair).Handle)
-        SplitCursor = New Cursor(ToScaledIcon(My.Resources.Split).Handle)
+        BlackCrosshairCursor = IconCursor(ToScaledIcon(My.Resources.BlackCrosshair))
+        SplitCursor = IconCursor(ToScaledIcon(My.Resources.Split))
         ToolStrip1.ImageScalingSize = New Size(nh, nh)
         Randomize()
         ' Debug logging is switched on only by the presence of the debug file, and this check has

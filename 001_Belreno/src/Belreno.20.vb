@@ -126,6 +126,16 @@ Partial Public Class Belreno
         End Using
     End Function
 
+    ''' <summary>A cursor with its hot spot in the middle of the icon, read from the icon as a .cur stream (under Mono an icon handle is no cursor: X11 BadCursor).</summary>
+    Private Function IconCursor(SourceIcon As Icon) As Cursor
+        Using Ico As New IO.MemoryStream
+            SourceIcon.Save(Ico)
+            Dim Cur() As Byte = Ico.ToArray
+            Cur(2) = 2 : Cur(10) = CByte(SourceIcon.Width \ 2) : Cur(11) = 0 : Cur(12) = CByte(SourceIcon.Height \ 2) : Cur(13) = 0
+            Return New Cursor(New IO.MemoryStream(Cur))
+        End Using
+    End Function
+
     ''' <summary>The window title: program name, version, trial mark and the given layout file.</summary>
     Private Sub InitBoxes(LayoutFile As String)
         DisplayLayoutFileLatestSavedDate(LayoutFile)
