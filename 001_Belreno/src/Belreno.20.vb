@@ -136,6 +136,12 @@ Partial Public Class Belreno
         End Using
     End Function
 
+    ''' <summary>Shows the shared right-click menu over Source. Every item reads the menu's SourceControl, which Mono's Show(Control, Point) leaves empty, so it is set first as Mono's own right click does (.NET sets it in Show).</summary>
+    Public Sub ShowRightClickMenu(Source As Control, At As Point)
+        GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.Invoke(RightMouseClickPopUp_CMS, {Source})
+        RightMouseClickPopUp_CMS.Show(Source, At)
+    End Sub
+
     ''' <summary>The window title: program name, version, trial mark and the given layout file.</summary>
     Private Sub InitBoxes(LayoutFile As String)
         DisplayLayoutFileLatestSavedDate(LayoutFile)

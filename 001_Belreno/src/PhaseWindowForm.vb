@@ -1777,7 +1777,7 @@ Public Class PhaseWindowForm
             Belreno.RightClick_FullView.Visible = True
             Belreno.RightClick_Properties.Visible = True
 
-            Belreno.RightMouseClickPopUp_CMS.Show(Me, clickPoint)
+            Belreno.ShowRightClickMenu(Me, clickPoint)
 
         Catch ex As Exception
         End Try
