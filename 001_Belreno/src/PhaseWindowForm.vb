@@ -1257,6 +1257,9 @@ Public Class PhaseWindowForm
         End Try
     End Sub
 
+    ' The separators between phase, brightness and JD in a point's tag (Tooltip1 and Tooltip2 above).
+    Private ReadOnly PointTagSeparators As String() = {d.xnd, d.xnf, d.xnh, d.xnj}
+
     Private Sub DrawMeanCurveAndLabels()
         Try
             DrawMeanCurve()
@@ -1845,7 +1848,7 @@ Public Class PhaseWindowForm
             ' format breaks this method, Chart1_MouseUp and XYPositionOfMPoint.
             XY_tag = Mid(XY_tag, 2, XY_tag.Length - 2)
 
-            XY_TagArray = XY_tag.Trim.Split(","c)
+            XY_TagArray = XY_tag.Trim.Split(PointTagSeparators, StringSplitOptions.None)
             XY_JD = CDbl(XY_TagArray(2))
             ' The clicked point's JD becomes the epoch. The title and phases are rebuilt, and a
             ' visible mean curve is refitted to the new folding.
@@ -2642,7 +2645,7 @@ Public Class PhaseWindowForm
 
             If result.ChartElementType = DataVisualization.Charting.ChartElementType.DataPoint AndAlso result.Series.Name = PhasePointsSeries.Name Then
 
-                Dim arrXYTag() As String = Split(PhasePointsSeries.Points(result.PointIndex).Tag, ",", , CompareMethod.Text)
+                Dim arrXYTag() As String = PhasePointsSeries.Points(result.PointIndex).Tag.ToString.Split(PointTagSeparators, StringSplitOptions.None)
 
                 X = CDbl(Base.CleanNumberText(arrXYTag(0)))
                 Dim arrYTag() As String = Split(arrXYTag(1).Trim, " ", , CompareMethod.Text)
@@ -2897,7 +2900,7 @@ Public Class PhaseWindowForm
                         XY_tag = Mid(XY_tag, 2, XY_tag.Length - 2)
 
                         Dim XY_TagArray() As String
-                        XY_TagArray = XY_tag.Trim.Split(","c)
+                        XY_TagArray = XY_tag.Trim.Split(PointTagSeparators, StringSplitOptions.None)
                         Dim XY_JD As Double = CDbl(XY_TagArray(2))
                         Dim XY_phase As Double = CDbl(XY_TagArray(1))
                         If InWWZPerWinMode Then
