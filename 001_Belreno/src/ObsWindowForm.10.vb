@@ -317,8 +317,8 @@ Partial Public Class ObsWindowForm
     ''' </summary>
     Public Sub GotoJD(ByVal JD As Double, ByVal Phase As Double)
         Dim half As Double = (ParentObsWin.GetXAxisMaxVisible() - ParentObsWin.GetXAxisMinVisible()) / 2
+        ParentObsWin.MagnifyChart(JD - half, JD + half, ParentObsWin.GetYAxisMaxVisible(), ParentObsWin.GetYAxisMinVisible())
         ParentObsWin.ZoomMode = True
-        ParentObsWin.AdjustObsWindow(JD - half, JD + half, ParentObsWin.GetYAxisMinVisible(), ParentObsWin.GetYAxisMaxVisible(), False, False)
         ExtremumCursorJD = JD
         ExtremumCursorVisible = True
         Call RedrawObsWin(True)

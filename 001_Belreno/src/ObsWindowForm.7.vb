@@ -503,7 +503,7 @@ Partial Public Class ObsWindowForm
         Catch ex As Exception
             LogException(ex, True)
         Finally
-            ChartAreaGraphics = Nothing 'e.Graphics is disposed after Paint; later drawers create their own
+            ChartAreaGraphics = Nothing     ' e.Graphics is disposed after Paint; later draws create their own
         End Try
     End Sub
 
