@@ -53,17 +53,18 @@ Public Module KweeVanWoerden
         Next
 
         ' First trial time at the lowest (highest) grid value, then step to the neighbour with the
-        ' smaller S until the middle one is smallest. The three sums use the same pair count K.
+        ' smaller S until the middle one is smallest. The three sums use the same pair count K,
+        ' which only shrinks (near an edge): a K growing back let the walk swing to and fro.
         Dim c As Integer = 0
         For j As Integer = 1 To N
             If (FindMinimum AndAlso g(j) < g(c)) OrElse (Not FindMinimum AndAlso g(j) > g(c)) Then c = j
         Next
         c = Math.Min(Math.Max(c, 2), N - 2)
 
-        Dim K As Integer
+        Dim K As Integer = N
         Dim S1, S2, S3 As Double
         For iter As Integer = 0 To N
-            K = Math.Min(c - 1, N - 1 - c)
+            K = Math.Min(K, Math.Min(c - 1, N - 1 - c))
             S1 = ReflectedSum(g, c - 1, K)
             S2 = ReflectedSum(g, c, K)
             S3 = ReflectedSum(g, c + 1, K)
@@ -75,7 +76,7 @@ Public Module KweeVanWoerden
                 Exit For
             End If
         Next
-        K = Math.Min(c - 1, N - 1 - c)
+        K = Math.Min(K, Math.Min(c - 1, N - 1 - c))
         S1 = ReflectedSum(g, c - 1, K)
         S2 = ReflectedSum(g, c, K)
         S3 = ReflectedSum(g, c + 1, K)

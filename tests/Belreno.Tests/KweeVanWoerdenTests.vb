@@ -76,6 +76,23 @@ Public Class KweeVanWoerdenTests
         Assert.True(errNoisy > errQuiet)
     End Sub
 
+    ' Noise on a broad peak: with the pair count growing back as the trial time moved, the search
+    ' swung between two times until it gave up (seen in the phase window's Find Extremum).
+    <Fact>
+    Public Sub ANoisyBroadPeakIsFound()
+        Dim n As Integer = 30
+        Dim t(n - 1), y(n - 1) As Double
+        For i As Integer = 0 To n - 1
+            Dim p As Double = 0.3 * i / (n - 1) + 0.002 * Math.Sin(i * 1.7)
+            t(i) = p * 86400
+            y(i) = -(0.5 * Math.Cos(2 * Math.PI * (p - 0.13)) + 0.03 * Math.Sin(i * i * 0.65))
+        Next
+        Dim msg As String = Nothing, ext, err As Double
+        KweeVanWoerden.UNIFIED_EXTREMUM_FIND(n - 1, 0, t, y, True, msg, ext, err)
+        Assert.Equal("", msg)
+        Assert.InRange(ext, 0.12, 0.14)
+    End Sub
+
     <Fact>
     Public Sub TooFewPointsAreReported()
         Dim msg As String = "", ext, err As Double
