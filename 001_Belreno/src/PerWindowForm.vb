@@ -2297,6 +2297,7 @@ Public Class PerWindowForm
             PhaseWinForm.Show()
             RefreshFormsData()
             Base.SetWindowPlacement(Me, PhaseWinForm, Base.eWindowPlacementMethod.cTopRightPlacement)
+            PhaseWinForm.Activate() 'RefreshFormsData brought the light-curve window to the front, over the new one
 
             Base.set_wait_cursor(False)
 
