@@ -253,6 +253,7 @@ Partial Public Class ObsWindow
             PerWin.PerWinForm = NewPerWinForm
             PerWin.PerWinForm.ParentObsWin = Me
             PerWin.LoadLayoutPerWin(Index)
+            Dim HasPhaseWin As Boolean = StrToBool(Belreno.LayoutFileReader.ReadProperty(csPhaseWin))
             set_wait_cursor(True)
             ' Manual start position must be set before Show, or Windows Forms ignores the restored
             ' Left and Top.
@@ -271,6 +272,7 @@ Partial Public Class ObsWindow
                 NewPerWinForm.StickyNoteForm.ShowForm(NewPerWinForm)
                 NewPerWinForm.StickyNoteForm.Show()
             End If
+            If HasPhaseWin Then LoadLayoutPhaseWindow(PerWin)
         Catch ex As Exception
         End Try
     End Sub
@@ -307,6 +309,29 @@ Partial Public Class ObsWindow
             End If
         Catch ex As Exception
             set_wait_cursor(False)
+            LogException(ex, False)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reopens the phase window of a period window just read, as PerWindowForm.CreatePeriodAtFrequencyCursor
+    ''' makes one (folded at the restored frequency cursor), then restores what PhaseWindow.SaveLayoutPhaseWin wrote.
+    ''' </summary>
+    Private Sub LoadLayoutPhaseWindow(ByVal PerWin As PerWindow)
+        Try
+            Dim NewPhaseWin As PhaseWindow = PhaseWinCreateNew(False)
+            NewPhaseWin.CreationDateJD = GetJulianDateNow()
+            Dim NewPhaseWinForm As PhaseWindowForm = PhaseWindowFormCreateNew(NewPhaseWin, False)
+            NewPhaseWinForm.InitAfterLoading(PerWin.PerWinForm, NewPhaseWin)
+            PerWin.PerWinForm.PhaseWinForm = NewPhaseWinForm
+            ' Keeps the form's Load from setting its default size.
+            PerWin.LoadLayoutOngoing = True
+            NewPhaseWinForm.Show()
+            NewPhaseWin.LoadLayoutPhaseWin()
+            PerWin.LoadLayoutOngoing = False
+            NewPhaseWinForm.ResizeAndRecreateEverything(False)
+        Catch ex As Exception
+            PerWin.LoadLayoutOngoing = False
             LogException(ex, False)
         End Try
     End Sub

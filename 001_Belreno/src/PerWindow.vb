@@ -933,13 +933,16 @@ Public Class PerWindow
             WriteLayout(NameOf(PerWinForm.FrequencyIndicatorFreq), PerWinForm.FrequencyIndicatorFreq)
             WriteLayout(NameOf(PerWinForm.FrequencyIndicatorVisible), PerWinForm.FrequencyIndicatorVisible)
             WriteLayout(NameOf(PerWinForm.StickyNoteFormVisible), PerWinForm.StickyNoteFormVisible)
+            ' The phase window of this period window follows, after a flag the reader reads first.
+            WriteLayout(ObsWindow.csPhaseWin, PerWinForm.PhaseWinFormVisible)
+            If PerWinForm.PhaseWinFormVisible Then PerWinForm.PhaseWinForm.ParentPhaseWin.SaveLayoutPhaseWin()
         Catch ex As Exception
             Base.LogException(ex, False)
         End Try
     End Sub
 
     ''' <summary>Numbers are written with a point, as Val reads them back.</summary>
-    Private Sub WriteLayout(ByVal Name As String, ByVal Value As Object)
+    Friend Shared Sub WriteLayout(ByVal Name As String, ByVal Value As Object)
         If TypeOf Value Is IFormattable Then Value = CType(Value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
         Belreno.LayoutFileWriter.WriteXmValue(Name, Value)
     End Sub
@@ -953,7 +956,7 @@ Public Class PerWindow
         End Using
     End Sub
 
-    Private Function ReadLayout(ByVal Name As String) As String
+    Friend Shared Function ReadLayout(ByVal Name As String) As String
         Return Belreno.LayoutFileReader.ReadProperty(Name)
     End Function
 

@@ -136,4 +136,54 @@ Public Class PhaseWindow
         End Try
     End Sub
 
+    ''' <summary>
+    ''' What a layout keeps of a phase window, by member name: the plotted range of this model, then
+    ''' the place, look, cursors and colours of its form.
+    ''' </summary>
+    Private Shared ReadOnly LayoutModelMembers As String() = {NameOf(XAxisMinOvershootValue), NameOf(XAxisMaxOvershootValue), NameOf(YAxisMinOvershootValue), NameOf(YAxisMaxOvershootValue), NameOf(XAxisMinZoomValue), NameOf(XAxisMaxZoomValue), NameOf(YAxisMinZoomValue), NameOf(YAxisMaxZoomValue), NameOf(ZoomMode)}
+    Private Shared ReadOnly LayoutFormMembers As String() = {NameOf(PhaseWindowForm.Left), NameOf(PhaseWindowForm.Top), NameOf(PhaseWindowForm.Width), NameOf(PhaseWindowForm.Height), NameOf(PhaseWindowForm.DoublePhaseView), NameOf(PhaseWindowForm.ReverseYAxis), NameOf(PhaseWindowForm.PhasePointsSize), NameOf(PhaseWindowForm.BackColor), NameOf(PhaseWindowForm.ChartAreaBackColor), NameOf(PhaseWindowForm.GridColor), NameOf(PhaseWindowForm.MarginCursorColor), NameOf(PhaseWindowForm.ExtremumColor), NameOf(PhaseWindowForm.LeftMarginCursorVisible), NameOf(PhaseWindowForm.RightMarginCursorVisible), NameOf(PhaseWindowForm.LeftMarginCursorPhase), NameOf(PhaseWindowForm.RightMarginCursorPhase), NameOf(PhaseWindowForm.ExtremumCursorVisible), NameOf(PhaseWindowForm.ExtremumCursorPhase), NameOf(PhaseWindowForm.ExtremumCursorPhaseErr)}
+
+    ''' <summary>
+    ''' Writes the phase window into the open section of its period window (PerWindow.SaveLayoutPerWin);
+    ''' each key is csPhaseWin and the member name.
+    ''' </summary>
+    Public Sub SaveLayoutPhaseWin()
+        For Each Name As String In LayoutModelMembers
+            WriteLayoutMember(Me, Name)
+        Next
+        For Each Name As String In LayoutFormMembers
+            WriteLayoutMember(PhaseWinForm, Name)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Reads back what SaveLayoutPhaseWin wrote, in the same order, once the form is shown (its Load
+    ''' parks it off-screen). A missing key keeps the current value.
+    ''' </summary>
+    Public Sub LoadLayoutPhaseWin()
+        LoadLayoutOngoing = True
+        For Each Name As String In LayoutModelMembers
+            ReadLayoutMember(Me, Name)
+        Next
+        For Each Name As String In LayoutFormMembers
+            ReadLayoutMember(PhaseWinForm, Name)
+        Next
+        LoadLayoutOngoing = False
+        PhaseWinForm.SetFormDimensionsToCurrentValues()
+    End Sub
+
+    Private Shared Sub WriteLayoutMember(ByVal Target As Object, ByVal Name As String)
+        Dim Value As Object = CallByName(Target, Name, CallType.Get)
+        If TypeOf Value Is Color Then Value = Belreno.CM.ColorToHex(CType(Value, Color))
+        PerWindow.WriteLayout(ObsWindow.csPhaseWin & Name, Value)
+    End Sub
+
+    Private Shared Sub ReadLayoutMember(ByVal Target As Object, ByVal Name As String)
+        Dim Text As String = PerWindow.ReadLayout(ObsWindow.csPhaseWin & Name)
+        If Text = "" Then Exit Sub
+        Dim Current As Object = CallByName(Target, Name, CallType.Get)
+        Dim Value As Object = If(TypeOf Current Is Color, Belreno.CM.StrToColor(Text), Convert.ChangeType(Text, Current.GetType, Globalization.CultureInfo.InvariantCulture))
+        CallByName(Target, Name, CallType.Let, Value)
+    End Sub
+
 End Class
