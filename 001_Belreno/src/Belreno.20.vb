@@ -201,6 +201,8 @@ Partial Public Class Belreno
         Zip.LoadZipArchive(ZipFileName)
         Dim LayoutFile As String = GetLayoutFileFromZipFile(ZipFileName)
         Zip.ExtractFileFromZipArchive(LayoutFile)
+        ' A renamed archive holds the document under the name it was saved with.
+        If Not File.Exists(LayoutFile) Then Zip.ExtractFileWithExtension(cLayoutDocumentExtension, LayoutFile)
         Return LayoutFile
     End Function
 

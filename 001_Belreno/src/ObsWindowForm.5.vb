@@ -165,7 +165,7 @@ Partial Public Class ObsWindowForm
             ' chart background. It does nothing when ChartAreaGraphics is not set.
             ChartAreaGraphics.FillRectangle(New SolidBrush(Me.Chart1.BackColor), New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
         Catch ex As Exception
-            LogException(ex, False)
+            LogException(ex, True)
         End Try
     End Sub
 

@@ -140,4 +140,15 @@ Public Class aZipArchive
         End Try
     End Function
 
+    ''' <summary>
+    ''' Extracts the first entry with this extension (".xml") to ToFile, whatever its name: an archive
+    ''' renamed after saving keeps the entry names it was saved with.
+    ''' </summary>
+    Public Sub ExtractFileWithExtension(ByVal Extension As String, ByVal ToFile As String)
+        Using ZipArc As ZipArchive = ZipFile.OpenRead(ZipArchiveFileName)
+            Dim Entry As ZipArchiveEntry = ZipArc.Entries.FirstOrDefault(Function(x) Path.GetExtension(x.FullName) = Extension)
+            If Entry IsNot Nothing Then Entry.ExtractToFile(ToFile, True)
+        End Using
+    End Sub
+
 End Class
