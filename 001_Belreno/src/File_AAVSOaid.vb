@@ -169,6 +169,7 @@ Module File_AAVSOaid
                 If (ObservedStar <> "") Then ObsWin.ObsWinForm.TitleLabel.Text = ObservedStar.Trim
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
+                ObsWin.SetObsSetAreas()
                 ObsWin.ObsWinForm.acru(False)
                 ObsWin.ObsWinForm.SetTimeText()
             Else
