@@ -941,9 +941,9 @@ Public Class PerWindow
         End Try
     End Sub
 
-    ''' <summary>Numbers are written with a point, as Val reads them back.</summary>
+    ''' <summary>Numbers are written with a point, as Val reads them back; doubles in full (round trip).</summary>
     Friend Shared Sub WriteLayout(ByVal Name As String, ByVal Value As Object)
-        If TypeOf Value Is IFormattable Then Value = CType(Value, IFormattable).ToString(Nothing, Globalization.CultureInfo.InvariantCulture)
+        If TypeOf Value Is IFormattable Then Value = CType(Value, IFormattable).ToString(If(TypeOf Value Is Double, "R", Nothing), Globalization.CultureInfo.InvariantCulture)
         Belreno.LayoutFileWriter.WriteXmValue(Name, Value)
     End Sub
 

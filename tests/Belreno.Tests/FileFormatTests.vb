@@ -79,6 +79,63 @@ Public Class FileFormatTests
         Assert.Equal(ChartDashStyle.Dash, back.ObsWinForm.GridLineStyle)
     End Sub
 
+    ' A periodogram from the program's Lomb-Scargle run and the phase window its frequency-cursor
+    ' command opens come back with the light curve, from an archive renamed after saving.
+    <Fact>
+    Public Sub LayoutWithPeriodogramAndPhaseWindowOpensAgainUnderANewName()
+        Dim main = MainForm()
+        main.ObsWins.Clear()
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        win.ObsSetAdd(NewSet(Enumerable.Range(0, 80).SelectMany(Function(i) {2459000.0 + i * 0.37, 12.0 + 0.3 * Math.Sin(2 * Math.PI * i * 0.37 / 0.7)}).ToArray), "sine", "AB", Color.Red, 5, Color.Silver, True, False)
+        Dim method As New Period_LombScargle
+        method.SetParentObsWinForm(win.ObsWinForm)
+        method.PeriodLomb(Base.PMethod.cLombAnalysis, 0.5, 2.0, 500, StringTable.BaseDays, StringTable.UnitTime, 0, 0, 0, 0.01, 0.05)
+        Dim perForm As PerWindowForm = method.ParentPerWin.PerWinForm
+        perForm.CreatePeriodAtFrequencyCursor()
+        Dim phase As PhaseWindowForm = perForm.PhaseWinForm
+        phase.GridColor = Color.Orange
+        phase.LeftMarginCursorVisible = True
+        phase.LeftMarginCursorPhase = 0.25
+        phase.DoublePhaseView = False
+        phase.Width = 610
+        Dim saved As String = TempFile("saved.pml")
+        Run(main, "AutoSaveLayoutFile", saved)
+        Dim renamed As String = Path.Combine(Path.GetDirectoryName(saved), "renamed.pml")
+        IO.File.Move(saved, renamed)
+
+        Run(main, "OpenLayoutFile", renamed, CShort(13))
+        Assert.Equal(2, main.ObsWins.Count)
+        Dim perBack As PerWindow = main.ObsWins.Last.PerWins.Single
+        Assert.Equal(method.ParentPerWin.Thetas, perBack.Thetas)
+        Assert.Equal(perForm.FrequencyIndicatorFreq, perBack.PerWinForm.FrequencyIndicatorFreq)
+        Dim phaseBack As PhaseWindowForm = perBack.PerWinForm.PhaseWinForm
+        Assert.Same(perBack, phaseBack.ParentPerWin)
+        Assert.Equal(Color.Orange.ToArgb, phaseBack.GridColor.ToArgb)
+        Assert.True(phaseBack.LeftMarginCursorVisible)
+        Assert.Equal(0.25, phaseBack.LeftMarginCursorPhase)
+        Assert.False(phaseBack.DoublePhaseView)
+        Assert.Equal(610, phaseBack.Width)
+        Assert.Equal(phase.ParentPhaseWin.PhasePoints.Select(Function(p) p.phase), phaseBack.ParentPhaseWin.PhasePoints.Select(Function(p) p.phase))
+        Assert.False(IO.File.Exists(Path.ChangeExtension(renamed, ".xml")))
+    End Sub
+
+    ' A Belreno 2 layout is read line by line: header, window count, then per window its overlays,
+    ' sets, place (twips), labels and axes, each set with its observations "JD mag error active",
+    ' the note pad and the periodogram count.
+    <Fact>
+    Public Sub Belreno2LayoutGivesItsWindowWithItsSet()
+        Dim lines As New List(Of String) From {"Belreno binary 1.40", "Layout v1", "1", "1", "0", "K1", "1",
+            "300", "300", "9000", "6000", "0", "2459000", "2459004", "11.8", "12.6", "", "JD", "Magnitude"}
+        lines.AddRange(Enumerable.Repeat("1", 22).Concat(Enumerable.Repeat("", 5)).Concat({"2459000", "2459004", "11.8", "12.6"}).Concat(Enumerable.Repeat("", 5)))
+        lines.AddRange({"Legacy star", "", "1", "0", "", "0", "S1", "", "first", "ABC", "0", "0", "0", "0", "0", "255", "3", "2", "1", "0", "0", "0",
+            "2459000", "2459004", "11.8", "12.6", "12.2", "first", "0", "1", "2459000.1 12.1 0.01 1", "2459000.6 12.5 0.01 0", "2459001.2 12.3 0.02 1", "",
+            "0 0 3000 2000 0", "0", "0"})
+        Dim win = OpenImport("old.bel", String.Join(vbCrLf, lines) & vbCrLf)
+        Assert.Equal({"first"}, win.ObsSets.Select(Function(s) s.Description))
+        Assert.Equal(Color.Red.ToArgb, win.ObsSets(0).MarkerColor.ToArgb)
+        Assert.Equal("2459000.1/12.1/0.01/ 2459000.6/12.5/0.01/x 2459001.2/12.3/0.02/", Points(win.ObsSets(0)))
+    End Sub
+
     ' Opens a file as File > Open does with no type chosen (the format is detected) and returns the
     ' new window.
     Private Shared Function OpenImport(name As String, text As String) As ObsWindow
