@@ -948,8 +948,6 @@ Module File_Belreno2
         Next
 
         mStickyNoteForm = New StickyNote
-        ' Set before the note's window exists: set inside its Load (as it does), Mono fails activating it.
-        mStickyNoteForm.MdiParent = My.Forms.Belreno
         mObsWin.ObsWinForm.StickyNoteForm = mStickyNoteForm
         mObsWin.ObsWinForm.StickyNoteForm.ShowForm(mObsWin.ObsWinForm)
         mObsWin.ObsWinForm.StickyNoteForm.Visible = myNotePadS.IsVisible
@@ -975,7 +973,6 @@ Module File_Belreno2
         Next
 
         mStickyNoteForm = New StickyNote
-        mStickyNoteForm.MdiParent = My.Forms.Belreno
 
         mPerWin.PerWinForm.StickyNoteForm = mStickyNoteForm
         mPerWin.PerWinForm.StickyNoteForm.ShowForm(mPerWin.PerWinForm)
@@ -1000,7 +997,6 @@ Module File_Belreno2
         Next
 
         mStickyNoteForm = New StickyNote
-        mStickyNoteForm.MdiParent = My.Forms.Belreno
         mPhaseWin.PhaseWinForm.StickyNoteForm = mStickyNoteForm
         mPhaseWin.PhaseWinForm.StickyNoteForm.ShowForm(mPhaseWin.PhaseWinForm)
         mPhaseWin.PhaseWinForm.StickyNoteForm.Visible = myNotePadS.IsVisible
