@@ -617,6 +617,8 @@ Module File_Belreno2
             ObsSet_Overlay.obs(nLng).mag = myObsSet.obs(nLng).Mag
             ObsSet_Overlay.obs(nLng).mag_error = myObsSet.obs(nLng).MagError
             ObsSet_Overlay.obs(nLng).Active = CBool(myObsSet.obs(nLng).Active)
+            ' Each point is drawn with the marker of the set its key names.
+            ObsSet_Overlay.obs(nLng).ObsSetKey = ObsSet_Overlay.Key
 
         Next
 

@@ -133,6 +133,7 @@ Public Class FileFormatTests
         Dim win = OpenImport("old.bel", String.Join(vbCrLf, lines) & vbCrLf)
         Assert.Equal({"first"}, win.ObsSets.Select(Function(s) s.Description))
         Assert.Equal(Color.Red.ToArgb, win.ObsSets(0).MarkerColor.ToArgb)
+        Assert.All(win.ObsSets(0).obs, Sub(o) Assert.Equal(win.ObsSets(0).Key, o.ObsSetKey))
         Assert.Equal("2459000.1/12.1/0.01/ 2459000.6/12.5/0.01/x 2459001.2/12.3/0.02/", Points(win.ObsSets(0)))
     End Sub
 
