@@ -126,6 +126,22 @@ Partial Public Class Belreno
         End Using
     End Function
 
+    ''' <summary>A cursor with its hot spot in the middle of the icon, read from the icon as a .cur stream (under Mono an icon handle is no cursor: X11 BadCursor).</summary>
+    Private Function IconCursor(SourceIcon As Icon) As Cursor
+        Using Ico As New IO.MemoryStream
+            SourceIcon.Save(Ico)
+            Dim Cur() As Byte = Ico.ToArray
+            Cur(2) = 2 : Cur(10) = CByte(SourceIcon.Width \ 2) : Cur(11) = 0 : Cur(12) = CByte(SourceIcon.Height \ 2) : Cur(13) = 0
+            Return New Cursor(New IO.MemoryStream(Cur))
+        End Using
+    End Function
+
+    ''' <summary>Shows the shared right-click menu over Source. Every item reads the menu's SourceControl, which Mono's Show(Control, Point) leaves empty, so it is set first as Mono's own right click does (.NET sets it in Show).</summary>
+    Public Sub ShowRightClickMenu(Source As Control, At As Point)
+        GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.Invoke(RightMouseClickPopUp_CMS, {Source})
+        RightMouseClickPopUp_CMS.Show(Source, At)
+    End Sub
+
     ''' <summary>The window title: program name, version, trial mark and the given layout file.</summary>
     Private Sub InitBoxes(LayoutFile As String)
         DisplayLayoutFileLatestSavedDate(LayoutFile)
@@ -201,6 +217,8 @@ Partial Public Class Belreno
         Zip.LoadZipArchive(ZipFileName)
         Dim LayoutFile As String = GetLayoutFileFromZipFile(ZipFileName)
         Zip.ExtractFileFromZipArchive(LayoutFile)
+        ' A renamed archive holds the document under the name it was saved with.
+        If Not File.Exists(LayoutFile) Then Zip.ExtractFileWithExtension(cLayoutDocumentExtension, LayoutFile)
         Return LayoutFile
     End Function
 
