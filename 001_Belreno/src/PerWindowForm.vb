@@ -2223,7 +2223,7 @@ Public Class PerWindowForm
             My.Forms.Belreno.ToolStripSeparator11.Visible = True
             My.Forms.Belreno.RightClick_Properties.Visible = True
             My.Forms.Belreno.RightClick_FullView.Visible = True
-            My.Forms.Belreno.RightMouseClickPopUp_CMS.Show(Me, eventLocation)
+            My.Forms.Belreno.ShowRightClickMenu(Me, eventLocation)
 
             My.Forms.Belreno.RightClick_CopyImageToPngFile.Visible = True
             My.Forms.Belreno.RightClick_ShowHideEEBLSfit.Visible = False
