@@ -1,6 +1,6 @@
 ''' <summary>
 ''' ASAS-SN Sky Patrol. Search: GET {ServiceAddress}/photometry/search.csv?ra=&amp;dec=&amp;radius=
-''' (degrees, arcminutes) answering "id,name,ra,dec,mean_mag,n_points,distance,source"; light curve:
+''' (degrees) answering "id,name,ra,dec,mean_mag,n_points,distance,source"; light curve:
 ''' GET {ServiceAddress}/photometry/{id}.csv?quality= answering "jd,mag,mag_err,filter".
 ''' </summary>
 Public Class AsasSnSurveyProvider

@@ -183,7 +183,7 @@ Module File_ASASSNlcg
             If selectorForm.ShowDialog(mParentObsWin.ObsWinForm) = DialogResult.OK Then
                 Dim index As Short = 0
                 For Each rec As AsasSnSearchResult In AnIDs
-                    If rec.Title & d.buh & rec.Distance.ToString & d.buj & rec.PointsNum.ToString & d.bul & rec.MedianMag.ToString & ")" = selectorForm.SelectedName Then
+                    If rec.Title & d.btz & rec.Distance.ToString & d.bub & rec.PointsNum.ToString & d.bud & rec.MedianMag.ToString & ")" = selectorForm.SelectedName Then
                         Return index
                     End If
                     index = CShort(index + 1)

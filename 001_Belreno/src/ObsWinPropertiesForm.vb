@@ -14,6 +14,7 @@ Public Class ObsWinPropertiesForm
 
     Public Sub New()
         InitializeComponent()
+        MdiParent = My.Forms.Belreno ' before the window exists: set in Load, Mono fails to activate it
     End Sub
 
     Private Sub ObsWinPropertiesForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load

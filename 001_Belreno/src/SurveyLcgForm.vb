@@ -17,6 +17,12 @@ Public Class SurveyLcgForm
         ParentObsWin = pObsWinForm.ParentObsWin
     End Sub
 
+    ' Mono fails to activate a form whose MDI parent is set inside Load; set before the window
+    ' exists, the assignment in Load changes nothing.
+    Public Sub New()
+        MdiParent = Belreno
+    End Sub
+
     Private Sub SurveyLcgForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Shown off screen first; the caller places it over its window.
         StartPosition = FormStartPosition.Manual

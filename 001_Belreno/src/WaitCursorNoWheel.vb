@@ -2,6 +2,13 @@ Public Class WaitCursorNoWheel
 
     Public ParentObsWin As ObsWindow
 
+    ' Mono fails to activate a form whose MDI parent is set inside Load; set before the window
+    ' exists, the assignment in Load changes nothing.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = Belreno
+    End Sub
+
     Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.StartPosition = FormStartPosition.Manual

@@ -83,8 +83,8 @@ Public Module SurveyServer
             Case "api.skymapper.nci.org.au"
                 Return SkyMapper(q("QUERY"))
             Case "asas-sn.osu.edu"
-                If p = "/photometry/search.csv" Then Return Rows("id,name,ra,dec,mean_mag,n_points,distance,source", Near(q("ra"), q("dec"), D(q("radius")) / 60),
-                                                                  Function(s) Join(s.Id(661400000000), s.Name, s.RA, s.Dec, s.Mean, 300, Dist(s, D(q("ra")), D(q("dec"))) * 60, "stand-in"))
+                If p = "/photometry/search.csv" Then Return Rows("id,name,ra,dec,mean_mag,n_points,distance,source", Near(q("ra"), q("dec"), D(q("radius"))),
+                                                                  Function(s) Join(s.Id(661400000000), s.Name, s.RA, s.Dec, s.Mean, 300, Math.Round(Dist(s, D(q("ra")), D(q("dec"))), 5), "stand-in"))
                 Return Curve("jd,mag,mag_err,filter", FindId(p.Substring(12).Replace(".csv", ""), Function(s) s.Id(661400000000)), 2456900, 2460000, 300,
                              Function(s, t, m, e, i) If(t < 2458400, Join(t, m, e, "V"), Join(t, m + 0.3, e, "g")))
             Case "www.astrouw.edu.pl"   ' ASAS-3: the query is "hhmmss+ddmm.m,asas3"
