@@ -47,7 +47,11 @@ Public Class Form_SuperWASP
             Else
                 NewSet.obs = Nothing
             End If
-            If FinishDownload({NewSet}, NewSet.StarName) Then RememberName(Belreno.PM.WASPlcg.UsedStarNamesList, Position)
+            If FinishDownload({NewSet}, NewSet.StarName) Then
+                RememberName(Belreno.PM.WASPlcg.UsedStarNamesList, Position)
+            Else
+                MsgBox("No SuperWASP light curve was found at " & Position & ".", MsgBoxStyle.Exclamation, Text)
+            End If
         Catch ex As Exception
             DropEmptySets({NewSet})
             LogException(ex, False)

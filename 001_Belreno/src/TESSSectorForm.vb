@@ -13,10 +13,15 @@ Public Class TESSSectorForm
     Private Downloading As Boolean
     Private StopRequested As Boolean
 
+    ' Mono crashed with the MDI parent set in Load; given here, before the window exists.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = My.Forms.Belreno
+    End Sub
+
     Private Sub TESSSectorForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.StartPosition = FormStartPosition.Manual
         Me.Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        Me.MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub TESSSectorForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

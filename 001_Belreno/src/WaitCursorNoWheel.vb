@@ -2,11 +2,10 @@ Public Class WaitCursorNoWheel
 
     Public ParentObsWin As ObsWindow
 
-    ' Mono fails to activate a form whose MDI parent is set inside Load; set before the window
-    ' exists, the assignment in Load changes nothing.
+    ' Given before the window exists: set first in Load, Mono left the wait window unshown.
     Public Sub New()
         InitializeComponent()
-        MdiParent = Belreno
+        MdiParent = My.Forms.Belreno
     End Sub
 
     Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
