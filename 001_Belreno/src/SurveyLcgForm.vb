@@ -18,9 +18,10 @@ Public Class SurveyLcgForm
     End Sub
 
     ' Mono fails to activate a form whose MDI parent is set inside Load; set before the window
-    ' exists, the assignment in Load changes nothing.
+    ' exists, the assignment in Load changes nothing. The light-curve window makes its survey
+    ' forms with itself, which may come before the main form is an MDI container.
     Public Sub New()
-        MdiParent = Belreno
+        If Belreno.IsMdiContainer Then MdiParent = Belreno
     End Sub
 
     Private Sub SurveyLcgForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -8,6 +8,7 @@ here=$(cd "$(dirname "$0")" && pwd)
 port=${1:-8766}
 bin=${2:-$here/../../001_Belreno/src/bin/Debug/net48}
 dotnet build -v q -clp:NoSummary "$here/SurveyServer.vbproj" >/dev/null
+mkdir -p "$bin"
 cp "$here/bin/Debug/net48/SurveyServer.exe" "$bin/"
 creator='type="System.Net.HttpRequestCreator, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"'
 block="<!--survey stand-in--><appSettings><add key=\"SurveyServer\" value=\"http://127.0.0.1:$port\" /></appSettings><system.net><webRequestModules>\

@@ -322,3 +322,92 @@ Public Class SurveyProviderTests
     End Sub
 
 End Class
+
+' Downloads through the program's survey providers and readers from the survey stand-in
+' (stubs/SurveyServer: made-up stars, e.g. BLR Vapor at 10.5 +30, BLR Nullius at 83.75 -5.25),
+' which answers in place of the services' addresses. .ci/run starts it and names it in
+' BELRENO_SURVEY_SERVER; without that the tests start it in this process.
+<Collection("Main form")>
+Public Class SurveyStandInTests
+
+    Private Shared ReadOnly Redirected As Boolean = Redirect()
+
+    Private Shared Function Redirect() As Boolean
+        Dim address = Environment.GetEnvironmentVariable("BELRENO_SURVEY_SERVER")
+        If String.IsNullOrEmpty(address) Then
+            Dim probe As New TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port.ToString
+            probe.Stop()
+            Dim t As New Threading.Thread(Sub() SurveyServer.SurveyServer.Main({port})) With {.IsBackground = True}
+            t.Start()
+            address = "http://127.0.0.1:" & port
+            Threading.Thread.Sleep(500)
+        End If
+        WebRequest.RegisterPrefix("http://", New SurveyServer.SurveyRedirect(address))
+        WebRequest.RegisterPrefix("https://", New SurveyServer.SurveyRedirect(address))
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub Asas3PositionGivesTheStarsFileWithItsFiveApertures()
+        Assert.True(Redirected)
+        Dim id As Object() = {"83.75 -5.25", ""}
+        Assert.True(CBool(FileFormatTests.Run("File_ASAS_3", "ConifigSearchStringForASAS", id)))
+        Dim file As Object() = {id(1), ""}
+        Assert.True(CBool(FileFormatTests.Run("File_ASAS_3", "GetASASFile", file)))
+        Dim main = FileFormatTests.MainForm()
+        FileFormatTests.Run(main, "OpenLayoutFile", file(1), CShort(13))
+        Dim s = main.ObsWins.Last.ObsSets.Single
+        Assert.Equal(5 * 250, s.obs.Length)
+        Assert.Equal({"MAG_0", "MAG_1", "MAG_2", "MAG_3", "MAG_4"}, s.obs.Select(Function(o) o.Filter).Distinct())
+        Assert.True(s.obs.All(Function(o) o.jd > 2451870 AndAlso o.jd < 2455150))
+        Assert.False(CBool(FileFormatTests.Run("File_ASAS_3", "GetASASFile", "000000+0000.0", "")))
+    End Sub
+
+    <Fact>
+    Public Sub PanStarrsBandsBecomeSetsOfMagnitudes()
+        Assert.True(Redirected)
+        Dim win As ObsWindow = FileFormatTests.MainForm().CreateNewObsWin(False, True)
+        Dim sets = Enumerable.Range(0, 5).Select(Function(i) New ObsSet With {.Key = If(i < 2, "k" & Guid.NewGuid.ToString("N"), "")}).ToArray
+        FileFormatTests.Run("File_PanSTARRS", "Folder_InitializeEnvironment", win)
+        Assert.True(CBool(FileFormatTests.Run("File_PanSTARRS", "import", sets(0), sets(1), sets(2), sets(3), sets(4), 83.75, -5.25, 1.0, 50.0)))
+        Dim g = sets(0)
+        Assert.Equal(20, g.obs.Length)
+        Assert.True(g.obs.All(Function(o) Math.Abs(o.mag - 11.1) < 0.35 AndAlso o.Filter = "g"))
+        Assert.Equal(2, g.obs.Count(Function(o) Not o.Active))
+        Assert.Null(sets(2).obs)
+    End Sub
+
+    <Fact>
+    Public Sub TessSectorLightCurveIsReadFromItsFolderListingAndFitsFile()
+        Dim p As New TessSurveyProvider
+        Assert.True(Redirected)
+        Dim lc = p.GetLightCurve("TIC 200001001", {CByte(1)})
+        Assert.Equal(SurveyRequestStatus.LOAD_SUCCESS, lc.Status)
+        Dim rows = SurveyCsv.ReadRows(lc.LC.AsCsvString, 0)
+        Assert.Equal(1350, rows.Count)
+        Assert.True(rows.All(Function(r) Double.Parse(r(0), Globalization.CultureInfo.InvariantCulture) >= 2458324.5 AndAlso Math.Abs(Double.Parse(r(1), Globalization.CultureInfo.InvariantCulture) - 11.4) < 0.45))
+        Assert.Equal(SurveyRequestStatus.LOAD_FAILED, p.GetLightCurve("TIC 200001001", {CByte(2)}).Status)
+    End Sub
+
+    <Fact>
+    Public Sub KeplerNameSearchKeepsTheAskedQuarters()
+        Dim p As New KeplerSurveyProvider
+        Assert.True(Redirected)
+        Dim found = p.SearchByTargetName("BLR Ficta", {CByte(1), CByte(3)}, KeplerMission.KEPLER, New KeplerSearchOptions).Records.Single
+        Assert.Equal("KIC 9002474", found.Title)
+        Assert.Equal({CByte(1), CByte(3)}, found.Datasets.Select(Function(x) x.Quarter))
+        Assert.Empty(p.SearchByTargetName("BLR Nowhere", Nothing, KeplerMission.K2EPIC, New KeplerSearchOptions).Records)
+    End Sub
+
+    <Fact>
+    Public Sub HipparcosPositionFindsTheNearestCatalogueStar()
+        Assert.True(Redirected)
+        Dim args As Object() = {10.51, 30.0, 0.05, ""}
+        Assert.True(CBool(FileFormatTests.Run("Base", "zmy", args)))
+        Assert.Equal("400006", args(3))
+        Assert.False(CBool(FileFormatTests.Run("Base", "zmy", 100.0, 30.0, 0.05, "")))
+    End Sub
+
+End Class
