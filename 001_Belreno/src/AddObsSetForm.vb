@@ -42,6 +42,13 @@ Public Class AddObsSetForm
 
     Public ObservedStar As String = ""    'Observerd star, needed to set "variable star"-property
 
+    ' The MDI parent is set before the window exists: set inside Load, Mono's window activation
+    ' throws and the error box hangs the program.
+    Public Sub New()
+        InitializeComponent()
+        MdiParent = Belreno
+    End Sub
+
     Private Sub AddObsSetForm_Loading(sender As Object, e As EventArgs) Handles MyBase.Load
         DebugLogger.DebugLog(FormatMethodName("Form_Loading"), "")
 
@@ -126,8 +133,8 @@ Public Class AddObsSetForm
             MarkerColorCB.Top = ScaleY(90)
             MagErrorColorCB.Top = ScaleY(116)
 
-            If Belreno.PM.AddObsSet.MagColorName.Length = 0 Then Belreno.PM.AddObsSet.MagColorName = cCaptions.AddObsSetForm_PM_MagColorName_Default
-            If Belreno.PM.AddObsSet.MagErrorColorName.Length = 0 Then Belreno.PM.AddObsSet.MagErrorColorName = cCaptions.AddObsSetForm_PM_MagErrorColorName_Default
+            If Len(Belreno.PM.AddObsSet.MagColorName) = 0 Then Belreno.PM.AddObsSet.MagColorName = cCaptions.AddObsSetForm_PM_MagColorName_Default
+            If Len(Belreno.PM.AddObsSet.MagErrorColorName) = 0 Then Belreno.PM.AddObsSet.MagErrorColorName = cCaptions.AddObsSetForm_PM_MagErrorColorName_Default
             MarkerColorCB.SelectedIndex = Belreno.CM.GetColorIndex(cCaptions.AddObsSetForm_ColorType_MagDotColor, Belreno.PM.AddObsSet.MagColorName)
             MagErrorColorCB.SelectedIndex = Belreno.CM.GetColorIndex(cCaptions.AddObsSetForm_ColorType_MagDotErrorColor, Belreno.PM.AddObsSet.MagErrorColorName)
 

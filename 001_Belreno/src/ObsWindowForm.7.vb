@@ -502,6 +502,8 @@ Partial Public Class ObsWindowForm
 
         Catch ex As Exception
             LogException(ex, True)
+        Finally
+            ChartAreaGraphics = Nothing     ' e.Graphics is disposed after Paint; later draws create their own
         End Try
     End Sub
 
