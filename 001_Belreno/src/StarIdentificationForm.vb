@@ -61,8 +61,13 @@ Public Class StarIdentificationForm
         Close()
     End Sub
 
-    Private Sub StarIdentificationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
+    Public Sub New()
+        InitializeComponent()
         MdiParent = Belreno
+    End Sub
+
+    Private Sub StarIdentificationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SetVisibleFlag(True)
     End Sub
 
