@@ -79,7 +79,8 @@ Public Class AddMultiObsSetForm
                 Exit Sub
             End If
             ParentObsWinForm.RefreshObsSetGrid()
-            ParentObsWinForm.RedrawObsWin(True)
+            ParentObsWinForm.UpdateMenuItems(False)
+            ParentObsWinForm.UpdateChart(True)      ' rescaled to show the new sets, as a single added set is
             Close()
         Catch ex As Exception
             set_wait_cursor(False)
@@ -148,7 +149,9 @@ Public Class AddMultiObsSetForm
         Close()
     End Sub
 
-    Private Sub AddMultiObsSetForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
+    Public Sub New()
+        InitializeComponent()
         MdiParent = Belreno
     End Sub
 

@@ -98,6 +98,8 @@ Partial Public Class Belreno
         Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(CultureUsed)
 
         Me.IsMdiContainer = True
+        ' Mono raises no MdiChildActivate when a child closes, so the menus follow the child left active.
+        AddHandler Controls.OfType(Of MdiClient).First.ControlRemoved, AddressOf MdiChildRemoved
         '===============================================
         ' Compute scaling factors
         '-----------------------------
@@ -266,6 +268,10 @@ Partial Public Class Belreno
         Catch ex As Exception
             'Do nothing if exception: just don't open any file.
         End Try
+    End Sub
+
+    Private Sub MdiChildRemoved(sender As Object, e As ControlEventArgs)
+        BeginInvoke(New MethodInvoker(AddressOf UpdateMainMenuItemsAndMainToolStripItemsVisibility))
     End Sub
 
     Private Sub MainForm_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
