@@ -27,7 +27,7 @@ Partial Public Class ObsWindowForm
     Dim acof As Integer = Base.ScaleY(100)
     Dim acoc As Integer = Base.ScaleX(60)
     Const acnv As Short = 0
-    Dim acnq, acnr, acns, acnt, acnu, acnw As Series
+    Dim acnq, acnr, acns, acnt, acnw As Series
     ' Model function (acot, acou) and residual (acov, acow) points
     Dim acot, acou, acov, acow As Double()
 
@@ -439,8 +439,9 @@ Partial Public Class ObsWindowForm
         ZoomToolTipHasBeenDisplayed = False
     End Sub
 
+    ' Only a shown extremum has a menu of its own (copy it); otherwise the shared menu comes up.
     Private Function IsInsidePlotArea(ByVal X As Integer, ByVal Y As Integer) As Boolean
-        Return X >= 0 AndAlso Y >= 0 AndAlso X <= DataPicture_Width AndAlso Y <= DataPicture_Height
+        Return ExtremumCursorVisible AndAlso X >= 0 AndAlso Y >= 0 AndAlso X <= DataPicture_Width AndAlso Y <= DataPicture_Height
     End Function
 
     Private Function IsParentObsWin(ByVal w As ObsWindow) As Boolean

@@ -255,8 +255,8 @@ Partial Public Class ObsWindowForm
         Try
 
             Chart1.Series.Add(New Series)
-            acnu = Chart1.Series(SeriesIndex) 'Gridlines 
-            With acnu
+            GridSeries = Chart1.Series(SeriesIndex) 'Gridlines 
+            With GridSeries
                 .ChartType = SeriesChartType.Line
                 .Color = GridColor
                 .BorderDashStyle = GridLineStyle

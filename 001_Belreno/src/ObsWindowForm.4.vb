@@ -615,8 +615,8 @@ Partial Public Class ObsWindowForm
         Try
             LeftJD = ParentObsWin.GetXAxisMinVisible
             RightJD = ParentObsWin.GetXAxisMaxVisible
-            LowerMag = ParentObsWin.GetYAxisMaxVisible
-            UpperMag = ParentObsWin.GetYAxisMinVisible
+            LowerMag = ParentObsWin.GetYAxisMinVisible   ' ticks run upward from the smaller value
+            UpperMag = ParentObsWin.GetYAxisMaxVisible
             Hstep = 20 'empirical setting of the horizontal step, it should vary according to the errorbar size
             If Height < ScaleY(600) Then Hstep = 10 'diminishing the Hstep
             If Height < ScaleY(400) Then Hstep = 5 'diminishing the Hstep
@@ -630,7 +630,7 @@ Partial Public Class ObsWindowForm
                     'place grid
                     Dim GridLength As Double = (RightJD - LeftJD) * GridLengthYAxis / 100
                     If ReverseYAxis Then
-                        ChartAreas.AxisY.IsReversed = True
+                        MainChartArea.AxisY.IsReversed = True
                         LineBegin = GridSeries.Points.AddXY(LeftJD, CurrentPosition)
                         LineEnd = GridSeries.Points.AddXY(LeftJD + GridLength, CurrentPosition)
                         GridSeries.Points(LineBegin).Color = Color.Transparent
@@ -639,9 +639,9 @@ Partial Public Class ObsWindowForm
                         LineEnd = GridSeries.Points.AddXY(RightJD - GridLength, CurrentPosition)
                         GridSeries.Points(LineBegin).Color = Color.Transparent
                         GridSeries.Points(LineEnd).Color = GridColor
-                        ChartAreas.AxisY.IsReversed = False
+                        MainChartArea.AxisY.IsReversed = False
                     Else
-                        ChartAreas.AxisY.IsReversed = True
+                        MainChartArea.AxisY.IsReversed = True
                         LineBegin = GridSeries.Points.AddXY(LeftJD, CurrentPosition)
                         LineEnd = GridSeries.Points.AddXY(LeftJD + GridLength, CurrentPosition)
                         GridSeries.Points(LineBegin).Color = Color.Transparent
