@@ -373,6 +373,7 @@ Partial Public Class ObsWindowForm
         If IsNothing(ParentObsWin) Then Exit Sub
         If DoRescaleChart AndAlso Not ParentObsWin.ZoomMode Then ParentObsWin.RescaleXAndYAxes()
         Call acru(False)
+        Call MakeScrollButtons()        ' the scroll buttons follow the chart's corners
     End Sub
 
     Private Sub RefreshChartArea(ByVal Recompute As Boolean)
@@ -452,14 +453,6 @@ Partial Public Class ObsWindowForm
     ''' Axis scale: MainScale is the tick step, SeriesScale the offset subtracted from the labels
     ''' (shown in the title) and SeriesScalePower its number of decimals.
     ''' </summary>
-    Private Sub GetPlotScale(ByVal AxisMin As Double, ByVal AxisMax As Double, ByVal MaxTicks As Integer, ByRef MainScale As Double, ByRef SeriesScale As Double, ByRef SeriesScalePower As Integer)
-        Dim range As Double = Math.Abs(AxisMax - AxisMin)
-        Dim p As Integer = CInt(Math.Floor(Math.Log10(range / Math.Max(MaxTicks, 1))))
-        MainScale = 10 ^ p
-        SeriesScalePower = Math.Max(0, -p)
-        SeriesScale = Math.Floor(Math.Min(AxisMin, AxisMax) / (10 * MainScale)) * 10 * MainScale
-    End Sub
-
     Private Function OoM(ByVal x As Double) As Double
         Return Math.Log10(Math.Abs(x))
     End Function

@@ -20,7 +20,7 @@ Partial Public Class ObsWindowForm
                 If Me.Width < ScaleX(1000) Then DecPl = 10 'make room for the label
                 If Me.Width < ScaleX(700) Then DecPl = 5
                 Dim MainScale As Double, SeriesScale As Double, SeriesScalePower As Integer
-                GetPlotScale(XAxisMin, XAxisMax, DecPl, MainScale, SeriesScale, SeriesScalePower)
+                CalculateScaleParameters(XAxisMin, XAxisMax, DecPl, MainScale, SeriesScale, SeriesScalePower)
                 ' The title ends with a closing parenthesis after the separator and the scale,
                 ' which is formatted with SeriesScalePower.
                 XAxisTitleLabel.Text = XAxisTitleLabelPrefix & MainSeparatorString & FormatDecimals(SeriesScale, CShort(SeriesScalePower)) & ")"
@@ -240,6 +240,8 @@ Partial Public Class ObsWindowForm
             My.Forms.Belreno.RightClick_ExportMeanCurveToFile.Visible = False
             ' The menu is displayed here. The items set below are changed only after it is already
             ' on screen.
+            ' Mono's Show(control, point) leaves SourceControl unset, and every item handler reads it.
+            GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.Invoke(My.Forms.Belreno.RightMouseClickPopUp_CMS, {Me})
             My.Forms.Belreno.RightMouseClickPopUp_CMS.Show(Me, e)
             My.Forms.Belreno.RightClick_CleanLPReportFiles.Enabled = ParentObsWin.IsLPReportFileLightCurve AndAlso Not CleanLPReportFileFormVisible
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Enabled = Not CopyToClipboardFormVisible

@@ -4,7 +4,7 @@ Partial Public Class ObsWindowForm
     'The default prefix for y and x axis labels
 
     'The visible range is divided by this number to get the scroll step:
-    Private XShift As Short
+    Private XShift As Short = 20
 
     Private MouseInGraph As Boolean
 
@@ -446,7 +446,7 @@ Partial Public Class ObsWindowForm
         End Try
     End Sub
 
-    Private Sub ScrollLeftButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles ScrollLeft_Btn.Click
+    Private Sub ScrollLeftButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
 
         Try
 
@@ -534,7 +534,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub ScrollRightButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles ScrollRight_Btn.Click
+    Private Sub ScrollRightButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
 
         Try
 
@@ -614,7 +614,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub ScrollUpButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles ScrollUp_Btn.Click
+    Private Sub ScrollUpButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
 
         Try
 
@@ -693,7 +693,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub ScrollDownButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles ScrollDown_Btn.Click
+    Private Sub ScrollDownButtonMouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
 
         Try
 

@@ -539,19 +539,19 @@ Partial Public Class ObsWindowForm
     End Sub
 
     Private Sub ScrollDown_Btn_Click(sender As Object, e As EventArgs) Handles ScrollDown_Btn.Click
-
+        ScrollDownButtonMouseClick(sender, If(TryCast(e, MouseEventArgs), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))   ' Mono's Click carries no mouse data
     End Sub
 
     Private Sub ScrollUp_Btn_Click(sender As Object, e As EventArgs) Handles ScrollUp_Btn.Click
-
+        ScrollUpButtonMouseClick(sender, If(TryCast(e, MouseEventArgs), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))   ' Mono's Click carries no mouse data
     End Sub
 
     Private Sub ScrollRight_Btn_Click(sender As Object, e As EventArgs) Handles ScrollRight_Btn.Click
-
+        ScrollRightButtonMouseClick(sender, If(TryCast(e, MouseEventArgs), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))   ' Mono's Click carries no mouse data
     End Sub
 
     Private Sub ScrollLeft_Btn_Click(sender As Object, e As EventArgs) Handles ScrollLeft_Btn.Click
-
+        ScrollLeftButtonMouseClick(sender, If(TryCast(e, MouseEventArgs), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))   ' Mono's Click carries no mouse data
     End Sub
 
     Private Function PhotometricSystemSeriesExist() As Boolean
