@@ -12,14 +12,15 @@ Public Class ObsWinPropertiesForm
 
     Private ParentObsWinForm As ObsWindowForm
 
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinPropertiesForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinPropertiesForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

@@ -499,6 +499,7 @@ Partial Public Class ObsWindowForm
             End If
 
             SetHorizontalScrollBars_ChartPictureExtendedSize()
+            DrawExtremumCursor()        ' drawn with each paint, like the margin cursors
 
         Catch ex As Exception
             LogException(ex, True)
