@@ -19,14 +19,15 @@ Public Class LCWorkbenchForm
     Private StatJDMax As Double
     Private ReadOnly BinUnitDays As Double() = {1.0, 1.0 / 24, 1.0 / 1440}
 
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub LCWorkbenchForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub LCWorkbenchForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
@@ -279,6 +280,12 @@ Public Class LCWorkbenchForm
                 Result.AppendLine("a" & i & " = " & Coef(i).ToString("G8"))
             Next
             Result.AppendLine("RMS = " & FormatDecimals(Math.Sqrt(Fitter.PolynomialLSF(Points, Coef) / Points.Count), bdigits))
+            Dim Extremum As ObsWindow.PolyFitExtremum = PFit.FindExtremum(Points)
+            If Extremum IsNot Nothing Then
+                PFit.HasExtremum = True
+                ObsWin.PolyFitsExtrema.Add(Extremum)
+                Result.AppendLine(Extremum.ExtType & ": JD " & FormatDecimals(Extremum.ExtX, Belreno.PM.MainLevel.TimeSignificantDigits) & " ± " & FormatDecimals(Extremum.ExtXError, Belreno.PM.MainLevel.TimeSignificantDigits) & ", " & FormatDecimals(Extremum.ExtY, bdigits))
+            End If
             PolyResult_TB.Text = Result.ToString
             ParentObsWinForm.RedrawObsWin(False)
         Catch ex As Exception

@@ -15,14 +15,15 @@ Public Class ObsWinExportObsForm
     Private ReadOnly FieldNames As String() = {"(none)", "JD", "Brightness", "Error", "Filter", "Code", "Observer", "Set"}
     Private ReadOnly SeparatorNames As String() = {"TAB", "Space", "Comma", "Semicolon"}
 
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinExportObsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinExportObsForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

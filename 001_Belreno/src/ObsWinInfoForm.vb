@@ -10,14 +10,15 @@ Public Class ObsWinInfoForm
 
     Private ParentObsWinForm As ObsWindowForm
 
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinInfoForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinInfoForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

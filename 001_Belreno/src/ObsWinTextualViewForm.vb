@@ -9,15 +9,16 @@ Public Class ObsWinTextualViewForm
 
     Private ParentObsWinForm As ObsWindowForm
 
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinTextualViewForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             StartPosition = FormStartPosition.Manual
             Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-            Me.MdiParent = Belreno
             SetWindowPlacement(ParentObsWinForm, Me, eWindowPlacementMethod.cTopRightPlacement)
         Catch ex As Exception
         End Try

@@ -239,6 +239,53 @@ Partial Public Class ObsWindow
         Public HasExtremum As Boolean
         Public NbrDataPoints As Short
 
+        ''' <summary>
+        ''' The turning point of the curve between JDActiveMin and JDActiveMax, with a jackknife
+        ''' error from refits of the fitted Points (JD - JD0, value) leaving out one point each;
+        ''' Nothing when the slope does not change sign there.
+        ''' </summary>
+        Public Function FindExtremum(Points As List(Of PointF)) As PolyFitExtremum
+            Dim X As Double = TurningPoint(Coef)
+            If Double.IsNaN(X) Then Return Nothing
+            Dim Fitter As New PolynomialFit
+            Dim Xs As New List(Of Double)
+            For i As Integer = 0 To Points.Count - 1
+                Dim Rest As New List(Of PointF)(Points)
+                Rest.RemoveAt(i)
+                Dim C As List(Of Double) = Fitter.PolynomialLeastSquaresFit(Rest, Coef.Count - 1)
+                Dim Xi As Double = If(IsNothing(C), Double.NaN, TurningPoint(C))
+                If Not Double.IsNaN(Xi) Then Xs.Add(Xi)
+            Next
+            Dim Err As Double = If(Xs.Count < 2, 0, Math.Sqrt((Xs.Count - 1) / Xs.Count * Xs.Sum(Function(v) (v - Xs.Average) ^ 2)))
+            Return New PolyFitExtremum With {.ParentPolyFitKey = Key, .ExtType = If(Slope(Coef, X, 2) > 0, "Minimum", "Maximum"),
+                .ExtX = JD0 + X, .ExtXError = Err, .ExtY = Fitter.Polynomial(Coef, X), .NbrDataPoints = NbrDataPoints}
+        End Function
+
+        ''' <summary>The first sign change of the slope of C within the active range, in JD - JD0.</summary>
+        Private Function TurningPoint(C As List(Of Double)) As Double
+            Const Steps As Integer = 200
+            Dim Lo As Double = JDActiveMin - JD0, Hi As Double = JDActiveMax - JD0
+            For k As Integer = 0 To Steps - 1
+                Dim A As Double = Lo + (Hi - Lo) * k / Steps, B As Double = Lo + (Hi - Lo) * (k + 1) / Steps
+                If Math.Sign(Slope(C, A, 1)) * Math.Sign(Slope(C, B, 1)) > 0 Then Continue For
+                For Iter As Integer = 1 To 60
+                    Dim M As Double = (A + B) / 2
+                    If Math.Sign(Slope(C, A, 1)) * Math.Sign(Slope(C, M, 1)) <= 0 Then B = M Else A = M
+                Next
+                Return (A + B) / 2
+            Next
+            Return Double.NaN
+        End Function
+
+        ''' <summary>The first (Order 1) or second (Order 2) derivative of the polynomial C at x.</summary>
+        Private Shared Function Slope(C As List(Of Double), x As Double, Order As Integer) As Double
+            Dim Sum As Double = 0
+            For k As Integer = Order To C.Count - 1
+                Sum += C(k) * If(Order = 1, k, k * (k - 1)) * x ^ (k - Order)
+            Next
+            Return Sum
+        End Function
+
     End Class
 
     ''' <summary>

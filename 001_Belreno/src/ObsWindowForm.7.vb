@@ -499,7 +499,14 @@ Partial Public Class ObsWindowForm
             End If
 
             SetHorizontalScrollBars_ChartPictureExtendedSize()
-            DrawExtremumCursor()        ' drawn with each paint, like the margin cursors
+            ' Overlays are drawn with each paint, like the margin cursors (a refresh wipes them).
+            DrawExtremumCursor()
+            acsa()
+            acrz()
+            For Each PFit As ObsWindow.PolyFit In ParentObsWin.PolyFits
+                acsi(PFit)
+            Next
+            AddMarginCursorJDText()
 
         Catch ex As Exception
             LogException(ex, True)
