@@ -175,6 +175,14 @@ Partial Public Class Belreno
    End Sub
 
 
+   Private Sub TextualViewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TextualViewToolStripMenuItem.Click
+      Try
+         CType(ActiveMdiChild, ObsWindowForm).TextualViewToolStripButton.PerformClick()
+      Catch ex As Exception
+      End Try
+   End Sub
+
+
    Private Sub PropertiesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PropertiesToolStripMenuItem.Click
 
       Try
