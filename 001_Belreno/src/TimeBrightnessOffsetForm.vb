@@ -83,7 +83,9 @@ Public Class TimeBrightnessOffsetForm
         Close()
     End Sub
 
-    Private Sub TimeBrightnessOffsetForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
+    Public Sub New()
+        InitializeComponent()
         MdiParent = Belreno
     End Sub
 
