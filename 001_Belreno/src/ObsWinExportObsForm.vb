@@ -15,10 +15,8 @@ Public Class ObsWinExportObsForm
     Private ReadOnly FieldNames As String() = {"(none)", "JD", "Brightness", "Error", "Filter", "Code", "Observer", "Set"}
     Private ReadOnly SeparatorNames As String() = {"TAB", "Space", "Comma", "Semicolon"}
 
-    ' The MDI parent is set before the window exists (set inside Load, Mono's activation throws).
     Public Sub New()
         InitializeComponent()
-        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinExportObsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -46,6 +44,9 @@ Public Class ObsWinExportObsForm
     Public Sub Initialize_Form(ByVal pObsWinForm As ObsWindowForm, ByVal WithHeader As Boolean)
         Try
             ParentObsWinForm = pObsWinForm
+            ' The MDI parent is set before the window exists (set inside Load, Mono's activation
+            ' throws); not in New, as every light-curve window makes two of these it never shows.
+            MdiParent = Belreno
             Header_CB.Checked = WithHeader
             Dim FieldCBs As ComboBox() = FieldComboBoxes()
             Dim FieldIndexes As Short() = StoredFieldIndexes()

@@ -114,4 +114,78 @@ Public Class LightCurveTests
         Assert.InRange(Shift(2460390.0, 0, 0), -0.0059, -0.0054)     ' 2024 Mar 20
         Assert.InRange(Shift(2460211.0, 270, 66.56), -0.0002, 0.0002)
     End Sub
+    Private Shared Function Member(target As Object, name As String) As Object
+        Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim f = target.GetType().GetField(name, Flags)
+        Return If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, Flags).GetValue(target))
+    End Function
+
+    ' Both axes are labelled after a set is drawn, and the time labels count from the offset the
+    ' axis title shows: title offset + label value is a time inside the visible range.
+    <Fact>
+    Public Sub AxesAreLabelledAndTimeLabelsCountFromTheTitleOffset()
+        Dim main = FileFormatTests.MainForm()
+        main.PM.AddObsSet.ColumnAttributes = Nothing
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        win.AddNewObsSetWithDescription(DialogRows(200), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        Dim form = win.ObsWinForm
+        Dim Inv = Globalization.CultureInfo.InvariantCulture
+        Dim Values = Function(name As String) CType(Member(form, name), Label()).Where(Function(l) l.Text <> "").Select(Function(l) Double.Parse(l.Text, Inv)).ToList
+        Dim Mags = Values("LeftAxisLabels")
+        Assert.True(Mags.Count >= 3, "magnitude labels: " & Mags.Count)
+        Assert.All(Mags, Sub(m) Assert.InRange(m, win.GetYAxisMinVisible, win.GetYAxisMaxVisible))
+        form.SetTimeText()      ' as the file readers do (a hidden window skips its own title update)
+        Dim Title As String = CType(Member(form, "XAxisTitleLabel"), Label).Text
+        Dim Offset As Double = Double.Parse(Title.Substring(Title.LastIndexOf("("c) + 1).TrimEnd(")"c), Inv)
+        Dim Times = Values("BottomAxisLabels")
+        Assert.True(Times.Count >= 3, "time labels: " & Times.Count)
+        Assert.All(Times, Sub(t) Assert.InRange(Offset + t, win.GetXAxisMinVisible, win.GetXAxisMaxVisible))
+        Assert.True(CType(Member(form, "GridSeries"), DataVisualization.Charting.Series).Points.Count > 0)
+    End Sub
+
+    ' A scroll button moves the view by a twentieth of its width and keeps the width.
+    <Fact>
+    Public Sub ScrollLeftMovesTheViewByATwentiethOfItsWidth()
+        Dim main = FileFormatTests.MainForm()
+        main.PM.AddObsSet.ColumnAttributes = Nothing
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        win.AddNewObsSetWithDescription(DialogRows(50), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        Dim Min As Double = win.GetXAxisMinVisible, Max As Double = win.GetXAxisMaxVisible
+        FileFormatTests.Run(win.ObsWinForm, "ScrollLeft")
+        Assert.Equal(Min - (Max - Min) / 20, win.GetXAxisMinVisible, 6)
+        Assert.Equal(Max - (Max - Min) / 20, win.GetXAxisMaxVisible, 6)
+    End Sub
+
+    ' The workbench's polynomial fit between the margin cursors around the faint turning point of a
+    ' sinusoid (period 0.7 d, faintest at JD 2460000.875) finds it; a fit over a part where the
+    ' curve only rises has no extremum.
+    <Fact>
+    Public Sub WorkbenchPolynomialFitFindsTheExtremumBetweenTheMarginCursors()
+        Dim main = FileFormatTests.MainForm()
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        Dim s As New ObsSet
+        s.obs = Enumerable.Range(0, 400).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i / 200.0,
+                    .mag = 11.0 + 0.5 * Math.Sin(2 * Math.PI * i / 200.0 / 0.7) + 0.003 * ((i * 7) Mod 5 - 2), .mag_error = 0.005, .Active = True}).ToArray
+        win.ObsSetAdd(s, "sin", "AB", Color.Green, 5, Color.Gray, True, False)
+        Dim Fit = Sub(Left As Double, Right As Double)
+                      With win.ObsWinForm
+                          .LeftMarginCursorVisible = True : .RightMarginCursorVisible = True
+                          .LeftMarginCursorJD = Left : .RightMarginCursorJD = Right
+                      End With
+                      Dim f As New LCWorkbenchForm
+                      f.fill_arrays(win.ObsWinForm)
+                      CType(Member(f, "PolyDegree_UD"), NumericUpDown).Value = 2
+                      FileFormatTests.Run(f, "PolyFit_Btn_Click", Nothing, EventArgs.Empty)
+                  End Sub
+        Fit(2460000.65, 2460001.1)
+        Assert.Single(win.PolyFits)
+        Dim e As ObsWindow.PolyFitExtremum = Assert.Single(win.PolyFitsExtrema)
+        Assert.Equal("Maximum", e.ExtType)
+        Assert.InRange(e.ExtX, 2460000.873, 2460000.877)
+        Assert.InRange(e.ExtXError, 0.00001, 0.003)
+        Assert.InRange(e.ExtY, 11.4, 11.5)
+        Fit(2460000.63, 2460000.77)
+        Assert.Equal(2, win.PolyFits.Count)
+        Assert.Single(win.PolyFitsExtrema)
+    End Sub
 End Class
