@@ -19,12 +19,18 @@ Public Class LightCurveTests
         Return lv
     End Function
 
-    <Fact>
-    Public Sub SetFromTheAddDialogIsStoredInTheWindowAndDrawn()
+    ' A new light-curve window with n such rows added as the dialog's OK adds them.
+    Private Shared Function WindowWithDialogSet(n As Integer) As ObsWindow
         Dim main = FileFormatTests.MainForm()
         main.PM.AddObsSet.ColumnAttributes = Nothing
         Dim win As ObsWindow = main.CreateNewObsWin(False, True)
-        win.AddNewObsSetWithDescription(DialogRows(200), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        win.AddNewObsSetWithDescription(DialogRows(n), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        Return win
+    End Function
+
+    <Fact>
+    Public Sub SetFromTheAddDialogIsStoredInTheWindowAndDrawn()
+        Dim win As ObsWindow = WindowWithDialogSet(200)
 
         Assert.Equal(1, win.GetObsSetsCount())
         Dim s As ObsSet = win.ObsSets(0)
@@ -124,10 +130,7 @@ Public Class LightCurveTests
     ' axis title shows: title offset + label value is a time inside the visible range.
     <Fact>
     Public Sub AxesAreLabelledAndTimeLabelsCountFromTheTitleOffset()
-        Dim main = FileFormatTests.MainForm()
-        main.PM.AddObsSet.ColumnAttributes = Nothing
-        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
-        win.AddNewObsSetWithDescription(DialogRows(200), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        Dim win As ObsWindow = WindowWithDialogSet(200)
         Dim form = win.ObsWinForm
         Dim Inv = Globalization.CultureInfo.InvariantCulture
         Dim Values = Function(name As String) CType(Member(form, name), Label()).Where(Function(l) l.Text <> "").Select(Function(l) Double.Parse(l.Text, Inv)).ToList
@@ -146,10 +149,7 @@ Public Class LightCurveTests
     ' A scroll button moves the view by a twentieth of its width and keeps the width.
     <Fact>
     Public Sub ScrollLeftMovesTheViewByATwentiethOfItsWidth()
-        Dim main = FileFormatTests.MainForm()
-        main.PM.AddObsSet.ColumnAttributes = Nothing
-        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
-        win.AddNewObsSetWithDescription(DialogRows(50), "SIN", "test", "ABC", Color.Red, 5, Color.Gray, True, False, New List(Of String))
+        Dim win As ObsWindow = WindowWithDialogSet(50)
         Dim Min As Double = win.GetXAxisMinVisible, Max As Double = win.GetXAxisMaxVisible
         FileFormatTests.Run(win.ObsWinForm, "ScrollLeft")
         Assert.Equal(Min - (Max - Min) / 20, win.GetXAxisMinVisible, 6)
