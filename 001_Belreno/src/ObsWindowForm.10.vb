@@ -397,9 +397,11 @@ Partial Public Class ObsWindowForm
         YAxisTitleLabel.BringToFront()
     End Sub
 
+    ' Bottom right, as the mouse-move text is placed (bottom left holds the time-axis title).
     Private Sub MoveMouseLabel()
-        MouseLabel.Left = DataPicture_Left
-        MouseLabel.Top = ClientSize.Height - MouseLabel.Height - 2
+        Dim Size As Size = TextRenderer.MeasureText(MouseLabel.Text, MouseLabel.Font)
+        MouseLabel.Left = ClientSize.Width - Size.Width - 2
+        MouseLabel.Top = ClientSize.Height - Size.Height - 2
         MouseLabel.BringToFront()
     End Sub
 
