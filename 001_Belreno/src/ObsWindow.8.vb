@@ -243,19 +243,12 @@ Partial Public Class ObsWindow
         ObsWindowSetToChanged()
     End Sub
 
-    ''' <summary>
-    ''' Opens the dialog that marks all sets as corrected or not, or applies the correction for the
-    ''' star coordinates chosen there (one dialog per window).
-    ''' </summary>
     Public Sub HeliocentricCorrectAllObsSets()
-        If ObsWinForm.HelioCorrectAllFormVisible Then
-            ObsWinForm.HelioCorrectAllForm.BringToFront()
-            Exit Sub
-        End If
-        ObsWinForm.HelioCorrectAllForm = New HeliocentricCorrectAllForm With {.MdiParent = Belreno}   ' before the window exists (Mono)
-        ObsWinForm.HelioCorrectAllForm.StartHelioCorrectAll1(ObsWinForm)
-        ObsWinForm.HelioCorrectAllForm.Show()
-        SetWindowPlacement(ObsWinForm, ObsWinForm.HelioCorrectAllForm, eWindowPlacementMethod.cTopRightPlacement)
+        For Each s In ObsSets
+            s.ApplyHeliocentricCorrection()
+        Next
+        RescaleXAndYAxes()
+        ObsWindowSetToChanged()
     End Sub
 
     Public Sub ShowHideTrendlineAllObsSets()
