@@ -240,9 +240,7 @@ Partial Public Class ObsWindowForm
             My.Forms.Belreno.RightClick_ExportMeanCurveToFile.Visible = False
             ' The menu is displayed here. The items set below are changed only after it is already
             ' on screen.
-            ' Mono's Show(control, point) leaves SourceControl unset, and every item handler reads it.
-            GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.Invoke(My.Forms.Belreno.RightMouseClickPopUp_CMS, {Me})
-            My.Forms.Belreno.RightMouseClickPopUp_CMS.Show(Me, e)
+            My.Forms.Belreno.ShowRightClickMenu(Me, e)
             My.Forms.Belreno.RightClick_CleanLPReportFiles.Enabled = ParentObsWin.IsLPReportFileLightCurve AndAlso Not CleanLPReportFileFormVisible
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Enabled = Not CopyToClipboardFormVisible
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Text = msg0180
