@@ -22,7 +22,6 @@ Public Class ObsWinExportObsForm
     Private Sub ObsWinExportObsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub ObsWinExportObsForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
@@ -45,6 +44,9 @@ Public Class ObsWinExportObsForm
     Public Sub Initialize_Form(ByVal pObsWinForm As ObsWindowForm, ByVal WithHeader As Boolean)
         Try
             ParentObsWinForm = pObsWinForm
+            ' The MDI parent is set before the window exists (set inside Load, Mono's activation
+            ' throws); not in New, as every light-curve window makes two of these it never shows.
+            MdiParent = Belreno
             Header_CB.Checked = WithHeader
             Dim FieldCBs As ComboBox() = FieldComboBoxes()
             Dim FieldIndexes As Short() = StoredFieldIndexes()

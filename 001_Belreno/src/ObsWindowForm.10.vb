@@ -27,7 +27,7 @@ Partial Public Class ObsWindowForm
     Dim acof As Integer = Base.ScaleY(100)
     Dim acoc As Integer = Base.ScaleX(60)
     Const acnv As Short = 0
-    Dim acnq, acnr, acns, acnt, acnu, acnw As Series
+    Dim acnq, acnr, acns, acnt, acnw As Series
     ' Model function (acot, acou) and residual (acov, acow) points
     Dim acot, acou, acov, acow As Double()
 
@@ -373,6 +373,7 @@ Partial Public Class ObsWindowForm
         If IsNothing(ParentObsWin) Then Exit Sub
         If DoRescaleChart AndAlso Not ParentObsWin.ZoomMode Then ParentObsWin.RescaleXAndYAxes()
         Call acru(False)
+        Call MakeScrollButtons()        ' the scroll buttons follow the chart's corners
     End Sub
 
     Private Sub RefreshChartArea(ByVal Recompute As Boolean)
@@ -396,9 +397,11 @@ Partial Public Class ObsWindowForm
         YAxisTitleLabel.BringToFront()
     End Sub
 
+    ' Bottom right, as the mouse-move text is placed (bottom left holds the time-axis title).
     Private Sub MoveMouseLabel()
-        MouseLabel.Left = DataPicture_Left
-        MouseLabel.Top = ClientSize.Height - MouseLabel.Height - 2
+        Dim Size As Size = TextRenderer.MeasureText(MouseLabel.Text, MouseLabel.Font)
+        MouseLabel.Left = ClientSize.Width - Size.Width - 2
+        MouseLabel.Top = ClientSize.Height - Size.Height - 2
         MouseLabel.BringToFront()
     End Sub
 
@@ -439,8 +442,9 @@ Partial Public Class ObsWindowForm
         ZoomToolTipHasBeenDisplayed = False
     End Sub
 
+    ' Only a shown extremum has a menu of its own (copy it); otherwise the shared menu comes up.
     Private Function IsInsidePlotArea(ByVal X As Integer, ByVal Y As Integer) As Boolean
-        Return X >= 0 AndAlso Y >= 0 AndAlso X <= DataPicture_Width AndAlso Y <= DataPicture_Height
+        Return ExtremumCursorVisible AndAlso X >= 0 AndAlso Y >= 0 AndAlso X <= DataPicture_Width AndAlso Y <= DataPicture_Height
     End Function
 
     Private Function IsParentObsWin(ByVal w As ObsWindow) As Boolean
@@ -451,14 +455,6 @@ Partial Public Class ObsWindowForm
     ''' Axis scale: MainScale is the tick step, SeriesScale the offset subtracted from the labels
     ''' (shown in the title) and SeriesScalePower its number of decimals.
     ''' </summary>
-    Private Sub GetPlotScale(ByVal AxisMin As Double, ByVal AxisMax As Double, ByVal MaxTicks As Integer, ByRef MainScale As Double, ByRef SeriesScale As Double, ByRef SeriesScalePower As Integer)
-        Dim range As Double = Math.Abs(AxisMax - AxisMin)
-        Dim p As Integer = CInt(Math.Floor(Math.Log10(range / Math.Max(MaxTicks, 1))))
-        MainScale = 10 ^ p
-        SeriesScalePower = Math.Max(0, -p)
-        SeriesScale = Math.Floor(Math.Min(AxisMin, AxisMax) / (10 * MainScale)) * 10 * MainScale
-    End Sub
-
     Private Function OoM(ByVal x As Double) As Double
         Return Math.Log10(Math.Abs(x))
     End Function

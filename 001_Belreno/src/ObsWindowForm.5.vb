@@ -20,7 +20,7 @@ Partial Public Class ObsWindowForm
                 If Me.Width < ScaleX(1000) Then DecPl = 10 'make room for the label
                 If Me.Width < ScaleX(700) Then DecPl = 5
                 Dim MainScale As Double, SeriesScale As Double, SeriesScalePower As Integer
-                GetPlotScale(XAxisMin, XAxisMax, DecPl, MainScale, SeriesScale, SeriesScalePower)
+                CalculateScaleParameters(XAxisMin, XAxisMax, DecPl, MainScale, SeriesScale, SeriesScalePower)
                 ' The title ends with a closing parenthesis after the separator and the scale,
                 ' which is formatted with SeriesScalePower.
                 XAxisTitleLabel.Text = XAxisTitleLabelPrefix & MainSeparatorString & FormatDecimals(SeriesScale, CShort(SeriesScalePower)) & ")"
@@ -240,7 +240,7 @@ Partial Public Class ObsWindowForm
             My.Forms.Belreno.RightClick_ExportMeanCurveToFile.Visible = False
             ' The menu is displayed here. The items set below are changed only after it is already
             ' on screen.
-            My.Forms.Belreno.RightMouseClickPopUp_CMS.Show(Me, e)
+            My.Forms.Belreno.ShowRightClickMenu(Me, e)
             My.Forms.Belreno.RightClick_CleanLPReportFiles.Enabled = ParentObsWin.IsLPReportFileLightCurve AndAlso Not CleanLPReportFileFormVisible
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Enabled = Not CopyToClipboardFormVisible
             My.Forms.Belreno.RightClick_CopyDataToClipboard.Text = msg0180
