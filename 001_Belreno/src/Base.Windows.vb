@@ -31,7 +31,7 @@ Partial Public Module Base
             WaitWindow.Text = Caption
             WaitWindow.Wait_Lbl.Text = Message
             WaitWindow.Show()
-            SetWindowPlacement(Owner.ObsWinForm, WaitWindow, eWindowPlacementMethod.cCenteredPlacement)
+            SetWindowPlacement(My.Forms.Belreno, WaitWindow, eWindowPlacementMethod.cCenteredPlacement)
             WaitWindow.BringToFront()
             Application.DoEvents()
         ElseIf WaitWindow IsNot Nothing Then

@@ -208,6 +208,7 @@ Public Class SurveyProviderTests
     <Fact>
     Public Sub GaiaSearchCrossMatchAndEpochPhotometry()
         Const Id As String = "2125982599343482624"
+        FileFormatTests.MainForm() ' the wait window is an MDI child of the main form
         Using svc As New LoopbackService(Function(m, pq, body)
                                              If m = "POST" AndAlso body.Contains("dr3_neighbourhood") Then
                                                  Dim c = Regex.Match(body, "DISTANCE\(ra, dec, ([-\d.]+), ([-\d.]+)\)")
