@@ -243,14 +243,6 @@ Partial Public Class ObsWindow
         ObsWindowSetToChanged()
     End Sub
 
-    Public Sub HeliocentricCorrectAllObsSets()
-        For Each s In ObsSets
-            s.ApplyHeliocentricCorrection()
-        Next
-        RescaleXAndYAxes()
-        ObsWindowSetToChanged()
-    End Sub
-
     Public Sub ShowHideTrendlineAllObsSets()
         Dim Show As Boolean = Not ObsSets.All(Function(s) s.LinearTrendLineIsVisible)
         For Each s In ObsSets
