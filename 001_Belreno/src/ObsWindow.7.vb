@@ -256,7 +256,8 @@ Partial Public Class ObsWindow
                 Dim Xi As Double = If(IsNothing(C), Double.NaN, TurningPoint(C))
                 If Not Double.IsNaN(Xi) Then Xs.Add(Xi)
             Next
-            Dim Err As Double = If(Xs.Count < 2, 0, Math.Sqrt((Xs.Count - 1) / Xs.Count * Xs.Sum(Function(v) (v - Xs.Average) ^ 2)))
+            Dim Mean As Double = If(Xs.Count = 0, 0, Xs.Average)
+            Dim Err As Double = If(Xs.Count < 2, 0, Math.Sqrt((Xs.Count - 1) / Xs.Count * Xs.Sum(Function(v) (v - Mean) ^ 2)))
             Return New PolyFitExtremum With {.ParentPolyFitKey = Key, .ExtType = If(Slope(Coef, X, 2) > 0, "Minimum", "Maximum"),
                 .ExtX = JD0 + X, .ExtXError = Err, .ExtY = Fitter.Polynomial(Coef, X), .NbrDataPoints = NbrDataPoints}
         End Function
