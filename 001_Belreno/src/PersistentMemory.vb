@@ -1608,10 +1608,10 @@ Public Class PersistentMemory
         ''' Keep equal to the fallback in ReadMainLevelProperties.
         ''' </summary>
         Public OptimizedRenderingTreshold As Long = 10000L
-        Public TimeSignificantDigits As Short
-        Public FrequencySignificantDigits As Short
-        Public BrightnessSignificantDigits As Short
-        Public ThetaSignificantDigits As Short
+        Public TimeSignificantDigits As Short = 5
+        Public FrequencySignificantDigits As Short = 5
+        Public BrightnessSignificantDigits As Short = 3
+        Public ThetaSignificantDigits As Short = 4
         Public PhaseSignificantDigits As Short
         Public EmailSMTP As String
         Public EmailPort As String

@@ -72,6 +72,8 @@ Public Class MainWindowTests
                 PM.ReadMemoryFromFile()
                 Assert.True(PM.MainLevel.OptimizedRendering)
                 Assert.Equal(10000L, PM.MainLevel.OptimizedRenderingTreshold)
+                ' Time, frequency, brightness and theta are shown with real digits, not as whole numbers.
+                Assert.Equal({5S, 5S, 3S, 4S}, {PM.MainLevel.TimeSignificantDigits, PM.MainLevel.FrequencySignificantDigits, PM.MainLevel.BrightnessSignificantDigits, PM.MainLevel.ThetaSignificantDigits})
                 Assert.Empty(Directory.GetFiles(folder))
             End Sub)
     End Sub
