@@ -353,10 +353,11 @@ Partial Public Class ObsWindow
     End Function
 
     ''' <summary>
-    ''' The layout archive of a layout file: the layout file is the archive name plus ".xml".
+    ''' The layout archive (.pml) of a layout document: the document is the archive's name with ".xml"
+    ''' in place of ".pml", so the sticky notes are kept in the layout file itself.
     ''' </summary>
     Private Function GetZipFilePath(LayoutFile As String) As String
-        Return IO.Path.Combine(IO.Path.GetDirectoryName(LayoutFile), IO.Path.GetFileNameWithoutExtension(LayoutFile))
+        Return IO.Path.ChangeExtension(LayoutFile, ".pml")
     End Function
 
     ''' <summary>

@@ -2,6 +2,7 @@ Imports Belreno
 
 ' Layout/settings XML (XmWriter then XmReader, as the save and open code calls them), the
 ' settings encryption and the layout zip archive.
+<Collection("Main form")>
 Public Class XmlLayoutTests
     Private Function TempPath(name As String) As String
         Return Path.Combine(Path.GetTempPath(), "XmlLayoutTests_" & Guid.NewGuid().ToString("N") & name)
@@ -63,5 +64,25 @@ Public Class XmlLayoutTests
         reader.ExtractFileFromZipArchive(note)
         Assert.Equal("sticky note", IO.File.ReadAllText(note))
         Directory.Delete(folder, True)
+    End Sub
+
+    ' The note is kept in the .pml itself: a copy of that file alone, in another folder, opens with it.
+    <Fact>
+    Public Sub StickyNoteIsKeptInTheLayoutFile()
+        Dim main = FileFormatTests.MainForm()
+        main.ObsWins.Clear() ' the layout holds only this window, not those other tests left
+        Dim win As ObsWindow = main.CreateNewObsWin(False, True)
+        win.ObsWinForm.StickyNoteKey = "note16"
+        win.ObsWinForm.StickyNoteRichTB.Text = "kept in the layout"
+        Dim saved As String = TempPath("")
+        Directory.CreateDirectory(saved)
+        FileFormatTests.Run(main, "AutoSaveLayoutFile", Path.Combine(saved, "lay1.pml"))
+        Dim copy As String = TempPath("copy.pml")
+        IO.File.Copy(Path.Combine(saved, "lay1.pml"), copy)
+        Directory.Delete(saved, True)
+
+        FileFormatTests.Run(main, "OpenLayoutFile", copy, CShort(1))
+        Assert.Equal("kept in the layout", main.ObsWins.Last.ObsWinForm.StickyNoteRichTB.Text.TrimEnd()) ' Mono's RTF ends the text with a line break
+        IO.File.Delete(copy)
     End Sub
 End Class
