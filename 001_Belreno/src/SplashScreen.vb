@@ -193,6 +193,13 @@ Public Class SplashScreen
     End Sub
 
     ''' <summary>
+    ''' Closed from its title bar: the next Help > About makes a new screen.
+    ''' </summary>
+    Private Sub SplashScreen_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        My.Forms.Belreno.mSplashScreenIsVisible = False
+    End Sub
+
+    ''' <summary>
     ''' This button is only visible in about mode, and it ends the whole program rather than just
     ''' this window.
     ''' </summary>
