@@ -845,7 +845,7 @@ Public Class SiLP
             If mName = mCPMess11 Then
                 Dim tc As String = mBTRL
                 mBTRL = mErrorUserPressedOK
-                mForm.Dispose()
+                mForm.Close()
                 mForm = New Form()
                 Dim m As String() = {mCPCRegKeyMess & GetRegestry(), mCPCRegKeyMess11}
                 Dim b As String = mCPCRegKeyMess12
@@ -854,7 +854,7 @@ Public Class SiLP
             ElseIf mName = mCPMess12 Then
                 Dim tc As String = mBTRL
                 mBTRL = mErrorUserPressedOK
-                mForm.Dispose()
+                mForm.Close()
                 mForm = New Form()
                 Dim b As String = mCPCRegKeyMess21
                 Dim Butto As String() = {mCPCRegKeyMess221}
@@ -878,14 +878,14 @@ Public Class SiLP
                 Dim SerialNumText As String = Rexa0(mCPCRegKeyMess222)
                 Dim RegKeyText As String = Rexa0(mCPCPRTMess11)
                 If ChkSerN(SerialNumText, RegKeyText) Then
-                    mForm.Dispose()
+                    mForm.Close()
                     mForm = New Form()
                     Dim m As String() = {mCPCPRTMess12, mCPCPRTMess13 & SerialNumText}
                     Dim b As String = mCPCPRTMess14
                     Dim Butto As String() = {mErrorBadErr}
                     MyMessageBox(b, m, Butto, MessageBoxIcon.Information, mErrorUserPressedOK)
                 Else
-                    mForm.Dispose()
+                    mForm.Close()
                     mForm = New Form()
                     Dim mMessArray As String() = {mCPCPRTMess15}
                     Dim b As String = mCPCPRTMess14
