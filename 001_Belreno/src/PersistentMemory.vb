@@ -511,7 +511,7 @@ Public Class PersistentMemory
             ' Each column is stored under its own key: the AddObsSet_ColumnAttributes prefix
             ' followed by the column index, so there is "…0", "…1", and so on. The count in
             ' NbrColumns decides how many keys are read, so it must be written together with them.
-            AddObsSet.ColumnAttributes(I) = AddObsSet.GetAttributeFromString(XmReader.ReadProperty(AddObsSet_ColumnAttributes & CStr(I)))
+            AddObsSet.ColumnAttributes(I) = XmReader.ReadProperty(AddObsSet_ColumnAttributes & CStr(I))
         Next
         ' Fewer than two columns is never kept. The import layout falls back to time in column 0
         ' and magnitude in column 1, which is the same pair SetDefaultColumns assigns for two
@@ -565,10 +565,9 @@ Public Class PersistentMemory
         XmWriter.WriteStartNode(AddObsSetRoot)
         XmWriter.WriteXmValue("NbrColumns", AddObsSet.NbrColumns)
         For I As Int16 = 0 To CShort(AddObsSet.NbrColumns - 1)
-            ' Column attributes are saved through GetStringFromAttribute, not as enum numbers.
-            ' Reading them back depends on GetAttributeFromString mapping each of those strings
-            ' back to the same member.
-            XmWriter.WriteXmValue(AddObsSet_ColumnAttributes & CStr(I), AddObsSet.GetStringFromAttribute(AddObsSet.ColumnAttributes(I)))
+            ' Column attributes are saved as their enum numbers, which ReadAddObsSet reads back
+            ' directly into the same members.
+            XmWriter.WriteXmValue(AddObsSet_ColumnAttributes & CStr(I), AddObsSet.ColumnAttributes(I))
         Next I
         XmWriter.WriteXmValue(AddObsSet_ModifyFormatDataSource, AddObsSet.ModifyFormatDataSource)
         XmWriter.WriteXmValue(AddObsSet_ModifyFormatSelectedFormat, AddObsSet.ModifyFormatSelectedFormat)
@@ -1749,8 +1748,7 @@ Public Class PersistentMemory
         End Sub
 
         ''' <summary>
-        ''' Values start at 1, so 0 in an array slot is not a member. The file stores the strings
-        ''' from GetStringFromAttribute, not these numbers.
+        ''' Values start at 1, so 0 in an array slot is not a member. The file stores these numbers.
         ''' </summary>
         Public Enum eColumnAttribute As Integer
             cTime = 1

@@ -137,6 +137,23 @@ Public Class FileFormatTests
         Assert.Equal("2459000.1/12.1/0.01/ 2459000.6/12.5/0.01/x 2459001.2/12.3/0.02/", Points(win.ObsSets(0)))
     End Sub
 
+    ' The add-set dialog reads the settings file again when it opens: the column kinds saved there
+    ' come back, so the next set added still has its time and magnitude columns.
+    <Fact>
+    Public Sub AddSetDialogColumnKindsSurviveTheSettingsFile()
+        MainWindowTests.InTempDocuments(
+            Sub(folder)
+                Dim main = MainForm()
+                main.ScaleX = 1 : main.ScaleY = 1   ' as the form's Load sets them at 96 DPI
+                Dim Kinds = {PersistentMemory.cAddObsSet.eColumnAttribute.cTime, PersistentMemory.cAddObsSet.eColumnAttribute.cMag, PersistentMemory.cAddObsSet.eColumnAttribute.cMagError}
+                main.PM.AddObsSet.NbrColumns = 3
+                main.PM.AddObsSet.ColumnAttributes = Kinds.ToArray
+                main.PM.SaveMemoryNow()
+                Call New AddObsSetForm().Initialize(main.CreateNewObsWin(False, True).ObsWinForm)
+                Assert.Equal(Kinds, main.PM.AddObsSet.ColumnAttributes)
+            End Sub)
+    End Sub
+
     ' Opens a file as File > Open does with no type chosen (the format is detected) and returns the
     ' new window.
     Private Shared Function OpenImport(name As String, text As String) As ObsWindow

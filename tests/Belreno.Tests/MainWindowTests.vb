@@ -11,7 +11,7 @@ Public Class MainWindowTests
     Private Const All As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
 
     ' Settings go to the main form's DocumentsFolder & "\Belreno.set", a folder of the test here.
-    Private Shared Sub InTempDocuments(job As Action(Of String))
+    Friend Shared Sub InTempDocuments(job As Action(Of String))
         Dim main = FileFormatTests.MainForm()
         Dim savedFolder As String = main.DocumentsFolder
         Dim savedCulture As CultureInfo = Thread.CurrentThread.CurrentCulture
