@@ -935,8 +935,8 @@ Public Class AddObsSetForm
             StrSeparators = Split(ClipboardRAW_Text, FileDelimiter())
 
             ' StrSeparators is one flat array for the whole paste, and row k starts at element k *
-            ' NbrColumns. With 3 columns and 2 rows, UBound is 5, so the loop runs for offsets 0
-            ' and 3.
+            ' NbrColumns. The loop runs while a whole row remains: with 2 columns and 2 rows, UBound
+            ' is 3, so it runs for offsets 0 and 2.
             total_elements = UBound(StrSeparators)
             nr_rows = 0
 
@@ -944,7 +944,7 @@ Public Class AddObsSetForm
             ListViewCounterLabel.Visible = True
 
             'go through data
-            While nr_rows < (total_elements - 1)
+            While nr_rows + Belreno.PM.AddObsSet.NbrColumns - 1 <= total_elements
                 DataInvalid = False
 
                 'loop through each column
@@ -1497,6 +1497,7 @@ Public Class AddObsSetForm
         Row = CleanUpString(Row)
         Row = Replace(Row, cCaptions.AddObsSetForm_ReplaceTextBefore_CR_LF, cCaptions.AddObsSetForm_ReplaceTextAfter_CR_LF)
         Row = Replace(Row, cCaptions.AddObsSetForm_ReplaceTextBefore_CR, cCaptions.AddObsSetForm_ReplaceTextAfter_CF)
+        Row = Replace(Row, vbLf, FileDelimiter())
         Row = Replace(Row, cCaptions.AddObsSetForm_ReplaceTextBefore_CommaColon, FileDelimiter())
         Row = Replace(Row, cCaptions.AddObsSetForm_ReplaceTextBefore_CommaText, FileDelimiter())
     End Sub

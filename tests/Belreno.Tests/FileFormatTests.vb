@@ -154,6 +154,22 @@ Public Class FileFormatTests
             End Sub)
     End Sub
 
+    ' A clipboard paste of two columns with LF line ends and none after the last row lists every row.
+    <Fact>
+    Public Sub AddSetDialogListsEveryRowOfATwoColumnLFPaste()
+        Dim main = MainForm()
+        main.ScaleX = 1 : main.ScaleY = 1
+        Dim f As New AddObsSetForm
+        f.Initialize(main.CreateNewObsWin(False, True).ObsWinForm)     ' reads the saved settings; the columns are set after it
+        main.PM.AddObsSet.NbrColumns = 2
+        main.PM.AddObsSet.ColumnAttributes = {PersistentMemory.cAddObsSet.eColumnAttribute.cTime, PersistentMemory.cAddObsSet.eColumnAttribute.cMag}
+        main.PM.AddObsSet.DelimiterIndex = 0
+        Windows.Forms.Clipboard.SetText("2460000.1,11.1" & vbLf & "2460000.2,11.2" & vbLf & "2460000.3,11.3")
+        Run(f, "Paste_From_Clipboard")
+        Dim lv = CType(GetType(AddObsSetForm).GetProperty("ListView1", All).GetValue(f), Windows.Forms.ListView)
+        Assert.Equal({"2460000.1 11.1", "2460000.2 11.2", "2460000.3 11.3"}, lv.Items.Cast(Of Windows.Forms.ListViewItem).Select(Function(r) r.Text & " " & r.SubItems(1).Text))
+    End Sub
+
     ' Opens a file as File > Open does with no type chosen (the format is detected) and returns the
     ' new window.
     Private Shared Function OpenImport(name As String, text As String) As ObsWindow
