@@ -17,9 +17,11 @@ Public Class AAVSOBandsForm
     Private Shared ReadOnly FamilyMarkerSymbols As String() = {"Circle", "Square", "Diamond", "Triangle"}
     Private Const UnknownBandMarkerSymbol As String = "Cross"
 
+    ' The MDI parent is given here, before the window exists: set in Load, Mono failed ("Specified cast is not valid").
     Public Sub New()
         InitializeComponent()
         CreateBandCheckBoxes()
+        MdiParent = Belreno
     End Sub
 
     ''' <summary>Bands Nothing keeps the AAVSO band list.</summary>
@@ -129,10 +131,6 @@ Public Class AAVSOBandsForm
             Show()
             If OwnerObsWinForm() IsNot Nothing Then SetWindowPlacement(OwnerObsWinForm(), Me, eWindowPlacementMethod.cTopRightPlacement)
         End If
-    End Sub
-
-    Private Sub AAVSOBandsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        MdiParent = Belreno
     End Sub
 
     Private Sub AAVSOBandsForm_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged

@@ -9,14 +9,15 @@ Public Class DASCH_ShowHideObsForm
 
     Private ParentObsWinForm As ObsWindowForm
 
+    ' The MDI parent is given here, before the window exists: set in Load, Mono failed ("Specified cast is not valid").
     Public Sub New()
         InitializeComponent()
+        MdiParent = Belreno
     End Sub
 
     Private Sub DASCH_ShowHideObsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
-        MdiParent = Belreno
     End Sub
 
     Private Sub DASCH_ShowHideObsForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
