@@ -275,9 +275,9 @@ Public Class GaiaSurveyProvider
             ' The id goes into the query unquoted, so only all-digit ids proceed; anything else
             ' returns Nothing without a request.
             Dim regexInt = New Regex("^\d+$")
-            ' Digits and dots only: a value with a minus sign or an exponent fails this, which
-            ' makes the result Nothing.
-            Dim regexFloat = New Regex("^[\d.]+$")
+            ' Digits and dots after an optional minus sign: a value with an exponent fails this,
+            ' which makes the result Nothing.
+            Dim regexFloat = New Regex("^-?[\d.]+$")
             If Not regexInt.IsMatch(gaiaId) Then
                 Return Nothing
             End If

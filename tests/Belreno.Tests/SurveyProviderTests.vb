@@ -381,6 +381,16 @@ Public Class SurveyStandInTests
     End Sub
 
     <Fact>
+    Public Sub GaiaDownloadFindsAStarSouthOfTheEquator()
+        Assert.True(Redirected)
+        FileFormatTests.MainForm() ' the wait window is an MDI child of the main form
+        FileFormatTests.Run("File_Gaia", "GaiaInitializeModuleVariables", New ObsWindow)
+        Dim s As New ObsSet With {.Key = "k" & Guid.NewGuid.ToString("N")}
+        Assert.True(CBool(FileFormatTests.Run("File_Gaia", "GetGaiaObservations", s, "230 -60 0.6", GaiaFluxUnits.MAGNITUDES, GaiaSource.GaiaDR3, "")))
+        Assert.True(s.obs.Skip(1).All(Function(o) Math.Abs(o.mag - 12.5) < 0.4))
+    End Sub
+
+    <Fact>
     Public Sub TessSectorLightCurveIsReadFromItsFolderListingAndFitsFile()
         Dim p As New TessSurveyProvider
         Assert.True(Redirected)
