@@ -103,6 +103,8 @@ Module File_TESS
             If (Result) OrElse (DataAvailableOnTessCacheServer) Then
 
                 ParentObsWinForm.ParentObsWin.removeDuplicateKeys()
+                ParentObsWinForm.ParentObsWin.SetObsSetAreas()
+                ParentObsWinForm.RedrawObsWin(True)
 
                 ParentObsWinForm.TitleLabel.Text = Belreno.PM.TESSlcg.StarName
 
