@@ -210,7 +210,7 @@ Partial Public Class ObsWindowForm
     End Sub
 
     Public Sub ResizeMaximized()
-        If WindowState = FormWindowState.Maximized Then Exit Sub
+        If Not IsThisObsWinMaximizedBecauseMainFormisMaximized Then Exit Sub
         IsResizingProgrammatically = True
         Width = My.Forms.Belreno.ClientSize.Width - SystemInformation.VerticalScrollBarWidth
         Height = My.Forms.Belreno.ClientSize.Height - My.Forms.Belreno.ToolStrip1.Height - My.Forms.Belreno.MenuStrip1.Height - SystemInformation.HorizontalScrollBarHeight
