@@ -102,12 +102,22 @@ Partial Public Class ObsWindowForm
     End Sub
 
     ''' <summary>
-    ''' Picture of the light curve: the chart draws itself (a form's DrawToBitmap leaves out its
-    ''' child controls under Mono).
+    ''' Picture of the light curve with its title, axis titles and scale labels: the client area
+    ''' below the tool strip, without the mouse label, framed by a black line as the period
+    ''' window's. It is composed from the child controls (a form's DrawToBitmap leaves them out
+    ''' under Mono), lowest in the z-order first.
     ''' </summary>
     Public Function GetObsWinDataBitmap() As Bitmap
-        Dim bmp As New Bitmap(Math.Max(Chart1.Width, 1), Math.Max(Chart1.Height, 1))
-        Chart1.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+        Dim Top As Integer = If(ToolStrip1.Visible, ToolStrip1.Height, 0)
+        Dim bmp As New Bitmap(Math.Max(ClientSize.Width, 1), Math.Max(ClientSize.Height - Top, 1))
+        Using G As Graphics = Graphics.FromImage(bmp)
+            G.Clear(BackColor)
+            For i As Integer = Controls.Count - 1 To 0 Step -1
+                Dim Ctl As Control = Controls(i)
+                If Ctl.Visible AndAlso Ctl IsNot ToolStrip1 AndAlso Ctl IsNot MouseLabel Then Ctl.DrawToBitmap(bmp, New Rectangle(Ctl.Left, Ctl.Top - Top, Ctl.Width, Ctl.Height))
+            Next
+            G.DrawRectangle(Pens.Black, 0, 0, bmp.Width - 1, bmp.Height - 1)
+        End Using
         Return bmp
     End Function
 
