@@ -255,6 +255,7 @@ Partial Public Class ObsWindowForm
          MagErrBarsSeries.Points.Clear()
          Special1ObservationsMagErrBarsSeries.Points.Clear()
          Special2ObservationsMagErrBarsSeries.Points.Clear()
+         GridSeries.Points.Clear()
 
       Catch ex As Exception
       End Try
