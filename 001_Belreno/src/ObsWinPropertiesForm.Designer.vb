@@ -78,6 +78,7 @@ Partial Class ObsWinPropertiesForm
         Me.OK_Btn = New System.Windows.Forms.Button()
         Me.Apply_Btn = New System.Windows.Forms.Button()
         Me.Cancel_Btn = New System.Windows.Forms.Button()
+        Me.SaveDefault_Btn = New System.Windows.Forms.Button()
         Me.Labels_GB.SuspendLayout()
         Me.Range_GB.SuspendLayout()
         Me.Lines_GB.SuspendLayout()
@@ -645,11 +646,21 @@ Partial Class ObsWinPropertiesForm
         Me.Cancel_Btn.Text = "Cancel"
         Me.Cancel_Btn.UseVisualStyleBackColor = True
         '
+        'SaveDefault_Btn
+        '
+        Me.SaveDefault_Btn.Location = New System.Drawing.Point(262, 510)
+        Me.SaveDefault_Btn.Name = "SaveDefault_Btn"
+        Me.SaveDefault_Btn.Size = New System.Drawing.Size(90, 23)
+        Me.SaveDefault_Btn.TabIndex = 7
+        Me.SaveDefault_Btn.Text = "Save as default"
+        Me.SaveDefault_Btn.UseVisualStyleBackColor = True
+        '
         'ObsWinPropertiesForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(440, 542)
+        Me.Controls.Add(Me.SaveDefault_Btn)
         Me.Controls.Add(Me.Cancel_Btn)
         Me.Controls.Add(Me.Apply_Btn)
         Me.Controls.Add(Me.OK_Btn)
@@ -737,4 +748,5 @@ Partial Class ObsWinPropertiesForm
     Friend WithEvents OK_Btn As Button
     Friend WithEvents Apply_Btn As Button
     Friend WithEvents Cancel_Btn As Button
+    Friend WithEvents SaveDefault_Btn As Button
 End Class

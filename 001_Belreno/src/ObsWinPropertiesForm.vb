@@ -218,4 +218,10 @@ Public Class ObsWinPropertiesForm
         Close()
     End Sub
 
+    ''' <summary>Applies the values and keeps the window's look as the one new windows take.</summary>
+    Private Sub SaveDefault_Btn_Click(sender As Object, e As EventArgs) Handles SaveDefault_Btn.Click
+        Apply_Btn.PerformClick()
+        ParentObsWinForm.ParentObsWin.SaveObsWinAsciiLayout()
+    End Sub
+
 End Class

@@ -130,7 +130,7 @@ Partial Public Class ObsWindow
     Public Const WinZoomModeString As String = "WinZoomModeString"
     Public Const StickyNoteRTBColorString As String = "SN_RTBColor"
     Public Const StickyNoteExt As String = ".rtf"
-    Public Const ObsWinLayoutAsciiFile As String = "ObsWinLayout.xml"
+    Public Const ObsWinLayoutAsciiFile As String = "\ObsWinLayout.xml"
     Public Const csObsSet As String = "ObsSet"
     Public Const csPerWin As String = "PerWin"
     Public Const csPhaseWin As String = "PhaseWin"

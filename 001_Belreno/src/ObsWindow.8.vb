@@ -59,6 +59,11 @@ Partial Public Class ObsWindow
     End Function
 
     Public Sub LoadLCParametersDefaultValues()
+        ' The look saved from a window's properties, laid out again for it (e.g. its tool strip)
+        If IO.File.Exists(Belreno.DocumentsFolder & ObsWinLayoutAsciiFile) Then
+            LoadLayoutGeneral()
+            ObsWinForm.RedrawObsWin(True)
+        End If
         ResidualsPolynomialDegree = 1
         GrayScaleObs = False
         ZoomMode = False
