@@ -101,6 +101,8 @@ Partial Public Class Belreno
                     set_wait_cursor(False)
                     Exit Sub
             End Select
+            ' The new windows were activated, and the menus set, before their data were added.
+            UpdateMainMenuItemsAndMainToolStripItemsVisibility()
 
             MRUFileList.AddFile(PM.MainLevel.LatestBelrenoLayoutFile) ' 20220918 make it possible to automatically open this layout file upon next program run.
             set_wait_cursor(False)
