@@ -877,6 +877,7 @@ Public Class SiLP
             ElseIf mName = mCPCRegKeyMess221 Then
                 Dim SerialNumText As String = Rexa0(mCPCRegKeyMess222)
                 Dim RegKeyText As String = Rexa0(mCPCPRTMess11)
+                mBTRL = mErrorUserPressedOK
                 If ChkSerN(SerialNumText, RegKeyText) Then
                     mForm.Close()
                     mForm = New Form()
