@@ -39,6 +39,7 @@ Partial Class PerWinPropertiesForm
         Me.FreqCursorColor_Btn = New System.Windows.Forms.Button()
         Me.GridColor_Lbl = New System.Windows.Forms.Label()
         Me.GridColor_Btn = New System.Windows.Forms.Button()
+        Me.Toolbar_CB = New System.Windows.Forms.CheckBox()
         Me.Apply_Btn = New System.Windows.Forms.Button()
         Me.Close_Btn = New System.Windows.Forms.Button()
         Me.Texts_GB.SuspendLayout()
@@ -198,22 +199,32 @@ Partial Class PerWinPropertiesForm
         Me.GridColor_Btn.TabIndex = 9
         Me.GridColor_Btn.UseVisualStyleBackColor = False
         '
+        'Toolbar_CB
+        '
+        Me.Toolbar_CB.AutoSize = True
+        Me.Toolbar_CB.Location = New System.Drawing.Point(10, 252)
+        Me.Toolbar_CB.Name = "Toolbar_CB"
+        Me.Toolbar_CB.Size = New System.Drawing.Size(62, 17)
+        Me.Toolbar_CB.TabIndex = 10
+        Me.Toolbar_CB.Text = "Toolbar"
+        Me.Toolbar_CB.UseVisualStyleBackColor = True
+        '
         'Apply_Btn
         '
-        Me.Apply_Btn.Location = New System.Drawing.Point(8, 252)
+        Me.Apply_Btn.Location = New System.Drawing.Point(8, 278)
         Me.Apply_Btn.Name = "Apply_Btn"
         Me.Apply_Btn.Size = New System.Drawing.Size(75, 23)
-        Me.Apply_Btn.TabIndex = 10
+        Me.Apply_Btn.TabIndex = 11
         Me.Apply_Btn.Text = "Apply"
         Me.Apply_Btn.UseVisualStyleBackColor = True
         '
         'Close_Btn
         '
         Me.Close_Btn.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Close_Btn.Location = New System.Drawing.Point(233, 252)
+        Me.Close_Btn.Location = New System.Drawing.Point(233, 278)
         Me.Close_Btn.Name = "Close_Btn"
         Me.Close_Btn.Size = New System.Drawing.Size(75, 23)
-        Me.Close_Btn.TabIndex = 11
+        Me.Close_Btn.TabIndex = 12
         Me.Close_Btn.Text = "Close"
         Me.Close_Btn.UseVisualStyleBackColor = True
         '
@@ -223,9 +234,10 @@ Partial Class PerWinPropertiesForm
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.Close_Btn
-        Me.ClientSize = New System.Drawing.Size(316, 284)
+        Me.ClientSize = New System.Drawing.Size(316, 310)
         Me.Controls.Add(Me.Texts_GB)
         Me.Controls.Add(Me.Lines_GB)
+        Me.Controls.Add(Me.Toolbar_CB)
         Me.Controls.Add(Me.Apply_Btn)
         Me.Controls.Add(Me.Close_Btn)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -259,6 +271,7 @@ Partial Class PerWinPropertiesForm
     Friend WithEvents FreqCursorColor_Btn As System.Windows.Forms.Button
     Friend WithEvents GridColor_Lbl As System.Windows.Forms.Label
     Friend WithEvents GridColor_Btn As System.Windows.Forms.Button
+    Friend WithEvents Toolbar_CB As System.Windows.Forms.CheckBox
     Friend WithEvents Apply_Btn As System.Windows.Forms.Button
     Friend WithEvents Close_Btn As System.Windows.Forms.Button
 End Class

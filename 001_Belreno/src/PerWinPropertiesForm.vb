@@ -37,6 +37,7 @@ Public Class PerWinPropertiesForm
             PeaksColor_Btn.BackColor = ParentPerWinForm.PeaksColor
             FreqCursorColor_Btn.BackColor = ParentPerWinForm.FrequencyIndicatorColor
             GridColor_Btn.BackColor = ParentPerWinForm.GridColor
+            Toolbar_CB.Checked = ParentPerWinForm.ToolStrip1.Visible
             UpdatePerWinForm_Text()
         Catch ex As Exception
             LogException(ex, False)
@@ -74,6 +75,7 @@ Public Class PerWinPropertiesForm
             ParentPerWinForm.TitleLabel.Visible = Title_TB.Text.Trim.Length > 0
             ParentPerWinForm.XAxisTitleLabelPrefix = XAxisTitle_TB.Text
             ParentPerWinForm.YAxisTitleLabelPrefix = YAxisTitle_TB.Text
+            ParentPerWinForm.ToolStrip1.Visible = Toolbar_CB.Checked
             ParentPerWinForm.RefreshFormForParameters()
         Catch ex As Exception
             LogException(ex, False)

@@ -823,6 +823,7 @@ Public Class PerWindow
             PerWinForm.FrequencyIndicatorFreq = Val(ReadLayout(NameOf(PerWinForm.FrequencyIndicatorFreq)))
             PerWinForm.FrequencyIndicatorVisible = CBool(ReadLayout(NameOf(PerWinForm.FrequencyIndicatorVisible)))
             PerWinForm.StickyNoteFormVisible = CBool(ReadLayout(NameOf(PerWinForm.StickyNoteFormVisible)))
+            PerWinForm.ToolStrip1.Visible = Base.StrToBool(ReadLayout(NameOf(PerWinForm.ToolStrip1)))
         Catch ex As Exception
             Base.LogException(ex, False)
         Finally
@@ -933,6 +934,7 @@ Public Class PerWindow
             WriteLayout(NameOf(PerWinForm.FrequencyIndicatorFreq), PerWinForm.FrequencyIndicatorFreq)
             WriteLayout(NameOf(PerWinForm.FrequencyIndicatorVisible), PerWinForm.FrequencyIndicatorVisible)
             WriteLayout(NameOf(PerWinForm.StickyNoteFormVisible), PerWinForm.StickyNoteFormVisible)
+            WriteLayout(NameOf(PerWinForm.ToolStrip1), PerWinForm.ToolStrip1.Visible)
             ' The phase window of this period window follows, after a flag the reader reads first.
             WriteLayout(ObsWindow.csPhaseWin, PerWinForm.PhaseWinFormVisible)
             If PerWinForm.PhaseWinFormVisible Then PerWinForm.PhaseWinForm.ParentPhaseWin.SaveLayoutPhaseWin()
