@@ -122,6 +122,13 @@ Public Class WWZPerWindowForm
         Me.BringToFront()
     End Sub
 
+    ' Mono raises the main form's MdiChildActivate only when a child is shown or activated in code,
+    ' and this form's Activated not each time it is clicked; the plot takes the focus whenever the
+    ' window is activated, so the main menus are brought to this window from there.
+    Private Sub PlotView1_GotFocus(sender As Object, e As EventArgs) Handles PlotView1.GotFocus
+        My.Forms.Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
+    End Sub
+
 #Region "Map"
 
     ''' <summary>
