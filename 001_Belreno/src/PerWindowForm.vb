@@ -2649,9 +2649,9 @@ Public Class PerWindowForm
 
             If Not MoveLeft Then
                 CurrentVisibleFreq *= -1.0
-                If Not SmallStep Then
-                    CurrentVisibleFreq *= 10
-                End If
+            End If
+            If Not SmallStep Then
+                CurrentVisibleFreq *= 10
             End If
 
             If ParentPerWin.UnitIsTime Then

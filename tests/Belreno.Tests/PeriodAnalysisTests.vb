@@ -189,6 +189,20 @@ Public Class PeriodAnalysisTests
         Assert.True(white.Thetas(white.GetCursorFrequencyIndex(1 / TruePeriod)) < white.PeakMatrix(1).power / 2)
     End Sub
 
+    ' Shift+Left and Shift+Right (large steps) move the frequency cursor's period by a hundredth
+    ' of the shown range each way, so one of each comes back to the start.
+    <Fact>
+    Public Sub LargeCursorStepsAreEqualBothWays()
+        Dim pw As PerWindow = Run(New Period_DCDFT, Base.PMethod.cDCDFTAnalysis, LightCurve(), steps:=300)
+        Dim form As PerWindowForm = pw.PerWinForm
+        Dim range As Double = pw.XAxisMaxOvershootValue - pw.XAxisMinOvershootValue
+        form.FrequencyIndicatorFreq = 1.0
+        form.MoveFrequencyCursor(True, False)
+        Assert.Equal(1.0 - range / 100, 1 / form.FrequencyIndicatorFreq, 10)
+        form.MoveFrequencyCursor(False, False)
+        Assert.Equal(1.0, 1 / form.FrequencyIndicatorFreq, 10)
+    End Sub
+
     ' Shuffled magnitudes never reach the peak of a clear signal: both false-alarm shares are 0.
     ' The window's own periodogram is restored afterwards.
     <Fact>
