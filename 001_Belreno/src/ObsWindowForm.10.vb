@@ -360,6 +360,8 @@ Partial Public Class ObsWindowForm
             MagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
             Special1ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
             Special2ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
+            ObsSeriesPlotted = NormalObservationsPointSeries
+            FlaggedObsSeriesPlotted = Special1ObservationsPointSeries
         End If
     End Sub
 

@@ -35,8 +35,8 @@ Partial Public Class ObsWindowForm
     Dim MovingMarginCursor As MarginCursorPosition
     Dim DataPictureMargin As Integer
 
-    Dim GaiaToolTip As InteractiveToolTip
-    Dim MyToolTip As ToolTip
+    Dim GaiaToolTip As New InteractiveToolTip
+    Dim MyToolTip As New ToolTip
     Dim MyToolTipIsActive As Boolean
 
     Dim myToolTipIsVisible As Boolean

@@ -1,6 +1,7 @@
 ' Replaces the framework's System.Windows.Forms.DataVisualization charting for Mono (Mono's copy is a
 ' non-working stub). Chart elements: enums, areas, axes, series, points and their collections.
 Imports System.Collections.ObjectModel
+Imports System.Linq
 
 Namespace System.Windows.Forms.DataVisualization.Charting
 
@@ -57,6 +58,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         End Sub
 
         Protected Overrides Sub InsertItem(index As Integer, item As T)
+            ' As the framework's collection does: an element added without a name gets the first free "Series1", "Series2", ...
+            If item.Name = "" Then
+                Dim n As Integer = 1
+                While Me.Any(Function(x) x.Name = GetType(T).Name & n)
+                    n += 1
+                End While
+                item.Name = GetType(T).Name & n
+            End If
             item.Chart = Owner
             MyBase.InsertItem(index, item)
             Owner.Invalidate()
