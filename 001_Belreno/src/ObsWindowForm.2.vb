@@ -635,6 +635,10 @@ Partial Public Class ObsWindowForm
 			End If
 
 			ParentObsWin.ObsSetAdd(mSingleObsSet)
+			' The split-off observations take the new set's key, so they are drawn with its colour.
+			For i As Integer = 0 To mSingleObsSet.obs.Length - 1
+				mSingleObsSet.obs(i).ObsSetKey = mSingleObsSet.Key
+			Next
 
 			PrepareChartUpdate()
 			PerformVisualUpdateOfChart(True)

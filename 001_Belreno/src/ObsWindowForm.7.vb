@@ -309,6 +309,12 @@ Partial Public Class ObsWindowForm
             If e.Button = MouseButtons.Left Then
                 If ParentObsWin.GetPointsCount() = 0 Then Exit Sub
 
+                ' Split mode armed by Observation Set > Split: the click picks the split time.
+                If EnableSplitMultiObsSet Then
+                    Call SplitObsSetAt(ValueFromPixelX(e.Location.X))
+                    Exit Sub
+                End If
+
                 ' Order of checks matters. Grabbing a margin cursor wins over modifiers. Shift
                 ' wins over any other modifier, so Shift+Ctrl zooms rather than cutting. Any other
                 ' modifier starts a cut line. No modifier starts a rectangle magnify.

@@ -188,4 +188,34 @@ Public Class LightCurveTests
         Assert.Equal(2, win.PolyFits.Count)
         Assert.Single(win.PolyFitsExtrema)
     End Sub
+
+    ' A new light-curve window showing one set of these observations, added and drawn as a file reader does.
+    Private Shared Function WindowShowing(Observations As IEnumerable(Of ObsSet.Observation)) As ObsWindow
+        Dim win As ObsWindow = FileFormatTests.MainForm().CreateNewObsWin(False, True)
+        Dim s As New ObsSet With {.obs = Observations.ToArray}
+        s.CalculateExtremumValuesDataOnly()
+        win.ObsSetAdd(s, "set", "AB", Color.Red, 5, Color.Gray, True, False)
+        win.ObsWinForm.ShowAll()
+        Return win
+    End Function
+
+    ' Observation Set > Split arms split mode; a left click on the chart then splits the set at the
+    ' clicked time: the observer's part there becomes a set of its own, keyed and drawn as one.
+    <Fact>
+    Public Sub SplitAtAClickedTimeGivesTwoSetsWithTheRightCounts()
+        Dim win As ObsWindow = WindowShowing(Enumerable.Range(0, 90).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i / 3.0,
+                    .mag = 11.0 + 0.1 * Math.Sin(i), .mag_error = 0.01, .Active = True, .ObsCode = If(i < 60, "AAA", "BBB")}))
+        Dim form = win.ObsWinForm
+        Dim Key As String = win.ObsSets(0).Key
+        form.SplitMultiObsSetIntoSingles()
+        Dim x As Integer = CInt(FileFormatTests.Run(form, "PixelFromValueX", 2460025.0))
+        FileFormatTests.Run(form, "OnMouseDown", form.Chart1, New MouseEventArgs(MouseButtons.Left, 1, x, 50, 0))
+        Assert.Equal(2, win.GetObsSetsCount())
+        Assert.Equal(60, win.ObsSets(0).GetObservationsCount())
+        Assert.All(win.ObsSets(0).obs, Sub(o) Assert.Equal("AAA", o.ObsCode))
+        Dim Part As ObsSet = win.ObsSets(1)
+        Assert.Equal(30, Part.GetObservationsCount())
+        Assert.All(Part.obs, Sub(o) Assert.Equal(Part.Key, o.ObsSetKey))
+        Assert.NotEqual(Key, Part.Key)
+    End Sub
 End Class
