@@ -226,22 +226,32 @@ Partial Public Class ObsWindow
     ''' </summary>
     Public Sub DetrendAllObsSets()
         For Each s In ObsSets
-            If IsNothing(s.obs) Then Continue For
-            Dim Act = s.obs.Where(Function(o) o.Active).ToList
-            If Act.Count < 2 Then Continue For
-            Dim mJD = Act.Average(Function(o) o.jd)
-            Dim mMag = Act.Average(Function(o) o.mag)
-            Dim Sxx = Act.Sum(Function(o) (o.jd - mJD) ^ 2)
-            If Sxx = 0 Then Continue For
-            Dim Slope = Act.Sum(Function(o) (o.jd - mJD) * (o.mag - mMag)) / Sxx
+            Dim Trend As Double() = LinearTrend(s)
+            If IsNothing(Trend) Then Continue For
             For i As Long = 0 To s.obs.LongLength - 1
-                s.obs(i).mag -= Slope * (s.obs(i).jd - mJD)
+                s.obs(i).mag -= Trend(2) * (s.obs(i).jd - Trend(0))
             Next
             s.RescaleYAxisOfObsSet()
         Next
         RescaleXAndYAxes()
         ObsWindowSetToChanged()
     End Sub
+
+    ''' <summary>
+    ''' The straight line fitted (least squares) to the active observations of a set, as {mean time,
+    ''' mean magnitude, slope}: it passes through their means. Nothing for fewer than two
+    ''' observations or a single time.
+    ''' </summary>
+    Public Function LinearTrend(s As ObsSet) As Double()
+        If IsNothing(s.obs) Then Return Nothing
+        Dim Act = s.obs.Where(Function(o) o.Active).ToList
+        If Act.Count < 2 Then Return Nothing
+        Dim mJD = Act.Average(Function(o) o.jd)
+        Dim mMag = Act.Average(Function(o) o.mag)
+        Dim Sxx = Act.Sum(Function(o) (o.jd - mJD) ^ 2)
+        If Sxx = 0 Then Return Nothing
+        Return {mJD, mMag, Act.Sum(Function(o) (o.jd - mJD) * (o.mag - mMag)) / Sxx}
+    End Function
 
     Public Sub ShowHideTrendlineAllObsSets()
         Dim Show As Boolean = Not ObsSets.All(Function(s) s.LinearTrendLineIsVisible)

@@ -512,6 +512,11 @@ Partial Public Class ObsWindowForm
             For Each PFit As ObsWindow.PolyFit In ParentObsWin.PolyFits
                 acsi(PFit)
             Next
+            ' Trend lines of the sets that show one, over each set's time range.
+            For Each s As ObsSet In ParentObsWin.ObsSets
+                Dim Trend As Double() = If(s.LinearTrendLineIsVisible, ParentObsWin.LinearTrend(s), Nothing)
+                If Not IsNothing(Trend) Then acsh(s.MinJD, s.MaxJD, Trend(2), Trend(1) - Trend(2) * Trend(0), 0)
+            Next
             AddMarginCursorJDText()
 
         Catch ex As Exception

@@ -218,4 +218,27 @@ Public Class LightCurveTests
         Assert.All(Part.obs, Sub(o) Assert.Equal(Part.Key, o.ObsSetKey))
         Assert.NotEqual(Key, Part.Key)
     End Sub
+
+    ' Fit/Show/Hide trend line: the least-squares line of a set whose magnitudes rise 0.02 a day
+    ' (observations 0.1 mag above and below it) is drawn in the window's trend-line colour along
+    ' that slope, not flat through the mean.
+    <Fact>
+    Public Sub TrendLineOfASetIsDrawnWithItsFittedSlope()
+        Dim win As ObsWindow = WindowShowing(Enumerable.Range(0, 300).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i / 10.0,
+                    .mag = 11.0 + 0.002 * i + If(i Mod 2 = 0, 0.1, -0.1), .mag_error = 0.01, .Active = True}))
+        Dim form = win.ObsWinForm
+        form.TrendlineColor = Color.Lime
+        form.Show3DTrendlineRegression()
+        Using bmp As New Bitmap(form.Chart1.Width, form.Chart1.Height)
+            form.Chart1.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+            Dim IsLine = Function(t As Double, mag As Double) As Boolean
+                             Dim px = CInt(FileFormatTests.Run(form, "PixelFromValueX", 2460000.0 + t)), py = CInt(FileFormatTests.Run(form, "PixelFromValueY", mag))
+                             Return Enumerable.Range(-1, 3).Any(Function(dy) bmp.GetPixel(px, py + dy).G > 200 AndAlso bmp.GetPixel(px, py + dy).R < 120)
+                         End Function
+            For Each t In {3.0, 15.0, 27.0}
+                Assert.True(IsLine(t, 11.0 + 0.02 * t), "no trend line at day " & t)
+            Next
+            Assert.False(IsLine(27.0, win.ObsSets(0).obs.Average(Function(o) o.mag)))
+        End Using
+    End Sub
 End Class
