@@ -508,6 +508,7 @@ Partial Public Class ObsWindowForm
         If Cursor = MarginCursor.Left Then LeftMarginCursorVisible = False Else RightMarginCursorVisible = False
         ParentObsWin.RefreshMarginCursorInfo()
         Call DrawMarginCursors()
+        Call RefreshButtonsMenus()
     End Sub
 
     Private Sub ChangeLeftMarginCursorPosition(ByVal JD As Double)
@@ -515,6 +516,7 @@ Partial Public Class ObsWindowForm
         LeftMarginCursorVisible = True
         ParentObsWin.RefreshMarginCursorInfo()
         Call DrawMarginCursors()
+        Call RefreshButtonsMenus()
     End Sub
 
     Private Function IsMouseOverMarginCursor(ByVal X As Integer) As Boolean

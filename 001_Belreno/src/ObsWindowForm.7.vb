@@ -369,6 +369,7 @@ Partial Public Class ObsWindowForm
                         LeftMarginCursorVisible = True
                         LeftMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
+                        Call RefreshButtonsMenus()
                         Exit Sub
                     End If
                 End If
@@ -379,6 +380,7 @@ Partial Public Class ObsWindowForm
                         RightMarginCursorVisible = True
                         RightMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
+                        Call RefreshButtonsMenus()
                         Exit Sub
                     End If
                 End If

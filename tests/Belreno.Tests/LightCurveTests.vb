@@ -241,4 +241,26 @@ Public Class LightCurveTests
             Assert.False(IsLine(27.0, win.ObsSets(0).obs.Average(Function(o) o.mag)))
         End Using
     End Sub
+
+    ' The time-of-extremum button comes on as soon as both margin cursors are placed by clicks on the
+    ' chart, and goes off again while only one is placed.
+    <Fact>
+    Public Sub ExtremumButtonIsEnabledOnceBothMarginCursorsAreSet()
+        Dim win As ObsWindow = WindowWithDialogSet(50)
+        Dim form = win.ObsWinForm
+        Dim Button = Function(name As String) CType(Member(form, name), ToolStripButton)
+        Dim Click = Sub(jd As Double)
+                        Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(FileFormatTests.Run(form, "PixelFromValueX", jd)), 50, 0)
+                        FileFormatTests.Run(form, "OnMouseDown", form.Chart1, e)
+                        FileFormatTests.Run(form, "OnMouseUp", form.Chart1, e)
+                    End Sub
+        Button("LeftMarginCursorToolStripButton").PerformClick()
+        Click(2460005.0)
+        Assert.True(form.LeftMarginCursorVisible)
+        Assert.False(Button("ExtremumToolStripButton").Enabled)
+        Button("RightMarginCursorToolStripButton").PerformClick()
+        Click(2460020.0)
+        Assert.True(form.RightMarginCursorVisible)
+        Assert.True(Button("ExtremumToolStripButton").Enabled)
+    End Sub
 End Class
