@@ -102,16 +102,23 @@ Partial Public Class Belreno
                 ArrayPosDateCounter += 1
             Next ActivatedObservation
 
+            ' The clone still has the time and brightness range of the source set.
+            CurrentObsSet.CalculateExtremumValuesDataOnly()
             ' The clone still points at the source window, so it is re-parented before being
             ' added.
             CurrentObsSet.ParentObsWin = ActiveObsWin
             ActiveObsWin.ObsSetAdd(CurrentObsSet)
+            ' The observations belong to the new set's key in this window, not the source set's.
+            For i As Integer = 0 To CurrentObsSet.obs.Length - 1
+                CurrentObsSet.obs(i).ObsSetKey = CurrentObsSet.Key
+            Next
             ActiveObsWinForm.PropagateObsSetChangesInOChart(CurrentObsSet)   'Insert the new observation set into the ObswindowForm
             ActiveObsWin.ZoomMode = False     'switches of ZoomMode
             ActiveObsWin.SetMagnification()
             ActiveObsWin.RadjustLengthObsName()
             ActiveObsWinForm.SetObsSetHistoryAreaText()
             ActiveObsWinForm.SetObsWinTitle(True)
+            ActiveObsWinForm.ShowAll()      ' redrawn over the whole range, imported observations included
 
         Catch ex As Exception
             LogException(ex, False)
