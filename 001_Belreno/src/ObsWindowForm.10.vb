@@ -370,6 +370,8 @@ Partial Public Class ObsWindowForm
             MagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
             Special1ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
             Special2ObservationsMagErrBarsSeries = NewPointSeries(SeriesChartType.ErrorBar)
+            ObsSeriesPlotted = NormalObservationsPointSeries
+            FlaggedObsSeriesPlotted = Special1ObservationsPointSeries
         End If
     End Sub
 
@@ -516,6 +518,7 @@ Partial Public Class ObsWindowForm
         If Cursor = MarginCursor.Left Then LeftMarginCursorVisible = False Else RightMarginCursorVisible = False
         ParentObsWin.RefreshMarginCursorInfo()
         Call DrawMarginCursors()
+        Call RefreshButtonsMenus()
     End Sub
 
     Private Sub ChangeLeftMarginCursorPosition(ByVal JD As Double)
@@ -523,6 +526,7 @@ Partial Public Class ObsWindowForm
         LeftMarginCursorVisible = True
         ParentObsWin.RefreshMarginCursorInfo()
         Call DrawMarginCursors()
+        Call RefreshButtonsMenus()
     End Sub
 
     Private Function IsMouseOverMarginCursor(ByVal X As Integer) As Boolean

@@ -35,8 +35,8 @@ Partial Public Class ObsWindowForm
     Dim MovingMarginCursor As MarginCursorPosition
     Dim DataPictureMargin As Integer
 
-    Dim GaiaToolTip As InteractiveToolTip
-    Dim MyToolTip As ToolTip
+    Dim GaiaToolTip As New InteractiveToolTip
+    Dim MyToolTip As New ToolTip
     Dim MyToolTipIsActive As Boolean
 
     Dim myToolTipIsVisible As Boolean
@@ -309,6 +309,12 @@ Partial Public Class ObsWindowForm
             If e.Button = MouseButtons.Left Then
                 If ParentObsWin.GetPointsCount() = 0 Then Exit Sub
 
+                ' Split mode armed by Observation Set > Split: the click picks the split time.
+                If EnableSplitMultiObsSet Then
+                    Call SplitObsSetAt(ValueFromPixelX(e.Location.X))
+                    Exit Sub
+                End If
+
                 ' Order of checks matters. Grabbing a margin cursor wins over modifiers. Shift
                 ' wins over any other modifier, so Shift+Ctrl zooms rather than cutting. Any other
                 ' modifier starts a cut line. No modifier starts a rectangle magnify.
@@ -363,6 +369,7 @@ Partial Public Class ObsWindowForm
                         LeftMarginCursorVisible = True
                         LeftMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
+                        Call RefreshButtonsMenus()
                         Exit Sub
                     End If
                 End If
@@ -373,6 +380,7 @@ Partial Public Class ObsWindowForm
                         RightMarginCursorVisible = True
                         RightMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
+                        Call RefreshButtonsMenus()
                         Exit Sub
                     End If
                 End If
@@ -505,6 +513,11 @@ Partial Public Class ObsWindowForm
             acrz()
             For Each PFit As ObsWindow.PolyFit In ParentObsWin.PolyFits
                 acsi(PFit)
+            Next
+            ' Trend lines of the sets that show one, over each set's time range.
+            For Each s As ObsSet In ParentObsWin.ObsSets
+                Dim Trend As Double() = If(s.LinearTrendLineIsVisible, ParentObsWin.LinearTrend(s), Nothing)
+                If Not IsNothing(Trend) Then acsh(s.MinJD, s.MaxJD, Trend(2), Trend(1) - Trend(2) * Trend(0), 0)
             Next
             AddMarginCursorJDText()
 

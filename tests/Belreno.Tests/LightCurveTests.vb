@@ -188,4 +188,79 @@ Public Class LightCurveTests
         Assert.Equal(2, win.PolyFits.Count)
         Assert.Single(win.PolyFitsExtrema)
     End Sub
+
+    ' A new light-curve window showing one set of these observations, added and drawn as a file reader does.
+    Private Shared Function WindowShowing(Observations As IEnumerable(Of ObsSet.Observation)) As ObsWindow
+        Dim win As ObsWindow = FileFormatTests.MainForm().CreateNewObsWin(False, True)
+        Dim s As New ObsSet With {.obs = Observations.ToArray}
+        s.CalculateExtremumValuesDataOnly()
+        win.ObsSetAdd(s, "set", "AB", Color.Red, 5, Color.Gray, True, False)
+        win.ObsWinForm.ShowAll()
+        Return win
+    End Function
+
+    ' Observation Set > Split arms split mode; a left click on the chart then splits the set at the
+    ' clicked time: the observer's part there becomes a set of its own, keyed and drawn as one.
+    <Fact>
+    Public Sub SplitAtAClickedTimeGivesTwoSetsWithTheRightCounts()
+        Dim win As ObsWindow = WindowShowing(Enumerable.Range(0, 90).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i / 3.0,
+                    .mag = 11.0 + 0.1 * Math.Sin(i), .mag_error = 0.01, .Active = True, .ObsCode = If(i < 60, "AAA", "BBB")}))
+        Dim form = win.ObsWinForm
+        Dim Key As String = win.ObsSets(0).Key
+        form.SplitMultiObsSetIntoSingles()
+        Dim x As Integer = CInt(FileFormatTests.Run(form, "PixelFromValueX", 2460025.0))
+        FileFormatTests.Run(form, "OnMouseDown", form.Chart1, New MouseEventArgs(MouseButtons.Left, 1, x, 50, 0))
+        Assert.Equal(2, win.GetObsSetsCount())
+        Assert.Equal(60, win.ObsSets(0).GetObservationsCount())
+        Assert.All(win.ObsSets(0).obs, Sub(o) Assert.Equal("AAA", o.ObsCode))
+        Dim Part As ObsSet = win.ObsSets(1)
+        Assert.Equal(30, Part.GetObservationsCount())
+        Assert.All(Part.obs, Sub(o) Assert.Equal(Part.Key, o.ObsSetKey))
+        Assert.NotEqual(Key, Part.Key)
+    End Sub
+
+    ' Fit/Show/Hide trend line: the least-squares line of a set whose magnitudes rise 0.02 a day
+    ' (observations 0.1 mag above and below it) is drawn in the window's trend-line colour along
+    ' that slope, not flat through the mean.
+    <Fact>
+    Public Sub TrendLineOfASetIsDrawnWithItsFittedSlope()
+        Dim win As ObsWindow = WindowShowing(Enumerable.Range(0, 300).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i / 10.0,
+                    .mag = 11.0 + 0.002 * i + If(i Mod 2 = 0, 0.1, -0.1), .mag_error = 0.01, .Active = True}))
+        Dim form = win.ObsWinForm
+        form.TrendlineColor = Color.Lime
+        form.Show3DTrendlineRegression()
+        Using bmp As New Bitmap(form.Chart1.Width, form.Chart1.Height)
+            form.Chart1.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+            Dim IsLine = Function(t As Double, mag As Double) As Boolean
+                             Dim px = CInt(FileFormatTests.Run(form, "PixelFromValueX", 2460000.0 + t)), py = CInt(FileFormatTests.Run(form, "PixelFromValueY", mag))
+                             Return Enumerable.Range(-1, 3).Any(Function(dy) bmp.GetPixel(px, py + dy).G > 200 AndAlso bmp.GetPixel(px, py + dy).R < 120)
+                         End Function
+            For Each t In {3.0, 15.0, 27.0}
+                Assert.True(IsLine(t, 11.0 + 0.02 * t), "no trend line at day " & t)
+            Next
+            Assert.False(IsLine(27.0, win.ObsSets(0).obs.Average(Function(o) o.mag)))
+        End Using
+    End Sub
+
+    ' The time-of-extremum button comes on as soon as both margin cursors are placed by clicks on the
+    ' chart, and goes off again while only one is placed.
+    <Fact>
+    Public Sub ExtremumButtonIsEnabledOnceBothMarginCursorsAreSet()
+        Dim win As ObsWindow = WindowWithDialogSet(50)
+        Dim form = win.ObsWinForm
+        Dim Button = Function(name As String) CType(Member(form, name), ToolStripButton)
+        Dim Click = Sub(jd As Double)
+                        Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(FileFormatTests.Run(form, "PixelFromValueX", jd)), 50, 0)
+                        FileFormatTests.Run(form, "OnMouseDown", form.Chart1, e)
+                        FileFormatTests.Run(form, "OnMouseUp", form.Chart1, e)
+                    End Sub
+        Button("LeftMarginCursorToolStripButton").PerformClick()
+        Click(2460005.0)
+        Assert.True(form.LeftMarginCursorVisible)
+        Assert.False(Button("ExtremumToolStripButton").Enabled)
+        Button("RightMarginCursorToolStripButton").PerformClick()
+        Click(2460020.0)
+        Assert.True(form.RightMarginCursorVisible)
+        Assert.True(Button("ExtremumToolStripButton").Enabled)
+    End Sub
 End Class
