@@ -293,6 +293,12 @@ Partial Public Class ObsWindowForm
         End Try
     End Sub
 
+    ' Mono raises the main form's MdiChildActivate only when a child is shown or activated in code;
+    ' the chart takes the focus whenever the window is activated, so the main menus follow it here.
+    Private Sub Chart1_GotFocus(sender As Object, e As EventArgs) Handles Chart1.GotFocus
+        My.Forms.Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
+    End Sub
+
     Private Sub OnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Chart1.MouseDown
         Try
 
