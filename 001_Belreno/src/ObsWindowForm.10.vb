@@ -154,17 +154,11 @@ Partial Public Class ObsWindowForm
 
     Public Sub DetrendCurrentObsSet()
         Dim mObsSet As ObsSet = ObsSetAtMouse()
-        If IsNothing(mObsSet) OrElse IsNothing(mObsSet.obs) OrElse mObsSet.obs.Length < 2 Then Exit Sub
-        Dim sx, sy, sxx, sxy As Double, n As Integer
-        Dim x0 As Double = mObsSet.obs(0).jd
-        For Each o As ObsSet.Observation In mObsSet.obs
-            If Not o.Active Then Continue For
-            sx += o.jd - x0 : sy += o.mag : sxx += (o.jd - x0) ^ 2 : sxy += (o.jd - x0) * o.mag : n += 1
-        Next
-        If n < 2 OrElse n * sxx - sx * sx = 0 Then Exit Sub
-        Dim slope As Double = (n * sxy - sx * sy) / (n * sxx - sx * sx)
+        If IsNothing(mObsSet) Then Exit Sub
+        Dim Trend As Double() = ParentObsWin.LinearTrend(mObsSet)
+        If IsNothing(Trend) Then Exit Sub
         For i As Integer = 0 To mObsSet.obs.Length - 1
-            mObsSet.obs(i).mag -= slope * (mObsSet.obs(i).jd - x0 - sx / n)
+            mObsSet.obs(i).mag -= Trend(2) * (mObsSet.obs(i).jd - Trend(0))
         Next
         mObsSet.RescaleYAxisOfObsSet()
         UpdateChart(True)
