@@ -1938,7 +1938,7 @@ Public Class PersistentMemory
         Public MethodSelectorRB As String
         Public RangeStartTB As String
         Public RangeEndTB As String
-        Public RangeResolutionTB As String
+        Public RangeResolutionTB As String = "1000"
         Public RangeStart_DaysTime As Double
         Public RangeEnd_DaysTime As Double
         Public Nb As String
