@@ -105,6 +105,14 @@ Public Class PeriodAnalysisTests
         AssertBest(Run(New Period_EEBLS, Base.PMethod.cEEBLSAnalysis, LightCurve(True), nb:=100, dm:=0.01, maxFrac:=0.2))
     End Sub
 
+    ' The depth is the in-box mean less the out-of-box mean: the 0.5 mag box, positive (fainter)
+    ' in magnitudes.
+    <Fact>
+    Public Sub EeblsGivesTheTransitDepth()
+        Dim pw As PerWindow = Run(New Period_EEBLS, Base.PMethod.cEEBLSAnalysis, LightCurve(True), nb:=100, dm:=0.01, maxFrac:=0.2)
+        Assert.InRange(pw.depth, 0.45, 0.55)
+    End Sub
+
     ' WWZ keeps no peak list: its largest Z over all time shifts lies at the true frequency.
     <Fact>
     Public Sub WwzPeaksAtThePeriod()
