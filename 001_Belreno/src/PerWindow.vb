@@ -733,12 +733,14 @@ Public Class PerWindow
         End Get
     End Property
 
-    'the point of the WWZ map the indicator is on
+    'the point of the WWZ map the indicator is on, or the map's maximum (largest WWZ) when no indicator is placed
     Public Function GetTime() As Double
+        If Not WWZPerWinForm.WWZIndicatorVisible Then Return WWZStatisticList.OrderByDescending(Function(Stat) Stat.WWZ).FirstOrDefault().Time
         Return WWZPerWinForm.WWZIndicatorTime
     End Function
 
     Public Function GetFrequency() As Double
+        If Not WWZPerWinForm.WWZIndicatorVisible Then Return WWZStatisticList.OrderByDescending(Function(Stat) Stat.WWZ).FirstOrDefault().Freq
         Return WWZPerWinForm.WWZIndicatorFreq
     End Function
 

@@ -113,6 +113,20 @@ Public Class PeriodAnalysisTests
         Assert.InRange(pw.depth, 0.45, 0.55)
     End Sub
 
+    ' With no marker placed in the maxima table, the Info box shows the map's maximum.
+    <Fact>
+    Public Sub WwzInfoShowsTheMapMaximumWithoutAMarker()
+        Dim pw As PerWindow = Run(New Period_WWZ, Base.PMethod.cWWZAnalysis, LightCurve(), nh:=5, dm:=0.001, steps:=100)
+        Dim best = pw.WWZStatisticList.OrderByDescending(Function(w) w.WWZ).First()
+        Dim info As New PerWinInfoForm
+        info.InitWWZPerInfo(pw.WWZPerWinForm)
+        info.UpdateWindow()
+        Dim Value = Function(name As String) CDbl(info.Controls.Find(name, True).Single.Text)
+        Assert.Equal(best.Time, Value("WWZTime_TB"), 4)
+        Assert.Equal(best.Freq, Value("WWZFrequency_TB"), 4)
+        Assert.Equal(best.WWZ, Value("WWZValue_TB"), 3)
+    End Sub
+
     ' WWZ keeps no peak list: its largest Z over all time shifts lies at the true frequency.
     <Fact>
     Public Sub WwzPeaksAtThePeriod()
