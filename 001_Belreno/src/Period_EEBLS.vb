@@ -105,7 +105,7 @@ Public Class Period_EEBLS
                 in1 = kin1
                 in2 = kin2
                 qtran = r3 / BigN
-                depth = s3 * BigN / (r3 * (BigN - r3))
+                depth = Math.Abs(s3 * BigN / (r3 * (BigN - r3)))
 
                 ParentPerWin.qtran = qtran
                 ParentPerWin.depth = depth

@@ -1622,9 +1622,13 @@ Public Class PhaseWindowForm
 
             Dim OutOfEclipseLevel As Double = ParentPerWin.GetEEBLS_epoch()
             Dim InEclipseLevel As Double
-            ' depth is the in-box mean less the out-of-box mean, in the data's units, so the box
-            ' points the same way as the data whether or not the Y axis is reversed.
-            InEclipseLevel = OutOfEclipseLevel + ParentPerWin.depth
+            ' The in-eclipse level goes up or down by depth depending on whether the observation
+            ' window plots brightness reversed. The box then points the same way as the data.
+            If ParentPerWinForm.ParentObsWin.ObsWinForm.ReverseYAxis Then
+                InEclipseLevel = OutOfEclipseLevel - ParentPerWin.depth
+            Else
+                InEclipseLevel = OutOfEclipseLevel + ParentPerWin.depth
+            End If
             Dim in_eclipse_start As Double = ParentPerWin.GetIngressPhase()
             Dim in_eclipse_end As Double = ParentPerWin.GetEgressPhase()
             Dim period As Double = ParentPerWin.GetEEBLS_period()

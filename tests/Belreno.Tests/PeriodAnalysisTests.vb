@@ -105,8 +105,7 @@ Public Class PeriodAnalysisTests
         AssertBest(Run(New Period_EEBLS, Base.PMethod.cEEBLSAnalysis, LightCurve(True), nb:=100, dm:=0.01, maxFrac:=0.2))
     End Sub
 
-    ' The depth is the in-box mean less the out-of-box mean: the 0.5 mag box, positive (fainter)
-    ' in magnitudes.
+    ' The depth is the size of the in-box mean less the out-of-box mean: the 0.5 mag box.
     <Fact>
     Public Sub EeblsGivesTheTransitDepth()
         Dim pw As PerWindow = Run(New Period_EEBLS, Base.PMethod.cEEBLSAnalysis, LightCurve(True), nb:=100, dm:=0.01, maxFrac:=0.2)
