@@ -159,18 +159,17 @@ Partial Public Class ObsWindow
         Return Not IsNothing(s) AndAlso s.IsASASSNObsSet
     End Function
 
+    ' ASAS-3 sets take the drawing's per-filter, per-code branch: apertures and grades as chosen.
     Public Function IsAPASSObsSet(Key As String) As Boolean
-        Dim s = FindObsSet(Key)
-        Return Not IsNothing(s) AndAlso s.Description.Contains("APASS")
+        Return IsASASObsSet(Key)
     End Function
 
     ''' <summary>
-    ''' An APASS observation code holds the number of nights its value comes from; zero means no
-    ''' proper value in this band.
+    ''' An ASAS-3 observation code holds its grade A-D; only a grade ticked in ASASGradesVisible is shown.
     ''' </summary>
     Public Function HasThisAPASSObservationProperValueBands(ObsCode As String) As Boolean
-        Dim n As Integer
-        Return Integer.TryParse(ObsCode, n) AndAlso n > 0
+        Dim n As Integer = Array.IndexOf({"A", "B", "C", "D"}, ObsCode)
+        Return n >= 0 AndAlso ASASGradesVisible(n)
     End Function
 
     Public Function IsAPASSFilterActiveInObsWin(Filter As String) As Boolean
@@ -182,9 +181,7 @@ Partial Public Class ObsWindow
     End Function
 
     Public Function GetColorForAPASSObsCode(ObsCode As String) As Color
-        Dim n As Integer
-        Integer.TryParse(ObsCode, n)
-        Return Belreno.CM.GetColor(ASASGradeScheme, Min(Max(n - 1, 0), 3))
+        Return ASASGradesColors(Array.IndexOf({"A", "B", "C", "D"}, ObsCode))
     End Function
 
     Public Sub ActivateAllObsSets()

@@ -263,4 +263,28 @@ Public Class LightCurveTests
         Assert.True(form.RightMarginCursorVisible)
         Assert.True(Button("ExtremumToolStripButton").Enabled)
     End Sub
+
+    ' ASAS-3: the aperture/grade selector decides which points are drawn and in what colour. A file
+    ' of two apertures and grades A-D is opened; grades C and D start hidden. Unticking MAG_1 and
+    ' ticking grade C in a colour of its own, then Apply, leaves the MAG_0 points of A, B and C.
+    <Fact>
+    Public Sub ASAS3AperturesAndGradesChosenDecideThePointsDrawn()
+        Dim main = FileFormatTests.MainForm()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "asas" & Guid.NewGuid().ToString("N") & ".txt")
+        IO.File.WriteAllText(file, "#desig= 183952-3327.4" & vbLf & "#dataset= 1" & vbLf & "#  HJD  MAG_0  MAG_1  MER_0 MER_1 GRADE FRAME" & vbLf &
+            String.Concat("ABCD".Select(Function(g, i) (1952 + i) & ".5 11.500 11.600 0.050 0.040 " & g & " 1234" & i & vbLf)))
+        FileFormatTests.Run(main, "OpenLayoutFile", file, CShort(13))
+        Dim form = main.ObsWins.Last.ObsWinForm
+        Dim Drawn = Function() CType(Member(form, "NormalObservationsPointSeries"), DataVisualization.Charting.Series).Points.ToList
+        Assert.Equal(4, Drawn().Count)
+        Dim f As New ASASApertureGradeForm
+        f.Initialize_Form(form)
+        CType(Member(f, "Apertures_CLB"), CheckedListBox).SetItemChecked(1, False)
+        CType(Member(f, "GradeC_CB"), CheckBox).Checked = True
+        CType(Member(f, "GradeC_Color_Btn"), Button).BackColor = Color.Lime
+        FileFormatTests.Run(f, "Apply_Btn_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(3, Drawn().Count)
+        Assert.All(Drawn(), Sub(p) Assert.Equal(11.5, p.YValues(0)))
+        Assert.Single(Drawn().Where(Function(p) p.MarkerColor = Color.Lime))
+    End Sub
 End Class
