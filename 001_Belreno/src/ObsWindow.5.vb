@@ -142,10 +142,10 @@ Partial Public Class ObsWindow
         ASASGradesVisible(2) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityb))
         ASASGradesVisible(3) = StrToBool(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeVisibilityc))
 
-        ASASGradesColors(0) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorAA))
-        ASASGradesColors(1) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColora))
-        ASASGradesColors(2) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorb))
-        ASASGradesColors(3) = Color.FromName(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorc))
+        ASASGradesColors(0) = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorAA))
+        ASASGradesColors(1) = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColora))
+        ASASGradesColors(2) = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorb))
+        ASASGradesColors(3) = Belreno.CM.StrToColor(Belreno.LayoutFileReader.ReadProperty(LayoutItemNames.ASASGradeColorc))
 
     End Sub
 

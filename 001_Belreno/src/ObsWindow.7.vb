@@ -396,10 +396,10 @@ Partial Public Class ObsWindow
             .WriteXmValue(LayoutItemNames.ASASGradeVisibilitya, ASASGradesVisible(1))
             .WriteXmValue(LayoutItemNames.ASASGradeVisibilityb, ASASGradesVisible(2))
             .WriteXmValue(LayoutItemNames.ASASGradeVisibilityc, ASASGradesVisible(3))
-            .WriteXmValue(LayoutItemNames.ASASGradeColorAA, ASASGradesColors(0).Name)
-            .WriteXmValue(LayoutItemNames.ASASGradeColora, ASASGradesColors(1).Name)
-            .WriteXmValue(LayoutItemNames.ASASGradeColorb, ASASGradesColors(2).Name)
-            .WriteXmValue(LayoutItemNames.ASASGradeColorc, ASASGradesColors(3).Name)
+            .WriteXmValue(LayoutItemNames.ASASGradeColorAA, Belreno.CM.ColorToHex(ASASGradesColors(0)))
+            .WriteXmValue(LayoutItemNames.ASASGradeColora, Belreno.CM.ColorToHex(ASASGradesColors(1)))
+            .WriteXmValue(LayoutItemNames.ASASGradeColorb, Belreno.CM.ColorToHex(ASASGradesColors(2)))
+            .WriteXmValue(LayoutItemNames.ASASGradeColorc, Belreno.CM.ColorToHex(ASASGradesColors(3)))
         End With
     End Sub
 
