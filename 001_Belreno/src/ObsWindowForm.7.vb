@@ -799,7 +799,6 @@ Partial Public Class ObsWindowForm
                 Else
                     MyToolTip.IsBalloon = True
                     MyToolTip.Active = True
-                    MyToolTip.Show(MesureLargesttooltip, Chart1, 100)
                     MyToolTip.Active = False
                     MyToolTip.Active = True
                     MyToolTip.Show(MesureLargesttooltip, Chart1, ToolTipMouseX + ScaleX(2), ToolTipMouseY + ScaleY(2))
