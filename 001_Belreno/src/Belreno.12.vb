@@ -62,15 +62,18 @@ Partial Public Class Belreno
                 .Document = Me.mPrintDocument
                 ' Toolbar items are hidden by index in Controls(1). This relies on the fixed order
                 ' of PrintPreviewDialog's built-in toolbar. Items 9 and those beyond 11 stay
-                ' visible.
-                CType(.Controls(1), ToolStrip).Items(3).Visible = False ' Removing Toolstrip image display button, it is working though.
-                CType(.Controls(1), ToolStrip).Items(4).Visible = False ' Removing Toolstrip zoom down minus
-                CType(.Controls(1), ToolStrip).Items(5).Visible = False ' Removing Toolstrip speed scrollbar
-                CType(.Controls(1), ToolStrip).Items(6).Visible = False ' Removing Toolstrip zoom up plus
-                CType(.Controls(1), ToolStrip).Items(7).Visible = False ' Removing Toolstrip speed combobox
-                CType(.Controls(1), ToolStrip).Items(8).Visible = False ' Removing Toolstrip Zoom out option for single , Multi, pagewidth, ...
-                CType(.Controls(1), ToolStrip).Items(10).Visible = False ' Removing Toolstrip
-                CType(.Controls(1), ToolStrip).Items(11).Visible = False ' Removing Toolstrip
+                ' visible. In Mono's dialog Controls(1) is the preview control (its toolbar is a
+                ' ToolBar), so there nothing is hidden.
+                If TypeOf .Controls(1) Is ToolStrip Then
+                    CType(.Controls(1), ToolStrip).Items(3).Visible = False ' Removing Toolstrip image display button, it is working though.
+                    CType(.Controls(1), ToolStrip).Items(4).Visible = False ' Removing Toolstrip zoom down minus
+                    CType(.Controls(1), ToolStrip).Items(5).Visible = False ' Removing Toolstrip speed scrollbar
+                    CType(.Controls(1), ToolStrip).Items(6).Visible = False ' Removing Toolstrip zoom up plus
+                    CType(.Controls(1), ToolStrip).Items(7).Visible = False ' Removing Toolstrip speed combobox
+                    CType(.Controls(1), ToolStrip).Items(8).Visible = False ' Removing Toolstrip Zoom out option for single , Multi, pagewidth, ...
+                    CType(.Controls(1), ToolStrip).Items(10).Visible = False ' Removing Toolstrip
+                    CType(.Controls(1), ToolStrip).Items(11).Visible = False ' Removing Toolstrip
+                End If
                 .ShowDialog(Me)
             End With
         Catch ex As Exception

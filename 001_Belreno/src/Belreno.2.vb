@@ -321,6 +321,9 @@ Partial Public Class Belreno
             PM.SaveMemoryNow()
             Thread.CurrentThread.CurrentCulture = myCultureInfo
             CloseCachingFiles()
+            ' Mono's Application.Exit disposes this form before the other open forms close; their
+            ' FormClosing (Belreno.PM) would then make a new main form, so they are closed first.
+            Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToList().ForEach(Sub(f) f.Close())
             ' Application.Exit raises FormClosing, which calls QuitScript again when quitting from
             ' the Exit menu. Every step here must therefore tolerate running twice.
             Application.Exit()

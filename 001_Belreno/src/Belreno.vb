@@ -166,7 +166,6 @@ Partial Public Class Belreno
     Private components As IContainer
     '--------------------------------------------------------
     'MenuStrip
-    Friend WithEvents MainMenuStrip As MenuStrip
     Friend WithEvents NewObservationToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents SaveLayoutToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents MRU_toolStripMenuItem As ToolStripMenuItem

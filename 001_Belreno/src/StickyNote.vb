@@ -94,7 +94,9 @@ Public Class StickyNote
 
     End Sub
 
-    Public Sub AdjustStickyControlSizes()
+    ' Mono does not raise ResizeEnd when an MDI child is drag-resized, only the size change: the
+    ' controls follow it here, and the parent's values are still set at ResizeEnd and on saving.
+    Public Sub AdjustStickyControlSizes() Handles Me.SizeChanged
         Try
             'Set the RichTextBox to an appropriate height:
             Me.Width = CInt(Base.Maximum(Base.ScaleX(250), Me.Width))

@@ -29,6 +29,17 @@ Public Class SurveyLcgForm
         StartPosition = FormStartPosition.Manual
         Location = New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
         MdiParent = Belreno
+        FollowMainMenusOnFocus(Me)
+    End Sub
+
+    ' Mono raises the main form's MdiChildActivate only when a child is shown or activated in code;
+    ' a form activated by its title bar gives the focus back to its focused control, so the main
+    ' menus follow the form from the GotFocus of each of its controls, as in the light-curve window.
+    Private Sub FollowMainMenusOnFocus(Parent As Control)
+        For Each Child As Control In Parent.Controls
+            AddHandler Child.GotFocus, Sub() Belreno.UpdateMainMenuItemsAndMainToolStripItemsVisibility()
+            FollowMainMenusOnFocus(Child)
+        Next
     End Sub
 
     Private Sub SurveyLcgForm_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
