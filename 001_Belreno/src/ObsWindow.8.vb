@@ -159,6 +159,9 @@ Partial Public Class ObsWindow
         Return Not IsNothing(s) AndAlso s.IsASASSNObsSet
     End Function
 
+    ' The ASAS-3 grades, in the slot order of ASASGradesVisible and ASASGradesColors.
+    Private Shared ReadOnly ASASGradeLetters As String() = {"A", "B", "C", "D"}
+
     ' ASAS-3 sets take the drawing's per-filter, per-code branch: apertures and grades as chosen.
     Public Function IsAPASSObsSet(Key As String) As Boolean
         Return IsASASObsSet(Key)
@@ -168,7 +171,7 @@ Partial Public Class ObsWindow
     ''' An ASAS-3 observation code holds its grade A-D; only a grade ticked in ASASGradesVisible is shown.
     ''' </summary>
     Public Function HasThisAPASSObservationProperValueBands(ObsCode As String) As Boolean
-        Dim n As Integer = Array.IndexOf({"A", "B", "C", "D"}, ObsCode)
+        Dim n As Integer = Array.IndexOf(ASASGradeLetters, ObsCode)
         Return n >= 0 AndAlso ASASGradesVisible(n)
     End Function
 
@@ -181,7 +184,7 @@ Partial Public Class ObsWindow
     End Function
 
     Public Function GetColorForAPASSObsCode(ObsCode As String) As Color
-        Return ASASGradesColors(Array.IndexOf({"A", "B", "C", "D"}, ObsCode))
+        Return ASASGradesColors(Array.IndexOf(ASASGradeLetters, ObsCode))
     End Function
 
     Public Sub ActivateAllObsSets()

@@ -735,13 +735,18 @@ Public Class PerWindow
 
     'the point of the WWZ map the indicator is on, or the map's maximum (largest WWZ) when no indicator is placed
     Public Function GetTime() As Double
-        If Not WWZPerWinForm.WWZIndicatorVisible Then Return WWZStatisticList.OrderByDescending(Function(Stat) Stat.WWZ).FirstOrDefault().Time
+        If Not WWZPerWinForm.WWZIndicatorVisible Then Return MapMaximum().Time
         Return WWZPerWinForm.WWZIndicatorTime
     End Function
 
     Public Function GetFrequency() As Double
-        If Not WWZPerWinForm.WWZIndicatorVisible Then Return WWZStatisticList.OrderByDescending(Function(Stat) Stat.WWZ).FirstOrDefault().Freq
+        If Not WWZPerWinForm.WWZIndicatorVisible Then Return MapMaximum().Freq
         Return WWZPerWinForm.WWZIndicatorFreq
+    End Function
+
+    'the first entry of the WWZ map with the largest WWZ (all zero for an empty map)
+    Private Function MapMaximum() As WWZStatistic
+        Return WWZStatisticList.OrderByDescending(Function(Stat) Stat.WWZ).FirstOrDefault()
     End Function
 
     ''' <summary>
