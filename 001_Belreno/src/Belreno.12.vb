@@ -7,10 +7,11 @@ Partial Public Class Belreno
     Private WithEvents mPrintDocument As New PrintDocument
 
     ''' <summary>
-    ''' Called at the start of page setup, preview and print, so PrintImage is attached before the
-    ''' document is used.
+    ''' Called at the start of page setup, preview and print, so the document is ready for use:
+    ''' Mono's preview leaves its own print controller on it, so each use starts from a standard one.
     ''' </summary>
     Private Sub CreatePrintDocument()
+        mPrintDocument.PrintController = New StandardPrintController()
     End Sub
 
     Private Sub DoPageSetup()

@@ -302,11 +302,13 @@ Partial Public Class Belreno
 
     Private Sub Belreno_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Mono's Application.Exit, unlike .NET's, has no guard against being called again from the
-        ' FormClosing it raises: QuitScript would recurse without end.
-        If e.CloseReason <> CloseReason.ApplicationExitCall Then QuitScript()
+        ' FormClosing it raises: QuitScript would recurse without end. At the close box the
+        ' light-curve windows have been asked first; a Cancel there comes in as e.Cancel.
+        If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso Not e.Cancel Then e.Cancel = QuitScript()
     End Sub
 
-    Private Sub QuitScript()
+    ''' <summary>True when a form cancelled its closing, so the program stays open.</summary>
+    Private Function QuitScript() As Boolean
         Try
             ' The registry entry is written only while FirstTimeUser is False.
             If Not mySiLP.FirstTimeUser Then SaveSetting(SettingsFileHKEY_CURRENT_USER, BelrenoSettingsFile)
@@ -324,6 +326,8 @@ Partial Public Class Belreno
             ' Mono's Application.Exit disposes this form before the other open forms close; their
             ' FormClosing (Belreno.PM) would then make a new main form, so they are closed first.
             Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToList().ForEach(Sub(f) f.Close())
+            ' A form still shown cancelled its closing (Cancel on a light-curve window's save question).
+            If Application.OpenForms.Cast(Of Form).Any(Function(f) f IsNot Me AndAlso f.Visible) Then Return True
             ' Application.Exit raises FormClosing, which calls QuitScript again when quitting from
             ' the Exit menu. Every step here must therefore tolerate running twice.
             Application.Exit()
@@ -331,7 +335,7 @@ Partial Public Class Belreno
             Thread.CurrentThread.CurrentCulture = myCultureInfo
             LogException(ex, False)
         End Try
-    End Sub
+    End Function
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
         Try

@@ -38,10 +38,11 @@ Partial Public Class ObsWindow
     End Function
 
     ''' <summary>
-    ''' The last open window without a parent window holds the layout: closing it closes the layout.
+    ''' A window without a parent window holds the layout of itself and its child windows, so
+    ''' closing it asks about the layout; a Cancel there then keeps every window open at Exit.
     ''' </summary>
     Public Function IsThisTheMasterBelrenoLayoutHolder() As Boolean
-        Return Not HasParentObsWin() AndAlso Not Belreno.ObsWins.Any(Function(w) w IsNot Me AndAlso Not w.HasParentObsWin())
+        Return Not HasParentObsWin()
     End Function
 
     ''' <summary>

@@ -1,6 +1,5 @@
 Option Compare Text
 
-' Out of the build until ObsWindowForm and Base.Windows (ScaleX) compile.
 Partial Public Class pToolTip
     Private Const cObsWinForm As String = "ObsWindowForm"      'the Name the designer gives every ObsWindowForm
     Public Sub ShowPointInfo(ByVal mLabel As String)                'update the point data information in the pointer tool tip win

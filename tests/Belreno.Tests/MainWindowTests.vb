@@ -1,3 +1,4 @@
+Imports System.Drawing.Printing
 Imports System.Globalization
 Imports System.Reflection
 Imports System.Threading
@@ -5,7 +6,7 @@ Imports System.Windows.Forms
 Imports Belreno
 
 ' The main window's jobs: settings saved at exit and read at start, the licence decision shown in
-' the splash, and File > New.
+' the splash, File > New and printing after a preview.
 <Collection("Main form")>
 Public Class MainWindowTests
     Private Const All As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
@@ -104,5 +105,16 @@ Public Class MainWindowTests
         Assert.Equal("Light curve " & main.ObsWinCounter, Win.ObsWinForm.Text)
         Assert.Empty(Win.ObsSets)
         Assert.Equal(Base.GetJulianDateNow(), Win.CreationDateJD, 2)
+    End Sub
+
+    ' File > Print after File > PrintPreview: Mono's preview leaves its own controller on the one
+    ' print document; CreatePrintDocument, run first by page setup, preview and print, replaces it.
+    <Fact>
+    Public Sub PrintAfterAPreviewPrintsAgain()
+        Dim main = FileFormatTests.MainForm()
+        Dim Doc = CType(GetType(Global.Belreno.Belreno).GetProperty("mPrintDocument", All).GetValue(main), PrintDocument)
+        Doc.PrintController = New PrintControllerWithStatusDialog(New PreviewPrintController())
+        GetType(Global.Belreno.Belreno).GetMethod("CreatePrintDocument", All).Invoke(main, Nothing)
+        Assert.IsType(Of StandardPrintController)(Doc.PrintController)
     End Sub
 End Class
