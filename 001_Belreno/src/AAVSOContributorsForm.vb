@@ -674,7 +674,7 @@ Public Class AAVSOContributorsForm
                 Next
             Else       'for first-time run only
                 For Each DTRow As DataRow In Me.SortedAAVSOContributorsDT.Rows
-                    ObsCheckBoxListI.ObsCode = DTRow(cObsCodeNameCol)
+                    ObsCheckBoxListI.ObsCode = DTRow(cObsCodeCol)
                     If Highlight Then
                         ObsCheckBoxListI.Checked = DTRow(cHighlightCol)
                     Else
