@@ -675,6 +675,9 @@ Partial Public Class Belreno
             DisplayLayoutFileLatestSavedDate(BelrenoLayoutFileName)
             SetIsBusyFlag(False)
         Catch ex As Exception
+            SetIsBusyFlag(False)
+            LogException(ex, False)
+            Throw
         End Try
 
 
