@@ -46,10 +46,9 @@ Partial Public Class Belreno
     Private Sub UserGuideLocalpdfToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UserGuidelocalToolStripMenuItem.Click
 
         Try
-            ' The path is built from Environment.CurrentDirectory at click time, not from the
-            ' executable folder. If the current directory has changed, the guide is looked for
-            ' elsewhere.
-            Help.ShowHelp(Me, Environment.CurrentDirectory & My.Resources.Constants.GuidePath)
+            ' The path is built from the executable folder, so a changed current directory does
+            ' not affect where the guide is looked for.
+            Help.ShowHelp(Me, Application.StartupPath & My.Resources.Constants.GuidePath)
         Catch ex As Exception
         End Try
 
