@@ -107,6 +107,7 @@ Partial Public Class Belreno
         ' 96 DPI is the 100 % baseline, so 144 DPI (150 %) gives a scale of 1.5.
         ScaleX = g.DpiX / 96
         ScaleY = g.DpiY / 96
+        g.Dispose()
         Dim nh As Integer = ScaleIconSize(20)
         BlackCrosshairCursor = IconCursor(ToScaledIcon(My.Resources.BlackCrosshair))
         SplitCursor = IconCursor(ToScaledIcon(My.Resources.Split))
@@ -592,7 +593,7 @@ Partial Public Class Belreno
                 PrintToolStripButton.Enabled = IsPrintEnable()
                 PrintPreviewToolStripButton.Enabled = Me.PrintToolStripButton.Enabled
                 PageSetupToolStripButton.Enabled = PrintToolStripButton.Enabled
-                CleanAllLPReportFilesToolStripMenuItem.Visible = True
+                CleanAllLPReportFilesToolStripMenuItem.Visible = HasAllObsWinActiveCurveFromLPReportFile()
                 ObsSet_SplitToolStripMenuItem.Enabled = Not IsXLSLCActive
                 ObsSet_DeleteToolStripMenuItem1.Enabled = Not IsXLSLCActive
                 SortByToolStripMenuItem.Enabled = Not IsXLSLCActive
