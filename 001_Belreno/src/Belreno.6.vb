@@ -18,6 +18,7 @@ Partial Public Class Belreno
                 CopyChildPhaseWindowImageToClipboard(ActiveMDIChild)
             End If
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
