@@ -15,6 +15,7 @@ Partial Public Class Belreno
                 DoCopyActivePhaseToTextBuffer(ActiveMDIChild)
             End If
         Catch ex As Exception
+            LogException(ex, False)
         End Try
     End Sub
 
