@@ -16,6 +16,7 @@ Partial Public Class Belreno
                 DoExportPhaseToFile(ActiveMDIChild)
             End If
         Catch ex As Exception
+            LogException(ex, False)
         End Try
     End Sub
 
