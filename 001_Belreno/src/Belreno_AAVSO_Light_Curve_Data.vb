@@ -255,6 +255,7 @@ Partial Public Class Belreno
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_ObsWindowImageCopiedToClipboard))
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -269,6 +270,7 @@ Partial Public Class Belreno
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_WindowImageCopiedToClipboard))
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -295,6 +297,7 @@ Partial Public Class Belreno
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageCopiedToClipboard))
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -603,13 +606,17 @@ Partial Public Class Belreno
                 BMP = obsWinForm.GetObsWinDataBitmap
 
                 ' The file is always written as PNG, whatever extension the user typed.
-                BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                BMP.Dispose()
+                Try
+                    BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                Finally
+                    BMP.Dispose()
+                End Try
                 MsgBox(LPCMsgBoxText(eMsgBoxText.cText_ImageSavedToFile))
 
             End If
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -640,13 +647,17 @@ Partial Public Class Belreno
 
                 BMP = winForm.CopyPerWindowImagetoBMP
 
-                BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                BMP.Dispose()
+                Try
+                    BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                Finally
+                    BMP.Dispose()
+                End Try
                 MsgBox(LPCMsgBoxText(eMsgBoxText.cText_WindowImageSavedToFile))
 
             End If
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
@@ -677,13 +688,17 @@ Partial Public Class Belreno
 
                 BMP = phaseWinForm.CopyChartAndLabelsToBmp
 
-                BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                BMP.Dispose()
+                Try
+                    BMP.Save(dialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                Finally
+                    BMP.Dispose()
+                End Try
                 MsgBox(LPCMsgBoxText(eMsgBoxText.cText_PlotImageSavedToFile))
 
             End If
 
         Catch ex As Exception
+            LogException(ex, False)
         End Try
 
     End Sub
