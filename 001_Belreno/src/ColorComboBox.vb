@@ -235,8 +235,10 @@ Public Class ColorComboBox
         ' In design mode the drop-down is left empty.
         If Me.DesignMode Then Return
         Items.Clear()
-        For i As Integer = 0 To colors.Count - 1
-            Items.Add(colors(i))
+        Dim shown As New List(Of Color)(colors)
+        If psv_SortAlphabetically Then shown.Sort(AddressOf ColorCompare_Name)
+        For i As Integer = 0 To shown.Count - 1
+            Items.Add(shown(i))
         Next i
     End Sub
 
@@ -271,6 +273,8 @@ Public Class ColorComboBox
             Font = New Font(Font.FontFamily, 12, Font.Style)
         ElseIf True = Font.SizeInPoints < 8 Then
             Font = New Font(Font.FontFamily, 8, Font.Style)
+        Else
+            MyBase.OnFontChanged(e)
         End If
     End Sub
 
@@ -293,8 +297,10 @@ Public Class ColorComboBox
             ' 11 tall at x = 5, and the text starts at x = 21, to the right of the swatch's
             ' outer border.
             Dim cl As System.Drawing.Color = CType(Items(e.Index), Color), rect As New System.Drawing.Rectangle(5, e.Bounds.Top + 2, e.Bounds.Height - 3, e.Bounds.Height - 5)
-            e.Graphics.DrawRectangle(New Pen(cl), rect)
-            e.Graphics.FillRectangle(New SolidBrush(cl), rect)
+            Using p As New Pen(cl), sb As New SolidBrush(cl)
+                e.Graphics.DrawRectangle(p, rect)
+                e.Graphics.FillRectangle(sb, rect)
+            End Using
             rect.Inflate(1, 1)
             e.Graphics.DrawRectangle(Pens.Black, rect)
             Dim br As System.Drawing.Brush = brush
