@@ -77,8 +77,8 @@ Public Class EmailSystem
             mResult = msg(1411)
             Exit Sub
         End If
+        Dim EmailMsg As New MailMessage
         Try
-            Dim EmailMsg As New MailMessage
 
             EmailMsg.From = New MailAddress(Belreno.PM.MainLevel.EmailFromAddress)
             ' Recipients are separated by semicolons; an empty part such as a trailing ";" makes
@@ -100,12 +100,14 @@ Public Class EmailSystem
             End If
 
             SMTP.Send(EmailMsg)
-
-            ' This releases the file stream the attachment holds open on AttachmentFile.
-            EmailMsg.Attachments.Dispose()
             mResult = msg(1410)
         Catch ex As Exception
             mResult = msg(1412)
+        Finally
+            ' This releases the file stream the attachment holds open on AttachmentFile, also after
+            ' a failed send. Mono's MailMessage.Dispose does not dispose the attachments.
+            EmailMsg.Attachments.Dispose()
+            EmailMsg.Dispose()
         End Try
 
 
