@@ -310,10 +310,10 @@ Public Class FalcWBForm
 
             ' The flag is cleared again on both the normal and the error path.
             iPeriodFalc.FalcWorkbenchHarmonic = True
-            mLowOrderLimit = Belreno.PM.FALCWB.Order
+            mLowOrderLimit = Math.Abs(Belreno.PM.FALCWB.Order)
             ' Orders run from Order to Order + Steps − 1. For example, Order 2 with Steps 300
             ' gives orders 2 to 301.
-            mHighOrderLimit = Belreno.PM.FALCWB.Order + Belreno.PM.FALCWB.Steps - 1
+            mHighOrderLimit = Math.Abs(Belreno.PM.FALCWB.Order) + Belreno.PM.FALCWB.Steps - 1
 
             For i = mLowOrderLimit To mHighOrderLimit
                 iPeriodFalc.PeriodLomb(Base.PMethod.cFALCAnalysis, mStartPer / 24.0#, mEndPer / 24.0#, 1, "Searching order", "Evaluating frequency", i, 0, 0, Belreno.PM.FALCWB.DefaultMagError, 0.05)
@@ -790,7 +790,7 @@ Public Class FalcWBForm
                         Order_TB.Text = FALCWBOrderMin
                     End If
                     If CInt(Order_TB.Text) < -20 Then
-                        Order_TB.Text = FALCWBOrderMax
+                        Order_TB.Text = -FALCWBOrderMax
                     End If
 
                     Order_TB.Text = CInt(Order_TB.Text)
