@@ -44,6 +44,14 @@ Module File_ASAS_3
             If tObjRASec.Length = 1 Then
                 tObjRASec = "0" & tObjRASec
             End If
+            If tObjRASec = "60" Then
+                tObjRASec = "00"
+                tObjRAMin = (CInt(tObjRAMin) + 1).ToString("00")
+                If tObjRAMin = "60" Then
+                    tObjRAMin = "00"
+                    tObjRAHour = ((CInt(tObjRAHour) + 1) Mod 24).ToString("00")
+                End If
+            End If
             tObjRA = tObjRAHour & tObjRAMin & tObjRASec
             tObjDeclDegAsDbl = DeclDegMinSecToDouble(tParams(3) & " " & tParams(4) & " " & tParams(5))
             ' Only the fractional part of the absolute declination is kept. The sign and whole
@@ -59,7 +67,11 @@ Module File_ASAS_3
             ' When rounding to 0.1 arcmin reaches 60.0, it is carried into the degree field.
             If tObjDeclSec = "60.0" Then
                 tObjDeclSec = "00.0"
-                tParams(3) = (CInt(tParams(3)) + 1).ToString
+                If Left(tParams(3), 1) = "-" Then
+                    tParams(3) = "-" & (Math.Abs(CInt(tParams(3))) + 1).ToString
+                Else
+                    tParams(3) = (CInt(tParams(3)) + 1).ToString
+                End If
             End If
             tObjDeclMin = tParams(3)
             ' The sign is tested on the text, not on a number, so a "-0" degree token keeps its
@@ -104,11 +116,15 @@ Module File_ASAS_3
             HttpWReq = WebRequest.Create(New Uri(tAddress))
             HttpWReq.Method = WebRequestMethods.Http.Get
             HttpWReq.Accept = htmlAcceptContentType
+            Dim tResult As String
             HttpWResp = HttpWReq.GetResponse
-            HttpWRespStream = HttpWResp.GetResponseStream
-            Dim vStreamReader As New StreamReader(HttpWRespStream)
-            ' read to the end of stream
-            Dim tResult As String = vStreamReader.ReadToEnd
+            Using HttpWResp
+                HttpWRespStream = HttpWResp.GetResponseStream
+                Using vStreamReader As New StreamReader(HttpWRespStream)
+                    ' read to the end of stream
+                    tResult = vStreamReader.ReadToEnd
+                End Using
+            End Using
             ' Path.Combine with one argument returns the temp path, which ends in a separator, so
             ' plain concatenation forms a valid path.
             FileName = Path.Combine(Path.GetTempPath()) & GenerateRandomAlphanumericString() & ASASFileExt
@@ -160,13 +176,16 @@ Module File_ASAS_3
 
             Dim formContent = New FormUrlEncodedContent(dictionary)
 
-            Dim dataStream As Stream = myHttpWebRequest.GetRequestStream
-            formContent.CopyToAsync(dataStream)
-            Dim myWebResponse As WebResponse = myHttpWebRequest.GetResponse()
-            Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
-            Dim sr As New StreamReader(ReceiveStream)
+            Using dataStream As Stream = myHttpWebRequest.GetRequestStream
+                formContent.CopyToAsync(dataStream).Wait()
+            End Using
+            Using myWebResponse As WebResponse = myHttpWebRequest.GetResponse()
+                Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
+                Using sr As New StreamReader(ReceiveStream)
 
-            result = sr.ReadToEnd()
+                    result = sr.ReadToEnd()
+                End Using
+            End Using
 
             'check if asasid searh succeeded
             If InStr(result, ASASAsasIdNotFound, CompareMethod.Text) <> 0 Then
