@@ -356,6 +356,7 @@ Module File_Belreno2
             ' On True, both header lines have been consumed and the reader stands at the window
             ' count.
             If Not OpenBelrenoLayout_TestIfFileIsLegacy() Then
+                LayoutFile.Close()
                 Exit Sub
             End If
 
