@@ -121,7 +121,7 @@ Module File_Gaia
 
                     o.obs(i - 1).jd = strArr2(0)
                     o.obs(i - 1).mag = strArr2(1)
-                    o.obs(i - 1).mag_error = strArr2(2)
+                    If strArr2.Length > 2 Then o.obs(i - 1).mag_error = strArr2(2)
                     o.obs(i - 1).Filter = "G"
                     o.obs(i - 1).Active = True
                     o.obs(i - 1).FainterThan = False
