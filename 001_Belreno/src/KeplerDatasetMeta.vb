@@ -44,8 +44,8 @@ Public Class KeplerDatasetMeta
     Public ReadOnly Property FitsSizeLabel As String
         Get
             Dim fsize As Long = Me.FitsSize
-            ' Floored after a single division by 1024: 2,097,152 shows as "2048 Mb".
-            Dim res As String = $"{Math.Floor(fsize / 1024)} Mb"
+            ' Floored after dividing by 1024 twice: 2,097,152 shows as "2 Mb".
+            Dim res As String = $"{Math.Floor(fsize / 1024 / 1024)} Mb"
             Return res
         End Get
     End Property
