@@ -138,7 +138,7 @@ Module Lowess_fit
 
                 ' For m1=20, m=11 and cmad=10. c is then 3*(rw(11)+rw(10)), six times the median
                 ' of the sorted values.
-                Dim m As Long = 1 + m1 / 2
+                Dim m As Long = 1 + m1 \ 2
                 Dim cmad As Long = m1 - m + 1
                 Dim c As Double = 3.0 * (rw(m) + rw(cmad))
                 ' Residuals up to 0.1% of c get full weight, and those beyond 99.9% get zero.
