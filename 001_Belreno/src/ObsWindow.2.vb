@@ -184,6 +184,8 @@ Partial Public Class ObsWindow
 
     Public Function GetVisibleNotHiddenPointsCount(XAxisMinZoom As Double, XAxisMaxZoom As Double, YAxisMinZoom As Double, YAxisMaxZoom As Double, Optional ObsCode As String = "") As Long
 
+        If ObsCode <> "" Then Return GetNotHiddenVisiblePointsCount(XAxisMinZoom, XAxisMaxZoom, YAxisMinZoom, YAxisMaxZoom, ObsCode)
+
         Return GetNotHiddenVisiblePointsCount(XAxisMinZoom, XAxisMaxZoom, YAxisMinZoom, YAxisMaxZoom) - GetVisibleHiddenPointsCount(XAxisMinZoom, XAxisMaxZoom, YAxisMinZoom, YAxisMaxZoom)
 
     End Function
