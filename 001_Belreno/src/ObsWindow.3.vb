@@ -484,7 +484,7 @@ Partial Public Class ObsWindow
                     Return YAxisMaxZoomValue
                 End If
             Else
-                If YAxisMaxOvershootValue > 9.99E+101 Then
+                If YAxisMaxOvershootValue < -9.99E+101 Then
                     Return YAxisMaxZoomValue
                 Else
                     Return YAxisMaxOvershootValue
@@ -507,7 +507,7 @@ Partial Public Class ObsWindow
                     Return YAxisMinZoomValue
                 End If
             Else
-                If YAxisMinOvershootValue < -9.99E+101 Then
+                If YAxisMinOvershootValue > 9.99E+101 Then
                     Return YAxisMinZoomValue
                 Else
                     Return YAxisMinOvershootValue
