@@ -497,17 +497,18 @@ Partial Public Class ObsWindowForm
 			Dim mHeight As Integer = Me.Height - mVerticalFrameSize - SystemInformation.BorderSize.Height - SystemInformation.FrameBorderSize.Height
 
 			Dim mRect As New Rectangle(mHorizontalFrameSize, mVerticalFrameSize, mWidth, mHeight)
-			Dim bmp2 As New Bitmap(mWidth, mHeight)
+			Dim bmp2 As Bitmap
 			bmp2 = mChartAsBitmap.Clone(mRect, mChartAsBitmap.PixelFormat)
 			mChartAsBitmap.Dispose()
 
-			Dim myGraphics As Graphics = Graphics.FromImage(bmp2)
+			Using myGraphics As Graphics = Graphics.FromImage(bmp2), mPen As New Pen(Brushes.Black, 1)
 
-			'Draw a black line around the whole mChartAsBitmap picture (such that the picture is not visible if White means "not selected" in the Microsof Word Paste Dialog:
-			myGraphics.DrawLine(New Pen(Brushes.Black, 1), New Point(0, 0), New Point(mWidth, 0))
-			myGraphics.DrawLine(New Pen(Brushes.Black, 1), New Point(mWidth - 1, 0), New Point(mWidth - 1, mHeight))
-			myGraphics.DrawLine(New Pen(Brushes.Black, 1), New Point(mWidth - 1, mHeight - 1), New Point(0, mHeight - 1))
-			myGraphics.DrawLine(New Pen(Brushes.Black, 1), New Point(0, mHeight), New Point(0, 0))
+				'Draw a black line around the whole mChartAsBitmap picture (such that the picture is not visible if White means "not selected" in the Microsof Word Paste Dialog:
+				myGraphics.DrawLine(mPen, New Point(0, 0), New Point(mWidth, 0))
+				myGraphics.DrawLine(mPen, New Point(mWidth - 1, 0), New Point(mWidth - 1, mHeight))
+				myGraphics.DrawLine(mPen, New Point(mWidth - 1, mHeight - 1), New Point(0, mHeight - 1))
+				myGraphics.DrawLine(mPen, New Point(0, mHeight), New Point(0, 0))
+			End Using
 
 			' Any exception falls through to the end, so the caller gets Nothing.
 			Return bmp2
@@ -773,6 +774,7 @@ Partial Public Class ObsWindowForm
 
 			' A new export form is made on each call. The visible flag is set so FormClosing will
 			' close it, and the set is passed after Form_Load and Show.
+			If CopyToClipboardFormVisible Then CopyToClipboardForm.Close()
 			CopyToClipboardForm = New ObsWinExportObsForm
 			CopyToClipboardFormVisible = True
 			CopyToClipboardForm.Initialize_Form(Me, False)
