@@ -593,18 +593,21 @@ Partial Public Class ObsWindowForm
                 ChartAreaGraphics.SetClip(R, Drawing2D.CombineMode.Replace)
             Catch ex As Exception
             End Try
+            R.Dispose()
 
-            ChartAreaGraphics.DrawLines(LowessPen, LowessPoints)
+            Try
+                ChartAreaGraphics.DrawLines(LowessPen, LowessPoints)
 
-            'Now drawing the +/-  Std Dev lines
+                'Now drawing the +/-  Std Dev lines
 
-            ChartAreaGraphics.DrawLines(StdDevPen, EnvelopDownPoints)
+                ChartAreaGraphics.DrawLines(StdDevPen, EnvelopDownPoints)
 
-            ChartAreaGraphics.DrawLines(StdDevPen, EnvelopUpPoints)
+                ChartAreaGraphics.DrawLines(StdDevPen, EnvelopUpPoints)
+            Finally
+                LowessPen.Dispose()
 
-            LowessPen.Dispose()
-
-            StdDevPen.Dispose()
+                StdDevPen.Dispose()
+            End Try
 
         Catch ex As Exception
             Call LogException(ex, True)
@@ -667,10 +670,13 @@ Partial Public Class ObsWindowForm
                 ChartAreaGraphics.SetClip(R, Drawing2D.CombineMode.Replace)
             Catch ex As Exception
             End Try
+            R.Dispose()
 
-            ChartAreaGraphics.DrawLines(aModelFunctionPen, aModelFunctionPoints)
-
-            aModelFunctionPen.Dispose()
+            Try
+                ChartAreaGraphics.DrawLines(aModelFunctionPen, aModelFunctionPoints)
+            Finally
+                aModelFunctionPen.Dispose()
+            End Try
 
         Catch ex As Exception
             Call LogException(ex, True)
