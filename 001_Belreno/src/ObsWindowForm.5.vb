@@ -124,9 +124,9 @@ Partial Public Class ObsWindowForm
             End If
             ' Linear map of the visible range onto 0..DataPicture_Width. Example: min 100, max
             ' 110, width 500, value 104 gives 0.4 * 500 = 200. Values outside the range give
-            ' negative results or results past the width. If CInt overflows, or anything else
-            ' throws, the function returns 0.
-            GetXPos = CInt((RawValue - ObsMin) / Range * DataPicture_Width)
+            ' negative results or results past the width. Results are limited to the same
+            ' far-outside magnitude as above. If anything else throws, the function returns 0.
+            GetXPos = CInt(Math.Max(-1073741824.0, Math.Min(1073741824.0, (RawValue - ObsMin) / Range * DataPicture_Width)))
         Catch ex As Exception
         End Try
     End Function
@@ -149,9 +149,9 @@ Partial Public Class ObsWindowForm
                 ' This equals DataPicture_Height - YPosVal, so the minimum lands at the bottom
                 ' edge. Example: height 400, YPosVal 100 gives 300. The branch below puts the
                 ' minimum at the top, row 0.
-                GetYPos = CInt((1 - YPosVal / DataPicture_Height) * DataPicture_Height)
+                GetYPos = CInt(Math.Max(-1073741824.0, Math.Min(1073741824.0, (1 - YPosVal / DataPicture_Height) * DataPicture_Height)))
             Else
-                GetYPos = CInt((RawValue - ObsMin) / Range * DataPicture_Height)
+                GetYPos = CInt(Math.Max(-1073741824.0, Math.Min(1073741824.0, (RawValue - ObsMin) / Range * DataPicture_Height)))
             End If
         Catch ex As Exception
         End Try
@@ -163,7 +163,9 @@ Partial Public Class ObsWindowForm
             If IsNothing(ChartAreaGraphics) Then Exit Sub
             ' Overwrites a 5 pixel strip just right of the data area, from y = 1 down, with the
             ' chart background. It does nothing when ChartAreaGraphics is not set.
-            ChartAreaGraphics.FillRectangle(New SolidBrush(Me.Chart1.BackColor), New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
+            Using b As New SolidBrush(Me.Chart1.BackColor)
+                ChartAreaGraphics.FillRectangle(b, New Rectangle(DataPicture_Width, 1, 5, DataPicture_Height))
+            End Using
         Catch ex As Exception
             LogException(ex, True)
         End Try
