@@ -72,10 +72,10 @@ Partial Public Class ObsWindowForm
                     ' that does not fit this shape lands in the Catch and returns False. The time
                     ' argument may already be overwritten by then.
                     q = Split(CStr(ObsSeriesPlotted.Points(p.PointIndex).Tag), ",")
-                    e = CDbl(CleanNumberText(q(0)))
+                    e = Double.Parse(CleanNumberText(q(0)), Globalization.CultureInfo.InvariantCulture)
 
                     Dim r() As String = Split(q(1).Trim, " ")
-                    f = CDbl(r(0))
+                    f = Double.Parse(r(0), Globalization.CultureInfo.InvariantCulture)
                     IsMouseNearDataPoint = True
                 Else
                     IsMouseNearDataPoint = False
@@ -176,6 +176,7 @@ Partial Public Class ObsWindowForm
             Dim WhiteBrush = New SolidBrush(Color.White)
             ' A white box under the text keeps it readable over data points and the line.
             ChartAreaGraphics.FillRectangle(WhiteBrush, MarginLeftNewString, MarginTopNewString, NewStringSize.Width, NewStringSize.Height)
+            WhiteBrush.Dispose()
 
             ChartAreaGraphics.DrawString(NewCutLineText, MouseLabelFont, NewCutLineTextBrush, MouseOverNewStringPoint)
             NewCutLineTextBrush.Dispose()
@@ -372,6 +373,8 @@ Partial Public Class ObsWindowForm
                 If LeftMarginCursorToolStripButton.Checked = True Then
                     If LeftMarginCursorVisible = False Then
                         MagnifyChart = False
+                        ZoomModeZoomInDirection = False
+                        CutLineMode = False
                         LeftMarginCursorVisible = True
                         LeftMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
@@ -383,6 +386,8 @@ Partial Public Class ObsWindowForm
                 If RightMarginCursorToolStripButton.Checked = True Then
                     If RightMarginCursorVisible = False Then
                         MagnifyChart = False
+                        ZoomModeZoomInDirection = False
+                        CutLineMode = False
                         RightMarginCursorVisible = True
                         RightMarginCursorJD = ValueFromPixelX(e.X)
                         Call DrawMarginCursors()
@@ -706,7 +711,7 @@ Partial Public Class ObsWindowForm
                 MouseBrightnessFromChart = Math.Round(MouseBrightnessFromChart, My.Forms.Belreno.PM.MainLevel.BrightnessSignificantDigits)
 
                 MouseLabel.Text = PositionString(MouseTimeFromChart, MouseBrightnessFromChart)
-                MouseLabel.Font = New Font(MouseLabel.Font, FontStyle.Regular)
+                If MouseLabel.Font.Style <> FontStyle.Regular Then MouseLabel.Font = New Font(MouseLabel.Font, FontStyle.Regular)
                 MouseLabel.ForeColor = MouseLabelDefaultColor
             End If
 
