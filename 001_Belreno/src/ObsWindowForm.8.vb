@@ -19,10 +19,10 @@ Partial Public Class ObsWindowForm
       Try
          Dim StringParts As String() = ChartSeriesPointTagString.Split(",")
 
-         ' Mid drops the first character, the "[" that BuildToolTipString puts before the JD. CDbl
-         ' parses with the current thread culture, the same culture ToString used when the tag was
+         ' Mid drops the first character, the "[" that BuildToolTipString puts before the JD. The
+         ' JD is parsed with the invariant culture, the same culture ToString used when the tag was
          ' built.
-         Dim dJD As Double = CDbl(Mid(StringParts(0), 2))
+         Dim dJD As Double = Double.Parse(Mid(StringParts(0), 2), CultureInfo.InvariantCulture)
          ' Round keeps TimeSignificantDigits decimals, so 2459000.123456 at 4 becomes
          ' 2459000.1235. A digit count outside 0 to 15 throws, and the outer catch leaves
          ' CalloutText as the caller passed it.
@@ -269,15 +269,15 @@ Partial Public Class ObsWindowForm
    Private Function BuildToolTipString(ByVal obs As ObsSet.Observation) As String
       Try
          Dim Result As String
-         Result = "[" & Math.Round(obs.jd, Belreno.PM.MainLevel.TimeSignificantDigits).ToString & MSG_GENERAL135  'JD is
+         Result = "[" & Math.Round(obs.jd, Belreno.PM.MainLevel.TimeSignificantDigits).ToString(CultureInfo.InvariantCulture) & MSG_GENERAL135  'JD is
          If obs.FainterThan Then
             Result = Result & "<"
          End If
-         Result = Result & Math.Round(obs.mag, Belreno.PM.MainLevel.BrightnessSignificantDigits).ToString
+         Result = Result & Math.Round(obs.mag, Belreno.PM.MainLevel.BrightnessSignificantDigits).ToString(CultureInfo.InvariantCulture)
          ' A mag_error whose absolute value equals 9.99E+101 adds no error text. The draw methods
          ' skip the error bar for the same value.
          If Math.Abs(obs.mag_error) <> 9.99E+101 Then
-            Result = Result & MSG_GENERAL136 & obs.mag_error.ToString("F" & Belreno.PM.MainLevel.BrightnessSignificantDigits.ToString)
+            Result = Result & MSG_GENERAL136 & obs.mag_error.ToString("F" & Belreno.PM.MainLevel.BrightnessSignificantDigits.ToString, CultureInfo.InvariantCulture)
          End If
          If Not IsNothing(obs.Filter) Then
             If obs.Filter.Length > 0 Then
