@@ -27,6 +27,7 @@ Public Class PerWinExportForm
             Belreno.PM.SaveMemoryNow()
             Call set_wait_cursor(False)
             If TrCalcFormIsParent Then
+                ParentTrCalcForm.ExportFormVisible = False
             ElseIf ParentPhaseIsParent Then
                 ParentPhaseWinForm.ExportFormVisible = False
             Else
@@ -147,6 +148,7 @@ Public Class PerWinExportForm
             FILE_NAME.Close()
             MsgBox("Export is successfully completed.", MsgBoxStyle.OkOnly, "Result")
         Catch ex As Exception
+            LogException(ex, False)
         End Try
     End Sub
     Private Sub Write_To_File(x As Double, y As Double, writer As StreamWriter, Optional z As Double = -1.0)
@@ -240,7 +242,7 @@ Public Class PerWinExportForm
     ''' Export reads the stored path, not the text box. Typed text takes effect only after this
     ''' handler has run.
     ''' </summary>
-    Private Sub ExportFileName_TB_LostFocus(sender As Object, e As EventArgs) Handles ExportFileName_TB.LostFocus
+    Private Sub ExportFileName_TB_LostFocus(sender As Object, e As EventArgs) Handles ExportFileName_TB.LostFocus, ExportFileName_TB.TextChanged
         If FillingData = True Then Exit Sub
         Belreno.PM.ExportForm.ExportPerfilePath = ExportFileName_TB.Text
     End Sub
