@@ -18,6 +18,8 @@ Public Class PerWinInfoForm
     Public MNPLFormVisible As Boolean = False
     Public EpochForm As PerEpochForm
     Public EpochFormVisible As Boolean = False
+    Private ExtraANOVAControls As New List(Of Control)
+    Private TTip As System.Windows.Forms.ToolTip
 #End Region
 #Region " Form Event Subroutines "
     Private Sub PerWinInfoForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -50,6 +52,7 @@ Public Class PerWinInfoForm
             ' forms are closed; see the note in MNPL_Btn_Click.
             If Me.MNPLFormVisible Then Me.MNPLForm.Close()
             If Me.EpochFormVisible Then Me.EpochForm.Close()
+            If TTip IsNot Nothing Then TTip.Dispose()
             MyBase.Dispose()
             ReleaseMemory()
         Catch AnyException As Exception
@@ -138,7 +141,7 @@ Public Class PerWinInfoForm
             Me.Text = "Period Info for " & Me.ParentPhaseWinForm.Text
 
             ' Phase mode labels the period as fixed rather than prominent.
-            If Not Me.ParentPerWinForm.ParentPerWin.BaseIsDays Then
+            If Not If(Is3DWWZPerWin, Me.ParentWWZPerWinForm.ParentPerWin, Me.ParentPerWinForm.ParentPerWin).BaseIsDays Then
                 Me.PromPeriodDays_Lbl.Text = "Fixed Period h"
                 Me.PromPeriodCycles_Lbl.Text = "Fixed Period cy/h"
             End If
@@ -367,6 +370,13 @@ Public Class PerWinInfoForm
                 CurrentPerWin = Me.ParentPerWinForm.ParentPerWin
             End If
 
+            For Each OldControl As Control In ExtraANOVAControls
+                Me.Controls.Remove(OldControl)
+                OldControl.Dispose()
+            Next
+            ExtraANOVAControls.Clear()
+            Dim ControlsBefore As List(Of Control) = Me.Controls.Cast(Of Control).ToList
+
             ' 405 and 335 are the unscaled form height and Close button top with no extra rows.
             ' Each extra row adds 25, and phase mode adds another 12 for the mean-amplitude row.
             Dim ExtraLabelsStartPosition As Integer = ScaleY(12)
@@ -388,7 +398,7 @@ Public Class PerWinInfoForm
                         Me.Height += ExtraLabelsStartPosition
                     End If
 
-                    ' These controls are created on every call and are not kept in fields. They
+                    ' These controls are created on every call and replace the previous call's. They
                     ' are placed one row (29 scaled pixels) below the epoch row.
                     Dim NthLabel As New Label
                     Dim NthTextBox As New TextBox
@@ -600,6 +610,8 @@ Public Class PerWinInfoForm
 
             End Select
 
+            ExtraANOVAControls.AddRange(Me.Controls.Cast(Of Control).Except(ControlsBefore))
+
         Catch AnyException As Exception
         End Try 'err PerWinInfoForm.ShowExtraANOVAdata()
     End Sub
@@ -659,7 +671,7 @@ Public Class PerWinInfoForm
             ' parse throws and no tooltip is set.
             If CurrentPerWin.BaseIsDays Then
                 If Me.TimeSpan_TB.Text.Length > 0 Then
-                    Dim TTip As New System.Windows.Forms.ToolTip
+                    If TTip Is Nothing Then TTip = New System.Windows.Forms.ToolTip
                     TTip.AutoPopDelay = 30000
                     TTip.UseFading = True
                     TTip.InitialDelay = 0
@@ -675,7 +687,7 @@ Public Class PerWinInfoForm
     Private Sub DisplaySignificanceTooltip()
 
         Try
-            Dim TTip As New System.Windows.Forms.ToolTip
+            If TTip Is Nothing Then TTip = New System.Windows.Forms.ToolTip
             TTip.AutoPopDelay = 30000
             TTip.UseFading = True
             TTip.InitialDelay = 0
