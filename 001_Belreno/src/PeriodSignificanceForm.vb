@@ -2,6 +2,7 @@ Public Class PeriodSignificanceForm
     Dim mParentWinForm As PerWindowForm
     Dim mParentPerWin As PerWindow
     Dim mLoading As Boolean = False
+    Dim mToolTip As ToolTip
 
     Public Sub New()
         ' This call is required by the designer.
@@ -29,6 +30,7 @@ Public Class PeriodSignificanceForm
             mParentPerWin.ClearPeriodAnalysisProgressbar()
             mParentWinForm.PreventRedraw = False
             mParentPerWin.PeriodAnalysisCanceled = True
+            If mToolTip IsNot Nothing Then mToolTip.Dispose()
             Me.Dispose()
             ClearBitmap()
         Catch ex As Exception
@@ -90,7 +92,8 @@ Public Class PeriodSignificanceForm
 
     Private Sub ShowTips()
         Try
-            Dim toolTip1 As ToolTip = New ToolTip()
+            If mToolTip Is Nothing Then mToolTip = New ToolTip()
+            Dim toolTip1 As ToolTip = mToolTip
             toolTip1.AutoPopDelay = 30000
             toolTip1.UseFading = True
             toolTip1.InitialDelay = 0
