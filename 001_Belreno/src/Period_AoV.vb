@@ -77,8 +77,8 @@ Public Class Period_AoV
                     'strings for theta
                     For I = 1 To BigN
                         ' Assigns bins by rank. Example: BigN=100, TrN=20, I=50 gives
-                        ' 50*20/100+1=11.
-                        ibin = Math.Round((I * TrN) / BigN + 1)
+                        ' floor(49*20/100)+1=10.
+                        ibin = FloorToLong(((I - 1) * TrN) / BigN) + 1
                         ystore(ibin) = ystore(ibin) + yy(xx(I))
                         phasett(ibin) = phasett(ibin) + 1
                     Next I
@@ -106,9 +106,9 @@ Public Class Period_AoV
                 Next i3
 
 
-                ' ntrs starts at 1, so the binning is accepted once the first TrN-1 windows each
+                ' ntrs starts at 0, so the binning is accepted once all TrN windows each
                 ' hold at least MinPointsPerBin points.
-                ntrs = 1
+                ntrs = 0
                 For i5 = 1 To TrN
 
 
