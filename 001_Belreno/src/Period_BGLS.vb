@@ -67,7 +67,7 @@ Public Class Period_BGLS
                 CalcBGLS(f, ym(FreqCounter), c(FreqCounter))
 
                 If ThetaError Then
-                    ProgressBarForm.CloseProgressBarForm()
+                    If ProgressBarForm IsNot Nothing Then ProgressBarForm.CloseProgressBarForm()
                     Exit Sub
                 End If
 
@@ -112,8 +112,8 @@ Public Class Period_BGLS
 
             Do Until FreqCounter >= Len
                 If ParentPerWin.PeriodAnalysisCanceled Then Exit Do
-                ' Every log value is shifted by the same maxchi2; CInt below rounds each
-                ' shifted value to a whole number.
+                ' Every log value is shifted by the same maxchi2 before it is turned into a
+                ' probability below.
                 FoptData(FreqCounter) = (FoptData(FreqCounter) - maxchi2)
                 FreqCounter += 1
             Loop
@@ -124,7 +124,7 @@ Public Class Period_BGLS
 
             Do Until FreqCounter >= Len
                 If ParentPerWin.PeriodAnalysisCanceled Then Exit Do
-                Probs(FreqCounter) = Base.zlf(CInt(FoptData(FreqCounter)))
+                Probs(FreqCounter) = System.Math.Pow(10.0#, FoptData(FreqCounter))
                 n += Probs(FreqCounter)
                 FreqCounter += 1
             Loop
@@ -153,7 +153,7 @@ Public Class Period_BGLS
             Exit Sub
 
         Catch ex As Exception
-
+            Base.LogException(ex, False)
         End Try
 
     End Sub
@@ -248,7 +248,7 @@ Public Class Period_BGLS
             Do While FreqCounter < Len
                 If ParentPerWin.PeriodAnalysisCanceled Then Exit Do
                 previoustheta = previousY
-                previousY = ParentPerWin.Thetas(FreqCounter)
+                previousY = ParentPerWin.Thetas(FreqCounter + 1)
 
                 AddMinThetas(jk, previousY, mm)
 
