@@ -178,7 +178,7 @@ Public Class Period_Base
                 ' Component1 sets ThetaError to stop the scan. The progress display is closed and
                 ' no end-of-run work follows.
                 If ThetaError Then
-                    ProgressBarForm.CloseProgressBarForm()
+                    If ProgressBarForm IsNot Nothing Then ProgressBarForm.CloseProgressBarForm()
                     Exit Sub
                 End If
                 AddMinThetas(freq, Theta, freqdelta)
