@@ -49,9 +49,10 @@ Public Class Period_ConditionalEntropy
 
             'now populate a 2-D histogram array
             For j = 0 To BigN
-                ' Mod keeps a scaled value of exactly 1 inside the array, in bin 0.
+                ' Mod keeps a phase of exactly 1 inside the array, in bin 0; a scaled
+                ' magnitude of exactly 1 is kept in the top bin.
                 PhaseBin(j) = Int(NumXBin * tempscal(j)) Mod NumXBin
-                MagBin(j) = Int(NumYBin * scaldatr(j)) Mod NumYBin
+                MagBin(j) = Math.Min(Int(NumYBin * scaldatr(j)), NumYBin - 1)
             Next
 
             For j = 0 To BigN
