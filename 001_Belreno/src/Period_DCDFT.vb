@@ -298,14 +298,18 @@ Public Class Period_DCDFT
 
             For j = 0 To N
                 ' For a zero pivot, a later row with a nonzero entry in column j is added to
-                ' row j. If none exists the routine returns with a only partly reduced and the
-                ' inverse never copied back.
+                ' row j. If none exists the matrix is singular; a is cleared and the routine
+                ' returns, so the caller gets zero coefficients.
                 If a(j, j) = 0.0# Then
-                    If j = N Then Exit Sub
+                    If j = N Then
+                        Array.Clear(a, 0, a.Length)
+                        Exit Sub
+                    End If
                     For k = j + 1 To N
                         If a(k, j) <> 0.0# Then
                             Exit For
                         ElseIf k = N Then
+                            Array.Clear(a, 0, a.Length)
                             Exit Sub
                         End If
                     Next
