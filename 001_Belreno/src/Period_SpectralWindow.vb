@@ -26,9 +26,9 @@ Public Class Period_SpectralWindow
                 cosda += Math.Cos(arg)
             Next
 
-            ' The sum has BigN+1 terms, so at f=0 this is ((BigN+1)/BigN)^2. Example: with 100
-            ' points it is 100²/99² ≈ 1.02.
-            defuse = (sinda * sinda + cosda * cosda) / BigN / BigN
+            ' The sum has BigN+1 terms, so at f=0 this is ((BigN+1)/(BigN+1))^2. Example: with 100
+            ' points it is 100²/100² = 1.
+            defuse = (sinda * sinda + cosda * cosda) / (BigN + 1) / (BigN + 1)
 
             ' A maximum marks a frequency where the sampling pattern itself produces a peak.
             If defuse < bestdefuse1 And bestdefuse1 >= bestdefuse2 Then
