@@ -165,6 +165,7 @@ Public Class Period_CLEANest
 			DFourAmp2 = 0
 
 		Catch ex As Exception
+			LogException(ex, False)
 
 		End Try
 	End Sub
@@ -192,6 +193,7 @@ Public Class Period_CLEANest
 			Next
 
 		Catch ex As Exception
+			LogException(ex, False)
 
 		End Try
 	End Sub
@@ -219,6 +221,7 @@ Public Class Period_CLEANest
 			Next
 
 		Catch ex As Exception
+			LogException(ex, False)
 
 		End Try
 	End Sub
