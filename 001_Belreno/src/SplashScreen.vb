@@ -120,6 +120,7 @@ Public Class SplashScreen
             ' The resource image is scaled to the form's current size, so it fills the window
             ' exactly.
             S1.DrawImage(My.Resources.SplashImage2, New Rectangle(0, 0, Me.Width, Me.Height))
+            S1.Dispose()
 
             ' Set the image on the panel as the form's background
             Me.BackgroundImage = zzyImage
