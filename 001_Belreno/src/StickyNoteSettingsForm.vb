@@ -10,7 +10,7 @@ Public Class StickyNoteSettingsForm
             ' Manual start position is needed, or Windows Forms ignores the Location set below on
             ' first show.
             Me.StartPosition = FormStartPosition.Manual
-            Dim mNewLocation As New Point(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+            Dim mNewLocation As New Point(Me.Location.X, Me.Location.Y)
             Me.Location = mNewLocation
             Me.MdiParent = Belreno
         Catch ex As Exception
