@@ -52,7 +52,6 @@ Public Class TessSurveyProvider
 			Dim coverage = CheckCoverage(TicId)
 			If TessCoverageResolverStatus.SUCCESS.Equals(coverage.Status) Then
 				result = InternalSearchByCoordinates(coverage.RA, coverage.DEC, options)
-				result.Status = SurveyRequestStatus.LOAD_SUCCESS
 			End If
 
 			Return result
@@ -278,8 +277,8 @@ Public Class TessSurveyProvider
 					Continue For
 				End If
 
-				Dim downloadUrl As String = GetTessLcDownloadUrl(ticId, letSector, options)
 				Try
+					Dim downloadUrl As String = GetTessLcDownloadUrl(ticId, letSector, options)
 					Using client = New WebClient()
 						Dim rawBytes As Byte() = client.DownloadData(downloadUrl)
 						Dim length As Int32 = rawBytes.Length
@@ -371,7 +370,7 @@ Public Class TessSurveyProvider
 							Case TESS_BINTABLE_HDU_TDIM_CARDNAME
 								tabDim = Convert.ToInt32(value)
 							Case TESS_PRIMARY_HDU_TSTART_CARDNAME
-								Tstart = Convert.ToInt32(value)
+								Tstart = Convert.ToDouble(value)
 							Case TESS_PRIMARY_HDU_TSTOP_CARDNAME
 								Tstop = Convert.ToDouble(value)
 							Case TESS_PRIMARY_HDU_TICID_CARDNAME
@@ -520,17 +519,21 @@ Public Class TessSurveyProvider
 			' Takes the first entry with the cadence suffix that contains the ID; only a match
 			' gets the download path prefix.
 			For Each folder As String In folders
-				fileName = folder.Split(New String() {TESS_LC_DOWNLOAD_FILE_SPLIT}, StringSplitOptions.RemoveEmptyEntries)(0)
+				Dim entryName As String = folder.Split(New String() {TESS_LC_DOWNLOAD_FILE_SPLIT}, StringSplitOptions.RemoveEmptyEntries)(0)
 
-				If Not fileName.EndsWith(cadence) Then
+				If Not entryName.EndsWith(cadence) Then
 					Continue For
 				End If
 
-				If fileName.Contains(ticId) Then
-					fileName = TESS_LIGHT_CURVE_DOWNLOAD_PATH_PREFIX & fileName
+				If entryName.Contains(ticId) Then
+					fileName = TESS_LIGHT_CURVE_DOWNLOAD_PATH_PREFIX & entryName
 					Exit For
 				End If
 			Next
+
+			If String.IsNullOrEmpty(fileName) Then
+				Throw New FileNotFoundException(String.Format("No light curve file for {0} in sector {1}.", ticId, sector))
+			End If
 
 			Dim url = strURL & "/" & fileName
 			Return url
