@@ -118,7 +118,7 @@ Partial Class WWZExportForm
         '
         'Select_Btn
         '
-        Me.Select_Btn.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Select_Btn.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Select_Btn.Location = New System.Drawing.Point(134, 166)
         Me.Select_Btn.Margin = New System.Windows.Forms.Padding(4, 5, 4, 5)
         Me.Select_Btn.Name = "Select_Btn"
