@@ -1,3 +1,5 @@
+Imports System.Globalization
+
 Public Class WWZExportForm
 
     Private ParentPerWinForm As WWZPerWindowForm
@@ -80,41 +82,43 @@ Public Class WWZExportForm
             ' No byte order mark, so each file starts directly with its header text.
             Dim EncodingInLoop As New System.Text.UTF8Encoding(False)
             ' Append is False: an existing FullData.txt in the folder is overwritten.
-            Dim ExportFileFull As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(FullFilename, False, EncodingInLoop)
-            Dim OutputLineFull As String = Belreno_CODES.Header_WWZ_Export_Full
-            ExportFileFull.WriteLine(OutputLineFull)
-            For Each wwzStat As PerWindow.WWZStatistic In ParentPerWinForm.ParentPerWin.WWZStatisticList
-                ' Fields follow the header's column order. Period is 1/Freq rounded to whole
-                ' units, e.g. Freq 0.00412 gives 242.7, written as 243; a zero Freq gives
-                ' Infinity, not an exception, since Double division does not throw.
-                OutputLineFull = wwzStat.Time.ToString & "," &
-                    Math.Round(1 / wwzStat.Freq, 0).ToString & "," &
-                    Math.Round(wwzStat.Freq, 5).ToString & "," &
-                    Math.Round(wwzStat.WWZ, 3).ToString & "," &
-                    Math.Round(wwzStat.SemiAmpl, 3).ToString & "," &
-                    Math.Round(wwzStat.MeanMag, 3).ToString & "," &
-                    Math.Round(wwzStat.EffNbr, 2).ToString
+            Using ExportFileFull As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(FullFilename, False, EncodingInLoop)
+                Dim OutputLineFull As String = Belreno_CODES.Header_WWZ_Export_Full
                 ExportFileFull.WriteLine(OutputLineFull)
-            Next
-            ExportFileFull.Close()
+                For Each wwzStat As PerWindow.WWZStatistic In ParentPerWinForm.ParentPerWin.WWZStatisticList
+                    ' Fields follow the header's column order. Period is 1/Freq rounded to whole
+                    ' units, e.g. Freq 0.00412 gives 242.7, written as 243; a zero Freq gives
+                    ' Infinity, not an exception, since Double division does not throw.
+                    OutputLineFull = wwzStat.Time.ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(1 / wwzStat.Freq, 0).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.Freq, 5).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.WWZ, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.SemiAmpl, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.MeanMag, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.EffNbr, 2).ToString(CultureInfo.InvariantCulture)
+                    ExportFileFull.WriteLine(OutputLineFull)
+                Next
+                ExportFileFull.Close()
+            End Using
 
             '-------------------------------------------------------- Export the MAX WWZ set -----------------------------------------------
             Dim MaxFilename As String = outFolder & "MaxData.txt"
-            Dim ExportFileMax As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(MaxFilename, False, EncodingInLoop)
-            Dim OutputLineMax As String = Belreno_CODES.Header_WWZ_Export_Max
-            ExportFileMax.WriteLine(OutputLineMax)
-            For Each wwzStat As PerWindow.WWZStatistic In ParentPerWinForm.ParentPerWin.WWZMaxStatisticList
-                ' Same row layout as the full file, so both files parse alike.
-                OutputLineMax = wwzStat.Time.ToString & "," &
-                    Math.Round(1 / wwzStat.Freq, 0).ToString & "," &
-                    Math.Round(wwzStat.Freq, 5).ToString & "," &
-                    Math.Round(wwzStat.WWZ, 3).ToString & "," &
-                    Math.Round(wwzStat.SemiAmpl, 3).ToString & "," &
-                    Math.Round(wwzStat.MeanMag, 3).ToString & "," &
-                    Math.Round(wwzStat.EffNbr, 2).ToString
+            Using ExportFileMax As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(MaxFilename, False, EncodingInLoop)
+                Dim OutputLineMax As String = Belreno_CODES.Header_WWZ_Export_Max
                 ExportFileMax.WriteLine(OutputLineMax)
-            Next
-            ExportFileMax.Close()
+                For Each wwzStat As PerWindow.WWZStatistic In ParentPerWinForm.ParentPerWin.WWZMaxStatisticList
+                    ' Same row layout as the full file, so both files parse alike.
+                    OutputLineMax = wwzStat.Time.ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(1 / wwzStat.Freq, 0).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.Freq, 5).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.WWZ, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.SemiAmpl, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.MeanMag, 3).ToString(CultureInfo.InvariantCulture) & "," &
+                        Math.Round(wwzStat.EffNbr, 2).ToString(CultureInfo.InvariantCulture)
+                    ExportFileMax.WriteLine(OutputLineMax)
+                Next
+                ExportFileMax.Close()
+            End Using
             '------------------------------------------------------------------------------------------------------------------------------
 
             Base.set_wait_cursor(False)
@@ -148,10 +152,11 @@ Public Class WWZExportForm
             Case DialogResult.OK
                 Belreno.PM.ExportForm.WWZExportFolder = FBD.SelectedPath
             Case DialogResult.Cancel
-                Belreno.PM.ExportForm.WWZExportFolder = " "
+                Exit Sub
         End Select
 
         WWZOutputFolder_TB.Text = Belreno.PM.ExportForm.WWZExportFolder
+        Export_Btn.Enabled = (WWZOutputFolder_TB.Text.Length > 0)
         ' Saved at once, so the choice persists even if no export follows.
         Belreno.PM.SaveMemoryNow()
 
