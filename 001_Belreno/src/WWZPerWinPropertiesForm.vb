@@ -108,6 +108,7 @@ Public Class WWZPerWinPropertiesForm
             Toolbar_Show_CB.Checked = ParentPerWinForm.ToolStrip1.Visible
 
             Dim CurrentColor As Color = ParentPerWinForm.PlotView1.BackColor
+            BackColor = CurrentColor
             ' These exact colors must match the ones FormInitApply writes, otherwise a Windows or
             ' Classic background reads back as Own color.
             If CurrentColor = Color.FromArgb(255, 240, 240, 240) Then
