@@ -24,7 +24,7 @@ Public Class WaitCursorNoWheel
     Private Sub WaitCursorNoWheel_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
 
         ' With no border style, this black outline is the form's only visible frame.
-        ControlPaint.DrawBorder(e.Graphics, e.ClipRectangle, Color.Black, ButtonBorderStyle.Solid)
+        ControlPaint.DrawBorder(e.Graphics, Me.ClientRectangle, Color.Black, ButtonBorderStyle.Solid)
 
     End Sub
 
