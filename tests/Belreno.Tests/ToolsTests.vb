@@ -180,4 +180,28 @@ Public Class ToolsTests
             Directory.Delete(folder, True)
         End Try
     End Sub
+
+    ' A send that fails (no server on port 1) leaves the attached observation file free to be written again.
+    <Fact>
+    Public Sub AfterAFailedSendTheAttachedFileCanBeWrittenAgain()
+        Dim file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim level = FileFormatTests.MainForm().PM.MainLevel
+        Dim saved = (level.ByPassInternetCheck, level.EmailFromAddress)
+        Try
+            IO.File.WriteAllText(file, "2459000.5 12.1")
+            level.ByPassInternetCheck = True
+            level.EmailFromAddress = "observer@example.org"
+            Dim mail As New EmailSystem With {.SMTP_Server = "127.0.0.1", .Authenticate = True, .UserName = "observer", .PassWord = "secret", .SMTP_Port = "1"}
+            Assert.True(mail.Connect())
+            Dim result As String = ""
+            mail.SendEmail("aavso@example.org", "Observations", "Attached.", file, result)
+            Assert.Equal(ProgramConstants.msg(1412), result)
+            IO.File.WriteAllText(file, "2459000.6 12.2")
+            Assert.Equal("2459000.6 12.2", IO.File.ReadAllText(file))
+        Finally
+            level.ByPassInternetCheck = saved.ByPassInternetCheck
+            level.EmailFromAddress = saved.EmailFromAddress
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
