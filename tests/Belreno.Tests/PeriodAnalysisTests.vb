@@ -8,8 +8,8 @@ Public Class PeriodAnalysisTests
 
     Private Const TruePeriod As Double = 0.7
 
-    ' 150 points over 40 days, a sinusoid (or a box-shaped transit) with small noise.
-    Private Shared Function LightCurve(Optional transit As Boolean = False, Optional second As Double = 0) As ObsWindowForm
+    ' 150 points over 40 days, a sinusoid (or a box-shaped transit) with noise, small by default.
+    Private Shared Function LightCurve(Optional transit As Boolean = False, Optional second As Double = 0, Optional noise As Double = 0.01) As ObsWindowForm
         Dim rnd As New Random(11)
         Dim obs(149) As ObsSet.Observation
         For i As Integer = 0 To 149
@@ -21,8 +21,8 @@ Public Class PeriodAnalysisTests
             Else
                 obs(i).mag = 12.0 + 0.3 * Math.Sin(2 * Math.PI * ph) + second * Math.Sin(2 * Math.PI * (t - 2459000.0) / 1.3)
             End If
-            obs(i).mag += 0.02 * (rnd.NextDouble() - 0.5)
-            obs(i).mag_error = 0.01
+            obs(i).mag += 2 * noise * (rnd.NextDouble() - 0.5)
+            obs(i).mag_error = noise
             obs(i).Active = True
         Next
         Return Window(obs)
@@ -73,6 +73,30 @@ Public Class PeriodAnalysisTests
         AssertBest(Run(New Period_Deeming, Base.PMethod.cFourierDeemingAnalysis, LightCurve()))
     End Sub
 
+    ' BGLS turns each frequency's log10 probability into a probability. With noise above
+    ' the signal the peak is broad, yet its top is still one frequency above its neighbours.
+    <Fact>
+    Public Sub BglsPeakIsAboveItsNeighbours()
+        Dim pw As PerWindow = Run(New Period_BGLS, Base.PMethod.cBGLSAnalysis, LightCurve(noise:=0.5))
+        Dim i As Integer = Array.IndexOf(pw.Thetas, pw.Thetas.Max())
+        Assert.True(pw.Thetas(i - 1) < pw.Thetas(i) AndAlso pw.Thetas(i + 1) < pw.Thetas(i))
+        Assert.Equal(pw.Frequencies(i), pw.PeakMatrix(1).Freq)
+    End Sub
+
+    ' Nightly observations all come back in phase at one cycle per day, where the window is 1.
+    <Fact>
+    Public Sub SpectralWindowOfNightlyObservationsIsOneAtOneCyclePerDay()
+        Dim obs(29) As ObsSet.Observation
+        For i As Integer = 0 To 29
+            obs(i).jd = 2459000.0 + i
+            obs(i).mag = 12.0 + 0.1 * (i Mod 3)
+            obs(i).mag_error = 0.01
+            obs(i).Active = True
+        Next
+        Dim pw As PerWindow = Run(New Period_SpectralWindow, Base.PMethod.cSpectralWindowAnalysis, Window(obs), steps:=300)
+        Assert.Equal(1.0, pw.PeakMatrix(1).power, 6)
+    End Sub
+
     <Fact>
     Public Sub PhaseDispersionAndStringLengthMethodsFindThePeriod()
         AssertBest(Run(New Period_PDM, Base.PMethod.cPDMAnalysis, LightCurve(), nb:=10, nc:=2))
@@ -86,6 +110,32 @@ Public Class PeriodAnalysisTests
         AssertBest(Run(New Period_Anova, Base.PMethod.cANOVAAnalysis, LightCurve(), nh:=2))
         AssertBest(Run(New Period_AoV, Base.PMethod.cAoVAnalysis, LightCurve(), nb:=10, nc:=2))
         AssertBest(Run(New Period_ConditionalEntropy, Base.PMethod.cCEAnalysis, LightCurve(), nb:=10, nc:=2))
+    End Sub
+
+    ' Nightly observations seen at one cycle per day share one phase, so the second of two
+    ' phase windows is empty and AoV bins by rank instead: five points each, with means 12.1 and
+    ' 12.5, give F = (0.4 / 1) / (0.08 / 8) = 40.
+    <Fact>
+    Public Sub AovBinsByRankWhenTheLastWindowIsEmpty()
+        Dim days() As Integer = {0, 1, 2, 3, 4, 5, 6, 7, 8, 14}
+        Dim mags() As Double = {12.0, 12.2, 12.0, 12.2, 12.1, 12.4, 12.6, 12.4, 12.6, 12.5}
+        Dim p As New Period_AoV With {.BigN = 9, .Nb = 2, .Nc = 1, .TrNb = 2, .TrNc = 1}
+        p.ParentPerWin = New PerWindow With {.a = Enumerable.Range(0, 10).Select(Function(i) New PerWindow.pObservation With {.jd = 2459000.0 + days(i), .mag = mags(i)}).ToArray()}
+        p.ConditionalOverride(0, 0, 0)
+        Assert.Equal(40.0, p.Component1(1.0), 6)
+    End Sub
+
+    ' The faint points lie in the first half of the cycle and the bright ones, the brightest
+    ' scaling to exactly 1, in the second: the phase fixes the magnitude bin, so no entropy is left.
+    <Fact>
+    Public Sub ConditionalEntropyIsZeroWhenThePhaseFixesTheMagnitude()
+        Dim p As New Period_ConditionalEntropy With {.BigN = 3}
+        p.ParentPerWin = New PerWindow With {.Nb = 2, .Nc = 2,
+            .a = {New PerWindow.pObservation With {.jd = 2459000.1, .mag = 12.0},
+                  New PerWindow.pObservation With {.jd = 2459000.2, .mag = 12.0},
+                  New PerWindow.pObservation With {.jd = 2459000.6, .mag = 13.0},
+                  New PerWindow.pObservation With {.jd = 2459000.7, .mag = 13.0}}}
+        Assert.Equal(0.0, p.Component1(1.0), 10)
     End Sub
 
     <Fact>
