@@ -284,6 +284,13 @@ Public Class FileFormatTests
     End Sub
 
     <Fact>
+    Public Sub GaiaRowsWithoutAnErrorColumnAreAllKept()
+        Dim gaia = Keyed("1")(0)
+        Assert.True(CBool(Run("File_Gaia", "LoadGaiaCsvData", "2457000.5,15.1" & vbLf & "2457001.5,15.2" & vbLf, gaia, "Gaia DR3", GaiaFluxUnits.MAGNITUDES, GaiaSource.GaiaDR3)))
+        Assert.Equal("2457000.5/15.1/0/G 2457001.5/15.2/0/G", Points(gaia))
+    End Sub
+
+    <Fact>
     Public Sub PanSTARRSFluxesBecomeMagnitudesAndBadFramesAreDropped()
         Dim parse As Object() = {0.5, New String() {"58000.0,1,36.31,0.3631,0.9", "58001.0,2,3.631,0.03631,0.2", "58002.0,1,-999,-999,-999", ""}, Nothing}
         Assert.True(CBool(Run("File_PanSTARRS", "Parse_PanSTARRS_LC_json", parse)))

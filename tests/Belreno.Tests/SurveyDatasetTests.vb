@@ -12,4 +12,9 @@ Public Class SurveyDatasetTests
         meta.FitsSize = 1000
         Assert.Equal(-1L, meta.PointsApproxNum)
     End Sub
+
+    <Fact>
+    Public Sub KeplerFileSizeIsShownInMegabytes()
+        Assert.Equal("2 Mb", New KeplerDatasetMeta With {.FitsSize = 2097152}.FitsSizeLabel)
+    End Sub
 End Class

@@ -367,6 +367,13 @@ Public Class SurveyStandInTests
     End Sub
 
     <Fact>
+    Public Sub Asas3IdCarriesSecondsAndArcminutesRoundedUpToSixty()
+        Dim id As Object() = {"5 34 59.6 -5 59 59.99", ""}
+        Assert.True(CBool(FileFormatTests.Run("File_ASAS_3", "ConifigSearchStringForASAS", id)))
+        Assert.Equal("053500-0600.0", id(1))
+    End Sub
+
+    <Fact>
     Public Sub PanStarrsBandsBecomeSetsOfMagnitudes()
         Assert.True(Redirected)
         Dim win As ObsWindow = FileFormatTests.MainForm().CreateNewObsWin(False, True)
