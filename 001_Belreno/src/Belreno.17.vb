@@ -126,7 +126,8 @@ Partial Public Class Belreno
             End If
             set_wait_cursor(False)
         Catch ex As Exception
-
+            set_wait_cursor(False)
+            LogException(ex, False)
         End Try
     End Sub
 
@@ -143,7 +144,7 @@ Partial Public Class Belreno
             LayoutFileReader.CloseXmlFile()
 
         Catch ex As Exception
-
+            LogException(ex, False)
         End Try
     End Sub
 
