@@ -511,6 +511,7 @@ Public Class WWZPerWindowForm
             End Using
             MsgBox(LPCMsgBoxText(eMsgBoxText.cText_WindowImageCopiedToClipboard))
         Catch ex As Exception
+            LogException(ex, False)
         End Try
     End Sub
 
