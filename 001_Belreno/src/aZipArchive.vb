@@ -96,6 +96,7 @@ Public Class aZipArchive
             End Using
             Return True
         Catch ex As Exception
+            LogException(ex, False)
             Return False
         End Try
 
