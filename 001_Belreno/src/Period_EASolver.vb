@@ -113,7 +113,7 @@ Public Class Period_EASolver
                 previoustheta = thetas
                 thetas = Component1(mdeltaFreq)
                 If ThetaError Then
-                    ProgressBarForm.CloseProgressBarForm()
+                    If ProgressBarForm IsNot Nothing Then ProgressBarForm.CloseProgressBarForm()
                     Exit Sub 'Exit if error
                 End If
 
