@@ -494,7 +494,7 @@ ER:
 				previoustheta = theta
 				theta = Component1(freq)
 				If ThetaError Then ' Theta Error ?
-					ProgressBarForm.CloseProgressBarForm()
+					If ProgressBarForm IsNot Nothing Then ProgressBarForm.CloseProgressBarForm()
 					Exit Sub
 				End If
 				AddMinThetas(freq, theta, ofo)
