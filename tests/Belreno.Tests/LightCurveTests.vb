@@ -287,4 +287,49 @@ Public Class LightCurveTests
         Assert.All(Drawn(), Sub(p) Assert.Equal(11.5, p.YValues(0)))
         Assert.Single(Drawn().Where(Function(p) p.MarkerColor = Color.Lime))
     End Sub
+
+    ' Under a culture with a decimal comma, the callout of a point still reads the whole JD and
+    ' magnitude from the point's tag (the tag's fields are separated by commas).
+    <Fact>
+    Public Sub PointCalloutUnderADecimalCommaCultureKeepsJDAndMagnitude()
+        Dim win As ObsWindow = WindowShowing({New ObsSet.Observation With {.jd = 2460000.25, .mag = 11.5, .mag_error = 0.02, .Active = True, .ObsCode = "ABC"}})
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim Args As Object() = {CStr(FileFormatTests.Run(win.ObsWinForm, "BuildToolTipString", win.ObsSets(0).obs(0))), "", CShort(0)}
+            FileFormatTests.Run(win.ObsWinForm, "ShowAllFieldsOfSelectedObservation", Args)
+            Assert.Contains("JD: " & (2460000.25).ToString, CStr(Args(1)))
+            Assert.Contains("Magnitude: 11.5", CStr(Args(1)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
+    ' Once every set of a window is deleted, its visible magnitude range is no longer the empty
+    ' window's start values (about -/+1.2E+102).
+    <Fact>
+    Public Sub VisibleMagnitudeRangeAfterAllSetsAreDeletedIsNoStartValue()
+        Dim win As ObsWindow = WindowShowing(Enumerable.Range(0, 10).Select(Function(i) New ObsSet.Observation With {.jd = 2460000.0 + i, .mag = 11.0 + 0.1 * i, .Active = True}))
+        win.DeleteAllObsSets()
+        win.ObsWinForm.ShowAll(False)
+        Assert.InRange(win.GetYAxisMaxVisible(), -1.0E+100, 1.0E+100)
+        Assert.InRange(win.GetYAxisMinVisible(), -1.0E+100, 1.0E+100)
+    End Sub
+
+    ' Before its grid is built, the AAVSO contributors box gives the check-box states by observer
+    ' code, the key that the layout file stores and SetCheckBoxValues matches.
+    <Fact>
+    Public Sub ContributorCheckBoxValuesAreKeyedByObserverCode()
+        Dim f As New AAVSOContributorsForm
+        Dim Col = Function(name As String) CStr(GetType(AAVSOContributorsForm).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing))
+        f.SortedAAVSOContributorsDT = New Data.DataTable
+        With f.SortedAAVSOContributorsDT.Columns
+            .Add(Col("cObsCodeCol"), GetType(String)) : .Add(Col("cObsCodeNameCol"), GetType(String))
+            .Add(Col("cDisplayCol"), GetType(Boolean)) : .Add(Col("cHighlightCol"), GetType(Boolean))
+        End With
+        f.SortedAAVSOContributorsDT.Rows.Add("ABC", "Ann Brown", True, False)
+        Dim v As AAVSOContributorsForm.ObsCodeCheckBoxValue = Assert.Single(f.GetCheckBoxValues(False))
+        Assert.Equal("ABC", v.ObsCode)
+        Assert.True(v.Checked)
+    End Sub
 End Class
