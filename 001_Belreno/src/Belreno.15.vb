@@ -188,7 +188,7 @@ Partial Public Class Belreno
         Try
             If Not JDcalculatorFormVisible Then Exit Sub
             Dim Parts() As String = MouseLabel.Split(","c)
-            Me.JDcalculatorForm.SetJulianDay(CDbl(Mid(Parts(0), 2)))
+            Me.JDcalculatorForm.SetJulianDay(Double.Parse(Mid(Parts(0), 2), Globalization.CultureInfo.InvariantCulture))
         Catch ex As Exception
         End Try
     End Sub
