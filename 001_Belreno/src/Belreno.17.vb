@@ -95,7 +95,7 @@ Partial Public Class Belreno
                 Case BelrenoFileType.cAIP4Win2 : Read_AAVSOExtendedFileFormat(FileName)
                 Case BelrenoFileType.cDASCH : ahej(FileName)
                 Case BelrenoFileType.cALCDEF : OpenALCDEFFile(FileName, Nothing)
-                ' Exiting here means zhy is never called for an unreadable file.
+                ' Exiting here means MRUFileList.AddFile is never called for an unreadable file.
                 Case BelrenoFileType.cUnknown
                     MsgBox(d.nig, , d.nii)
                     set_wait_cursor(False)

@@ -44,8 +44,8 @@ Module File_ASASSNlcg
             Dim searchResult As AstroSurveySearchResult(Of AsasSnSearchResult) = New AstroSurveySearchResult(Of AsasSnSearchResult)
             searchResult = mSurveyProvider.afwe(RAdegrees, DECdegrees, Rad)
 
-            ' Each later exit calls Base.zqx(False) before returning; the Catch path calls
-            ' Base.zqy instead. Keep this pairing when adding returns.
+            ' Each later exit calls Base.set_wait_cursor(False) before returning; the Catch path calls
+            ' Base.show_wait_cursor instead. Keep this pairing when adding returns.
             Base.set_wait_cursor(True)
 
             ' OrElse skips the record count when the search failed.

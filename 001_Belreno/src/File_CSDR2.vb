@@ -83,7 +83,7 @@ Module File_CSDR2
 			End Try
 			Base.show_wait_cursor(True, d.fph, ParentObsWin, "")
 			' Reset before starting. The completion handler sets this only on success, so a failed
-			' or cancelled download keeps the loop waiting until Base.zny() is False or the user
+			' or cancelled download keeps the loop waiting until Base.circular_wait_cursor() is False or the user
 			' cancels.
 			CSDR2_DownloadComplete = False
 			Base.set_wait_time(600)

@@ -21,7 +21,7 @@ Private isDownloadCompleted As Boolean = False
     End Sub
     ''' <summary>
     ''' Returns True once the text has been parsed. ahak swallows its own errors, so True can come
-    ''' with partial sets. Only sets whose Key passes Base.zqw are filled.
+    ''' with partial sets. Only sets whose Key passes Base.IsValidKey are filled.
     ''' </summary>
     Public Function ahaj(ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ByRef iObsSet As ObsSet, ObjectName As String) As Boolean
         Try
@@ -51,7 +51,7 @@ Private isDownloadCompleted As Boolean = False
             client.DownloadStringAsync(New Uri(QueryString))
 
             ' A failed or cancelled download never sets isDownloadCompleted. The loop then runs
-            ' until Base.zny() turns false or the user cancels.
+            ' until Base.circular_wait_cursor() turns false or the user cancels.
             Do While (Not isDownloadCompleted) AndAlso Base.circular_wait_cursor() AndAlso Not mParentObsWin.CircularWaitCursorCanceled
                 Base.wait(0.1, False)
             Loop

@@ -126,7 +126,7 @@ Module Lowess_fit
 
                 'Bi-square weights based on six times the median absolute residual
                 For j As Long = 1 To m1
-                    ' rw temporarily holds zlh of each residual for the median sort. It is
+                    ' rw temporarily holds Absolute of each residual for the median sort. It is
                     ' overwritten with weights below.
                     rw(j) = Absolute(res(j))
                 Next

@@ -87,7 +87,7 @@ Partial Public Class ObsWindowForm
 
             Chart1.BackColor = acnx
 
-            ' The area must exist before acnp is taken from index 0, and acrs/acrt configure acnp,
+            ' The area must exist before MainChartArea is taken from index 0, and acrs/acrt configure MainChartArea,
             ' so they must come after.
             Chart1.ChartAreas.Add(New ChartArea())
 
@@ -328,7 +328,7 @@ Partial Public Class ObsWindowForm
 
         Try
             ' This call acts as a probe. If the parent window is not ready it throws, and the
-            ' redraw is skipped before zqx(True).
+            ' redraw is skipped before set_wait_cursor(True).
             Dim cDummy As Integer = ParentObsWin.GetObsSetsCount()
         Catch ex As Exception
             Exit Sub
@@ -336,7 +336,7 @@ Partial Public Class ObsWindowForm
 
         Try
 
-            ' zqx(True) is paired with zqx(False) both at the end and in the Catch, so the flag is
+            ' set_wait_cursor(True) is paired with set_wait_cursor(False) both at the end and in the Catch, so the flag is
             ' reset even when drawing fails.
             Call set_wait_cursor(True)
 
@@ -346,7 +346,7 @@ Partial Public Class ObsWindowForm
             If SkipSetFormDimensions = False Then Call acrw()
 
             ' Axis limits are set before acrv tests them and before anything is drawn with
-            ' acqs/acqt.
+            ' PixelFromValueX/PixelFromValueY.
             Call acrx()
 
             ' Series and GDI drawing run only when acrv accepts the limits. The steps after the If
@@ -568,7 +568,7 @@ Partial Public Class ObsWindowForm
 
                 EnvelopDownPoints(i - 1).X = LowessPoints(i - 1).X
                 ' The envelope is the smoothed value minus and plus EnvelopeStdDev in magnitude,
-                ' mapped by acqt.
+                ' mapped by PixelFromValueY.
                 EnvelopDownPoints(i - 1).Y = PixelFromValueY(ParentObsWin.Lowess_Ysmoothed(i) - ParentObsWin.Lowess_Parameters.EnvelopeStdDev)
 
                 EnvelopUpPoints(i - 1).X = LowessPoints(i - 1).X
@@ -579,7 +579,7 @@ Partial Public Class ObsWindowForm
             Next
 
             ' With Count of 1 or less, aCount is 0 and the arrays become empty. DrawLines needs at
-            ' least two points, so the exception is passed to zqv.
+            ' least two points, so the exception is passed to LogException.
             ReDim Preserve LowessPoints(aCount - 1)
             ReDim Preserve EnvelopDownPoints(aCount - 1)
             ReDim Preserve EnvelopUpPoints(aCount - 1)

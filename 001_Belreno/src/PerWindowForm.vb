@@ -436,7 +436,7 @@ Public Class PerWindowForm
                                     SystemInformation.VerticalScrollBarWidth / 2 +
                                     Base.ScaleX(5))
                     ' The height leaves out the main toolbar, the menu strip and half a scroll bar
-                    ' height, then adds Base.zqd(5).
+                    ' height, then adds Base.ScaleY(5).
                     Me.Height = CInt(My.Forms.Belreno.ClientSize.Height -
                                      My.Forms.Belreno.ToolStrip1.Height -
                                      My.Forms.Belreno.MenuStrip1.Height -
@@ -492,8 +492,8 @@ Public Class PerWindowForm
     Public Sub RefreshFormForParameters(Optional SkipSetFormDimensions As Boolean = False)
         Try
 
-            ' Base.zqx(True) and Base.zqx(False) bracket the redraw, and the Catch calls
-            ' Base.zqx(False) as well.
+            ' Base.set_wait_cursor(True) and Base.set_wait_cursor(False) bracket the redraw, and the Catch calls
+            ' Base.set_wait_cursor(False) as well.
             Base.set_wait_cursor(True)
 
             ClearGridAndTickLabels()
@@ -825,8 +825,8 @@ Public Class PerWindowForm
     Public Sub RefreshGraphicForm(Optional SkipSetFormDimensions As Boolean = False)
         Try
 
-            ' PreventRedraw returns before Base.zqx(True), so this path needs no matching
-            ' Base.zqx(False). Every later exit goes through Base.zqx(False), including the Catch.
+            ' PreventRedraw returns before Base.set_wait_cursor(True), so this path needs no matching
+            ' Base.set_wait_cursor(False). Every later exit goes through Base.set_wait_cursor(False), including the Catch.
             If PreventRedraw Then
                 Exit Sub
             End If
@@ -1173,7 +1173,7 @@ Public Class PerWindowForm
             Dim LegendTextSize As New Size(CType(TextRenderer.MeasureText(LegendText, LegendFont), Point))
 
             ' The legend box sits in the top-right corner of the data area. It is three rows tall,
-            ' each row LegendTextSize.Height + Base.zqd(2).
+            ' each row LegendTextSize.Height + Base.ScaleY(2).
             Dim LegendX As Integer = DataPicture_Width - LegendTextSize.Width - Base.ScaleX(28)
             Dim LegendY As Integer = 3 * (LegendTextSize.Height + Base.ScaleY(2)) + Base.ScaleY(1)
             Dim LegendRect As New Rectangle(LegendX, Base.ScaleY(1),
@@ -1685,7 +1685,7 @@ Public Class PerWindowForm
             DataPicture_Left = YTickLabelsRight + Base.ScaleX(3)
         Else
             ' Both branches end at the same value: DataPicture_Left becomes YTickLabelsRight +
-            ' Base.zqc(3). Example: labels ending at 50 with a left edge of 60 give an overlap of
+            ' Base.ScaleX(3). Example: labels ending at 50 with a left edge of 60 give an overlap of
             ' -10, so the new left is 60 - 10 + 3 = 53.
             DataPicture_Left += Overlap + Base.ScaleX(3)
         End If
@@ -1712,8 +1712,8 @@ Public Class PerWindowForm
             YAxisMin = ParentPerWin.YAxisMinOvershootValue
             YAxisMax = ParentPerWin.YAxisMaxOvershootValue
 
-            ' The tick count drops to 10 below a width of Base.zqc(1000) and to 5 below
-            ' Base.zqc(700). The upper value must not exceed the 20 tick labels created in
+            ' The tick count drops to 10 below a width of Base.ScaleX(1000) and to 5 below
+            ' Base.ScaleX(700). The upper value must not exceed the 20 tick labels created in
             ' SetupGraphicForm, because each tick indexes XTickLabel.
             MaxTicks = 20
             If Me.Width < Base.ScaleX(1000) Then
@@ -1907,7 +1907,7 @@ Public Class PerWindowForm
                                                     YTickLabel(LabelIdx).Height / 2.3)
                     YTickLabel(LabelIdx).Left = Base.ScaleX(18)
 
-                    ' Every Y label starts at Base.zqc(18). YTickLabelsRight keeps the right edge
+                    ' Every Y label starts at Base.ScaleX(18). YTickLabelsRight keeps the right edge
                     ' of the most recently laid-out label, and AdjustDataPictureLeft reads it.
                     YTickLabelsRight = YTickLabel(LabelIdx).Left + YTickLabel(LabelIdx).Size.Width
 
@@ -3077,7 +3077,7 @@ Public Class PerWindowForm
 
             If LeftMarginCursorVisible Then
                 CursorArrowX = FindPlotAreasValueOfX(LeftMarginCursorFreq)
-                ' The left cursor is tested first, so when both are within Base.zqc(8) of the
+                ' The left cursor is tested first, so when both are within Base.ScaleX(8) of the
                 ' pointer the left one is dragged.
                 If Abs(CursorArrowX - eventX) < Base.ScaleX(8) Then
                     DraggingMarginCursorNumber = MarginCursors.Left
@@ -3117,7 +3117,7 @@ Public Class PerWindowForm
                 CursorArrowX = FindPlotAreasValueOfX(ExtremumCursorFreq)
             End If
 
-            ' The value label counts as hit within Base.zqc(50) of the cursor horizontally, and in
+            ' The value label counts as hit within Base.ScaleX(50) of the cursor horizontally, and in
             ' a band about 20 units high above the bottom of the data area. That band sits higher
             ' when the frequency label is shown below it.
             If Abs(CursorArrowX - eventX) < Base.ScaleX(50) Then
@@ -3160,7 +3160,7 @@ Public Class PerWindowForm
                 CursorArrowX = FindPlotAreasValueOfX(FrequencyIndicatorFreq)
             End If
 
-            ' Uses the same Base.zqc(8) catch width as the margin cursors.
+            ' Uses the same Base.ScaleX(8) catch width as the margin cursors.
             Return Abs(CursorArrowX - eventX) < Base.ScaleX(8)
 
         Catch ex As Exception
@@ -3325,7 +3325,7 @@ Public Class PerWindowForm
             Me.Select()
 
             If e.Button = MouseButtons.Left Then
-                ' Priority on a press: a margin cursor within Base.zqc(8) of the pointer, then the
+                ' Priority on a press: a margin cursor within Base.ScaleX(8) of the pointer, then the
                 ' frequency cursor, otherwise a rectangle selection.
                 If IsMouseInProximityOfMarginCursors(e.Location.X) Then
                     DraggingMarginCursor = True

@@ -81,7 +81,7 @@ Public Class Period_FALC
 				mWeightedMags(j) = ParentPerWin.a(j - 1).mag / ParentPerWin.a(j - 1).mag_error
 			Next
 
-			' The weighted mean JD is sum(jd*w)/sum(w), passed through zmd with a half-day shift
+			' The weighted mean JD is sum(jd*w)/sum(w), passed through FloorToLong with a half-day shift
 			' on each side. Subtracting it keeps the reduced times small, so the phase t/P keeps
 			' more significant digits.
 			mJDZero = FloorToLong(mJDZero / mSumWeights + 0.5) - 0.5
@@ -90,7 +90,7 @@ Public Class Period_FALC
 				mReducedJD(j) = ParentPerWin.a(j - 1).jd - mJDZero
 			Next
 
-			' From here on mSumWeights holds zlg(1 / sum of weights), not the sum named in its
+			' From here on mSumWeights holds SquareRoot(1 / sum of weights), not the sum named in its
 			' declaration. It serves as the scale of the amplitude constraint.
 			mSumWeights = SquareRoot(1 / mSumWeights)
 

@@ -336,7 +336,7 @@ Public Class PhaseWindowForm
                     SetFormDimensionsToSavedValues()
                     IgnoreFormResize = False
                 Else
-                    ' A normal resize is held at a minimum size of Base.zqc(500) by Base.zqd(270),
+                    ' A normal resize is held at a minimum size of Base.ScaleX(500) by Base.ScaleY(270),
                     ' and the result becomes the saved geometry that maximise and minimise return
                     ' to.
                     Me.Width = Base.Maximum(Base.ScaleX(500), Me.Width)
@@ -364,7 +364,7 @@ Public Class PhaseWindowForm
     Public Sub InitAfterLoading(pPerWinForm As PerWindowForm, ByVal pPhaseWin As PhaseWindow)
         Try
 
-            ' Every path out of this method must reach Base.zqx(False), which is why the Catch
+            ' Every path out of this method must reach Base.set_wait_cursor(False), which is why the Catch
             ' repeats it.
             Base.set_wait_cursor(True)
 
@@ -869,7 +869,7 @@ Public Class PhaseWindowForm
             DataPicture_Width = Me.ClientSize.Width - DataPicture_Left
             ' The height leaves room for the mouse label, two 2-pixel gaps and the X label row.
             ' The blocks below then move the top down past the title, the tool strip, both, or a
-            ' fixed Base.zqd(10).
+            ' fixed Base.ScaleY(10).
             DataPicture_Height = Me.ClientSize.Height - DataPicture_Top - MouseLabel.Height - 2 - 2 - LabelSize.Height
 
             If (TitleLabel.Visible AndAlso TitleLabel.Text <> "") Then
@@ -911,7 +911,7 @@ Public Class PhaseWindowForm
                 End If
             Else
                 ' With single phase view and no zoom, the stored maximum is combined with 1.5
-                ' through Base.zla. In zoom mode the zoomed range is used as is.
+                ' through Base.Minimum. In zoom mode the zoomed range is used as is.
                 If (ParentPhaseWin.ZoomMode = False) Then
                     ParentPhaseWin.XAxisMaxOvershootValue = Base.Minimum(1.5, ParentPhaseWin.XAxisMaxOvershootValue)
                 End If
@@ -936,8 +936,8 @@ Public Class PhaseWindowForm
     End Sub
 
     Private Sub SetDataPictureDimensions()
-        ' Both branches end with the chart's left edge Base.zqc(3) right of the Y label area. With
-        ' that area at 60 and Base.zqc(3) = 3, the left edge is 63 and the width is the rest of
+        ' Both branches end with the chart's left edge Base.ScaleX(3) right of the Y label area. With
+        ' that area at 60 and Base.ScaleX(3) = 3, the left edge is 63 and the width is the rest of
         ' the client area.
         Dim WidthDiff As Integer = YAxisTitleAreaWidth - DataPicture_Left
         If (WidthDiff > 0) Then
@@ -1509,7 +1509,7 @@ Public Class PhaseWindowForm
 
     ''' <summary>
     ''' Labels for visible polynomial-fit extrema are stacked downward from the top, each
-    ''' Base.zqd(5) below the previous. Those outside the plot width are skipped. The extremum from
+    ''' Base.ScaleY(5) below the previous. Those outside the plot width are skipped. The extremum from
     ''' the margin cursors is labelled at the bottom.
     ''' </summary>
     Private Sub DrawExtremumLabel()
@@ -1537,7 +1537,7 @@ Public Class PhaseWindowForm
                 LabelText &= d.xnt & Base.FormatDecimals(PolyFitExtremum.ExtY, Math.Round(Base.Maximum(5, Belreno.PM.MainLevel.BrightnessSignificantDigits)))
                 LabelSize = TextRenderer.MeasureText(LabelText, LabelFont)
                 ' A label that would cross the right edge is pulled back. Its left side is then
-                ' kept at least Base.zqc(5) from the left.
+                ' kept at least Base.ScaleX(5) from the left.
                 If LabelHder + LabelSize.Width > DataPicture_Width Then LabelHder = DataPicture_Width - (LabelSize.Width / 2) - Base.ScaleX(3)
                 LabelLeft = DataPicture_Left + LabelHder - LabelSize.Width
                 LabelLeft = Math.Round(Base.Maximum(Base.ScaleX(5), LabelLeft))
@@ -2509,7 +2509,7 @@ Public Class PhaseWindowForm
     End Function
 
     ''' <summary>
-    ''' The left cursor is tested first, so when the pointer is within Base.zqc(8) pixels of both,
+    ''' The left cursor is tested first, so when the pointer is within Base.ScaleX(8) pixels of both,
     ''' the left one is dragged.
     ''' </summary>
     Private Function MouseCursorIsCloseToAnyMarginCursor(ByVal mouseX As Integer) As Boolean
@@ -2548,8 +2548,8 @@ Public Class PhaseWindowForm
     End Function
 
     ''' <summary>
-    ''' True only near the extremum label at the bottom of the plot: within Base.zqc(50) pixels of
-    ''' the line horizontally and Base.zqd(21) of the bottom.
+    ''' True only near the extremum label at the bottom of the plot: within Base.ScaleX(50) pixels of
+    ''' the line horizontally and Base.ScaleY(21) of the bottom.
     ''' </summary>
     Private Function MouseCursorNearEnough(ByVal mouseX As Integer, ByVal mouseY As Integer) As Boolean
         Try
@@ -2662,8 +2662,8 @@ Public Class PhaseWindowForm
     End Function
 
     ''' <summary>
-    ''' Draws the measuring line from the press point to the pointer, kept Base.zqc(5) and
-    ''' Base.zqd(5) inside the plot. The label gives the phase and brightness differences and is
+    ''' Draws the measuring line from the press point to the pointer, kept Base.ScaleX(5) and
+    ''' Base.ScaleY(5) inside the plot. The label gives the phase and brightness differences and is
     ''' bold when both ends sit on data points.
     ''' </summary>
     Private Sub DrawNoteRangeShadow(highX As Integer, highY As Integer)

@@ -146,7 +146,7 @@ Public Class PreWhiteningForm
                     parentPerWin.RunAnalysisFromPerWin(1 / ((1 / whiteningFrequency) / 24), 1 / ((1 / rangeEnd) / 24), 1 / ((1 / rangeStart) / 24), CInt(rangeSteps), False)
                 End If
             End If
-            ' Paired with Base.zqx(True) above. The Catch block repeats this call, so an exception
+            ' Paired with Base.set_wait_cursor(True) above. The Catch block repeats this call, so an exception
             ' does not leave it set.
             Base.set_wait_cursor(False)
 
