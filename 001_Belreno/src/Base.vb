@@ -104,7 +104,7 @@ Public Module Base
     End Sub
 
     ''' <summary>Starts the download timer again with the time last set, so the wait counts from the request.</summary>
-    Public Sub zrm()
+    Public Sub restart_wait_time()
         WaitDeadline = Date.Now.AddSeconds(WaitSeconds)
     End Sub
 
@@ -136,14 +136,14 @@ Public Module Base
         GC.WaitForPendingFinalizers()
     End Sub
 
-    ''' <summary>Cone search in the Hipparcos main catalogue (VizieR, tab-separated answer) for zmy.</summary>
+    ''' <summary>Cone search in the Hipparcos main catalogue (VizieR, tab-separated answer) for FindHipparcosHDNumber.</summary>
     Public Const HipparcosCatalogueUrl As String = "https://vizier.cds.unistra.fr/viz-bin/asu-tsv?-source=I/239/hip_main&-out=HD&-sort=_r&-out.max=1"
 
     ''' <summary>
     ''' The HD number of the Hipparcos star nearest to RA, Dec (degrees) within Radius (degrees);
     ''' False when the catalogue can't be reached or has no star there.
     ''' </summary>
-    Public Function zmy(RA As Double, Dec As Double, Radius As Double, ByRef HDNumber As String) As Boolean
+    Public Function FindHipparcosHDNumber(RA As Double, Dec As Double, Radius As Double, ByRef HDNumber As String) As Boolean
         Try
             Dim Url As String = HipparcosCatalogueUrl & "&-c=" & Uri.EscapeDataString(RA.ToString(CultureInfo.InvariantCulture) & " " & Dec.ToString(CultureInfo.InvariantCulture)) & "&-c.rd=" & Radius.ToString(CultureInfo.InvariantCulture)
             Using Client As New Net.WebClient
@@ -236,7 +236,7 @@ Public Module Base
     End Function
 
     ''' <summary>True when the point (x, y) lies inside the rectangle given by its X and Y ranges.</summary>
-    Public Function zmc(x As Double, y As Double, XMin As Double, XMax As Double, YMin As Double, YMax As Double) As Boolean
+    Public Function IsPointInRectangle(x As Double, y As Double, XMin As Double, XMax As Double, YMin As Double, YMax As Double) As Boolean
         Return IsInRange(x, XMin, XMax) AndAlso IsInRange(y, YMin, YMax)
     End Function
 
@@ -251,7 +251,7 @@ Public Module Base
     End Sub
 
     ''' <summary>The error of the period 1/f from the error of the frequency: FreqErr / Freq².</summary>
-    Public Function zpd(Freq As Double, FreqErr As Double) As Double
+    Public Function PeriodErrorFromFrequencyError(Freq As Double, FreqErr As Double) As Double
         Return FreqErr / (Freq * Freq)
     End Function
 
@@ -429,7 +429,7 @@ Public Module Base
         Return True
     End Function
 
-    Public Function zka(Key As String) As String
+    Public Function TrimKey(Key As String) As String
         Return Key.Trim
     End Function
 
@@ -470,7 +470,7 @@ Public Module Base
     End Function
 
     ''' <summary>The file name without its extension.</summary>
-    Public Function zkg(FileName As String) As String
+    Public Function FileNameWithoutExtension(FileName As String) As String
         Return IO.Path.GetFileNameWithoutExtension(FileName)
     End Function
 

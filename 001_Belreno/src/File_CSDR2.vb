@@ -216,7 +216,7 @@ Module File_CSDR2
 			' Excel names the single sheet of an opened CSV after the file, so the sheet name is
 			' derived from the file name.
 			Dim SheetName As String = Base.RemoveSubstrFrom(CSVFile, Base.GetFilePath(CSVFile))
-			SheetName = Base.CleanNumberText(Base.zkg(SheetName))
+			SheetName = Base.CleanNumberText(Base.FileNameWithoutExtension(SheetName))
 			
 			xlBook = xlApp.Workbooks.Open(CSVFile)
 			xlSheet = xlBook.Sheets(SheetName)
@@ -320,7 +320,7 @@ Module File_CSDR2
 		Dim xlRange As Microsoft.Office.Interop.Excel.Range
 		
 		Dim SheetName As String = Base.RemoveSubstrFrom(mCSVFile, Base.GetFilePath(mCSVFile))
-		SheetName = Base.CleanNumberText(Base.zkg(SheetName))
+		SheetName = Base.CleanNumberText(Base.FileNameWithoutExtension(SheetName))
 		
 		xlBook = xlApp.Workbooks.Open(mCSVFile)
 		xlSheet = xlBook.Sheets(SheetName)

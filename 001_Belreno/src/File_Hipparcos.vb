@@ -40,7 +40,7 @@ Module File_Hipparcos
 				Dim ra As Double = CDbl(words(0))
 				Dim dec As Double = CDbl(words(1))
 				Dim Radius As Double = CDbl(words(2)) / 60.0 ' d
-				If Not Base.zmy(ra, dec, Radius, xds) Then
+				If Not Base.FindHipparcosHDNumber(ra, dec, Radius, xds) Then
 					Base.set_wait_cursor(False)
 					Return False
 				End If
@@ -56,7 +56,7 @@ Module File_Hipparcos
 			' The completion handler sets this flag and Data only on success.
 			HipparcosLightCurveDownloaded = False
 			Base.set_wait_time(60)
-			Base.zrm()
+			Base.restart_wait_time()
 			MyHipparcosWebClient.DownloadStringAsync(New Uri(url))
 			Do Until HipparcosLightCurveDownloaded OrElse Not Base.circular_wait_cursor OrElse ParentObsWin.CircularWaitCursorCanceled
 				Base.wait(0.1, False)

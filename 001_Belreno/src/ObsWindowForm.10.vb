@@ -196,7 +196,7 @@ Partial Public Class ObsWindowForm
         For Each s As ObsSet In ParentObsWin.ObsSets
             If IsNothing(s.obs) Then Continue For
             For i As Integer = 0 To s.obs.Length - 1
-                If Not Base.zmc(s.obs(i).jd, s.obs(i).mag, XMin, XMax, YMin, YMax) Then s.obs(i).Active = False
+                If Not Base.IsPointInRectangle(s.obs(i).jd, s.obs(i).mag, XMin, XMax, YMin, YMax) Then s.obs(i).Active = False
             Next
         Next
         UpdateChart(False)

@@ -741,7 +741,7 @@ Partial Public Class ObsWindowForm
             For i = 0 To acov.Count - 1
                 ' Only points inside the current limits are added. They become chart points in
                 ' acnt, not GDI drawing.
-                If Base.zmc(acov(i), acow(i), XMin, XMax, YMin, YMax) = True Then
+                If Base.IsPointInRectangle(acov(i), acow(i), XMin, XMax, YMin, YMax) = True Then
                     acnt.Points.AddXY(acov(i), acow(i))
                     acnt.Points(acnt.Points.Count - 1).MarkerBorderColor = aBorderColor
                     acnt.Points(acnt.Points.Count - 1).MarkerColor = ResidualsColor

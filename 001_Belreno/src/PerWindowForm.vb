@@ -1523,7 +1523,7 @@ Public Class PerWindowForm
                     ECVString = Base.FormatDecimals(1.0 / ExtremumCursorFreq,
                                          My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                     ECVString += ""
-                    ECVString += Base.FormatDecimals(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr),
+                    ECVString += Base.FormatDecimals(Base.PeriodErrorFromFrequencyError(ExtremumCursorFreq, ExtremumCursorFreqErr),
                                           My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                 Else
                     ECVString = Base.FormatDecimals(ExtremumCursorFreq,
@@ -1537,7 +1537,7 @@ Public Class PerWindowForm
                     ECVString = Base.FormatDecimals(1.0 / ExtremumCursorFreq * 24.0,
                                          My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                     ECVString += ""
-                    ECVString += Base.FormatDecimals(Base.zpd(ExtremumCursorFreq, ExtremumCursorFreqErr) * 24.0,
+                    ECVString += Base.FormatDecimals(Base.PeriodErrorFromFrequencyError(ExtremumCursorFreq, ExtremumCursorFreqErr) * 24.0,
                                           My.Forms.Belreno.PM.MainLevel.TimeSignificantDigits)
                 Else
                     ECVString = Base.FormatDecimals(ExtremumCursorFreq / 24.0,

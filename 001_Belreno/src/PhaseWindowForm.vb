@@ -254,7 +254,7 @@ Public Class PhaseWindowForm
             End If
 
             ' Every entry whose key matches this window's key is removed, duplicates included.
-            ParentObsWin.PhaseWins.RemoveAll(Function(pw As PhaseWindow) pw.Key = Base.zka(Me.ParentPhaseWin.Key))
+            ParentObsWin.PhaseWins.RemoveAll(Function(pw As PhaseWindow) pw.Key = Base.TrimKey(Me.ParentPhaseWin.Key))
 
             If InWWZPerWinMode Then
                 ParentWWZPerWinForm.PhaseWinFormVisible = False

@@ -423,9 +423,9 @@ Public Class SurveyStandInTests
     Public Sub HipparcosPositionFindsTheNearestCatalogueStar()
         Assert.True(Redirected)
         Dim args As Object() = {10.51, 30.0, 0.05, ""}
-        Assert.True(CBool(FileFormatTests.Run("Base", "zmy", args)))
+        Assert.True(CBool(FileFormatTests.Run("Base", "FindHipparcosHDNumber", args)))
         Assert.Equal("400006", args(3))
-        Assert.False(CBool(FileFormatTests.Run("Base", "zmy", 100.0, 30.0, 0.05, "")))
+        Assert.False(CBool(FileFormatTests.Run("Base", "FindHipparcosHDNumber", 100.0, 30.0, 0.05, "")))
     End Sub
 
 End Class
