@@ -9,7 +9,7 @@ Public Class AsasSnSurveyProvider
 
     Public Property ParentObsWin As ObsWindow
 
-    Public Function afwe(ra As Double, dec As Double, radius As Double) As AstroSurveySearchResult(Of AsasSnSearchResult)
+    Public Function Search(ra As Double, dec As Double, radius As Double) As AstroSurveySearchResult(Of AsasSnSearchResult)
         Dim url = String.Format("{0}/photometry/search.csv?ra={1}&dec={2}&radius={3}", ServiceAddress, SurveyCsv.Q(ra), SurveyCsv.Q(dec), SurveyCsv.Q(radius))
         Return SurveyCsv.Search(url, ra, dec, radius, AddressOf ToSearchResult)
     End Function
@@ -23,7 +23,7 @@ Public Class AsasSnSurveyProvider
     ''' <summary>
     ''' quality is the value-quality code the caller asks for (0 = values of any quality).
     ''' </summary>
-    Public Function afwf(id As String, quality As Short) As AstroSurveyRecord(Of LightCurveCsvModel)
+    Public Function LoadLightCurve(id As String, quality As Short) As AstroSurveyRecord(Of LightCurveCsvModel)
         Dim url = String.Format("{0}/photometry/{1}.csv?quality={2}", ServiceAddress, SurveyCsv.Q(id), quality)
         Return SurveyCsv.LoadLightCurve(url, "ASAS-SN " & id, "ASAS-SN Sky Patrol (Shappee et al. 2014; Kochanek et al. 2017)", Function(c) String.Join(",", c.Take(4)))
     End Function

@@ -40,9 +40,9 @@ Partial Public Class Belreno
                 Case BelrenoFileType.cBelreno2File : IsCorrect = BelrenoBinary_IsAFormerBelrenoLayoutFile(File)
                 Case BelrenoFileType.cASAS : IsCorrect = IsASASFile(File)
                 Case BelrenoFileType.cASASSN : IsCorrect = IsASASSNFile(File)
-                Case BelrenoFileType.cAAVSOaid : IsCorrect = ahec(File)
+                Case BelrenoFileType.cAAVSOaid : IsCorrect = IsAAVSOaidFile(File)
                 Case BelrenoFileType.cAIP4Win2 : IsCorrect = IsItLesveP_AAVSO_FileFormat(File)
-                Case BelrenoFileType.cDASCH : IsCorrect = ahef(File)
+                Case BelrenoFileType.cDASCH : IsCorrect = IsDASCHFile(File)
                 Case BelrenoFileType.cALCDEF : IsCorrect = IsALCDEFFile(File)
                 ' cTxt is never confirmed here and never returned by probing.
                 Case BelrenoFileType.cTxt : IsCorrect = False
@@ -60,9 +60,9 @@ Partial Public Class Belreno
             If BelrenoBinary_IsAFormerBelrenoLayoutFile(File) Then Return BelrenoFileType.cBelreno2File
             If IsASASFile(File) Then Return BelrenoFileType.cASAS
             If IsASASSNFile(File) Then Return BelrenoFileType.cASASSN
-            If ahec(File) Then Return BelrenoFileType.cAAVSOaid
+            If IsAAVSOaidFile(File) Then Return BelrenoFileType.cAAVSOaid
             If IsItLesveP_AAVSO_FileFormat(File) Then Return BelrenoFileType.cAIP4Win2
-            If ahef(File) Then Return BelrenoFileType.cDASCH
+            If IsDASCHFile(File) Then Return BelrenoFileType.cDASCH
             If IsALCDEFFile(File) Then Return BelrenoFileType.cALCDEF
             set_wait_cursor(False)
             Return BelrenoFileType.cUnknown
@@ -91,9 +91,9 @@ Partial Public Class Belreno
                 Case BelrenoFileType.cBelreno2File : BelrenoBinary_OpenAsBelrenoOneDotThreePointSevenLayoutFile(FileName)
                 Case BelrenoFileType.cASAS : ConvertASASFileToDataObjects(FileName, Nothing)
                 Case BelrenoFileType.cASASSN : OpenASASSNFile(FileName)
-                Case BelrenoFileType.cAAVSOaid : ahee(FileName)
+                Case BelrenoFileType.cAAVSOaid : OpenAAVSOaidFile(FileName)
                 Case BelrenoFileType.cAIP4Win2 : Read_AAVSOExtendedFileFormat(FileName)
-                Case BelrenoFileType.cDASCH : ahej(FileName)
+                Case BelrenoFileType.cDASCH : OpenDASCHFile(FileName)
                 Case BelrenoFileType.cALCDEF : OpenALCDEFFile(FileName, Nothing)
                 ' Exiting here means MRUFileList.AddFile is never called for an unreadable file.
                 Case BelrenoFileType.cUnknown

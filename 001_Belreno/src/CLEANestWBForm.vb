@@ -150,7 +150,7 @@ Public Class CLEANestWBForm
     Private Sub Fit()
         Dim Power, Amp2 As Double
         SetFrequencies()
-        Cleanest.ahjt(Freqs.Count, Power, Amp2)
+        Cleanest.CalcMultiFrequencyFit(Freqs.Count, Power, Amp2)
         FillDGV(True)
         ParentPerWinForm.RefreshChart()
     End Sub
@@ -186,7 +186,7 @@ Public Class CLEANestWBForm
             set_wait_cursor(True)
             SetFrequencies()
             PW.PeakMatrix = Nothing
-            Cleanest.ahjm()
+            Cleanest.HillClimbPeriods()
             For i As Integer = 1 To Freqs.Count
                 Freqs(i - 1) = PW.FreqToTest(i)
             Next
@@ -207,7 +207,7 @@ Public Class CLEANestWBForm
         Try
             set_wait_cursor(True)
             SetFrequencies()
-            Cleanest.ahjn()
+            Cleanest.AddFrequencyAndEstimateErrors()
             ' The scan's peaks now head the window's peak list, so only the frequencies are listed.
             FillDGV(False)
             PW.DetermineExtremeFreqs()
@@ -222,7 +222,7 @@ Public Class CLEANestWBForm
     Private Sub Fit_Btn_Click(sender As Object, e As EventArgs) Handles Fit_Btn.Click
         Try
             Fit()
-            Cleanest.ahjo()
+            Cleanest.ComputeFitValues()
             Plot(True)
         Catch ex As Exception
             LogException(ex, False)
@@ -232,7 +232,7 @@ Public Class CLEANestWBForm
     Private Sub Residuals_Btn_Click(sender As Object, e As EventArgs) Handles Residuals_Btn.Click
         Try
             Fit()
-            Cleanest.ahjp()
+            Cleanest.ComputeResiduals()
             Plot(False)
         Catch ex As Exception
             LogException(ex, False)
@@ -274,7 +274,7 @@ Public Class CLEANestWBForm
                 Dlg.RestoreDirectory = True
                 If Dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
                 Fit()
-                Cleanest.ahjq(Dlg.FileName)
+                Cleanest.WriteResidualsFile(Dlg.FileName)
             End Using
         Catch ex As Exception
             LogException(ex, False)

@@ -3,7 +3,7 @@ Option Compare Text
 ''' <summary>
 ''' Hides the DASCH observations of a window by their plate flags: one check box per AFLAGS bit
 ''' (31) and per QFLAGS bit (13). The checked bits form the window's filter strings, most
-''' significant bit on the left, which File_DASCH.ahei compares with each observation's flags.
+''' significant bit on the left, which File_DASCH.FlagsPassFilter compares with each observation's flags.
 ''' </summary>
 Public Class DASCH_ShowHideObsForm
 

@@ -8,7 +8,7 @@ Module File_AAVSOaid
     ''' Returns True only when the first non-blank line has "Uncertainty" at character 14, 1-based.
     ''' A missing, unreadable or empty file goes to the catch and returns False.
     ''' </summary>
-    Public Function ahec(ByVal aFile As String) As Boolean
+    Public Function IsAAVSOaidFile(ByVal aFile As String) As Boolean
         Try
             If aFile = "" Then Return False
 
@@ -143,7 +143,7 @@ Module File_AAVSOaid
     ''' The set is attached to the window before parsing. On failure it is detached and the window
     ''' closed again.
     ''' </summary>
-    Public Sub ahee(ByVal DataFilePath As String)
+    Public Sub OpenAAVSOaidFile(ByVal DataFilePath As String)
         Try
             set_wait_cursor(True)
             Dim obsset1 As New ObsSet

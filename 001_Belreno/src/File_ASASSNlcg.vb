@@ -14,7 +14,7 @@ Module File_ASASSNlcg
     Private mSurveyProvider As AsasSnSurveyProvider
 
     ''' <summary>
-    ''' Missing is passed as the second argument to afwf.
+    ''' Missing is passed as the second argument to LoadLightCurve.
     ''' </summary>
     Private Const Missing As Short = 0 'if value is missing
     Private Const Valid As Short = 1 'valid value
@@ -42,7 +42,7 @@ Module File_ASASSNlcg
 
             '-------------  Search by RA, DEC, and Radius -------------
             Dim searchResult As AstroSurveySearchResult(Of AsasSnSearchResult) = New AstroSurveySearchResult(Of AsasSnSearchResult)
-            searchResult = mSurveyProvider.afwe(RAdegrees, DECdegrees, Rad)
+            searchResult = mSurveyProvider.Search(RAdegrees, DECdegrees, Rad)
 
             ' Each later exit calls Base.set_wait_cursor(False) before returning; the Catch path calls
             ' Base.show_wait_cursor instead. Keep this pairing when adding returns.
@@ -70,7 +70,7 @@ Module File_ASASSNlcg
 
             If success Then
                 Dim rec As AsasSnSearchResult = searchResult.Records(selectedIndex)
-                Dim lcRecord As AstroSurveyRecord(Of LightCurveCsvModel) = mSurveyProvider.afwf(rec.ID, Missing)
+                Dim lcRecord As AstroSurveyRecord(Of LightCurveCsvModel) = mSurveyProvider.LoadLightCurve(rec.ID, Missing)
 
                 If lcRecord.Status.Equals(SurveyRequestStatus.LOAD_SUCCESS) Then
                     ' Set before parsing, so the caller sees the title even when parsing fails.

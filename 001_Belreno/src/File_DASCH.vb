@@ -8,7 +8,7 @@ Module File_DASCH
     ''' The first line, uppercased, must start with d.fsj and contain d.fsl and d.fsn. Any exception
     ''' returns False.
     ''' </summary>
-    Public Function ahef(ByVal aFile As String) As Boolean
+    Public Function IsDASCHFile(ByVal aFile As String) As Boolean
 
         Dim LineOk As Boolean = False
         Dim ThisHeader As String = d.fsj.ToUpper
@@ -72,7 +72,7 @@ Module File_DASCH
     ''' below 0.4 and must pass both flag masks. With BlackObs False, a row is kept when either mask
     ''' fails. A row with error 0.4 or more that passes both masks ends up in neither set.
     ''' </summary>
-    Public Function aheh(ByVal FilePath As String,
+    Public Function ReadDASCHObservations(ByVal FilePath As String,
                          ByVal BlackObs As Boolean,
                          ByVal ObsSetKey As String,
                          ByRef Obs() As ObsSet.Observation,
@@ -117,8 +117,8 @@ Module File_DASCH
                 Obs1(curObs).mag = CDbl(s(2))
                 Obs1(curObs).mag_error = CDbl(s(3))
                 Obs1(curObs).Active = True
-                Obs1(curObs).Filter = zjt(CLng(s(11)))
-                Obs1(curObs).ObsCode = zjt(CLng(s(14)))
+                Obs1(curObs).Filter = FlagsToBinary(CLng(s(11)))
+                Obs1(curObs).ObsCode = FlagsToBinary(CLng(s(14)))
                 curObs += 1
                 ReDim Preserve Obs1(curObs)
             End While
@@ -133,8 +133,8 @@ Module File_DASCH
             ReDim Obs(curObs)
             For i As Long = 0 To Obs1.Count - 1
                 If BlackObs And Obs1(i).mag_error >= 0.4 Then Continue For
-                Dim GoodFilter As Boolean = ahei(Obs1(i).Filter, d.fsp)
-                Dim GoodObsCode As Boolean = ahei(Obs1(i).ObsCode, "0000000010001")
+                Dim GoodFilter As Boolean = FlagsPassFilter(Obs1(i).Filter, d.fsp)
+                Dim GoodObsCode As Boolean = FlagsPassFilter(Obs1(i).ObsCode, "0000000010001")
                 If BlackObs Then
                     If Not (GoodFilter) OrElse Not (GoodObsCode) Then Continue For
                 Else
@@ -169,7 +169,7 @@ Module File_DASCH
     ''' j=13, which holds "1", so the result is False. Flag positions beyond the filter's left end
     ''' are ignored. An empty AQflags, or an exception, gives True.
     ''' </summary>
-    Public Function ahei(ByVal AQflags As String, ByVal AQFLAGSFilter As String) As Boolean
+    Public Function FlagsPassFilter(ByVal AQflags As String, ByVal AQFLAGSFilter As String) As Boolean
         'Returns FALSE if AQFLAGSFilter (e.g. "1011000") contains any 1's in the 
         'same positions as AQflags (e.g. "1101110").
         Try
@@ -192,7 +192,7 @@ Module File_DASCH
     ''' Both sets are attached before reading. The red set is read first and the black set only if
     ''' red succeeded. A failed set is detached.
     ''' </summary>
-    Public Sub ahej(ByVal DataFilePath As String)
+    Public Sub OpenDASCHFile(ByVal DataFilePath As String)
         Try
             set_wait_cursor(True)
             Dim BlackObset As New ObsSet
@@ -218,7 +218,7 @@ Module File_DASCH
 
 
             ''Fetch the red observations first
-            If (aheh(DataFilePath, False, RedObsset.Key, RedObs, MinJD, MaxJD, MinMag, MaxMag)) Then
+            If (ReadDASCHObservations(DataFilePath, False, RedObsset.Key, RedObs, MinJD, MaxJD, MinMag, MaxMag)) Then
 
                 weHaveRedData = True
 
@@ -246,7 +246,7 @@ Module File_DASCH
             ''Fetch Black Obs
             If weHaveRedData Then
                 ' This call overwrites MinJD through MaxMag, which the red set has already copied.
-                If (aheh(DataFilePath, True, BlackObset.Key, BlackObs, MinJD, MaxJD, MinMag, MaxMag)) Then
+                If (ReadDASCHObservations(DataFilePath, True, BlackObset.Key, BlackObs, MinJD, MaxJD, MinMag, MaxMag)) Then
 
                     weHaveRedData = True
 
@@ -286,8 +286,8 @@ Module File_DASCH
     End Sub
 
 
-    ''' <summary>The flag word as binary digits, most significant first: 18 gives "10010", as ahei compares them.</summary>
-    Private Function zjt(ByVal Flags As Long) As String
+    ''' <summary>The flag word as binary digits, most significant first: 18 gives "10010", as FlagsPassFilter compares them.</summary>
+    Private Function FlagsToBinary(ByVal Flags As Long) As String
         Return Convert.ToString(Flags, 2)
     End Function
 End Module

@@ -8,7 +8,7 @@ Imports Accord.Math
 
 ''' <summary>
 ''' Module-level fields hold the window, the downloaded text and the completion flag, so only one
-''' download can run at a time. ahai must run before ahaj because ahaj uses mParentObsWin.
+''' download can run at a time. SetParentObsWin must run before DownloadZTFLightCurves because DownloadZTFLightCurves uses mParentObsWin.
 ''' </summary>
 Module File_ZTF_Irsa
 Private mParentObsWin As ObsWindow
@@ -16,14 +16,14 @@ Private SvyXmlString As String
     Private pXmR As XmReader = New XmReader
 Private isDownloadCompleted As Boolean = False
 
-    Public Sub ahai(mObsWin As ObsWindow)
+    Public Sub SetParentObsWin(mObsWin As ObsWindow)
         mParentObsWin = mObsWin
     End Sub
     ''' <summary>
-    ''' Returns True once the text has been parsed. ahak swallows its own errors, so True can come
+    ''' Returns True once the text has been parsed. ReadZTFVOTable swallows its own errors, so True can come
     ''' with partial sets. Only sets whose Key passes Base.IsValidKey are filled.
     ''' </summary>
-    Public Function ahaj(ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ByRef iObsSet As ObsSet, ObjectName As String) As Boolean
+    Public Function DownloadZTFLightCurves(ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ByRef iObsSet As ObsSet, ObjectName As String) As Boolean
         Try
 
             'Build online query command
@@ -75,7 +75,7 @@ Private isDownloadCompleted As Boolean = False
             ' GetTempPath ends with a separator, so plain concatenation gives a valid path.
             Dim pathName As String = IO.Path.Combine({IO.Path.GetTempPath}) + Base.GenerateRandomAlphanumericString + d.eno       'temporary data file
             IO.File.WriteAllText(pathName, SvyXmlString)
-            ahak(pathName, rObsSet, gObsSet, iObsSet)
+            ReadZTFVOTable(pathName, rObsSet, gObsSet, iObsSet)
 
             ' If the delete fails, it is ignored and the temporary file stays behind.
             Try
@@ -100,7 +100,7 @@ Private isDownloadCompleted As Boolean = False
     ''' Each array keeps one spare slot past its last stored observation. The slots are trimmed
     ''' after the loop.
     ''' </summary>
-    Public Sub ahak(ZTFxmlFile As String, ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ByRef iObsSet As ObsSet)
+    Public Sub ReadZTFVOTable(ZTFxmlFile As String, ByRef rObsSet As ObsSet, ByRef gObsSet As ObsSet, ByRef iObsSet As ObsSet)
 
         Dim gObsCount As Long = 1
         Dim rObsCount As Long = 1
@@ -126,7 +126,7 @@ Private isDownloadCompleted As Boolean = False
                 'Download attribute values until end of columns      
                 .MoveToSection(d.ens)
 
-                Do While .ahaz
+                Do While .ReadNext
                     If Not NextDataAvailable Then Exit Do
 
                     NextDataAvailable = ReadNextObservation(tObsCode, tJD, tmag, tdMag, tBand)   'get col values
@@ -248,11 +248,11 @@ Private isDownloadCompleted As Boolean = False
     ''' </summary>
     Private Function GetNextValue(ByRef nextValue As String) As Boolean
         Try
-            If Not (pXmR.ahaz) Then Return False
-            If Not (pXmR.ahaz) Then Return False
-            nextValue = pXmR.ahba()
-            If Not (pXmR.ahaz) Then Return False
-            If Not (pXmR.ahaz) Then Return False
+            If Not (pXmR.ReadNext) Then Return False
+            If Not (pXmR.ReadNext) Then Return False
+            nextValue = pXmR.CurrentValue()
+            If Not (pXmR.ReadNext) Then Return False
+            If Not (pXmR.ReadNext) Then Return False
             Return True
         Catch ex As Exception
         End Try
@@ -263,12 +263,12 @@ Private isDownloadCompleted As Boolean = False
             tString = ""
             ' Option Compare Text makes this comparison case-insensitive.
             Do While tString <> "TR"
-                If Not (pXmR.ahaz) Then Return False
-                tString = pXmR.ahbb()
+                If Not (pXmR.ReadNext) Then Return False
+                tString = pXmR.CurrentName()
             Loop
 
-            If Not (pXmR.ahaz) Then Return False        'goto next line
-            If Not (pXmR.ahaz) Then Return False        'goto next line
+            If Not (pXmR.ReadNext) Then Return False        'goto next line
+            If Not (pXmR.ReadNext) Then Return False        'goto next line
             Return True
         Catch ex As Exception
         End Try

@@ -71,12 +71,12 @@ Public Class Form_ZTFlcg
             With Belreno.PM.ZTFlcg
                 If .IrsaIsSource Then
                     If Not (.gFilter OrElse .rFilter OrElse .iFilter) Then Exit Try
-                    File_ZTF_Irsa.ahai(ParentObsWin)
+                    File_ZTF_Irsa.SetParentObsWin(ParentObsWin)
                     If .gFilter Then gSet = AddSurveySet("ZTF g", Target, .MarkerSize, .ShowMagErrorBars)
                     If .rFilter Then rSet = AddSurveySet("ZTF r", Target, .MarkerSize, .ShowMagErrorBars)
                     If .iFilter Then iSet = AddSurveySet("ZTF i", Target, .MarkerSize, .ShowMagErrorBars)
                     ' IRSA takes the cone as "RA Dec radius" in degrees.
-                    Loaded = File_ZTF_Irsa.ahaj(rSet, gSet, iSet, String.Format(CultureInfo.InvariantCulture, "{0} {1} {2}", RA, Dec, .SearchRadius / 3600.0))
+                    Loaded = File_ZTF_Irsa.DownloadZTFLightCurves(rSet, gSet, iSet, String.Format(CultureInfo.InvariantCulture, "{0} {1} {2}", RA, Dec, .SearchRadius / 3600.0))
                 Else
                     If Not (.gLasairFilter OrElse .rLasairFilter) Then Exit Try
                     ZTFInitialize(ParentObsWin)

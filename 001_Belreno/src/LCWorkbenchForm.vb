@@ -307,13 +307,13 @@ Public Class LCWorkbenchForm
 #Region "LOWESS"
 
     ''' <summary>Lowess_fit announces the number of steps of the run.</summary>
-    Public Sub accx(ByVal Steps As Long)
+    Public Sub StartLowessProgress(ByVal Steps As Long)
         Lowess_PB.Maximum = CInt(Math.Min(Math.Max(Steps, 1), Integer.MaxValue))
         Lowess_PB.Value = 0
     End Sub
 
     ''' <summary>One step of the LOWESS run; every 100th lets the Cancel button be clicked.</summary>
-    Public Sub acda()
+    Public Sub StepLowessProgress()
         If Lowess_PB.Value < Lowess_PB.Maximum Then Lowess_PB.Value += 1
         If Lowess_PB.Value Mod 100 = 0 Then Application.DoEvents()
     End Sub
@@ -335,7 +335,7 @@ Public Class LCWorkbenchForm
             LowessCancelClicked = False
             LowessRun_Btn.Enabled = False
             LowessCancel_Btn.Enabled = True
-            Lowess_fit.ahel(Me)
+            Lowess_fit.SetParentForm(Me)
             ObsWin.Lowess_X = Nothing
             ObsWin.Lowess_FitIsVisible = True
             ObsWin.ObsWindowSetToChanged()

@@ -1,11 +1,11 @@
 Module Lowess_fit
     ''' <summary>
-    ''' ahel must be called before ahem. Otherwise the first form access throws, and the empty catch
-    ''' ends ahem silently.
+    ''' SetParentForm must be called before LowessFit. Otherwise the first form access throws, and the empty catch
+    ''' ends LowessFit silently.
     ''' </summary>
     Private ParentLCWBForm As LCWorkbenchForm
 
-    Public Sub ahel(ByVal mParentLCWBForm As LCWorkbenchForm)
+    Public Sub SetParentForm(ByVal mParentLCWBForm As LCWorkbenchForm)
         ParentLCWBForm = mParentLCWBForm
     End Sub
 
@@ -14,7 +14,7 @@ Module Lowess_fit
     ''' The arrays are 1-based and index 0 is ignored. m1 is both the last index and the point
     ''' count. For the test case, f=0.25 and m1=20 give Int(f*m1)=5.
     ''' </summary>
-    Public Sub ahem(x() As Double, y() As Double, f As Double, nsteps As Integer, delta As Double, _
+    Public Sub LowessFit(x() As Double, y() As Double, f As Double, nsteps As Integer, delta As Double, _
         ByRef ys() As Double, rw() As Double, ByRef res() As Double)
         Try
             'Computes the robust locally weighted regression (LOWESS) curve,
@@ -34,7 +34,7 @@ Module Lowess_fit
 
 
             ' For the test case this is 20*3=60.
-            ParentLCWBForm.accx(m1 * (nsteps + 1))
+            ParentLCWBForm.StartLowessProgress(m1 * (nsteps + 1))
 
 
             ' There are nsteps+1 passes. The first is unweighted, and the last computes residuals
@@ -54,7 +54,7 @@ Module Lowess_fit
 
                 Do
 
-                    ParentLCWBForm.acda()
+                    ParentLCWBForm.StepLowessProgress()
 
 
                     'Find best update point
@@ -255,7 +255,7 @@ Module Lowess_fit
     ''' The test data put ten points at x=6 (indices 6-15) to exercise ties, and an isolated point
     ''' at x=50.
     ''' </summary>
-    Public Sub aheo()
+    Public Sub RunLowessTestCase()
         'Run Lowess with a simple test case:
 
         Dim x(20) As Double
@@ -311,7 +311,7 @@ Module Lowess_fit
         Dim nsteps As Integer = 2
         Dim delta As Double = 0.0
 
-        ahem(x, y, f, nsteps, delta, ys, rw, res)
+        LowessFit(x, y, f, nsteps, delta, ys, rw, res)
 
     End Sub
 

@@ -82,7 +82,7 @@ Public Class ObsSet
     ''' </summary>
     Private Function IsRejected(o As Observation) As Boolean
         If ParentObsWin Is Nothing OrElse Not ParentObsWin.IsDASCHLightCurve Then Return False
-        Return Not ahei(o.Filter, ParentObsWin.DASCH_AFLAGS_Filter) OrElse Not ahei(o.ObsCode, ParentObsWin.DASCH_QFLAGS_Filter)
+        Return Not FlagsPassFilter(o.Filter, ParentObsWin.DASCH_AFLAGS_Filter) OrElse Not FlagsPassFilter(o.ObsCode, ParentObsWin.DASCH_QFLAGS_Filter)
     End Function
 
     Public Function GetObservationsCount() As Long

@@ -460,7 +460,7 @@ Partial Public Class ObsWindow
         ReDim Lowess_Ysmoothed(n - 1), Lowess_Weights(n - 1), Lowess_Residuals(n - 1)
         Dim Span As Double = Lowess_Parameters.Smoothing / 100.0
         If Span <= 0 OrElse Span > 1 Then Span = 0.3
-        Lowess_fit.ahem(Lowess_X, Lowess_Y, Span, Lowess_Parameters.Iterations, 0, Lowess_Ysmoothed, Lowess_Weights, Lowess_Residuals)
+        Lowess_fit.LowessFit(Lowess_X, Lowess_Y, Span, Lowess_Parameters.Iterations, 0, Lowess_Ysmoothed, Lowess_Weights, Lowess_Residuals)
     End Sub
 
     ''' <summary>

@@ -11,7 +11,7 @@ Public Class Period_CLEANest
 	''' Hill climbing in period. The outer loop ends only after lst frequencies in a row give no
 	''' gain, because any gain resets ifre to 0.
 	''' </summary>
-	Public Sub ahjm()
+	Public Sub HillClimbPeriods()
 		Dim a1() As Double
 		Dim u() As Double
 
@@ -124,19 +124,19 @@ Public Class Period_CLEANest
 				ParentPerWin.FindPeakEnd(freq, h, PerWindow.SortOrder.SortAscending)
 			Next
 
-			ahjt(NbrFrequencies, j, amp2)		'for the last time
+			CalcMultiFrequencyFit(NbrFrequencies, j, amp2)		'for the last time
 
 		Catch ex As Exception
 			LogException(ex, False)
 		End Try
 	End Sub
 
-	Public Sub ahjn()
+	Public Sub AddFrequencyAndEstimateErrors()
 		Dim dummy1 As Double
 		Dim dummy2 As Double
 		Try
 			' now calc the fourier coefficients after the last multiple DCDFT
-			ahjt(NbrFrequencies, dummy1, dummy2)
+			CalcMultiFrequencyFit(NbrFrequencies, dummy1, dummy2)
 			DFourAmp2 = dummy2
 
 			NbrFrequencies += 1
@@ -173,7 +173,7 @@ Public Class Period_CLEANest
 	''' <summary>
 	''' Fitted value at each observation time. Slots 0..BigN are filled; slot BigN+1 stays 0.
 	''' </summary>
-	Public Sub ahjo()
+	Public Sub ComputeFitValues()
 		Dim f As Double
 		Dim fitval As Double
 		Dim dummy As Double
@@ -201,7 +201,7 @@ Public Class Period_CLEANest
 	''' <summary>
 	''' Residuals shifted by mean_mag, so they lie at the light curve's mean level.
 	''' </summary>
-	Public Sub ahjp()
+	Public Sub ComputeResiduals()
 		Dim f As Double
 		Dim fitval As Double
 		Dim dummy As Double
@@ -230,7 +230,7 @@ Public Class Period_CLEANest
 	''' Writes JD, residual+mean, original mag and fit per line, in UTF-8 without BOM. The file is
 	''' opened outside Try, so a failure to open reaches the caller.
 	''' </summary>
-	Public Sub ahjq(ByVal aFile As String)
+	Public Sub WriteResidualsFile(ByVal aFile As String)
 
 		Dim mUTF8 As New System.Text.UTF8Encoding(False)
 		Dim mWriter As System.IO.StreamWriter
@@ -349,7 +349,7 @@ Public Class Period_CLEANest
 		End Try
 	End Sub
 
-	Public Sub ahjt(ByVal NbrFrequencies As Integer, ByRef Power As Double, ByRef amp2 As Double)
+	Public Sub CalcMultiFrequencyFit(ByVal NbrFrequencies As Integer, ByRef Power As Double, ByRef amp2 As Double)
 		Dim CanditatePeriod As Double
 		Dim isin As Integer
 		Dim Isinp As Integer
@@ -381,7 +381,7 @@ Public Class Period_CLEANest
 			' calculate the errors
 			' the orbital frequency
 			tJD = ParentPerWin.a(BigN).jd - ParentPerWin.a(0).jd
-			yisvar = zlx(variance_mag, BigN + 1) ^ 2
+			yisvar = SampleStandardDeviation(variance_mag, BigN + 1) ^ 2
 			' Scales the variance by (BigN - 2*Power)/(BigN - 3*NbrFrequencies). A negative result
 			' is clamped to 0.
 			yisvar = yisvar * (BigN - 2 * Power) / (BigN - 3 * NbrFrequencies) 'powrat
@@ -407,7 +407,7 @@ Public Class Period_CLEANest
 				If Not (ParentPerWin.PeakMatrix(i).cosi = 0) Then
 					t43 = -ParentPerWin.PeakMatrix(i).sini / ParentPerWin.PeakMatrix(i).cosi
 					SinPhaseErr = Math.Atan(t43)
-					SinPhaseErr = zlv(-ParentPerWin.PeakMatrix(i).sini, ParentPerWin.PeakMatrix(i).cosi)
+					SinPhaseErr = PrincipalArcTangent(-ParentPerWin.PeakMatrix(i).sini, ParentPerWin.PeakMatrix(i).cosi)
 					PhaseJ = SinPhaseErr / 2.0# / Math.PI
 				ElseIf ParentPerWin.PeakMatrix(i).sini > 0 Then
 					PhaseJ = -0.25
@@ -434,7 +434,7 @@ Public Class Period_CLEANest
 	''' <summary>
 	''' Standard deviation of n values with the population variance v, with the n - 1 divisor.
 	''' </summary>
-	Private Function zlx(ByVal v As Double, ByVal n As Long) As Double
+	Private Function SampleStandardDeviation(ByVal v As Double, ByVal n As Long) As Double
 		If n < 2 Then Return SquareRoot(v)
 		Return SquareRoot(v * n / (n - 1))
 	End Function
@@ -442,7 +442,7 @@ Public Class Period_CLEANest
 	''' <summary>
 	''' Principal arc tangent of y / x, in (-pi/2, pi/2); the caller folds the quadrant.
 	''' </summary>
-	Private Function zlv(ByVal y As Double, ByVal x As Double) As Double
+	Private Function PrincipalArcTangent(ByVal y As Double, ByVal x As Double) As Double
 		Return Math.Atan(y / x)
 	End Function
 

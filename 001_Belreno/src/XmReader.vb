@@ -37,7 +37,7 @@ Public Class XmReader
     ''' ReinitializeAtLastElement. If no match is found, the reader is left at end of file.
     ''' </summary>
     Public Sub MoveToSection(ElementName As String)        'initialize reader at given element
-        ahav()
+        CloseStream()
 
         pStream = XmlReader.Create(XMLFile, pRe)
 
@@ -64,7 +64,7 @@ Public Class XmReader
 
     End Sub
 
-    Public Sub ahav(Optional ElementName As String = "")
+    Public Sub CloseStream(Optional ElementName As String = "")
         If Base.IsValidKey(pStream) = True Then
             pStream.Close()
             pStream.Dispose()
@@ -110,7 +110,7 @@ Public Class XmReader
 
 
 
-    Public Sub ahay(AttrName As String, ByRef AttrCtl As System.Windows.Forms.Control)      'assign string to control
+    Public Sub ReadIntoControl(AttrName As String, ByRef AttrCtl As System.Windows.Forms.Control)      'assign string to control
         ' Control types are matched by their lower-cased type name. The element text is converted
         ' implicitly to each property's type.
         Dim ctlt As Type = AttrCtl.GetType          'get control type
@@ -128,13 +128,13 @@ Public Class XmReader
             CType(AttrCtl, System.Windows.Forms.NumericUpDown).Value = CInt(ReadProperty(AttrName))
         End If
     End Sub
-    Public Function ahaz() As Boolean        'read single element of tag
+    Public Function ReadNext() As Boolean        'read single element of tag
         Return pStream.Read
     End Function
-    Public Function ahba() As String
+    Public Function CurrentValue() As String
         Return pStream.Value
     End Function
-    Public Function ahbb() As String
+    Public Function CurrentName() As String
         Return pStream.Name
     End Function
 

@@ -103,7 +103,7 @@ End Class
 
 ''' <summary>
 ''' Element name of the document root, and the lower-cased control type names that XmWriter.WriteXmNode
-''' and XmReader.ahay compare with GetType.Name.ToLower.
+''' and XmReader.ReadIntoControl compare with GetType.Name.ToLower.
 ''' </summary>
 Public Module XmKeys
     Public Const gNodeRoot As String = "Belreno"

@@ -105,9 +105,9 @@ Public Class SurveyProviderTests
             Dim saved = AsasSnSurveyProvider.ServiceAddress
             AsasSnSurveyProvider.ServiceAddress = svc.Address
             Try
-                Dim found = New AsasSnSurveyProvider().afwe(StarRA, StarDec, 1.0)
+                Dim found = New AsasSnSurveyProvider().Search(StarRA, StarDec, 1.0)
                 Assert.Equal("661427528902", found.Records.Single.ID)
-                Assert.Empty(New AsasSnSurveyProvider().afwe(10.0, -20.0, 1.0).Records)
+                Assert.Empty(New AsasSnSurveyProvider().Search(10.0, -20.0, 1.0).Records)
 
                 Dim s = NewSet()
                 Dim args As Object() = {s, StarRA, StarDec, 1.0, "291.366 42.784"}
