@@ -116,7 +116,7 @@ Public Class Form_AAVSOlcg
                 Obs.Add(o)
                 TargetSet.SetMinMaxJD(o.jd)
                 TargetSet.SetMinMaxMag(o.mag)
-                If o.ObsCode.Length > 0 Then ParentObsWin.agan(o.ObsCode, If(cName >= 0, f(cName), ""), If(cCountry >= 0, f(cCountry), ""), If(cAffil >= 0, f(cAffil), ""))
+                If o.ObsCode.Length > 0 Then ParentObsWin.AddAAVSOContributor(o.ObsCode, If(cName >= 0, f(cName), ""), If(cCountry >= 0, f(cCountry), ""), If(cAffil >= 0, f(cAffil), ""))
             Next
         End If
         TargetSet.obs = Obs.ToArray

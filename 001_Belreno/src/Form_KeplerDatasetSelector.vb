@@ -18,7 +18,7 @@ Public Class Form_KeplerDatasetSelector
             Datasets_LV.Items.Clear()
             For Each Meta As KeplerDatasetMeta In Target.Datasets
                 Dim Item As New ListViewItem({Meta.DatasetKey, CStr(Meta.Quarter), Meta.StartDate, Meta.EndDate, Meta.PointsApproxNumLabel, Meta.FitsSizeLabel})
-                Item.Checked = ParentObsWin.agav(Meta.DatasetKey)
+                Item.Checked = ParentObsWin.ContainsDataSet(Meta.DatasetKey)
                 Datasets_LV.Items.Add(Item)
             Next
             ParentObsWinForm.KeplerDataSelectorVisible = True

@@ -24,7 +24,7 @@ Public Class Form_TESSDatasetSelector
                     Key.SectorId = Sector.Sector
                     Key.ShortCadence = Sector.Cadence = TessCadenceType.SHORT_CADENCE
                     DatasetKeys.Add(Key)
-                    Datasets_CLB.Items.Add(Star.Title & "   Tmag " & FormatDecimals(Star.MedianMag, 2) & "   sector " & Key.SectorId & If(Key.ShortCadence, "   short cadence", "   long cadence"), ParentObsWin.agaz(Key))
+                    Datasets_CLB.Items.Add(Star.Title & "   Tmag " & FormatDecimals(Star.MedianMag, 2) & "   sector " & Key.SectorId & If(Key.ShortCadence, "   short cadence", "   long cadence"), ParentObsWin.ContainsTESSLightCurve(Key))
                 Next
             Next
             ParentObsWinForm.TessDataSelectorVisible = True

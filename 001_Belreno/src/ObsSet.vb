@@ -281,21 +281,21 @@ Public Class ObsSet
     ''' <summary>
     ''' Filters this observer used in the set, each followed by a space.
     ''' </summary>
-    Public Function agsh(ObsCode As String) As String
+    Public Function FiltersOfObserver(ObsCode As String) As String
         Return String.Concat(AllObs.Where(Function(o) o.ObsCode = ObsCode).Select(Function(o) o.Filter).Distinct.Select(Function(f) f & " "))
     End Function
 
     ''' <summary>
     ''' True when this set is the data set of that key (the set's Description).
     ''' </summary>
-    Public Function agsj(DataSetKey As String) As Boolean
+    Public Function IsDataSet(DataSetKey As String) As Boolean
         Return Description = DataSetKey
     End Function
 
     ''' <summary>
     ''' True when this set holds that TESS light curve (Description as File_TESS builds it).
     ''' </summary>
-    Public Function agsk(LightCurveID As TESSLightCurveID) As Boolean
+    Public Function IsTESSLightCurve(LightCurveID As TESSLightCurveID) As Boolean
         If LightCurveID.ShortCadence Then
             Return Description = Loc.JSONObservationSetDesc1 + LightCurveID.TICId.ToString + Loc.JSONObservationSetDesc2 + LightCurveID.SectorId.ToString + Loc.JSONObservationSetDesc3
         End If

@@ -4,12 +4,12 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Joins the text each data set returns for this observer, in ObsSets order.
     ''' </summary>
-    Public Function agal(ObsCode As String) As String
+    Public Function FiltersOfObserver(ObsCode As String) As String
         Try
             Dim mResult As String = ""
 
             For Each it In ObsSets
-                mResult += it.agsh(ObsCode)
+                mResult += it.FiltersOfObserver(ObsCode)
             Next
 
             Return mResult
@@ -34,7 +34,7 @@ Partial Public Class ObsWindow
 
 #End Region
 
-    Public Sub agan(ObsCode As String,
+    Public Sub AddAAVSOContributor(ObsCode As String,
                     ObsName As String,
                     ObsCountry As String,
                     ObsAffiliation As String,
@@ -124,7 +124,7 @@ Partial Public Class ObsWindow
         Try
             For Each it In DonorObsWin.AAVSOContributorsDict.Keys
                 Dim mContr As AAVSOcontributor = DonorObsWin.AAVSOContributorsDict(it)
-                agan(mContr.ObsCode, mContr.ObsName, mContr.ObsCountry, mContr.ObsAffiliation, mContr.ObsShow, mContr.ObsHighlight)
+                AddAAVSOContributor(mContr.ObsCode, mContr.ObsName, mContr.ObsCountry, mContr.ObsAffiliation, mContr.ObsShow, mContr.ObsHighlight)
             Next
             ObsWinForm.AAVSOContributorsForm.Form_Reset()
         Catch ex As Exception
@@ -203,7 +203,7 @@ Partial Public Class ObsWindow
             ' Runs backwards so RemoveAt(i) on ky hits the same item as DataSetKeys(i). Count - 1
             ' must fit in Int16, or the function returns Nothing.
             For i As Int16 = DataSetKeys.Count - 1 To 0 Step -1
-                If agav(DataSetKeys(i)) Then ky.RemoveAt(i)
+                If ContainsDataSet(DataSetKeys(i)) Then ky.RemoveAt(i)
             Next
             Return ky.ToArray
         Catch ex As Exception
@@ -213,11 +213,11 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Any exception ends with the default result, False.
     ''' </summary>
-    Public Function agav(DataSetKey As String) As Boolean
+    Public Function ContainsDataSet(DataSetKey As String) As Boolean
 
         Try
             For Each it In ObsSets
-                If it.agsj(DataSetKey) Then
+                If it.IsDataSet(DataSetKey) Then
                     Return True
                 End If
             Next
@@ -255,7 +255,7 @@ Partial Public Class ObsWindow
     Private Function ObsSetMatchesAnyKey(mObsSet As ObsSet, LightCurveIDs() As TESSLightCurveID) As Boolean
         Try
             For i As Int16 = LightCurveIDs.Count - 1 To 0 Step -1
-                If mObsSet.agsk(LightCurveIDs(i)) Then
+                If mObsSet.IsTESSLightCurve(LightCurveIDs(i)) Then
                     Return True
                 End If
             Next
@@ -272,18 +272,18 @@ Partial Public Class ObsWindow
         Try
             Dim ky As List(Of TESSLightCurveID) = DataSetKeys.ToList
             For i As Int16 = DataSetKeys.Count - 1 To 0 Step -1
-                If agaz(DataSetKeys(i)) Then ky.RemoveAt(i)
+                If ContainsTESSLightCurve(DataSetKeys(i)) Then ky.RemoveAt(i)
             Next
             Return ky.ToArray
         Catch ex As Exception
         End Try
     End Function
 
-    Public Function agaz(DataSetKey As TESSLightCurveID) As Boolean
+    Public Function ContainsTESSLightCurve(DataSetKey As TESSLightCurveID) As Boolean
 
         Try
             For Each it In ObsSets
-                If it.agsk(DataSetKey) Then
+                If it.IsTESSLightCurve(DataSetKey) Then
                     Return True
                 End If
             Next

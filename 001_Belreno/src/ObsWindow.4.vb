@@ -2,7 +2,7 @@ Option Compare Text
 Imports System.IO
 
 Partial Public Class ObsWindow
-    Private afwi As String
+    Private PendingAAVSOBandsLayout As String
 
     Public Sub ReadAndSetWin_Layout()
         ' Any failing read or cast skips only that statement. The property keeps its earlier value
@@ -121,12 +121,12 @@ Partial Public Class ObsWindow
         ReadObsSet_Layout(RefObsWindowKey)
 
         set_wait_cursor(True)
-        ' This is applied only after the ObsSets are read. Clearing afwi stops the same band
+        ' This is applied only after the ObsSets are read. Clearing PendingAAVSOBandsLayout stops the same band
         ' selection being applied on a later load.
-        If afwi <> "" Then
-            Dim lb = convstringtobooleanlist(afwi)
+        If PendingAAVSOBandsLayout <> "" Then
+            Dim lb = convstringtobooleanlist(PendingAAVSOBandsLayout)
             ObsWinForm.AAVSOBandsForm.IncludeAAVSOobs(lb)
-            afwi = Nothing
+            PendingAAVSOBandsLayout = Nothing
         End If
 
         set_wait_cursor(True)

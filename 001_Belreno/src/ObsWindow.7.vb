@@ -376,7 +376,7 @@ Partial Public Class ObsWindow
     ''' </summary>
     Private Sub ReadObs_Layout()
         LoadLayoutAAVSOBandsFormSpecific()
-        afwi = AAVSOBandsLayoutHeader
+        PendingAAVSOBandsLayout = AAVSOBandsLayoutHeader
     End Sub
 
     ''' <summary>

@@ -444,7 +444,7 @@ Partial Public Class ObsWindow
     ''' when the fit itself deactivates its outliers): it is fitted again, with the window's
     ''' parameters, only when those observations changed.
     ''' </summary>
-    Public Sub afyx()
+    Public Sub UpdateLowessFit()
         If Not Lowess_FitIsVisible Then Exit Sub
         Dim Act = GetObservationList(Not Lowess_Parameters.OutliersDeactivated).OrderBy(Function(o) o.jd).ToList
         Dim n As Integer = Act.Count
@@ -466,7 +466,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Outliers: residuals beyond EnvelopeStdDev standard deviations of the residuals.
     ''' </summary>
-    Public Sub afzg()
+    Public Sub FindLowessOutliers()
         If IsNothing(Lowess_Residuals) OrElse Lowess_Residuals.Length < 2 Then Exit Sub
         Dim Mean = Lowess_Residuals.Average
         Dim SD = Sqrt(Lowess_Residuals.Sum(Function(r) (r - Mean) ^ 2) / (Lowess_Residuals.Length - 1))
@@ -479,7 +479,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' With OutliersDeactivated, the LOWESS outliers become inactive observations.
     ''' </summary>
-    Public Sub afzh()
+    Public Sub DeactivateLowessOutliers()
         If Not Lowess_Parameters.OutliersDeactivated OrElse IsNothing(Lowess_Outliers) Then Exit Sub
         For Each s In ObsSets
             If IsNothing(s.obs) Then Continue For
@@ -494,7 +494,7 @@ Partial Public Class ObsWindow
     ''' <summary>
     ''' Redraws the light curve (after a child window changed what it shows) and brings it forward.
     ''' </summary>
-    Public Sub afwj()
+    Public Sub RedrawAndActivate()
         ObsWinForm.RedrawObsWin(True)
         ObsWinForm.Activate()
     End Sub

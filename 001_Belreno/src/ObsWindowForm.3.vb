@@ -68,7 +68,7 @@ Partial Public Class ObsWindowForm
 
     Public Sub acrj()
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 
@@ -508,11 +508,11 @@ Partial Public Class ObsWindowForm
         Try
 
             ' The LOWESS arrays are updated here, before acrz reads them.
-            ParentObsWin.afyx() 'Update Lowess Smooth Array
+            ParentObsWin.UpdateLowessFit() 'Update Lowess Smooth Array
 
-            ParentObsWin.afzg()
+            ParentObsWin.FindLowessOutliers()
 
-            ParentObsWin.afzh()
+            ParentObsWin.DeactivateLowessOutliers()
 
             Call acrz() 'Draw LOWESS Smooth
 
@@ -690,7 +690,7 @@ Partial Public Class ObsWindowForm
         acot = x
         acou = y
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 
@@ -701,7 +701,7 @@ Partial Public Class ObsWindowForm
         acot = Nothing
         acou = Nothing
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 
@@ -763,7 +763,7 @@ Partial Public Class ObsWindowForm
         acov = x
         acow = y
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 
@@ -773,7 +773,7 @@ Partial Public Class ObsWindowForm
         acov = Nothing
         acow = Nothing
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 

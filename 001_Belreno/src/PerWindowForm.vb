@@ -597,7 +597,7 @@ Public Class PerWindowForm
 
     Public Sub RefreshFormsData()
 
-        ParentObsWin.afwj()
+        ParentObsWin.RedrawAndActivate()
 
     End Sub
 

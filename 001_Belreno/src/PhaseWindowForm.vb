@@ -618,9 +618,9 @@ Public Class PhaseWindowForm
 
     Public Sub SetFocusBackOnParentObsWinForm()
         If InWWZPerWinMode Then
-            ParentPerWin.WWZPerWinForm.ParentObsWin.afwj()
+            ParentPerWin.WWZPerWinForm.ParentObsWin.RedrawAndActivate()
         Else
-            ParentPerWin.PerWinForm.ParentObsWin.afwj()
+            ParentPerWin.PerWinForm.ParentObsWin.RedrawAndActivate()
         End If
     End Sub
 
