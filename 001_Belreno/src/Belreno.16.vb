@@ -273,7 +273,7 @@ Partial Public Class Belreno
             ControlName = CurrControlMenuStrip.SourceControl.Name.ToUpper
             If ControlName = cMnuObsSet.ToUpper Then
                 ObsWindow = CType(CurrControlMenuStrip.SourceControl, ObsWindowForm)
-                ObsWindow.acrh()
+                ObsWindow.ShowTimeBrightnessOffsetFormForObsSetAtMouse()
             End If
         Catch ex As Exception
             LogException(ex, False)

@@ -171,8 +171,8 @@ Partial Public Class Belreno
                 If ObsWin.HasParentObsWin() Then
                     ObsForm.Text &= ObsWin.GetParentProperties()
                 End If
-                ObsForm.acrr()
-                ObsForm.acru(False)
+                ObsForm.ApplyGridSettings()
+                ObsForm.DrawChart(False)
                 set_wait_cursor(True)
                 ObsForm.Left = ObsForm.ObsWinFormLeft
 
@@ -212,7 +212,7 @@ Partial Public Class Belreno
                 ' OrElse keeps CDbl away from an empty version string. CDbl parses with the
                 ' culture set before this loop, so "3.0003" must match that culture's decimal
                 ' separator.
-                If BelrenoFile_CreatedWithVersion.Length = 0 OrElse CDbl(BelrenoFile_CreatedWithVersion) < 3.0003 Then ObsForm.acqo() ' set scaling of the Y error bars (from Min to Max) for all graphs in layout file
+                If BelrenoFile_CreatedWithVersion.Length = 0 OrElse CDbl(BelrenoFile_CreatedWithVersion) < 3.0003 Then ObsForm.RescaleErrorBarsOfOldLayout() ' set scaling of the Y error bars (from Min to Max) for all graphs in layout file
                 ' Pending window messages are handled before the next window is built, so event
                 ' handlers can run in the middle of loading.
                 Application.DoEvents()

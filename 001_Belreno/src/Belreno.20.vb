@@ -445,7 +445,7 @@ Partial Public Class Belreno
         Next
         If IsASASSN Then ObsWin.IsASASSNLightCurve = True
         ObsWin.SetObsSetAreas()
-        ObsWin.ObsWinForm.acru(False)
+        ObsWin.ObsWinForm.DrawChart(False)
         ObsWin.ObsWinForm.SetTimeText()
         set_wait_cursor(False)
     End Sub

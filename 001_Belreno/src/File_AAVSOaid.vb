@@ -170,7 +170,7 @@ Module File_AAVSOaid
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.SetObsSetAreas()
-                ObsWin.ObsWinForm.acru(False)
+                ObsWin.ObsWinForm.DrawChart(False)
                 ObsWin.ObsWinForm.SetTimeText()
             Else
                 set_wait_cursor(False)

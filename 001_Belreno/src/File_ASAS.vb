@@ -294,7 +294,7 @@ Module File_ASAS
             End While
             objReader.Close()
             aParentObsWin.SetObsSetAreas()
-            aParentObsWin.ObsWinForm.acru(False)
+            aParentObsWin.ObsWinForm.DrawChart(False)
             aParentObsWin.ObsWinForm.SetTimeText()
             Base.set_wait_cursor(False)
             Return True

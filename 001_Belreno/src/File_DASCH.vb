@@ -272,7 +272,7 @@ Module File_DASCH
                 ObsWin.ObsWinForm.Left = ObsWin.ObsWinForm.ObsWinFormLeft
 
                 ObsWin.SetObsSetAreas()
-                ObsWin.ObsWinForm.acru(False)
+                ObsWin.ObsWinForm.DrawChart(False)
                 ObsWin.ObsWinForm.SetTimeText()
             Else
                 ObsWin.StartWithDotsAndCrosses()

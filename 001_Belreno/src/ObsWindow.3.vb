@@ -365,8 +365,8 @@ Partial Public Class ObsWindow
             YAxisMinZoomValue = Mag_Start - (Mag_End - Mag_Start) / 10.0
             YAxisMaxZoomValue = Mag_End + (Mag_End - Mag_Start) / 10.0
 
-            ObsWinForm.acxa()
-            ObsWinForm.acru(True)
+            ObsWinForm.ClearModelAndResidualPoints()
+            ObsWinForm.DrawChart(True)
             ObsWinForm.PropagateObsSetChangesInOChart(mObsSet)
 
             If (ObsWinForm.ObsSetPropertiesFormVisible) Then

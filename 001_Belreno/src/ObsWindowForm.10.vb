@@ -21,15 +21,15 @@ Partial Public Class ObsWindowForm
     Dim SplitMultiObsSet As ObsSet
     Dim ZoomToolTipHasBeenDisplayed As Boolean
 
-    ' Chart parts built by acrk: background, title font, Y-title height, left margin of the plot
-    Dim acnx As Color = Color.White
-    Dim acod As New Drawing.Font(defaultTextFontName, 12, FontStyle.Bold)
-    Dim acof As Integer = Base.ScaleY(100)
-    Dim acoc As Integer = Base.ScaleX(60)
-    Const acnv As Short = 0
-    Dim acnq, acnr, acns, acnt, acnw As Series
-    ' Model function (acot, acou) and residual (acov, acow) points
-    Dim acot, acou, acov, acow As Double()
+    ' Chart parts built by InitializeChart: background, title font, Y-title height, left margin of the plot
+    Dim ChartBackColor As Color = Color.White
+    Dim ChartTitleFont As New Drawing.Font(defaultTextFontName, 12, FontStyle.Bold)
+    Dim YAxisTitleHeight As Integer = Base.ScaleY(100)
+    Dim PlotLeftMargin As Integer = Base.ScaleX(60)
+    Const GridSeriesIndex As Short = 0
+    Dim ObservationsSeries, ManualStarSeries, ThinErrorBarSeries, ManualCircleSeries, ThickErrorBarSeries As Series
+    ' Model function (ModelFunctionX, ModelFunctionY) and residual (ResidualX, ResidualY) points
+    Dim ModelFunctionX, ModelFunctionY, ResidualX, ResidualY As Double()
 
     Const MainSeparatorString As String = " ("
     Const TabulationString As String = vbTab
@@ -134,7 +134,7 @@ Partial Public Class ObsWindowForm
 
     Public Sub ReDrawAllGraphics(ByVal FormLeft As Integer)
         Left = FormLeft
-        Call acru(False)
+        Call DrawChart(False)
     End Sub
 
     Public Sub RedrawLine()
@@ -313,7 +313,7 @@ Partial Public Class ObsWindowForm
 
     Public Sub Resize_LabelSync()
         Call PositionTitleLabel()
-        Call acru(False)
+        Call DrawChart(False)
     End Sub
 
     ''' <summary>
@@ -331,7 +331,7 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Older layout files: the error bars of all sets are shown from their minimum to maximum.
     ''' </summary>
-    Public Sub acqo()
+    Public Sub RescaleErrorBarsOfOldLayout()
         For Each s As ObsSet In ParentObsWin.ObsSets
             s.RescaleYAxisOfObsSet()
         Next
@@ -341,11 +341,11 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Drops the model function and residual points before a zoom is redrawn.
     ''' </summary>
-    Public Sub acxa()
-        acot = Nothing
-        acou = Nothing
-        acov = Nothing
-        acow = Nothing
+    Public Sub ClearModelAndResidualPoints()
+        ModelFunctionX = Nothing
+        ModelFunctionY = Nothing
+        ResidualX = Nothing
+        ResidualY = Nothing
     End Sub
 
 #End Region
@@ -356,7 +356,7 @@ Partial Public Class ObsWindowForm
     ''' Builds the chart area, its series and the axis labels on first use.
     ''' </summary>
     Private Sub PrepareChartUpdate()
-        If Chart1.ChartAreas.Count = 0 Then Call acrk()
+        If Chart1.ChartAreas.Count = 0 Then Call InitializeChart()
         If IsNothing(NormalObservationsPointSeries) Then
             NormalObservationsPointSeries = NewPointSeries(SeriesChartType.Point)
             Special1ObservationsPointSeries = NewPointSeries(SeriesChartType.Point)
@@ -378,7 +378,7 @@ Partial Public Class ObsWindowForm
     Private Sub PerformVisualUpdateOfChart(ByVal DoRescaleChart As Boolean)
         If IsNothing(ParentObsWin) Then Exit Sub
         If DoRescaleChart AndAlso Not ParentObsWin.ZoomMode Then ParentObsWin.RescaleXAndYAxes()
-        Call acru(False)
+        Call DrawChart(False)
         Call MakeScrollButtons()        ' the scroll buttons follow the chart's corners
     End Sub
 

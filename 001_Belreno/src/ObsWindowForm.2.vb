@@ -14,7 +14,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Partial Public Class ObsWindowForm
 	Inherits System.Windows.Forms.Form
 
-	Private Sub acqb(a As Object, b As System.EventArgs) Handles MyBase.Load
+	Private Sub ObsWindowForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
 		Try
 
@@ -56,7 +56,7 @@ Partial Public Class ObsWindowForm
 
 	End Sub
 
-	Private Sub acqc(a As Object, b As FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub ObsWindowForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 		If IsDisposed Then Exit Sub
 		Try
 			Dim mStopLatestBelrenoLayoutTracking As Boolean = False
@@ -72,7 +72,7 @@ Partial Public Class ObsWindowForm
 						mStopLatestBelrenoLayoutTracking = My.Forms.Belreno.AutoSaveLayoutFile()
 
 					ElseIf m_Response = MsgBoxResult.Cancel Then
-						b.Cancel = True
+						e.Cancel = True
 						Exit Sub
 					End If
 				End If
@@ -180,7 +180,7 @@ Partial Public Class ObsWindowForm
 		End Try
 	End Sub
 
-	Private Sub acqd(a As Object, b As MouseEventArgs) Handles Me.MouseClick
+	Private Sub ObsWindowForm_MouseClick(sender As Object, e As MouseEventArgs) Handles Me.MouseClick
 		Me.BringToFront()
 	End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class ObsWindowForm
 		Top = NormalModeTop
 	End Sub
 
-	Private Sub acqg(a As Object, b As EventArgs) Handles Me.Resize
+	Private Sub ObsWindowForm_Resize(sender As Object, e As EventArgs) Handles Me.Resize
 		Try
 			' Setting WindowState or the size below raises Resize again; these two flags stop that
 			' re-entry, and LoadLayoutOngoing also holds off saving sizes while the form or its
@@ -295,11 +295,11 @@ Partial Public Class ObsWindowForm
 		End Try
 	End Sub
 
-	Private Sub acqh(a As Object, b As EventArgs) Handles Me.ResizeEnd
+	Private Sub ObsWindowForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
 		SaveNormalModeWidthHeightTopLeft(-100)
 	End Sub
 
-	Private Sub acqi(a As Object, b As EventArgs) Handles Me.ResizeBegin
+	Private Sub ObsWindowForm_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin
 		HideZoomToolTip()
 	End Sub
 

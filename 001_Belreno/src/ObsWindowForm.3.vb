@@ -6,7 +6,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Partial Public Class ObsWindowForm
     Inherits System.Windows.Forms.Form
 
-    Public Sub acrh()
+    Public Sub ShowTimeBrightnessOffsetFormForObsSetAtMouse()
 
         Try
             ' If no observation set is found for the current selection, no form is opened.
@@ -41,7 +41,7 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Show the Time / Brightness Offset form for Add a new item
     ''' </summary>
-    Public Sub acri()
+    Public Sub ShowTimeBrightnessOffsetForm()
 
         Try
 
@@ -66,28 +66,28 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Public Sub acrj()
+    Public Sub RedrawAndActivate()
 
         ParentObsWin.RedrawAndActivate()
 
     End Sub
 
-    Private Sub acrk()
+    Private Sub InitializeChart()
 
         Try
 
             Me.Controls.Add(Chart1)
 
-            Me.BackColor = acnx
-            TitleLabel.Font = acod
+            Me.BackColor = ChartBackColor
+            TitleLabel.Font = ChartTitleFont
 
 
             'https://docs.microsoft.com/en-us/dotnet/api/system.windows.forms.datavisualization.charting.datapointcollectioneditor?view=netframework-4.8
             'https://www.aspsnippets.com/Articles/MS-Chart-The-data-series-is-missing-X-value-data-points-do-not-have-X-values-and-were-assigned-indexes.aspx
 
-            Chart1.BackColor = acnx
+            Chart1.BackColor = ChartBackColor
 
-            ' The area must exist before MainChartArea is taken from index 0, and acrs/acrt configure MainChartArea,
+            ' The area must exist before MainChartArea is taken from index 0, and SetupChartXAxis/SetupChartYAxis configure MainChartArea,
             ' so they must come after.
             Chart1.ChartAreas.Add(New ChartArea())
 
@@ -109,22 +109,22 @@ Partial Public Class ObsWindowForm
                 .InnerPlotPosition = New ElementPosition(0.0F, 0.0F, 100.0F, 100.0F)
             End With
 
-            Call acrs()
+            Call SetupChartXAxis()
 
-            Call acrt()
+            Call SetupChartYAxis()
 
             'Axes labels
             YAxisTitleLabel.RotationAngle = 270
             YAxisTitleLabel.QuadrantMode = True
             YAxisTitleLabel.Font = New System.Drawing.Font(d.qen, 8.25!, FontStyle.Regular, GraphicsUnit.Point)
             YAxisTitleLabel.ForeColor = Color.Black
-            YAxisTitleLabel.Size = New Size(20, acof)
+            YAxisTitleLabel.Size = New Size(20, YAxisTitleHeight)
             YAxisTitleLabel.Location = New System.Drawing.Point(1, 1)
             YAxisTitleLabel.Text = ""
             YAxisTitleLabel.Left = ScaleX(1)
             ' This centres the label vertically. For example, with a client height of 400, a width
-            ' of 20 and acof of 100, Top = 200 - 10 - 50 = 140.
-            YAxisTitleLabel.Top = ClientSize.Height / 2 - YAxisTitleLabel.Width / 2 - acof / 2
+            ' of 20 and YAxisTitleHeight of 100, Top = 200 - 10 - 50 = 140.
+            YAxisTitleLabel.Top = ClientSize.Height / 2 - YAxisTitleLabel.Width / 2 - YAxisTitleHeight / 2
             Me.Controls.Add(YAxisTitleLabel)
 
             'instantiate label arrays
@@ -136,12 +136,12 @@ Partial Public Class ObsWindowForm
             Next
 
             'Define Chart types and name
-            Call acrq(acnv)                 'Grid
-            Call acrp(1)                    'Thick Error Bars
-            Call acrl(2)                    '.mes # results
-            Call acro(3)                    'Thin Error Bars
-            Call acrm(4)                    'Manual # Results (*) (display object magnitude with tags)
-            Call acrn(5)                    'Manual # Results (o) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
+            Call AddGridSeries(GridSeriesIndex)                 'Grid
+            Call AddThickErrorBarSeries(1)                    'Thick Error Bars
+            Call AddObservationsSeries(2)                    '.mes # results
+            Call AddThinErrorBarSeries(3)                    'Thin Error Bars
+            Call AddManualStarSeries(4)                    'Manual # Results (*) (display object magnitude with tags)
+            Call AddManualCircleSeries(5)                    'Manual # Results (o) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
 
         Catch ex As Exception
             Call LogException(ex, False)
@@ -150,13 +150,13 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrl(ByVal SeriesIndex As Short)
+    Private Sub AddObservationsSeries(ByVal SeriesIndex As Short)
 
         Try
 
             Chart1.Series.Add(New Series)
-            acnq = Chart1.Series(SeriesIndex) 'Observations
-            With acnq
+            ObservationsSeries = Chart1.Series(SeriesIndex) 'Observations
+            With ObservationsSeries
                 .ChartType = SeriesChartType.Point
                 .MarkerStyle = MarkerStyle.Circle
                 .MarkerColor = Color.Black
@@ -170,13 +170,13 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrm(ByVal SeriesIndex As Short)
+    Private Sub AddManualStarSeries(ByVal SeriesIndex As Short)
 
         Try
 
             Chart1.Series.Add(New Series)
-            acnr = Chart1.Series(SeriesIndex)          '(*) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
-            With acnr
+            ManualStarSeries = Chart1.Series(SeriesIndex)          '(*) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
+            With ManualStarSeries
                 .ChartType = SeriesChartType.Point
                 .MarkerStyle = MarkerStyle.Star10
                 .MarkerColor = Color.Yellow
@@ -191,13 +191,13 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrn(ByVal SeriesIndex As Short)
+    Private Sub AddManualCircleSeries(ByVal SeriesIndex As Short)
 
         Try
 
             Chart1.Series.Add(New Series)
-            acnt = Chart1.Series(SeriesIndex)          '(o) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
-            With acnt
+            ManualCircleSeries = Chart1.Series(SeriesIndex)          '(o) for display of the measured magnitudes tagged with seasonal information for the Manual Mode.
+            With ManualCircleSeries
                 .ChartType = SeriesChartType.Point
                 .MarkerStyle = MarkerStyle.Circle
                 .MarkerColor = Color.Black
@@ -212,13 +212,13 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acro(ByVal SeriesIndex As Short)
+    Private Sub AddThinErrorBarSeries(ByVal SeriesIndex As Short)
 
         Try
 
             Chart1.Series.Add(New Series)
-            acns = Chart1.Series(SeriesIndex)          'Thin Error Bars
-            With acns
+            ThinErrorBarSeries = Chart1.Series(SeriesIndex)          'Thin Error Bars
+            With ThinErrorBarSeries
                 .ChartType = SeriesChartType.ErrorBar
                 .Color = Color.LightGray
                 .Name = d.qev
@@ -231,13 +231,13 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrp(ByVal SeriesIndex As Short)
+    Private Sub AddThickErrorBarSeries(ByVal SeriesIndex As Short)
 
         Try
 
             Chart1.Series.Add(New Series)
-            acnw = Chart1.Series(SeriesIndex)          'Thick Error Bars
-            With acnw
+            ThickErrorBarSeries = Chart1.Series(SeriesIndex)          'Thick Error Bars
+            With ThickErrorBarSeries
                 .ChartType = SeriesChartType.ErrorBar
                 .Color = Color.LightGray
                 .Name = d.qez
@@ -250,7 +250,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrq(ByVal SeriesIndex As Short)
+    Private Sub AddGridSeries(ByVal SeriesIndex As Short)
 
         Try
 
@@ -270,11 +270,11 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Public Sub acrr()
+    Public Sub ApplyGridSettings()
 
         ' This reapplies the current grid settings to the existing series without adding a new
         ' one.
-        With Chart1.Series(acnv) 'Gridlines
+        With Chart1.Series(GridSeriesIndex) 'Gridlines
             .Color = GridColor
             .BorderDashStyle = GridLineStyle
             .BorderWidth = GridLineWidth
@@ -282,7 +282,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrs()
+    Private Sub SetupChartXAxis()
 
         Try
             With MainChartArea.AxisX
@@ -300,7 +300,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrt()
+    Private Sub SetupChartYAxis()
 
         Try
 
@@ -322,7 +322,7 @@ Partial Public Class ObsWindowForm
     ''' It must be called from the point that changes the limits
     ''' </summary>
     ''' <param name="SkipSetFormDimensions"></param>
-    Public Sub acru(Optional ByVal SkipSetFormDimensions As Boolean = False)
+    Public Sub DrawChart(Optional ByVal SkipSetFormDimensions As Boolean = False)
 
         If PreventRedraw = True Then Exit Sub
 
@@ -343,21 +343,21 @@ Partial Public Class ObsWindowForm
             Call PrepareChartUpdate()
 
             ' When skipped, the DataPicture size from the previous call is kept.
-            If SkipSetFormDimensions = False Then Call acrw()
+            If SkipSetFormDimensions = False Then Call SetDataPictureBounds()
 
-            ' Axis limits are set before acrv tests them and before anything is drawn with
+            ' Axis limits are set before AxisLimitsAreValid tests them and before anything is drawn with
             ' PixelFromValueX/PixelFromValueY.
-            Call acrx()
+            Call SetAxisLimits()
 
-            ' Series and GDI drawing run only when acrv accepts the limits. The steps after the If
+            ' Series and GDI drawing run only when AxisLimitsAreValid accepts the limits. The steps after the If
             ' run in every case.
-            If acrv() = True Then
+            If AxisLimitsAreValid() = True Then
                 Call CleanPlottedDataPicture()
-                Call acrr()
+                Call ApplyGridSettings()
                 Call DrawMagnitudes()
                 Call DrawExtremumCursor()
-                Call acsa()
-                Call acry()
+                Call DrawModelFunctionAndResiduals()
+                Call DrawLowessAndCursorText()
 
                 Chart1.Refresh()
 
@@ -385,7 +385,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Function acrv() As Boolean
+    Private Function AxisLimitsAreValid() As Boolean
 
         Dim YMin, YMax As Double
         Dim XMin, XMax As Double
@@ -420,10 +420,10 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' This procedure computes the position and size of the data plotting area
     ''' </summary>
-    Private Sub acrw()
+    Private Sub SetDataPictureBounds()
 
         Try
-            ' This probe exits early if the label arrays have not been filled yet by acrk.
+            ' This probe exits early if the label arrays have not been filled yet by InitializeChart.
             Dim cDummy As Integer = LeftAxisLabels(0).Height
         Catch ex As Exception
             Exit Sub
@@ -433,7 +433,7 @@ Partial Public Class ObsWindowForm
 
             If IsNothing(LeftAxisLabels) = True Then Exit Sub
 
-            DataPicture_Left = acoc
+            DataPicture_Left = PlotLeftMargin
             DataPicture_Top = ScaleY(1)
 
             ' This measures one line of text in the default label font. Its height is reserved at
@@ -472,7 +472,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrx()
+    Private Sub SetAxisLimits()
 
         Try
 
@@ -503,18 +503,18 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Data Plotting is done in this procedure.
     ''' </summary>
-    Private Sub acry()
+    Private Sub DrawLowessAndCursorText()
 
         Try
 
-            ' The LOWESS arrays are updated here, before acrz reads them.
+            ' The LOWESS arrays are updated here, before DrawLowessFit reads them.
             ParentObsWin.UpdateLowessFit() 'Update Lowess Smooth Array
 
             ParentObsWin.FindLowessOutliers()
 
             ParentObsWin.DeactivateLowessOutliers()
 
-            Call acrz() 'Draw LOWESS Smooth
+            Call DrawLowessFit() 'Draw LOWESS Smooth
 
             Call AddMarginCursorJDText() ' Last to draw
 
@@ -524,7 +524,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Private Sub acrz()
+    Private Sub DrawLowessFit()
 
         If ParentObsWin.Lowess_FitIsVisible = False Then Exit Sub
 
@@ -618,28 +618,28 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Draw Model Function in the Chart Control
     ''' </summary>
-    Private Sub acsa()
+    Private Sub DrawModelFunctionAndResiduals()
 
-        Call acsb()
+        Call DrawModelFunction()
 
-        Call acse()
+        Call DrawResiduals()
 
     End Sub
 
-    Public Sub acsb()
+    Public Sub DrawModelFunction()
 
         Try
 
-            If IsNothing(acot) = True Then Exit Sub
+            If IsNothing(ModelFunctionX) = True Then Exit Sub
 
             If IsNothing(ChartAreaGraphics) = True Then
                 ChartAreaGraphics = Chart1.CreateGraphics()
                 If IsNothing(ChartAreaGraphics) = True Then Exit Sub
             End If
 
-            ' Both the first and last model points are left out. For example, with acot.Count =
+            ' Both the first and last model points are left out. For example, with ModelFunctionX.Count =
             ' 10, points 1 to 8 fill slots 0 to 7.
-            Dim aModelFunctionPoints(acot.Count - 2) As Point
+            Dim aModelFunctionPoints(ModelFunctionX.Count - 2) As Point
 
             Dim aModelFunctionPen As Pen = New Pen(ModelFunctionColor, ModelFunctionLineWidth)
             aModelFunctionPen.DashStyle = ConvertDashStyle(ModelFunctionLineStyle)
@@ -651,11 +651,11 @@ Partial Public Class ObsWindowForm
 
             Dim aCount As Long = 0
 
-            ' acou is read at the same indices as acot, so it must hold at least as many values.
-            For i = 1 To (acot.Count - 2)
+            ' ModelFunctionY is read at the same indices as ModelFunctionX, so it must hold at least as many values.
+            For i = 1 To (ModelFunctionX.Count - 2)
 
-                aModelFunctionPoints(i - 1).X = PixelFromValueX(acot(i))
-                aModelFunctionPoints(i - 1).Y = PixelFromValueY(acou(i))
+                aModelFunctionPoints(i - 1).X = PixelFromValueX(ModelFunctionX(i))
+                aModelFunctionPoints(i - 1).Y = PixelFromValueY(ModelFunctionY(i))
 
                 aCount += 1
 
@@ -684,22 +684,22 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Public Sub acsc(ByVal x() As Double, ByVal y() As Double)
+    Public Sub SetModelFunctionPoints(ByVal x() As Double, ByVal y() As Double)
 
-        ' The arrays are kept as given, and acse reads acow at each index of acov.
-        acot = x
-        acou = y
+        ' The arrays are kept as given, and DrawResiduals reads ResidualY at each index of ResidualX.
+        ModelFunctionX = x
+        ModelFunctionY = y
 
         ParentObsWin.RedrawAndActivate()
 
     End Sub
 
 
-    Public Sub acsd()
+    Public Sub ClearModelFunctionPoints()
 
-        ' With both set to Nothing, acsb exits without drawing.
-        acot = Nothing
-        acou = Nothing
+        ' With both set to Nothing, DrawModelFunction exits without drawing.
+        ModelFunctionX = Nothing
+        ModelFunctionY = Nothing
 
         ParentObsWin.RedrawAndActivate()
 
@@ -708,11 +708,11 @@ Partial Public Class ObsWindowForm
     ''' <summary>
     ''' Draw Horizontal Residuals in the Chart Control
     ''' </summary>
-    Public Sub acse()
+    Public Sub DrawResiduals()
 
         Try
 
-            If IsNothing(acov) = True Then Exit Sub
+            If IsNothing(ResidualX) = True Then Exit Sub
 
             If IsNothing(ChartAreaGraphics) = True Then
                 ChartAreaGraphics = Chart1.CreateGraphics()
@@ -738,16 +738,16 @@ Partial Public Class ObsWindowForm
             Else
                 aBorderColor = ResidualsColor
             End If
-            For i = 0 To acov.Count - 1
+            For i = 0 To ResidualX.Count - 1
                 ' Only points inside the current limits are added. They become chart points in
-                ' acnt, not GDI drawing.
-                If Base.IsPointInRectangle(acov(i), acow(i), XMin, XMax, YMin, YMax) = True Then
-                    acnt.Points.AddXY(acov(i), acow(i))
-                    acnt.Points(acnt.Points.Count - 1).MarkerBorderColor = aBorderColor
-                    acnt.Points(acnt.Points.Count - 1).MarkerColor = ResidualsColor
-                    acnt.Points(acnt.Points.Count - 1).MarkerSize = aResidualsDotSize
-                    acnt.Points(acnt.Points.Count - 1).MarkerStyle = MarkerStyle.Circle
-                    acnt.Points(acnt.Points.Count - 1).Tag = "" 'for select by curve
+                ' ManualCircleSeries, not GDI drawing.
+                If Base.IsPointInRectangle(ResidualX(i), ResidualY(i), XMin, XMax, YMin, YMax) = True Then
+                    ManualCircleSeries.Points.AddXY(ResidualX(i), ResidualY(i))
+                    ManualCircleSeries.Points(ManualCircleSeries.Points.Count - 1).MarkerBorderColor = aBorderColor
+                    ManualCircleSeries.Points(ManualCircleSeries.Points.Count - 1).MarkerColor = ResidualsColor
+                    ManualCircleSeries.Points(ManualCircleSeries.Points.Count - 1).MarkerSize = aResidualsDotSize
+                    ManualCircleSeries.Points(ManualCircleSeries.Points.Count - 1).MarkerStyle = MarkerStyle.Circle
+                    ManualCircleSeries.Points(ManualCircleSeries.Points.Count - 1).Tag = "" 'for select by curve
                 End If
             Next
 
@@ -757,21 +757,21 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Public Sub acsf(ByVal x() As Double, ByVal y() As Double)
+    Public Sub SetResidualPoints(ByVal x() As Double, ByVal y() As Double)
 
-        ' acse reads acow at each index of acov, so y must be at least as long as x.
-        acov = x
-        acow = y
+        ' DrawResiduals reads ResidualY at each index of ResidualX, so y must be at least as long as x.
+        ResidualX = x
+        ResidualY = y
 
         ParentObsWin.RedrawAndActivate()
 
     End Sub
 
-    Public Sub acsg()
+    Public Sub ClearResidualPoints()
 
-        ' With both set to Nothing, acse adds no residual points.
-        acov = Nothing
-        acow = Nothing
+        ' With both set to Nothing, DrawResiduals adds no residual points.
+        ResidualX = Nothing
+        ResidualY = Nothing
 
         ParentObsWin.RedrawAndActivate()
 
@@ -785,12 +785,12 @@ Partial Public Class ObsWindowForm
     ''' <param name="a">Slope of Trendline</param>
     ''' <param name="b">Constant of Trendline</param>
     ''' <param name="xTrunc"></param>
-    Public Sub acsh(ByVal JDMin As Double, ByVal JDMax As Double, _
+    Public Sub DrawTrendline(ByVal JDMin As Double, ByVal JDMax As Double, _
               ByVal a As Double, ByVal b As Double, ByVal xTrunc As Integer)
 
         Try
 
-            ' Unlike acsb and acse, this method does not create ChartAreaGraphics. It draws
+            ' Unlike DrawModelFunction and DrawResiduals, this method does not create ChartAreaGraphics. It draws
             ' nothing until one of them has run.
             If IsNothing(ChartAreaGraphics) = True Then Exit Sub
 
@@ -811,7 +811,7 @@ Partial Public Class ObsWindowForm
 
     End Sub
 
-    Public Sub acsi(ByVal PFit As ObsWindow.PolyFit)
+    Public Sub DrawPolyFit(ByVal PFit As ObsWindow.PolyFit)
 
         Try
 

@@ -100,7 +100,7 @@ Partial Public Class ObsWindowForm
     Public Sub RedrawObsWin(Optional ByVal Recompute As Boolean = False)
         Try
             ' True: the data changed, so the chart is rebuilt before it is repainted.
-            If Recompute Then Call acru(False)
+            If Recompute Then Call DrawChart(False)
             ' Invalidate only queues a repaint. Chart1 is redrawn later on the message loop, not
             ' inside this call.
             Chart1.Invalidate()

@@ -872,7 +872,7 @@ Partial Public Class ObsWindowForm
                         ' A change in size needs a full layout. Otherwise only the title is moved
                         ' back into place.
                         If FontSizeChanged Then
-                            acru(False)
+                            DrawChart(False)
                         Else
                             Call PositionTitleLabel()
                         End If
@@ -1009,7 +1009,7 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            acru(False)
+                            DrawChart(False)
                         Else
                             ' With an unchanged size, only the X title is repositioned against the
                             ' current visible JD range.
@@ -1142,7 +1142,7 @@ Partial Public Class ObsWindowForm
                         Call PutBackLabels()
 
                         If FontSizeChanged Then
-                            acru(False)
+                            DrawChart(False)
                         Else
                             Call OrganizeYAxisTitleLabel()
                         End If
@@ -1274,7 +1274,7 @@ Partial Public Class ObsWindowForm
                         MouseLabel.ForeColor = MouseLabelDefaultColor
 
                         If FontSizeChanged Then
-                            acru(False)
+                            DrawChart(False)
                         Else
                             Call MoveMouseLabel()
                         End If

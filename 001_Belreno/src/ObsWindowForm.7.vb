@@ -520,15 +520,15 @@ Partial Public Class ObsWindowForm
             SetHorizontalScrollBars_ChartPictureExtendedSize()
             ' Overlays are drawn with each paint, like the margin cursors (a refresh wipes them).
             DrawExtremumCursor()
-            acsa()
-            acrz()
+            DrawModelFunctionAndResiduals()
+            DrawLowessFit()
             For Each PFit As ObsWindow.PolyFit In ParentObsWin.PolyFits
-                acsi(PFit)
+                DrawPolyFit(PFit)
             Next
             ' Trend lines of the sets that show one, over each set's time range.
             For Each s As ObsSet In ParentObsWin.ObsSets
                 Dim Trend As Double() = If(s.LinearTrendLineIsVisible, ParentObsWin.LinearTrend(s), Nothing)
-                If Not IsNothing(Trend) Then acsh(s.MinJD, s.MaxJD, Trend(2), Trend(1) - Trend(2) * Trend(0), 0)
+                If Not IsNothing(Trend) Then DrawTrendline(s.MinJD, s.MaxJD, Trend(2), Trend(1) - Trend(2) * Trend(0), 0)
             Next
             AddMarginCursorJDText()
 

@@ -128,7 +128,7 @@ Public Class SurveyLcgForm
         If Filled Then
             ParentObsWinForm.TitleLabel.Text = Title
             ParentObsWin.SetObsSetAreas()
-            ParentObsWinForm.acru(False)
+            ParentObsWinForm.DrawChart(False)
             ParentObsWinForm.SetTimeText()
             ParentObsWinForm.SetAllTitles()
         End If
