@@ -120,7 +120,7 @@ Public Class AAVSOBandsForm
     End Sub
 
     ''' <summary>Reopens the selector of a layout that had it open (the caller restores its place).</summary>
-    Public Sub zsp()
+    Public Sub ShowAgain()
         Show()
     End Sub
 

@@ -21,7 +21,7 @@ Imports Accord
 Partial Public Class Belreno
     Inherits System.Windows.Forms.Form
 
-    Private yrk As Boolean
+    Private IsPassingLayoutFile As Boolean
 
 
     ''' <summary>
@@ -536,21 +536,21 @@ Partial Public Class Belreno
     End Sub
 
     ''' <summary>
-    ''' yrk marks that a file is being passed on, so a nested tick skips the scan. A file is deleted
-    ''' only after CreateMailSlotClient returns. If that call throws, the file stays in place, yrk
+    ''' IsPassingLayoutFile marks that a file is being passed on, so a nested tick skips the scan. A file is deleted
+    ''' only after CreateMailSlotClient returns. If that call throws, the file stays in place, IsPassingLayoutFile
     ''' is cleared, and the next tick tries again.
     ''' </summary>
     Private Sub KillExtraBelrenoInstances()
         Try
-            If yrk = True Then Exit Sub
+            If IsPassingLayoutFile = True Then Exit Sub
             For Each ExtraInstanceBelrenoLayOutFile In FindPhoransoLayoutFiles(PhoransoDocumentsFolder)
-                yrk = True
+                IsPassingLayoutFile = True
                 CreateMailSlotClient(ExtraInstanceBelrenoLayOutFile)
                 File.Delete(ExtraInstanceBelrenoLayOutFile)
-                yrk = False
+                IsPassingLayoutFile = False
             Next
         Catch ex As Exception
-            yrk = False
+            IsPassingLayoutFile = False
         End Try
     End Sub
     ''' <summary>

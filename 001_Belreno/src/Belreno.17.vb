@@ -30,7 +30,7 @@ Partial Public Class Belreno
         End Select
     End Function
 
-    Public Function zia(File As String, Optional FileTypeHint As BelrenoFileType = BelrenoFileType.cUnknown) As BelrenoFileType
+    Public Function DetectFileType(File As String, Optional FileTypeHint As BelrenoFileType = BelrenoFileType.cUnknown) As BelrenoFileType
         Try
             Dim IsCorrect As Boolean = False
             Select Case FileTypeHint
@@ -84,7 +84,7 @@ Partial Public Class Belreno
             ' This is stored before the format is known, so it is set even when the file later
             ' turns out to be unknown.
             PM.MainLevel.LatestBelrenoLayoutFile = FileName
-            Select Case zia(FileName, CType(FileTypeCode, BelrenoFileType))
+            Select Case DetectFileType(FileName, CType(FileTypeCode, BelrenoFileType))
                 Case BelrenoFileType.cBelreno3File : OpenBelreno3File(FileName)
                 Case BelrenoFileType.cLPAAVSOFile, BelrenoFileType.cAAVSOeff : Read_AAVSOExtendedFileFormat(FileName)
                 Case BelrenoFileType.cLPCBAFile : ImportLesveP_ZALVONORLightCurve(FileName)
@@ -178,7 +178,7 @@ Partial Public Class Belreno
 
                 ' reopen Display panel (previously open) with Display panel position restored
                 If ObsForm.AAVSOBandsFormVisible AndAlso ObsWin.IsAAVSOLightCurve = True Then
-                    ObsForm.AAVSOBandsForm.zsp()
+                    ObsForm.AAVSOBandsForm.ShowAgain()
                     ObsForm.AAVSOBandsForm.Left = ObsForm.AAVSOBandsForm_DeferredLeft
                     ObsForm.AAVSOBandsForm.Top = ObsForm.AAVSOBandsForm_DeferredTop
                 End If

@@ -289,7 +289,7 @@ Partial Public Class ObsWindowForm
         End If
         TimeBrightnessOffSetForm = New TimeBrightnessOffsetForm()
         TimeBrightnessOffSetFormVisible = True
-        TimeBrightnessOffSetForm.afdw(Me, Nothing)
+        TimeBrightnessOffSetForm.BindToObsWindowForm(Me, Nothing)
         TimeBrightnessOffSetForm.Show()
         SetWindowPlacement(Me, TimeBrightnessOffSetForm, eWindowPlacementMethod.cTopRightPlacement)
     End Sub

@@ -24,7 +24,7 @@ Partial Public Class ObsWindowForm
             TimeBrightnessOffSetForm = New TimeBrightnessOffsetForm()
             TimeBrightnessOffSetFormVisible = True
 
-            TimeBrightnessOffSetForm.afdw(Me, curObsSet)
+            TimeBrightnessOffSetForm.BindToObsWindowForm(Me, curObsSet)
 
             TimeBrightnessOffSetForm.Show()
 
@@ -54,7 +54,7 @@ Partial Public Class ObsWindowForm
             TimeBrightnessOffSetFormVisible = True
 
             ' Passing Nothing opens the form with no observation set.
-            TimeBrightnessOffSetForm.afdw(Me, Nothing)
+            TimeBrightnessOffSetForm.BindToObsWindowForm(Me, Nothing)
 
             TimeBrightnessOffSetForm.Show()
 

@@ -23,7 +23,7 @@ Public Class PerWinPeriodInputForm
     End Sub
 
     ''' <summary>Binds the form to the period window and shows the cursor's period.</summary>
-    Public Sub aebe(ByVal PerWinForm As PerWindowForm)
+    Public Sub BindToPerWindow(ByVal PerWinForm As PerWindowForm)
         Try
             ParentPerWinForm = PerWinForm
             ParentPerWinForm.PeriodInputFormVisible = True

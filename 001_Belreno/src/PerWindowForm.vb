@@ -3573,7 +3573,7 @@ Public Class PerWindowForm
                 End If
 
                 PeriodInputForm = New PerWinPeriodInputForm
-                PeriodInputForm.aebe(Me)
+                PeriodInputForm.BindToPerWindow(Me)
                 PeriodInputForm.Show()
                 Base.SetWindowPlacement(Me, PeriodInputForm, Base.eWindowPlacementMethod.cCenteredPlacement)
 

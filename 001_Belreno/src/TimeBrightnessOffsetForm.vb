@@ -10,7 +10,7 @@ Public Class TimeBrightnessOffsetForm
     ''' <summary>Nothing: every set of the window.</summary>
     Private TargetObsSet As ObsSet
 
-    Public Sub afdw(cParentForm As ObsWindowForm, cObsSet As ObsSet)
+    Public Sub BindToObsWindowForm(cParentForm As ObsWindowForm, cObsSet As ObsSet)
         ParentObsWinForm = cParentForm
         TargetObsSet = cObsSet
         Text = "Time and brightness offset - " & cParentForm.Text
