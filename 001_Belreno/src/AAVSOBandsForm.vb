@@ -94,7 +94,7 @@ Public Class AAVSOBandsForm
     End Function
 
     Public Function GetBandColor(Filter As String) As Color
-        Return Belreno.CM.GetColor(Lop.cfmFilter, Filter)
+        Return Belreno.CM.GetColor(AAVSOFileMarkers.cfmFilter, Filter)
     End Function
 
     ''' <summary>The check state of every slot, row after row (saved with the layout).</summary>

@@ -121,7 +121,7 @@ Partial Public Class Belreno
 
 
         ' Ensure Documents Belreno Folder is created
-        If Not pvxDirectoryExists(DocumentsFolder) Then
+        If Not DirectoryExists(DocumentsFolder) Then
             FileIO.FileSystem.CreateDirectory(DocumentsFolder)
         End If
 
@@ -132,9 +132,9 @@ Partial Public Class Belreno
         mySiLP.FirstTimeUser = String.IsNullOrEmpty(BelrenoSettingsFile)
         ' With Option Compare Text and a String operand, "= Nothing" is also True for an empty
         ' string.
-        If BelrenoSettingsFile = Nothing OrElse Not pvxFileExists(BelrenoSettingsFile) Then
+        If BelrenoSettingsFile = Nothing OrElse Not FileExists(BelrenoSettingsFile) Then
             ' If not found assign it to default location
-            BelrenoSettingsFile = DocumentsFolder & pvxSettingsFile
+            BelrenoSettingsFile = DocumentsFolder & SettingsFile
         End If
         PM.BelrenoSettingsFile = BelrenoSettingsFile
         Global.Belreno.DebugLogger.DebugLog(FormatMethodName("MainForm_Load"), "The settings file is: " & PM.BelrenoSettingsFile)
@@ -194,10 +194,10 @@ Partial Public Class Belreno
 
     Private Sub CheckIfDebugLoggerIsDeclared()
         Try
-            Dim DebugFileName As String = DocumentsFolder & pvxDebugFile
+            Dim DebugFileName As String = DocumentsFolder & DebugLogFileName
             DebugLogger = FileIO.FileSystem.FileExists(DebugFileName)
         Catch ex As Exception
-            MsgBox(pvxBelrenoLogInitializationError, MsgBoxStyle.Critical, pvxFatalError)
+            MsgBox(BelrenoLogInitializationError, MsgBoxStyle.Critical, FatalErrorTitle)
         End Try
     End Sub
 
@@ -214,7 +214,7 @@ Partial Public Class Belreno
             Dim oldCI As CultureInfo = Thread.CurrentThread.CurrentCulture
             Try
                 ' Use comma decimal mark when sending requests
-                Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(pvxCodingCultureInfo)
+                Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture(CodingCultureName)
                 ' New Version throws unless the string has the form
                 ' major.minor[.build[.revision]]. The inner Catch then skips the update check, and
                 ' the culture is still restored below.
@@ -253,12 +253,12 @@ Partial Public Class Belreno
     Private Sub ParseCommandLineArgs()
         Try
             For Each Arg As String In My.Application.CommandLineArgs
-                Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxCommandLine + Arg)
+                Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), CommandLineArgLogPrefix + Arg)
                 ' Option Compare Text makes this comparison case-insensitive.
-                If Arg = pvxDebugCommandLineArg Then
+                If Arg = DebugCommandLineArg Then
                     DebugLogger = True
                     Global.Belreno.DebugLogger.ActivateDebugLogger()
-                    Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), pvxDebugIsOn)
+                    Global.Belreno.DebugLogger.DebugLog(FormatMethodName("ParseCommandLineArgs"), DebugIsOnText)
                 Else
                     OpenBelrenoLayoutFile(Arg, CommandList.LoadFileFromCommandLine)
 
@@ -395,7 +395,7 @@ Partial Public Class Belreno
 
             ObsWinCounter = ObsWinCounter + 1
 
-            Dim title As String = pvxObsWin & Trim(CStr(ObsWinCounter))
+            Dim title As String = ObsWinTitlePrefix & Trim(CStr(ObsWinCounter))
             newObsWinForm.Text = title
             ' Set before Show so the form opens as an MDI child rather than as a top-level window.
             newObsWinForm.MdiParent = Me
@@ -568,11 +568,11 @@ Partial Public Class Belreno
 
                 If IsPerWinActive Then
                     If IsFrequencyIndicatorVisible Then
-                        ShowFrequencyCursorToolStripMenuItem.Text = pvxHideFrequencyCursor
+                        ShowFrequencyCursorToolStripMenuItem.Text = HideFrequencyCursorText
                         FrequencyCursorValueToolStripMenuItem.Enabled = True
                         PhaseWinAtFrequencyCursorValueToolStripMenuItem.Enabled = True
                     Else
-                        ShowFrequencyCursorToolStripMenuItem.Text = pvxDisplayFrequencyCursor
+                        ShowFrequencyCursorToolStripMenuItem.Text = ShowFrequencyCursorText
                         FrequencyCursorValueToolStripMenuItem.Enabled = False
                         PhaseWinAtFrequencyCursorValueToolStripMenuItem.Enabled = False
                     End If
@@ -652,7 +652,7 @@ Partial Public Class Belreno
         Try
             ' With no active child, ActiveMdiChild is Nothing and the Catch returns False. The
             ' name comparison is case-insensitive under Option Compare Text.
-            Return Me.ActiveMdiChild.Name = pvxObsWindow
+            Return Me.ActiveMdiChild.Name = ObsWindowFormName
         Catch ex As Exception
             Return False
         End Try
@@ -660,7 +660,7 @@ Partial Public Class Belreno
 
     Private Function IsPerWinActive() As Boolean
         Try
-            Return Me.ActiveMdiChild.Name = pvxPerWindow
+            Return Me.ActiveMdiChild.Name = PerWindowFormName
         Catch ex As Exception
             Return False
         End Try
@@ -670,7 +670,7 @@ Partial Public Class Belreno
         Try
             ' Both conditions must hold. The window name alone is not enough without the CLEANest
             ' analysis method.
-            Return Me.ActiveMdiChild.Name = pvxCleanestWorkbench AndAlso CType(Me.ActiveMdiChild, PerWindowForm).ParentPerWin.PeriodAnalysisMethod = PMethod.cCleanestAnalysis
+            Return Me.ActiveMdiChild.Name = CleanestWorkbenchFormName AndAlso CType(Me.ActiveMdiChild, PerWindowForm).ParentPerWin.PeriodAnalysisMethod = PMethod.cCleanestAnalysis
         Catch ex As Exception
             Return False
         End Try

@@ -13,11 +13,11 @@ Partial Public Class Belreno
 
     ' Registry value holding the path of the settings file (HKCU\Software\Belreno).
     Private Const SettingsFileHKEY_CURRENT_USER As String = "Belreno_Latest_SettingsFilePath"
-    Private Const cRegistrySubKey As String = "Software" & pvxExeName
+    Private Const cRegistrySubKey As String = "Software" & ProgramSubFolder
     Private Const cMruListName As String = "Belreno"
 
-    Private Const cchObsWindowWithPseudoName As String = pvxObsWindow
-    Private Const cMNIChangeSelectionActive As String = pvxObsWindow
+    Private Const cchObsWindowWithPseudoName As String = ObsWindowFormName
+    Private Const cMNIChangeSelectionActive As String = ObsWindowFormName
     Private Const cmtObsWin As String = "Light curve"
     Private Const cchDelAllObsSets As String = "Delete all observation sets of this window?"
     Private Const cchConfirm As String = "Confirm"
@@ -105,11 +105,11 @@ Partial Public Class Belreno
         End Try
     End Sub
 
-    Private Function pvxDirectoryExists(Folder As String) As Boolean
+    Private Function DirectoryExists(Folder As String) As Boolean
         Return FileIO.FileSystem.DirectoryExists(Folder)
     End Function
 
-    Private Function pvxFileExists(FileName As String) As Boolean
+    Private Function FileExists(FileName As String) As Boolean
         Return FileIO.FileSystem.FileExists(FileName)
     End Function
 
@@ -431,7 +431,7 @@ Partial Public Class Belreno
         For Each Entry As KeyValuePair(Of String, List(Of ObsSet.Observation)) In Sets
             If Entry.Value.Count = 0 Then Continue For
             Dim NewSet As New ObsSet
-            ObsWin.ObsSetAdd(NewSet, Entry.Key, Observer, CM.GetColor(Lop.cfmFilter, Entry.Value(0).Filter), 5, Color.Silver, True, False)
+            ObsWin.ObsSetAdd(NewSet, Entry.Key, Observer, CM.GetColor(AAVSOFileMarkers.cfmFilter, Entry.Value(0).Filter), 5, Color.Silver, True, False)
             NewSet.StarName = StarName
             NewSet.IsASASSNObsSet = IsASASSN
             Dim Obs As ObsSet.Observation() = Entry.Value.ToArray()

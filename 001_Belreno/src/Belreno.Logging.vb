@@ -4,9 +4,9 @@ Partial Public Class Belreno
     Public DebugLogger As Boolean = False
 
     ''' <summary>
-    ''' pvxExeName is appended directly with no separator added, and the settings and debug file
+    ''' ProgramSubFolder is appended directly with no separator added, and the settings and debug file
     ''' names are appended the same way.
     ''' </summary>
-    Public DocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & pvxExeName
+    Public DocumentsFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & ProgramSubFolder
 
 End Class

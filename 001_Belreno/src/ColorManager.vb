@@ -28,11 +28,11 @@ Partial Public Class ColorManager
         Dim ErrorPalette As String() = {"Gray", "Silver", "DarkGray", "DimGray"}.Union(Palette).ToArray()
         AddScheme(cCaptions.AddObsSetForm_ColorType_MagDotErrorColor, ErrorPalette, ErrorPalette)
         ' Photometric filters (Johnson-Cousins, Sloan, visual, unfiltered with tricolour/V/R zero points).
-        AddScheme(Lop.cfmFilter,
+        AddScheme(AAVSOFileMarkers.cfmFilter,
                   {"U", "B", "V", "R", "I", "SG", "g", "SR", "SI", "Vis.", "TG", "TB", "TR", "CV", "CR"},
                   {"DarkViolet", "Blue", "Green", "Red", "DarkRed", "Teal", "Teal", "OrangeRed", "Maroon", "Black", "LimeGreen", "RoyalBlue", "Tomato", "Gray", "DarkOrange"})
         ' The data-grid column caption "Filter" names the same scheme.
-        Schemes(ML.LangPack.Get("ObsWinColumnFilter")) = Schemes(Lop.cfmFilter)
+        Schemes(ML.LangPack.Get("ObsWinColumnFilter")) = Schemes(AAVSOFileMarkers.cfmFilter)
         ' ASAS photometric grades, in the slot order of ObsWindow.ASASGradesColors.
         AddScheme(ASASGrades, {"AA", "A", "B", "C"}, {"Blue", "Green", "DarkOrange", "Red"})
     End Sub

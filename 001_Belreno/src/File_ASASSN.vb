@@ -80,7 +80,7 @@ Module File_ASASSN
             If Rows.Count = 0 Then Return False
             Obs = Rows.ToArray
             ObservedStar = Path.GetFileNameWithoutExtension(FileLocation)
-            ObsColorString = Belreno.CM.GetColor(Lop.cfmFilter, Obs(0).Filter).Name
+            ObsColorString = Belreno.CM.GetColor(AAVSOFileMarkers.cfmFilter, Obs(0).Filter).Name
             Return True
         Catch ex As Exception
             LogException(ex, False)

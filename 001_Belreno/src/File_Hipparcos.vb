@@ -27,26 +27,26 @@ Module File_Hipparcos
 			Base.set_wait_cursor(True)
 			
 			' Get Hipparcos_Main identification
-			Dim xds As String
+			Dim HDNumber As String
 			
 			' Read with pure HDE
 			If Left(ObjectName, 3) = d.cex Then
 				' Get HD number
 				Dim words As String() = ObjectName.Split(" ")
-				xds = words(1).Trim
+				HDNumber = words(1).Trim
 			Else
 				' Calculate HDE
 				Dim words As String() = ObjectName.Split(" ")
 				Dim ra As Double = CDbl(words(0))
 				Dim dec As Double = CDbl(words(1))
 				Dim Radius As Double = CDbl(words(2)) / 60.0 ' d
-				If Not Base.FindHipparcosHDNumber(ra, dec, Radius, xds) Then
+				If Not Base.FindHipparcosHDNumber(ra, dec, Radius, HDNumber) Then
 					Base.set_wait_cursor(False)
 					Return False
 				End If
 			End If
 			
-			Dim url As String = d.cez & xds & "h"
+			Dim url As String = d.cez & HDNumber & "h"
 			Dim MyHipparcosWebClient As New Base.CookieAwareWebClient
 			
 			Base.show_wait_cursor(True, d.cfb, ParentObsWin, "")

@@ -386,7 +386,7 @@ Module File_LesveP_ZALVONOR
                     OSet.MaxJD = MaxJD
                     OSet.StarName = ObservedStar
                     OSet.InitObsCode()
-                    OSet.MarkerColor = My.Forms.Belreno.CM.GetColor(Lop.cfmFilter, Filter)
+                    OSet.MarkerColor = My.Forms.Belreno.CM.GetColor(AAVSOFileMarkers.cfmFilter, Filter)
                     If ObservedStar <> "" Then ObsWindow.ObsWinForm.TitleLabel.Text = ObservedStar.Trim
                 Else
                     ' One failing filter discards every set and closes the window, so nothing is

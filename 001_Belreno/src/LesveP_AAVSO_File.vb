@@ -11,7 +11,7 @@ Imports System.Windows.Forms
 Module LesveP_AAVSO_File
 
     ''' <summary>
-    ''' Reads the whole file. It passes only when the Lop.cDelimitedAAVSOFile text, a #DELIM line
+    ''' Reads the whole file. It passes only when the AAVSOFileMarkers.cDelimitedAAVSOFile text, a #DELIM line
     ''' and a #OBSTYPE line all appear somewhere. An empty path returns False without opening
     ''' anything.
     ''' </summary>
@@ -36,7 +36,7 @@ Module LesveP_AAVSO_File
                 xString = InFile.ReadLine
                 ' ElseIf counts a line for its first matching tag only, so one line holding two
                 ' tags satisfies just one check.
-                If InStr(xString, Lop.cDelimitedAAVSOFile, CompareMethod.Text) <> 0 Then
+                If InStr(xString, AAVSOFileMarkers.cDelimitedAAVSOFile, CompareMethod.Text) <> 0 Then
                     DelimitedAAVSOFileExists = True
                 ElseIf InStr(xString, "#DELIM", CompareMethod.Text) <> 0 Then
                     DelimeterExists = True
@@ -139,7 +139,7 @@ Module LesveP_AAVSO_File
     End Function
 
     ''' <summary>
-    ''' Scans the data lines after the Lop.cStarData line, ignoring blank and '#' lines, and returns
+    ''' Scans the data lines after the AAVSOFileMarkers.cStarData line, ignoring blank and '#' lines, and returns
     ''' each filter once. Any error, including a short data line, returns Nothing. The busy state is
     ''' left on for the caller.
     ''' </summary>
@@ -155,9 +155,9 @@ Module LesveP_AAVSO_File
 
             Dim InFile As StreamReader = My.Computer.FileSystem.OpenTextFileReader(aFile)
             Dim xString As String = ""
-            ' Exits after reading the line holding Lop.cStarData, so that line is never treated as
+            ' Exits after reading the line holding AAVSOFileMarkers.cStarData, so that line is never treated as
             ' data.
-            Do While Not (InFile.EndOfStream) AndAlso Not (xString.Contains(Lop.cStarData))
+            Do While Not (InFile.EndOfStream) AndAlso Not (xString.Contains(AAVSOFileMarkers.cStarData))
                 xString = InFile.ReadLine.Trim
             Loop
 
@@ -201,8 +201,8 @@ Module LesveP_AAVSO_File
 
     ''' <summary>
     ''' Fills Obs with the data lines whose filter matches Filter. The header must have, in this
-    ''' order, a first non-blank line containing Lop.cDELIM, a Lop.cOBSCODE line, a Lop.cDELIM line
-    ''' at or after it, and a Lop.cStarData line. Reaching end of file while looking for any of
+    ''' order, a first non-blank line containing AAVSOFileMarkers.cDELIM, a AAVSOFileMarkers.cOBSCODE line, a AAVSOFileMarkers.cDELIM line
+    ''' at or after it, and a AAVSOFileMarkers.cStarData line. Reaching end of file while looking for any of
     ''' them, including finding it on the last line, returns False.
     ''' </summary>
     Public Function AAVSOExtFileFormat_Data(ByVal FilePath As String,
@@ -224,13 +224,13 @@ Module LesveP_AAVSO_File
             Do While xString.Length = 0 AndAlso Not InFile.EndOfStream
                 xString = InFile.ReadLine.Trim
             Loop
-            If InFile.EndOfStream OrElse Not xString.ToUpper.Contains(Lop.cDELIM) Then
+            If InFile.EndOfStream OrElse Not xString.ToUpper.Contains(AAVSOFileMarkers.cDELIM) Then
                 InFile.Close()
                 Return False
             End If
 
             'Read up to the observer code line
-            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(Lop.cOBSCODE)
+            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(AAVSOFileMarkers.cOBSCODE)
                 xString = InFile.ReadLine.Trim
             Loop
             If InFile.EndOfStream Then
@@ -239,10 +239,10 @@ Module LesveP_AAVSO_File
             End If
 
             ' This code is written to ObsCode on every observation.
-            Observer = Trim(StripComments(xString, Lop.cOBSCODE))
+            Observer = Trim(StripComments(xString, AAVSOFileMarkers.cOBSCODE))
 
             'Read up to the #DELIM line
-            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(Lop.cDELIM)
+            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(AAVSOFileMarkers.cDELIM)
                 xString = InFile.ReadLine.Trim
             Loop
             If InFile.EndOfStream Then
@@ -251,9 +251,9 @@ Module LesveP_AAVSO_File
             End If
 
             'Figure out the delimeter
-            Dim Delimiter As String = Trim(StripComments(xString.ToUpper, Lop.cDELIM))
+            Dim Delimiter As String = Trim(StripComments(xString.ToUpper, AAVSOFileMarkers.cDELIM))
 
-            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(Lop.cStarData)
+            Do While Not InFile.EndOfStream AndAlso Not xString.ToUpper.Contains(AAVSOFileMarkers.cStarData)
                 xString = InFile.ReadLine.Trim
             Loop
             If InFile.EndOfStream Then
@@ -423,7 +423,7 @@ Module LesveP_AAVSO_File
                     ' StarName is shared by all filters, so the title shows the name read last.
                     NewObsSet.StarName = StarName
                     NewObsSet.SetReportTransit()
-                    NewObsSet.MarkerColor = Belreno.CM.GetColor(Lop.cfmFilter, nextfilter)
+                    NewObsSet.MarkerColor = Belreno.CM.GetColor(AAVSOFileMarkers.cfmFilter, nextfilter)
 
                     If StarName <> "" Then
                         theParentObsWin.ObsWinForm.TitleLabel.Text = StarName.Trim

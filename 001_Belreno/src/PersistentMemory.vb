@@ -73,7 +73,7 @@ Public Class PersistentMemory
             ' the settings file name in the documents folder.
             If BelrenoSettingsFile = Nothing OrElse Not FileIO.FileSystem.FileExists(BelrenoSettingsFile) Then
 
-                BelrenoSettingsFile = Belreno.DocumentsFolder & pvxSettingsFile
+                BelrenoSettingsFile = Belreno.DocumentsFolder & SettingsFile
 
             End If
 
@@ -150,7 +150,7 @@ Public Class PersistentMemory
             ' documents-folder file is written instead.
             If BelrenoSettingsFile = Nothing OrElse Not FileIO.FileSystem.FileExists(BelrenoSettingsFile) Then
 
-                BelrenoSettingsFile = Belreno.DocumentsFolder & pvxSettingsFile
+                BelrenoSettingsFile = Belreno.DocumentsFolder & SettingsFile
 
             End If
 

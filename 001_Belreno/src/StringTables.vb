@@ -71,7 +71,7 @@ End Class
 ''' <summary>
 ''' Header markers of AAVSO extended format files.
 ''' </summary>
-Public NotInheritable Class Lop
+Public NotInheritable Class AAVSOFileMarkers
     Public Const cDelimitedAAVSOFile As String = "Delimited AAVSO File"
     Public Const cDELIM As String = "#DELIM"
     Public Const cOBSCODE As String = "#OBSCODE"

@@ -54,9 +54,9 @@ Public Class ColorManagerTests
     <Fact>
     Public Sub FiltersAndGradesHaveTheirColours()
         Dim CM = NewManager()
-        Assert.Equal(Color.Green, CM.GetColor(Lop.cfmFilter, "V"))
-        Assert.Equal(CM.GetColor(Lop.cfmFilter, "g"), CM.GetColor(ML.LangPack.Get("ObsWinColumnFilter"), "g"))
-        Assert.Equal(Color.Black, CM.GetColor(Lop.cfmFilter, "XYZ"))
+        Assert.Equal(Color.Green, CM.GetColor(AAVSOFileMarkers.cfmFilter, "V"))
+        Assert.Equal(CM.GetColor(AAVSOFileMarkers.cfmFilter, "g"), CM.GetColor(ML.LangPack.Get("ObsWinColumnFilter"), "g"))
+        Assert.Equal(Color.Black, CM.GetColor(AAVSOFileMarkers.cfmFilter, "XYZ"))
         Assert.Equal(CM.GetColor("ASAS", 0), CM.GetColor_ASASObservation())
         Assert.Equal(Color.Red, CM.GetColor("ASAS", 3))
     End Sub
