@@ -595,7 +595,7 @@ Public Class GaiaSurveyProvider
                                         photSb.Append(String.Format("{0:0.000000}, ", Convert.ToDouble(dataList(1))))
                                         photSb.Append(String.Format("{0:0.000000}, ", Convert.ToDouble(mjd)))
                                         ' The error column is always written as 0.000.
-                                        photSb.AppendLine(String.Format("{0:0.000}", Convert.ToDouble(0.0)))
+                                        photSb.AppendLine(String.Format("{0:0.000}", 0.0))
                                     End If
                                 End If
                             End If

@@ -329,7 +329,7 @@ Partial Public Class ObsWindowForm
         Try
             ' This call acts as a probe. If the parent window is not ready it throws, and the
             ' redraw is skipped before set_wait_cursor(True).
-            Dim cDummy As Integer = ParentObsWin.GetObsSetsCount()
+            Call ParentObsWin.GetObsSetsCount()
         Catch ex As Exception
             Exit Sub
         End Try
