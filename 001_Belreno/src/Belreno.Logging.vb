@@ -1,4 +1,4 @@
-' Fields of the main form that DebugLogger reads; kept in a part of the form that builds now.
+' Fields of the main form that DebugLogger reads.
 Partial Public Class Belreno
 
     Public DebugLogger As Boolean = False
