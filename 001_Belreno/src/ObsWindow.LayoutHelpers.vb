@@ -140,7 +140,7 @@ Partial Public Class ObsWindow
 
 
     ''' <summary>
-    ''' Keys of the layout readers in ObsWindow.5.vb: the same keys as the writers' named constants;
+    ''' Keys of the layout readers in ObsWindow.LayoutLoad.vb: the same keys as the writers' named constants;
     ''' the ASAS, LOWESS and period-window keys are their own names.
     ''' </summary>
     Public Class LayoutItemNames
