@@ -6,7 +6,7 @@
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 port=${1:-8766}
-bin=${2:-$here/../../001_Belreno/src/bin/Debug/net48}
+bin=${2:-$here/../../Belreno/src/bin/Debug/net48}
 dotnet build -v q -clp:NoSummary "$here/SurveyServer.vbproj" >/dev/null
 mkdir -p "$bin"
 cp "$here/bin/Debug/net48/SurveyServer.exe" "$bin/"
