@@ -177,7 +177,7 @@ Module File_ASAS
                     ' The first field is stored with 2450000 added, e.g. 3456.789 becomes
                     ' 2453456.789.
                     mObs(counter).jd = tLineJD + 2450000
-                    Base.UpdateMinMaxValue(tLineJD, aMinJD, aMaxJD)
+                    Base.UpdateMinMaxValue(mObs(counter).jd, aMinJD, aMaxJD)
                     GetJDAndMagFromASASAsASASlong(aLineString, aFilternumber, tGetToFilter, tMag, tMagError)
                     aFilternumber += 1
                     If tMag = -1 OrElse tMagError = -1 Then

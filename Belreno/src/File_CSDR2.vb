@@ -238,10 +238,12 @@ Module File_CSDR2
 				Next
 				arr = Nothing
 			Catch ex As Exception
+				xlApp.Quit()
 				Return False
 			End Try
 			
 			xlBook.Close()
+			xlApp.Quit()
 			
 			' Clean up
 			xlRange = Nothing

@@ -126,6 +126,7 @@ Module File_Kepler1
             If Kepler1_GetLC(LightCurve, ObsSetA, starName, IsK2LightCurve) = True Then
             Else
                 gObsWin.ParentObsWin.ObsSetDelete(ObsSetA.Key)
+                ReDim ObsSetA.obs(-1)
             End If
             ' An empty array, or a first element without a set key, means no row was parsed.
             If ObsSetA.obs.Count = 0 OrElse IsNothing(ObsSetA.obs(0).ObsSetKey) Then
@@ -267,12 +268,13 @@ Module File_Kepler1
     End Sub
 
     ''' <summary>
-    ''' Only one selector exists at a time. While it is open it is only brought to the front, and
-    ''' its contents stay from the search that opened it.
+    ''' Only one selector exists at a time. While it is open it is filled again with the new search's
+    ''' target and brought to the front.
     ''' </summary>
     Private Sub ShowKeplerDatasetSelector(records As KeplerSearchResult, IsK2Light As Boolean)
         Try
             If gObsWin.KeplerDataSelectorVisible Then
+                gObsWin.KeplerDataSelector.Init(gObsWin, records, IsK2Light)
                 gObsWin.KeplerDataSelector.BringToFront()
             Else
                 gObsWin.KeplerDataSelector = New Form_KeplerDatasetSelector

@@ -93,8 +93,8 @@ Module File_LesveP_ZALVONOR
                 Return TheField.Trim
             End If
             FilterFieldPos = FieldPos
-            ' Computed on first use from CurrentFile, which GetFilters sets, as the
-            ' comparison-star count plus 10.
+            ' Computed on first use from CurrentFile, which GetFilters sets (clearing the count), as
+            ' the comparison-star count plus 10.
             If FieldsCount = 0 Then
                 FieldsCount = CountLesveP_ZALVONORLines(CurrentFile) + 10
             End If
@@ -171,6 +171,7 @@ Module File_LesveP_ZALVONOR
             Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(aFile)
             ' Must be set before GetField runs, because the first call counts fields in this file.
             CurrentFile = aFile
+            FieldsCount = 0
             Dim OneLine As String = ""
             ' Every line after the "T (JD)" header is treated as data, and its filter field is
             ' collected.

@@ -139,7 +139,7 @@ Module File_PanSTARRS
                     r_ObsSet.obs(r_index - 1).Active = psObs(j).active
 
                     r_ObsSet.obs(r_index - 1).FainterThan = False
-                    r_ObsSet.obs(r_index - 1).ObsCode = Lang.StringTable.PanSTARRS_code & nameParts(0) & "]"
+                    r_ObsSet.obs(r_index - 1).ObsCode = Lang.StringTable.PanSTARRSr_code & nameParts(0) & "]"
                     r_ObsSet.obs(r_index - 1).ObsSetKey = r_ObsSet.Key
 
                     r_ObsSet.SetMinMaxJD(psObs(j).jd)

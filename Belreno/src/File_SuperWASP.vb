@@ -53,7 +53,6 @@ Module File_SuperWASP
             End If
             waspResult = Nothing
             Call set_wait_cursor(False)
-            Wasp_DownloadData = True
         Catch ex As Exception
             Call set_wait_cursor(False)
             Wasp_DownloadData = False

@@ -326,6 +326,7 @@ Module File_TESS
             Else
 
                 ParentObsWinForm.ParentObsWin.ObsSetDelete(TESSObsSet.Key)
+                ReDim TESSObsSet.obs(-1)
 
             End If
 

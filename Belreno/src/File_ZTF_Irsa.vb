@@ -30,8 +30,8 @@ Private isDownloadCompleted As Boolean = False
             Dim QueryString As String = d.emu + ObjectName.Trim
             If Base.IsValidKey(rObsSet.Key) = True Then
                 QueryString += d.emw
-                If Base.IsValidKey(gObsSet.Key) = True Then QueryString += d.emy
             End If
+            If Base.IsValidKey(gObsSet.Key) = True Then QueryString += d.emy
             If Base.IsValidKey(iObsSet.Key) = True Then QueryString += d.ena
             QueryString += d.enc
 
@@ -127,9 +127,8 @@ Private isDownloadCompleted As Boolean = False
                 .MoveToSection(d.ens)
 
                 Do While .ReadNext
-                    If Not NextDataAvailable Then Exit Do
-
                     NextDataAvailable = ReadNextObservation(tObsCode, tJD, tmag, tdMag, tBand)   'get col values
+                    If Not NextDataAvailable Then Exit Do
 
                     'Update g array
                     If (tBand = d.enu) AndAlso Base.IsValidKey(gObsSet.Key) Then

@@ -172,6 +172,7 @@ Module File_ZTF_Lasair
                 Return False
             End If
             hide_wait_cursor()
+            If G24_Win.CircularWaitCursorCanceled Then Return False
             Result = G24_ResponseString
             MyHWC = webClient.ResponseHeaders
             Return True

@@ -530,7 +530,7 @@ Public Class GaiaSurveyProvider
                                     lc.Extra(ObjectExtra.KEY_TARGETNAME) = rmt0.Groups(2).Value
                                 End If
                             Case 1
-                                Dim rg1 As Regex = New Regex("<td>([\-\.\d]+)<\/td>")
+                                Dim rg1 As Regex = New Regex("<td>([\-\.\d]+)<\/td>\s*<td>([\-\.\d]+)<\/td>")
                                 Dim rmt1 As Match = rg1.Match(line)
                                 If rmt1.Success Then
                                     lc.Extra(GaiaAlertId.KEY_GAIA_RA) = rmt1.Groups(1).Value

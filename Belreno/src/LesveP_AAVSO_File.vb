@@ -285,6 +285,8 @@ Module LesveP_AAVSO_File
                 If (xString.Length = 0) OrElse (Left(xString, 1) = "#") Then
 
                     If (IsLastLine) Then
+                        ' The free slot made after the last stored line is cut off.
+                        ReDim Preserve Obs(LineCount - 1)
                         Exit Do
                     Else
                         xString = InFile.ReadLine.Trim

@@ -18,6 +18,7 @@ Public Module Lang
         Public Const Edrn As String = ""
         Public Const karaket_newline As String = vbCrLf
         Public Const PanSTARRS_code As String = "[PanSTARRS "
+        Public Const PanSTARRSr_code As String = "[PanSTARRS r "
         Public Const PanSTARRSi_code As String = "[PanSTARRS i "
         Public Const PanSTARRSz_code As String = "[PanSTARRS z "
         Public Const PanSTARRSy_code As String = "[PanSTARRS y "

@@ -5,6 +5,10 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Application
         Public ReadOnly Property Workbooks As New Global.Microsoft.Office.Interop.Excel.Workbooks()
+
+        ' Ends the Excel program; no program runs behind this stand-in.
+        Public Sub Quit()
+        End Sub
     End Class
 
     Public Class Workbooks

@@ -198,6 +198,14 @@ Public Class FileFormatTests
         Assert.Equal("2459000.5/7.512/0.005/V 2459000.7/7.9/0.01/V<", Points(win.ObsSets(0)))
         Assert.Equal("2459000.6/8.012/-/B", Points(win.ObsSets(1)))
         Assert.Equal({"XYZ"}, win.ObsSets(0).obs.Select(Function(o) o.ObsCode).Distinct())
+
+        ' A comment after the last data line adds no empty observation.
+        win = OpenImport("report2.txt", String.Join(vbCrLf,
+            "#DELIM=,", "#TYPE=EXTENDED", "#OBSCODE=XYZ", "#SOFTWARE=Delimited AAVSO File", "#DELIM=,", "#DATE=JD", "#OBSTYPE=CCD",
+            "#STARID,DATE,MAGNITUDE,MAGERR,FILTER,TRANS,MTYPE,CNAME,CMAG,KNAME,KMAG,AMASS,GROUP,CHART,NOTES",
+            "RR LYR,2459000.5,7.512,0.005,V,NO,STD,na,na,na,na,na,na,X1,na",
+            "# end") & vbCrLf)
+        Assert.Equal("2459000.5/7.512/0.005/V", Points(win.ObsSets.Single))
     End Sub
 
     <Fact>
@@ -300,6 +308,7 @@ Public Class FileFormatTests
         Assert.Equal(1, sets(1).obs.Length)
         Assert.Equal(7.5, sets(1).obs(0).mag, 9)
         Assert.False(sets(1).obs(0).Active)
+        Assert.Equal("[PanSTARRS r PSO J1]", sets(1).obs(0).ObsCode)
     End Sub
 
     <Fact>

@@ -154,9 +154,11 @@ Public Class SurveyProviderTests
     Public Sub SuperWaspDownloadAndNothingFoundElsewhere()
         Using svc As New LoopbackService(Function(m, pq, body)
                                              If pq.StartsWith("/search?") Then
-                                                 Return Text("id,ra,dec,mean_mag,n_points|" & If(AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")), "1SWASP J192527.88+424703.2,291.3662,42.7842,7.6,2|", ""))
+                                                 Return Text("id,ra,dec,mean_mag,n_points|" & If(AtStar(QueryValue(pq, "ra"), QueryValue(pq, "dec")), "1SWASP J192527.88+424703.2,291.3662,42.7842,7.6,2|", "") &
+                                                             If(QueryValue(pq, "ra").StartsWith("20"), "1SWASP J012000.00+100000.0,20.0,10.0,9.1,0|", ""))
                                              End If
                                              If pq = "/csv/1SWASP J192527.88+424703.2" Then Return Text("hjd,mag,mag_err|2454000.1,7.60,0.01|2454000.2,7.70,0.01|")
+                                             If pq = "/csv/1SWASP J012000.00+100000.0" Then Return Text("hjd,mag,mag_err|")
                                              Return Nothing
                                          End Function)
             Dim saved = SuperWaspSurveyProvider.ServiceAddress
@@ -172,6 +174,10 @@ Public Class SurveyProviderTests
                 args = {nothingThere, PositionText(10.0, -20.0, 0.5)}
                 Assert.False(CBool(CallReader("File_SuperWASP", "Wasp_DownloadData", args)))
                 Assert.Null(nothingThere.obs)
+
+                ' A star found whose light curve holds no rows is no download either.
+                args = {NewSet(), PositionText(20.0, 10.0, 0.5)}
+                Assert.False(CBool(CallReader("File_SuperWASP", "Wasp_DownloadData", args)))
             Finally
                 SuperWaspSurveyProvider.ServiceAddress = saved
             End Try
@@ -417,6 +423,22 @@ Public Class SurveyStandInTests
         Assert.Equal("KIC 9002474", found.Title)
         Assert.Equal({CByte(1), CByte(3)}, found.Datasets.Select(Function(x) x.Quarter))
         Assert.Empty(p.SearchByTargetName("BLR Nowhere", Nothing, KeplerMission.K2EPIC, New KeplerSearchOptions).Records)
+    End Sub
+
+    ' A second search while the data-set selector of the first is still open fills it with the new
+    ' target's data sets.
+    <Fact>
+    Public Sub KeplerSelectorStillOpenShowsTheNextTarget()
+        Assert.True(Redirected)
+        Dim win As ObsWindow = FileFormatTests.MainForm().CreateNewObsWin(False, True)
+        FileFormatTests.Run("File_Kepler1", "Kepler1_Load", win)
+        FileFormatTests.Run("File_Kepler1", "Kepler1_Search", "KIC 9001237;1", False)
+        FileFormatTests.Run("File_Kepler1", "Kepler1_Search", "KIC 9002474;1", False)
+        Dim selector = win.ObsWinForm.KeplerDataSelector
+        Assert.EndsWith("KIC 9002474", selector.Text)
+        Assert.All(CType(selector.Controls.Find("Datasets_LV", True).Single, Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem),
+                   Sub(i) Assert.StartsWith("KPLR009002474", i.Text))
+        selector.Close()
     End Sub
 
     <Fact>
