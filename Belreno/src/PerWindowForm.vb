@@ -3394,7 +3394,7 @@ Public Class PerWindowForm
                     DraggingRectSelection = False
 
                     FrequencyIndicatorVisible = True
-                    FrequencyIndicatorFreq = FindMouseLabelValueofX(e.X)
+                    FrequencyIndicatorFreq = If(ParentPerWin.UnitIsTime, 1.0 / FindMouseLabelValueofX(e.X), FindMouseLabelValueofX(e.X))
                     RefreshChart()
                     Exit Sub
                 End If

@@ -770,7 +770,8 @@ Public Class PeriodMethodForm
                     SWPeriod.ParentPerWin.PeriodResolutionValue = CDbl(RangeResolution_TB.Text)
             End Select
         Catch ex As Exception
-            ' Failures end here without a message; only the busy state is cleared.
+            ' Failures end here without a message.
+        Finally
             Base.set_wait_cursor(False)
         End Try
     End Sub
@@ -829,12 +830,12 @@ Public Class PeriodMethodForm
     End Sub
     ''' <summary>
     ''' Used for the Hours base with the Frequency unit. The LostFocus handlers turn a frequency
-    ''' back into days with 1/(f × 24), so a period of 0.5 days corresponds to 1/12 ≈ 0.0833 cycles
-    ''' per hour.
+    ''' back into days with 1/(f × 24), so the ends swap as in the Days case, and a period of 0.5
+    ''' days corresponds to 1/12 ≈ 0.0833 cycles per hour.
     ''' </summary>
     Private Sub CheckUnitFreqOption(ByRef Period0 As Double, ByRef Period1 As Double)
-        Period0 = Base.DaysToHourFrequency(RangeStart_DaysTime)
-        Period1 = Base.DaysToHourFrequency(RangeEnd_DaysTime)
+        Period0 = Base.DaysToHourFrequency(RangeEnd_DaysTime)
+        Period1 = Base.DaysToHourFrequency(RangeStart_DaysTime)
     End Sub
     ' ****************************************************************************************************
 

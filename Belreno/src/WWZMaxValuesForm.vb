@@ -302,7 +302,7 @@ Public Class WWZMaxValuesForm
             ' activate DGV
             Me.Show()
             ' Updates stay suspended while rows are added. The matching False call is at the end
-            ' of this method and in FormClosing.
+            ' of this method, in its Catch and in FormClosing.
             Base.set_wait_cursor(True)
 
             ' Range loop DGV
@@ -321,7 +321,7 @@ Public Class WWZMaxValuesForm
             Base.set_wait_cursor(False)
 
         Catch ex As Exception
-
+            Base.set_wait_cursor(False)
         End Try
 
     End Sub

@@ -46,9 +46,9 @@ Public Module cComplex
 
     'only runs once/no checks
     Public Function ComplexSquareRoot(ByRef n1 As pComplex) As pComplex
-        ' The imaginary part is sqrt((|z|-Re)/2), and the real part follows from Re = a²-b².
-        ' Example: 3+4i gives imaginary 1 and real sqrt(3+1)=2, so 2+i.
-        ComplexSquareRoot.Imag = SquareRoot(-0.5 * n1.Real + 0.5 * SquareRoot(Math.Pow(n1.Imag, 2) + Math.Pow(n1.Real, 2)))
+        ' The imaginary part is sqrt((|z|-Re)/2) with the sign of Im, and the real part follows from
+        ' Re = a²-b². Example: 3+4i gives imaginary 1 and real sqrt(3+1)=2, so 2+i; 3-4i gives 2-i.
+        ComplexSquareRoot.Imag = If(n1.Imag < 0, -1, 1) * SquareRoot(-0.5 * n1.Real + 0.5 * SquareRoot(Math.Pow(n1.Imag, 2) + Math.Pow(n1.Real, 2)))
         ComplexSquareRoot.Real = SquareRoot(n1.Real + Math.Pow(ComplexSquareRoot.Imag, 2))
     End Function
 

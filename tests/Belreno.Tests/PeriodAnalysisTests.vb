@@ -274,6 +274,53 @@ Public Class PeriodAnalysisTests
         Assert.Equal(1.0, 1 / form.FrequencyIndicatorFreq, 10)
     End Sub
 
+    ' A click with the frequency-cursor button down places the cursor at the period clicked.
+    <Fact>
+    Public Sub ClickPlacesTheFrequencyCursorAtThePeriodClicked()
+        Dim form As PerWindowForm = Run(New Period_DCDFT, Base.PMethod.cDCDFTAnalysis, LightCurve(), steps:=300).PerWinForm
+        form.FrequencyIndicatorVisible = False
+        CType(form.GetType().GetProperty("SetUnsetFrequencyCursorToolStripButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Windows.Forms.ToolStripButton).Checked = True
+        FileFormatTests.Run(form, "PerWindowForm_Load", form, EventArgs.Empty) ' as the window's first showing does
+        FileFormatTests.Run(form, "UpdatedAxis") ' as painting the chart does
+        Dim click As New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, CInt(FileFormatTests.Run(form, "FindPlotAreasValueOfX", 1.2)), 100, 0)
+        FileFormatTests.Run(form, "Chart1_MouseDown", form.Chart1, click)
+        FileFormatTests.Run(form, "Chart1_MouseUp", form.Chart1, click)
+        Assert.True(form.FrequencyIndicatorVisible)
+        Assert.InRange(1 / form.FrequencyIndicatorFreq, 1.19, 1.21)
+    End Sub
+
+    ' The dialog under the Hours base and the Frequency unit shows the range from the lower
+    ' frequency to the higher, as its range boxes read it back.
+    <Fact>
+    Public Sub DialogInHoursAndFrequencyKeepsTheRange()
+        Dim form As ObsWindowForm = LightCurve()
+        Dim stored = FileFormatTests.MainForm().PM.PeriodMethodForm
+        stored.BaseSelectorRB = BaseDaysStr : stored.UnitSelectorRB = UnitTimeStr
+        stored.RangeStart_DaysTime = 0.5 : stored.RangeEnd_DaysTime = 2.0
+        stored.RangeStartTB = "0.5" : stored.RangeEndTB = "2" : stored.RangeResolutionTB = "300"
+        Using dialog As New PeriodMethodForm
+            dialog.StartPeriodAnalysis(form, Base.PMethod.cDCDFTAnalysis)
+            Dim Box = Function(name As String) dialog.Controls.Find(name, True).Single
+            CType(Box("BaseHours_RB"), Windows.Forms.RadioButton).Checked = True
+            CType(Box("UnitFreq_RB"), Windows.Forms.RadioButton).Checked = True
+            Assert.InRange(CDbl(Box("RangeStart_TB").Text), 0.0208, 0.0209)
+            Assert.InRange(CDbl(Box("RangeEnd_TB").Text), 0.0833, 0.0834)
+            FileFormatTests.Run(dialog, "RangeStart_TB_LostFocus", dialog, EventArgs.Empty)
+            Assert.InRange(stored.RangeStart_DaysTime, 0.499, 0.501)
+        End Using
+    End Sub
+
+    ' The complex square root keeps the sign of the imaginary part, so it squares back to its input.
+    <Fact>
+    Public Sub ComplexSquareRootSquaresBackToItsInput()
+        For Each z In {cComplex.Complex(3, 4), cComplex.Complex(3, -4), cComplex.Complex(-4, 0)}
+            Dim root = cComplex.ComplexSquareRoot(z)
+            Dim square = cComplex.ComplexMult(root, root)
+            Assert.Equal(z.Real, square.Real, 9)
+            Assert.Equal(z.Imag, square.Imag, 9)
+        Next
+    End Sub
+
     ' Shuffled magnitudes never reach the peak of a clear signal: both false-alarm shares are 0.
     ' The window's own periodogram is restored afterwards.
     <Fact>
