@@ -322,13 +322,14 @@ Partial Public Class Belreno
             PM.Geometry.Height = CShort(Me.Height)
             PM.Geometry.WindowState = Me.WindowState
             PM.SaveMemoryNow()
-            Thread.CurrentThread.CurrentCulture = myCultureInfo
             CloseCachingFiles()
             ' Mono's Application.Exit disposes this form before the other open forms close; their
             ' FormClosing (Belreno.PM) would then make a new main form, so they are closed first.
             Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToList().ForEach(Sub(f) f.Close())
             ' A form still shown cancelled its closing (Cancel on a light-curve window's save question).
+            ' The program then runs on, so the culture forced at Load stays.
             If Application.OpenForms.Cast(Of Form).Any(Function(f) f IsNot Me AndAlso f.Visible) Then Return True
+            Thread.CurrentThread.CurrentCulture = myCultureInfo
             ' Application.Exit raises FormClosing, which calls QuitScript again when quitting from
             ' the Exit menu. Every step here must therefore tolerate running twice.
             Application.Exit()

@@ -641,6 +641,7 @@ Public Class PersistentMemory
 
         XmWriter.WriteXmValue(AddMultiObsSet_HelioCorrected, AddMultiObsSet.HelioCorrected)
         XmWriter.WriteXmValue(AddMultiObsSet_LinuxFile, AddMultiObsSet.LinuxFile)
+        XmWriter.WriteEndNode()
 
     End Sub
 

@@ -46,6 +46,10 @@ Public Class MainWindowTests
                 Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
                 PM.SaveMemoryNow()
                 Assert.Single(Directory.GetFiles(folder, "*.set"))
+                ' Every section is a child of the root, not of the section written before it.
+                Dim saved As New Xml.XmlDocument
+                saved.Load(Directory.GetFiles(folder, "*.set").Single)
+                Assert.NotNull(saved.SelectSingleNode("/*/AAVSOlcgRoot"))
 
                 Dim Back As New PersistentMemory()
                 Back.ReadMemoryFromFile()
