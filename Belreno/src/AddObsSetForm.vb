@@ -621,10 +621,24 @@ Public Class AddObsSetForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Clears the source format flags and the band list. Each format menu handler calls it and
+    ''' then sets its own flag, as Initialize does for the saved format; a free file format sets none.
+    ''' </summary>
+    Friend Sub ClearFormatFlags()
+        IAS_ASASSN_LC = False
+        IAS_LPReportFile_LC = False
+        IAS_AAVSOeff_LC = False
+        IAS_AIP4Win2_LC = False
+        IADS_ASASSN_VorG = New List(Of String)
+    End Sub
+
     Private Sub ModifyFormat_File_Button_Aip4Win2_Click()
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
+            IAS_AIP4Win2_LC = True
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -650,6 +664,8 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
+            IAS_LPReportFile_LC = True
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -676,6 +692,8 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
+            IAS_LPReportFile_LC = True
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -702,6 +720,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -739,6 +758,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -763,6 +783,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -793,6 +814,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -822,6 +844,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -852,6 +875,7 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
@@ -877,6 +901,8 @@ Public Class AddObsSetForm
         Try
             If ModifyFormat_Clipboard_FormVisible Then ModifyFormat_Clipboard_Form.Close()
             If ModifyFormat_File_FormVisible Then ModifyFormat_File_Form.Close()
+            ClearFormatFlags()
+            IAS_AAVSOeff_LC = True
 
             'setting defaults
             Belreno.PM.AddObsSet.ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile

@@ -348,11 +348,13 @@ Module File_CSDR2
 			
 		Catch ex As Exception
 			
+			xlApp.Quit()
 			Return Nothing
 			
 		End Try
 		
 		xlBook.Close()
+		xlApp.Quit()
 		
 		' Clean up
 		xlRange = Nothing

@@ -22,8 +22,8 @@ Module File_Kepler1
     ''' </summary>
     Public Sub Kepler1_LoadData(DataSetKeys() As String, IsK2LightCurve As Boolean)
         Try
-            Call set_wait_cursor(True)
             If IsNothing(DataSetKeys) Then Exit Sub
+            Call set_wait_cursor(True)
             Dim actionWasCancelled As Boolean = mObsWin.CancelTheAction(DataSetKeys)
             DataSetKeys = mObsWin.OnlyNewDatasets(DataSetKeys)
             Dim options As KeplerSearchOptions = KeplerSearchOptions.CreateInstance

@@ -239,6 +239,7 @@ Module File_TESS
 
         Catch ex As Exception
 
+            show_wait_cursor(False, "", Nothing, "")
             set_wait_cursor(False)
 
         End Try

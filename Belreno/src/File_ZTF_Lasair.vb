@@ -134,9 +134,11 @@ Module File_ZTF_Lasair
             Dim Antwort = ResultText.Split(","c)
             RADegrees = CDbl(Antwort(0))
             DECdegrees = CDbl(Antwort(1))
+            set_wait_cursor(False)
             Return True
         Catch ex As Exception
             show_wait_cursor(False, "", Nothing, "")
+            set_wait_cursor(False)
             Return False
         End Try
     End Function
@@ -279,6 +281,7 @@ Module File_ZTF_Lasair
 
                             'Mag is provided
                             mMag = entry(gbl)
+                            magkey = entry(gbj)
                             ' A missing error field gives the sentinel -9.99E+101 instead of
                             ' dropping the point.
                             Try

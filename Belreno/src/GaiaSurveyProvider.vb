@@ -56,7 +56,7 @@ Public Class GaiaSurveyProvider
 
         Dim sb As New StringBuilder
         sb.Append("query=")
-        sb.Append(String.Format("SELECT source_id, designation, ra, dec, phot_g_mean_mag as Gmag, cntr, ruwe, dr2_neighbourhood.dr2_source_id AS dr2Id, dr3_neighbourhood.dr3_source_id AS dr3Id, DISTANCE(ra, dec, {0}, {1}) AS dist ", ra, dec))
+        sb.Append(String.Format("SELECT source_id, designation, ra, dec, phot_g_mean_mag as Gmag, cntr, ruwe, dr3_neighbourhood.dr2_source_id AS dr2Id, dr3_neighbourhood.dr3_source_id AS dr3Id, DISTANCE(ra, dec, {0}, {1}) AS dist ", ra, dec))
         sb.Append(String.Format("FROM "))
         sb.Append(String.Format("{0} AS dr3_source ", gaiaTable))
         sb.Append(String.Format("LEFT JOIN dr3_neighbourhood ON dr3_neighbourhood.dr3_source_id=dr3_source.source_id "))

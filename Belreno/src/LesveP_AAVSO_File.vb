@@ -393,6 +393,7 @@ Module LesveP_AAVSO_File
         Dim MaxJD As Double
         Dim MinMag As Double
         Dim MaxMag As Double
+        Dim theParentObsWin As ObsWindow = Nothing
 
         Try
             set_wait_cursor(True)
@@ -400,7 +401,7 @@ Module LesveP_AAVSO_File
             ObserverName = ""
             StarName = ""
 
-            Dim theParentObsWin = Belreno.CreateNewObsWin(True, True)
+            theParentObsWin = Belreno.CreateNewObsWin(True, True)
 
             theParentObsWin.CreationDateJD = GetJulianDateNow()
 
@@ -459,6 +460,7 @@ Module LesveP_AAVSO_File
             set_wait_cursor(False)
             MsgBox("This is not a proper AAVSO Extended File Format file",
                        MsgBoxStyle.Critical, "File type error")
+            If theParentObsWin IsNot Nothing Then theParentObsWin.ObsWinForm.Close()
 
         End Try
 

@@ -80,6 +80,7 @@ Public Class ModifyFormatForm
             Else
                 .ModifyFormatDataSource = PersistentMemory.cAddObsSet.eModifyFormatDataSource.cFile
                 .ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFree
+                ParentAddObsSetForm.ClearFormatFlags()
                 .SkipRows = SkipRows_CB.Checked
                 .SkipRowsNbr = CShort(SkipRows_UD.Value)
                 .SkipStartingWith = SkipStartingWith_CB.Checked

@@ -91,6 +91,8 @@ Public Class PreWhiteningForm
                     WhiteningFreq_TB.Text = Math.Round(whiteningFrequency / 24, significantDigits)
                 End If
             End If
+            ' From here on the field holds the value shown, period or frequency, as OK reads it back.
+            whiteningFrequency = CDbl(WhiteningFreq_TB.Text)
             Start_TB.Text = Math.Round(rangeStart, significantDigits).ToString
             End_TB.Text = Math.Round(rangeEnd, significantDigits).ToString
             ' The step count is shown unrounded.

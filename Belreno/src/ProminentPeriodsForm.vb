@@ -171,6 +171,7 @@ Public Class ProminentPeriodsForm
             DGV.CurrentCell = currCell
             set_wait_cursor(False)
         Catch ex As Exception
+            set_wait_cursor(False)
         End Try
     End Sub
     '*******************************************************************************

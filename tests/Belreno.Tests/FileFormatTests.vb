@@ -170,6 +170,30 @@ Public Class FileFormatTests
         Assert.Equal({"2460000.1 11.1", "2460000.2 11.2", "2460000.3 11.3"}, lv.Items.Cast(Of Windows.Forms.ListViewItem).Select(Function(r) r.Text & " " & r.SubItems(1).Text))
     End Sub
 
+    ' AAVSO effective picked from the dialog's format menu after an ASAS-SN format gives the window
+    ' one set per filter, not one ASAS-SN set.
+    <Fact>
+    Public Sub AddSetDialogFormatPickedFromTheMenuDecidesTheSets()
+        MainWindowTests.InTempDocuments(
+            Sub(folder)
+                Dim main = MainForm()
+                main.ScaleX = 1 : main.ScaleY = 1
+                main.PM.AddObsSet.ModifyFormatSelectedFormat = PersistentMemory.cAddObsSet.eModifyFormatSelectedFormat.cFixed
+                main.PM.AddObsSet.ModifyFormatFixedFormat = PersistentMemory.cAddObsSet.eModifyFormatFixedFormat.cASASSN_V
+                main.PM.SaveMemoryNow()
+                Dim win = main.CreateNewObsWin(False, True)
+                Dim f As New AddObsSetForm
+                f.Initialize(win.ObsWinForm)
+                Run(f, "ModifyFormat_File_Button_aavsoEFF_Click")
+                Dim lv = CType(GetType(AddObsSetForm).GetProperty("ListView1", All).GetValue(f), Windows.Forms.ListView)
+                lv.Items.Add(New Windows.Forms.ListViewItem({"2460000.1", "11.1", "0.01", "V", "XYZ"}))
+                lv.Items.Add(New Windows.Forms.ListViewItem({"2460000.2", "11.9", "0.01", "B", "XYZ"}))
+                Run(f, "OKBtn_Click", f, EventArgs.Empty)
+                Assert.False(win.IsASASSNLightCurve)
+                Assert.Equal(2, win.GetObsSetsCount())
+            End Sub)
+    End Sub
+
     ' Opens a file as File > Open does with no type chosen (the format is detected) and returns the
     ' new window.
     Private Shared Function OpenImport(name As String, text As String) As ObsWindow

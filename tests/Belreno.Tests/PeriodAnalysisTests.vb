@@ -245,12 +245,22 @@ Public Class PeriodAnalysisTests
     End Sub
 
     ' Pre-whitening at the strongest frequency opens a new window in which the second signal
-    ' (1.3 d) is the best peak and the first is gone.
+    ' (1.3 d) is the best peak and the first is gone. Its dialog shows that peak as a period, and
+    ' keeps the period shown when an entry is not a number.
     <Fact>
     Public Sub PreWhiteningRemovesTheFrequency()
         Dim form As ObsWindowForm = LightCurve(second:=0.15)
         Dim pw As PerWindow = Run(New Period_DCDFT, Base.PMethod.cDCDFTAnalysis, form)
         AssertBest(pw)
+        Using dialog As New PreWhiteningForm
+            dialog.LinkPreWhiteningForm(pw.PerWinForm)
+            Dim Box = dialog.Controls.Find("WhiteningFreq_TB", True).Single
+            Dim Shown As String = Box.Text
+            Box.Text = "x"
+            FileFormatTests.Run(dialog, "WhiteningFreq_TB_LostFocus", dialog, EventArgs.Empty)
+            Assert.Equal(Shown, Box.Text)
+            Assert.InRange(CDbl(Box.Text), 0.69, 0.71)
+        End Using
         Dim count As Integer = form.ParentObsWin.PerWins.Count
         pw.RunAnalysisFromPerWin(pw.GetActiveFreq(), 0.5, 2.0, 1000, False)
         Assert.Equal(count + 1, form.ParentObsWin.PerWins.Count)
@@ -258,6 +268,19 @@ Public Class PeriodAnalysisTests
         Assert.True(white.PerWinForm.IsPreWhitened)
         AssertBest(white, period:=1.3)
         Assert.True(white.Thetas(white.GetCursorFrequencyIndex(1 / TruePeriod)) < white.PeakMatrix(1).power / 2)
+    End Sub
+
+    ' The prominent-periods table of a periodogram without peaks is empty, and the program is no
+    ' longer busy once it is filled.
+    <Fact>
+    Public Sub ProminentPeriodsTableWithoutPeaksLeavesTheProgramIdle()
+        Dim pw As PerWindow = Run(New Period_DCDFT, Base.PMethod.cDCDFTAnalysis, LightCurve(), steps:=300)
+        ReDim pw.PeakMatrix(0)
+        Using table As New ProminentPeriodsForm
+            table.ProminentPeriodsForm_Init(pw.PerWinForm)
+            Assert.Equal(0, CType(table.Controls.Find("DGV", True).Single, Windows.Forms.DataGridView).RowCount)
+            Assert.False(Windows.Forms.Application.UseWaitCursor)
+        End Using
     End Sub
 
     ' Shift+Left and Shift+Right (large steps) move the frequency cursor's period by a hundredth
