@@ -799,7 +799,6 @@ Public Class AddObsSetForm
             SetListViewColumnHeaders()          'presents on form
             ' A new list replaces the previous band choice, so picking a band again does not add
             ' duplicate entries.
-            IADS_ASASSN_VorG = New List(Of String)
             ListView1.Enabled = True
             IAS_ASASSN_LC = True             'start processing
             IADS_ASASSN_VorG.Add("V")
@@ -828,7 +827,6 @@ Public Class AddObsSetForm
             MagErrorColor_Lbl.Enabled = False
 
             SetListViewColumnHeaders()          'presents on form
-            IADS_ASASSN_VorG = New List(Of String)
             ListView1.Enabled = True
             IAS_ASASSN_LC = True             'start processing
             IADS_ASASSN_VorG.Add("g")
@@ -857,7 +855,6 @@ Public Class AddObsSetForm
             MagErrorColor_Lbl.Enabled = False
 
             SetListViewColumnHeaders()          'presents on form
-            IADS_ASASSN_VorG = New List(Of String)
             ListView1.Enabled = True
             IAS_ASASSN_LC = True             'start processing
             ' The order in IADS_ASASSN_VorG is the order Import_ASAS_SN_Watcher reads the bands;
